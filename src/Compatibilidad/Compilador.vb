@@ -1,0 +1,37 @@
+Imports System.CodeDom.Compiler
+
+Namespace Compatibilidad
+''' <summary>
+''' Supplies the compiler and references used to build user-typed formulas at run time.
+''' </summary>
+Class Compilador
+
+#Region "URL Tutorial sintáxis matemática"
+
+    ''' <summary>
+    ''' Reference pages for the complex-number syntax available in formulas, in Spanish and English.
+    ''' </summary>
+    Friend Const RefSintaxisES As String = "https://docs.microsoft.com/es-es/dotnet/api/system.numerics.complex?view=netframework-4.7.2"
+    Friend Const RefSintaxisEN As String = "https://docs.microsoft.com/en-us/dotnet/api/system.numerics.complex?view=netframework-4.7.2"
+
+#End Region
+
+#Region "Compilador"
+
+    Friend Shared Function DameCompilador() As CodeDomProvider
+        ' Formulas are therefore compiled as Visual Basic source.
+        Return New VBCodeProvider()
+    End Function
+
+    Friend Shared Function DameParametros() As CompilerParameters
+        Dim parametros As New CompilerParameters()
+        ' System.Numerics is referenced so that compiled formulas can use Complex.
+        parametros.ReferencedAssemblies.Add("System.Numerics.dll")
+        parametros.ReferencedAssemblies.Add("mscorlib.dll")
+        Return parametros
+    End Function
+
+#End Region
+
+End Class
+End Namespace

@@ -1,0 +1,50 @@
+Partial Class FRMArchivo
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SFDGuardarImagen As SaveFileDialog
+    Friend WithEvents OFDImportarPaletas As OpenFileDialog
+    Friend WithEvents GBLienzo As GroupBox
+    Friend WithEvents CBFractales As ComboBox
+    Friend WithEvents BTNNuevoLienzo As Button
+    Friend WithEvents GBImagenes As GroupBox
+    Friend WithEvents BTNGuardarImagen As Button
+    Friend WithEvents BTNAbrirImagenes As Button
+    Friend WithEvents TCArchivo As TabControl
+    Friend WithEvents TPPuntoActual As TabPage
+    Friend WithEvents TPRecuperarPunto As TabPage
+    Friend WithEvents LVRecuperarParametros As ListView
+    Friend WithEvents CHTipoRP As ColumnHeader
+    Friend WithEvents CHFecha As ColumnHeader
+    Friend WithEvents CHNumeroRP As ColumnHeader
+    Friend WithEvents ILMiniaturasRecuperar As ImageList
+    Friend WithEvents ILMiniaturasPuntos As ImageList
+    Friend WithEvents TPPuntosRegistrados As TabPage
+    Friend WithEvents LVParametrosRegistrados As ListView
+    Friend WithEvents CHNombre As ColumnHeader
+    Friend WithEvents CHTipoPG As ColumnHeader
+    Friend WithEvents CHComentario As ColumnHeader
+    Friend WithEvents BTNRecuperar As Button
+    Friend WithEvents CHKSeleccionarTodosLosParametrosRegistrados As CheckBox
+    Friend WithEvents BTNBorrarParametros As Button
+    Friend WithEvents BTNCargarParametros As Button
+    Friend WithEvents BTNRenombrarParametros As Button
+    Friend WithEvents CHKSeleccionarTodosLosPuntosDescartados As CheckBox
+    Friend WithEvents OFDImportarPatrones As OpenFileDialog
+    Friend WithEvents PPuntoActual As Panel
+    Friend WithEvents TXTComentarioParametros As TextBox
+    Friend WithEvents PBVistaPrevia As PictureBox
+    Friend WithEvents BTNRegistrarParametros As Button
+    Friend WithEvents TXTNombreParametros As TextBox
+    Friend WithEvents TPPaletas As TabPage
+    Friend WithEvents CHKSeleccionarTodasLasPaletas As CheckBox
+    Friend WithEvents LVPaletas As ListView
+    Friend WithEvents CHNombrePaleta As ColumnHeader
+    Friend WithEvents ILMiniaturasPaletasIntegradas As ImageList
+    Friend WithEvents BTNImportarPaletas As Button
+    Friend WithEvents BTNBorrarPaletas As Button
+    Friend WithEvents CHNumeroColoresPaleta As ColumnHeader
+    Friend WithEvents TPPatrones As TabPage
+    Friend WithEvents BTNImportarPatrones As Button
+    Friend WithEvents BTNBorrarPatrones As Button
+    Friend WithEvents CHKSeleccionarTodosLosPatrones As CheckBox
+End Class

@@ -1,0 +1,49 @@
+Partial Class FRMEdicion
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BTNRestablecerRotacion As System.Windows.Forms.Button
+    Friend WithEvents PInfoRotacion As System.Windows.Forms.Panel
+    Friend WithEvents PColorUltimaIteracion As System.Windows.Forms.Panel
+    Friend WithEvents CHKColorearUltimaIteracion As System.Windows.Forms.CheckBox
+    Friend WithEvents CDColorUltimaIteracion As System.Windows.Forms.ColorDialog
+    Friend WithEvents CHKDibujarUltimaIteracionSobreTrampa As System.Windows.Forms.CheckBox
+    Friend WithEvents LBLColorearUltimaIteracion As System.Windows.Forms.Label
+    Friend WithEvents LBLDibujarUltimaIteracionSobreTrampa As System.Windows.Forms.Label
+    Friend WithEvents LBLRotacionTrampa As System.Windows.Forms.Label
+    Friend WithEvents HSBRotacionTrampa As System.Windows.Forms.HScrollBar
+    Friend WithEvents LBLValorRotacionTrampa As System.Windows.Forms.Label
+    Friend WithEvents CHKMultiple As System.Windows.Forms.CheckBox
+    Friend WithEvents BTNEditor As System.Windows.Forms.Button
+    Friend WithEvents PBVistaPreviaTiraColor As System.Windows.Forms.PictureBox
+    Friend WithEvents LBLValorDesplazamientoPaletaTrampa As System.Windows.Forms.Label
+    Friend WithEvents CHKSepararColores As System.Windows.Forms.CheckBox
+    Friend WithEvents CHKSuavizadoTrampa As System.Windows.Forms.CheckBox
+    Friend WithEvents CHKIluminadoColoracion As System.Windows.Forms.CheckBox
+    Friend WithEvents CHKUltimaIteracionPaleta As System.Windows.Forms.CheckBox
+    Friend WithEvents LBLGamma As System.Windows.Forms.Label
+    Friend WithEvents HSBGamma As System.Windows.Forms.HScrollBar
+    Friend WithEvents LBLValorGamma As System.Windows.Forms.Label
+    Friend WithEvents TemporizadorGamma As System.Windows.Forms.Timer
+    Friend WithEvents CHKColoracionJuliter As System.Windows.Forms.CheckBox
+    Friend WithEvents CHKSuavizadoColoracion As System.Windows.Forms.CheckBox
+    Friend WithEvents LBSuperFormulas As System.Windows.Forms.ListBox
+    Friend WithEvents RBSuperFormula As System.Windows.Forms.RadioButton
+    Friend WithEvents BTNSuperFormula As System.Windows.Forms.Button
+    Friend WithEvents LBLValorDivisorTrampa As System.Windows.Forms.Label
+    Friend WithEvents HSBDivisorTrampa As System.Windows.Forms.HScrollBar
+    Friend WithEvents LBLDivisorTrampa As System.Windows.Forms.Label
+    Friend WithEvents HSBAnguloLuz As System.Windows.Forms.HScrollBar
+    Friend WithEvents LBLValorAnguloLuz As System.Windows.Forms.Label
+    Friend WithEvents LBLValorAlturaLuz As System.Windows.Forms.Label
+    Friend WithEvents HSBAlturaLuz As System.Windows.Forms.HScrollBar
+    Friend WithEvents LBLAlturaLuz As System.Windows.Forms.Label
+    Friend WithEvents LBLAnguloLuz As System.Windows.Forms.Label
+    Friend WithEvents CDColorSombra As System.Windows.Forms.ColorDialog
+    Friend WithEvents PColorSombra As System.Windows.Forms.Panel
+    Friend WithEvents PControlesColoracionAngulo As System.Windows.Forms.Panel
+    Friend WithEvents CHKRetrato As System.Windows.Forms.CheckBox
+    Friend WithEvents PInfoColoracionAngulo As System.Windows.Forms.Panel
+    Friend WithEvents LBLValorDivisor As System.Windows.Forms.Label
+    Friend WithEvents LBLDivisor As System.Windows.Forms.Label
+    Friend WithEvents PControlesColoracionDistancia As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,49 @@
+Partial Class FRMParametros
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LBLI23 As Label
+    Friend WithEvents TXTZImaginariaFormula As TextBox
+    Friend WithEvents TXTZRealFormula As TextBox
+    Friend WithEvents LBLZInicialFormula As Label
+    Friend WithEvents LBFormulas As ListBox
+    Friend WithEvents LBLFormula As Label
+    Friend WithEvents CHKJuliterFormula As CheckBox
+    Friend WithEvents HSBIteracionJuliterFormula As HScrollBar
+    Friend WithEvents LBLJuliterFormula As Label
+    Friend WithEvents LBLI28 As Label
+    Friend WithEvents TXTJuliterImaginariaFormula As TextBox
+    Friend WithEvents TXTJuliterRealFormula As TextBox
+    Friend WithEvents PLineaV2Formula As Panel
+    Friend WithEvents PLineaV1Formula As Panel
+    Friend WithEvents LBLI31 As Label
+    Friend WithEvents TXTCImaginariaFormula As TextBox
+    Friend WithEvents TXTCRealFormula As TextBox
+    Friend WithEvents CHKJuliaFormula As CheckBox
+    Friend WithEvents BTNRestablecer As Button
+    Friend WithEvents CBPlanoMandelbrot As ComboBox
+    Friend WithEvents CBPlanoPhoenix As ComboBox
+    Friend WithEvents CBPlanoBShip As ComboBox
+    Friend WithEvents CBPlanoLambda As ComboBox
+    Friend WithEvents CBPlanoMagnet As ComboBox
+    Friend WithEvents CBPlanoSpider As ComboBox
+    Friend WithEvents CBPlanoManowar As ComboBox
+    Friend WithEvents CBPlanoNova As ComboBox
+    Friend WithEvents CBPlanoIRF As ComboBox
+    Friend WithEvents CBPlanoFatou As ComboBox
+    Friend WithEvents CBPlanoCollatz As ComboBox
+    Friend WithEvents CBPlanoFormula As ComboBox
+    Friend WithEvents LBLPlanoMandelbrot As Label
+    Friend WithEvents LBLPlanoPhoenix As Label
+    Friend WithEvents LBLPlanoBShip As Label
+    Friend WithEvents LBLPlanoLambda As Label
+    Friend WithEvents LBLPlanoMagnet As Label
+    Friend WithEvents LBLPlanoSpider As Label
+    Friend WithEvents LBLPlanoManowar As Label
+    Friend WithEvents LBLPlanoNova As Label
+    Friend WithEvents LBLPlanoIRF As Label
+    Friend WithEvents LBLPlanoFatou As Label
+    Friend WithEvents LBLPlanoCollatz As Label
+    Friend WithEvents LBLPlanoFormula As Label
+    Friend WithEvents LBLHomogeneo As Label
+    Friend WithEvents CHKHomogeneo As CheckBox
+End Class

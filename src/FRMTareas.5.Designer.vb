@@ -1,0 +1,4 @@
+Partial Class FRMTareas
+    Inherits System.Windows.Forms.Form
+
+End Class
