@@ -325,11 +325,11 @@ Partial Friend Class FRMEdicion
 		' path.
 		If TCEdicion.SelectedTab.Name = TPColoracion.Name And RBAngulo.Checked Or TCEdicion.SelectedTab.Name = TPPaletas.Name Then
 			Select Case TBDecimal.Value
-				Case 0 : EtiquetaDecimal = Comun.Recursos.GetString(NameOf(My.Resources.FRMEdicion_Baja), CIRecursos)
-				Case 1 : EtiquetaDecimal = Comun.Recursos.GetString(NameOf(My.Resources.FRMEdicion_Media), CIRecursos)
-				Case 2 : EtiquetaDecimal = Comun.Recursos.GetString(NameOf(My.Resources.FRMEdicion_Alta), CIRecursos)
+				Case 0 : EtiquetaDecimal = Comun.Recursos.GetString(NameOf(Textos.FRMEdicion_Baja), CIRecursos)
+				Case 1 : EtiquetaDecimal = Comun.Recursos.GetString(NameOf(Textos.FRMEdicion_Media), CIRecursos)
+				Case 2 : EtiquetaDecimal = Comun.Recursos.GetString(NameOf(Textos.FRMEdicion_Alta), CIRecursos)
 			End Select
-			LBLDecimal.Text = Comun.Recursos.GetString(NameOf(My.Resources.FRMEdicion_Precision), CIRecursos) & ": " & EtiquetaDecimal
+			LBLDecimal.Text = Comun.Recursos.GetString(NameOf(Textos.FRMEdicion_Precision), CIRecursos) & ": " & EtiquetaDecimal
 		Else
 			'El minimo decimales acotado con maximo decimales permitidos.
 			EtiquetaControlDecimal = Replace(FormateaNumero(1 / 10 ^ TBDecimal.Value, CByte(TBDecimal.Maximum), False), "1", " * ")
@@ -508,11 +508,11 @@ Partial Friend Class FRMEdicion
 		'Si no se ha podido configurar adecuadamente la trampa, se coloca la trampa por defecto (NULL).
 		Dim ClaveTrampaSeleccionada = Diccionarios.DameClaveTipoTrampaNombre(DameNombreTrampaConfigurada)
 		If ClaveTrampaSeleccionada = 0 Then Return New Trampa With {
-				.Paleta = PaletaColor.DamePaleta(Comun.Recursos.GetString(NameOf(My.Resources.General_STRPorDefecto), CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, False, 0, Nothing)
+				.Paleta = PaletaColor.DamePaleta(Comun.Recursos.GetString(NameOf(Textos.General_STRPorDefecto), CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, False, 0, Nothing)
 			} Else Return New Trampa(ClaveTrampaSeleccionada, HSBOpacidadTrampa.Value, New Complex(DesplazamientoXTrampa, -DesplazamientoYTrampa), RadioTrampa, CDColorExterior.Color, If(
-				 ClaveTrampaSeleccionada = Enumeraciones.AlgoritmoTrampaOrbital.PATRON AndAlso LBPatrones.SelectedIndex > -1, Comun.TraduceCadena(LBPatrones.SelectedItem.ToString), Comun.Recursos.GetString(NameOf(My.Resources.General_STRPorDefecto), CIGuardar)),
+				 ClaveTrampaSeleccionada = Enumeraciones.AlgoritmoTrampaOrbital.PATRON AndAlso LBPatrones.SelectedIndex > -1, Comun.TraduceCadena(LBPatrones.SelectedItem.ToString), Comun.Recursos.GetString(NameOf(Textos.General_STRPorDefecto), CIGuardar)),
 					 PaletaTrampa, If(CHKSepararColores.Checked, Enumeraciones.ModoColoracionTrampa.SEPARARCOLORES, If(CHKSuavizadoTrampa.Checked, Enumeraciones.ModoColoracionTrampa.PALETASUAVE, Enumeraciones.ModoColoracionTrampa.PALETACOMPLETA)),
-						 (0 - HSBRotacionTrampa.Value) / 100, If(ClaveTrampaSeleccionada = Enumeraciones.AlgoritmoTrampaOrbital.SUPERFORMULA AndAlso LBSuperFormulas.SelectedIndex > -1, Comun.TraduceCadena(LBSuperFormulas.SelectedItem.ToString), Comun.Recursos.GetString(NameOf(My.Resources.General_STRPorDefecto), CIGuardar)),
+						 (0 - HSBRotacionTrampa.Value) / 100, If(ClaveTrampaSeleccionada = Enumeraciones.AlgoritmoTrampaOrbital.SUPERFORMULA AndAlso LBSuperFormulas.SelectedIndex > -1, Comun.TraduceCadena(LBSuperFormulas.SelectedItem.ToString), Comun.Recursos.GetString(NameOf(Textos.General_STRPorDefecto), CIGuardar)),
 							 If(HSBDivisorTrampa.Value = -1, 0, Divisores360(HSBDivisorTrampa.Value)))
 	End Function
 End Class

@@ -305,7 +305,7 @@ Partial Friend Class FRMEdicion
                 ' when it changes. While Tag is Nothing, this branch sets no image.
                 If Not IsNothing(CHKSepararColores.Tag) Then
                     If (CHKSepararColores.Tag.ToString <> "S") Then
-                        CHKSepararColores.BackgroundImage = Resources.ColoresSeparados
+                        CHKSepararColores.BackgroundImage = My.Resources.ColoresSeparados
                         CHKSepararColores.Tag = "S"
                     End If
                 End If
@@ -318,7 +318,7 @@ Partial Friend Class FRMEdicion
                     TTSepararColores.SetToolTip(Me.CHKSepararColores, Recursos.GetString("FRMEdicion_SepararColores", CIRecursos))
                     If Not IsNothing(CHKSepararColores.Tag) Then
                         If CHKSepararColores.Tag.ToString <> "C" Then
-                            CHKSepararColores.BackgroundImage = Resources.ColoresContinuos
+                            CHKSepararColores.BackgroundImage = My.Resources.ColoresContinuos
                             CHKSepararColores.Tag = "C"
                         End If
                     End If

@@ -58,33 +58,12 @@ Partial Friend Class FRMEdicion
     Private RectanguloInteriorExtendido As Rectangle
     Private RectanguloInteriorTira As Rectangle
     'VARIABLES AUXILIARES
-    Private MovimientoArriba As Boolean
-    Private MovimientoAbajo As Boolean
-    Private MovimientoIzquierda As Boolean
-    Private MovimientoDerecha As Boolean
-    Private MovimientoClick As Boolean
-    Private DesplazamientoPendiente As Point 'El cambio de centro se aplicará al entrar en FRMMain
-    Private AplicarDesplazamientoPendiente As Boolean
-    Private TocadoBordeDerecho As Boolean
-    Private TocadoBordeIzquierdo As Boolean
-    Private TocadoBordeSuperior As Boolean
-    Private TocadoBordeInferior As Boolean
-    Private PosicionCursor As Point
     Private Reseteando As Boolean
     Private DesplazamientoPaletaTrampa As Integer
     Private NuevoDesplazamientoPaletaTrampa As Integer
     Private PrimerColorPaletaExterna As Color
     Private NuevoDesplazamientoPaletaPrincipal As Integer
     Private RadioTrampa As Double
-    Private RadioTrampasInfinitas As Double
-    Private RadioTrampasPequeñas As Double
-    Private RadioTrampasMedianas As Double
-    Private RadioTrampasGrandes As Double
-    Private RadioPatron As Double
-    Private RadioSuperFormula As Double
-    Private auxOpacidadTrampaOrbital As Double
-    Private auxRotacionTrampaOrbital As Double
-    Private auxAnguloReferenciaTrampaOrbital As Double
     'PDRSCORRECCION
     Private Const PosicionadorRadio As Integer = 1000000
     Private Const PosicionadorRotacionTrampa As Integer = 100
@@ -97,15 +76,10 @@ Partial Friend Class FRMEdicion
     ''' </summary>
     Private Const PosicionadorColoracion As Integer = 1000000
     Private Const PosicionadorGamma As Integer = 100
-    Private DecimalColoracion As Byte
-    Private DecimalRotacion As Byte
-    Private PixelesSaltoPaleta As Integer
-    Private PrecisionColoracion As Byte
-    Private PixelesSaltoColoracion As Integer
     ''' <summary>
-    ''' The trailing As applies to every name in the list, so all twelve are Integer and start at 0.
+    ''' The trailing As applies to every name in the list, so all ten are Integer and start at 0.
     ''' </summary>
-    Private X1P, X2P, X1C, Y1C, X2C, Y2C, X1T, Y1T, X2T, Y2T, X1R, X2R As Integer
+    Private X1C, Y1C, X2C, Y2C, X1T, Y1T, X2T, Y2T, X1R, X2R As Integer
     ''' <summary>
     ''' Bitmap owns unmanaged GDI+ memory; replacing one of these fields without disposing the old
     ''' bitmap keeps that memory until finalization.
@@ -124,30 +98,13 @@ Partial Friend Class FRMEdicion
     Private GraficosMBColoracionCopia As Graphics
     Private MBRotacion, MBRotacionCopia As Bitmap
     Private GraficosMBRotacionCopia As Graphics
-    ''' <summary>
-    ''' Each Pen owns a GDI+ handle, so both named here need disposing along with the form.
-    ''' </summary>
-    Private LapizBlancoDiscontinuoPersonalizadoCorto As Pen
-    Private LapizAzulDiscontinuoPersonalizado As Pen
     Private InterrumpirSelector As Boolean
-    Private CorreccionPosicionCirculo As Point 'El borde de un círculo es circular. La parte central cambia según su diámetro.
-    ''' <summary>
-    ''' All eight are Double and start at 0.0 until assigned.
-    ''' </summary>
-    Private DXMaxT As Double
-    Private DYMinT As Double
-    Private DYMaxT As Double
-    Private DXMinC As Double
-    Private DXMaxC As Double
-    Private DYMinC As Double
-    Private DYMaxC As Double
     Private IncrementoIndiceAnguloReferencia As Double
     ''' <summary>
     ''' An enum field starts at the member whose value is 0.
     ''' </summary>
     Private DistanciaForma As Enumeraciones.AlgoritmoTrampaOrbital
     Private DistanciaFormula As String
-    Private DistanciaRotacion As Double
     Private DistanciaCentroX As Double
     Private DistanciaCentroY As Double
     Private NuevoDesplazamientoXDeColoracion As Double
@@ -159,34 +116,13 @@ Partial Friend Class FRMEdicion
     Private RotacionActualVistaPrevia As Double
 
     'DIÁLOGOS DE AVISO
-    Private Mensaje04 As DLGInformacionEnlace
-    Private Mensaje05 As DLGInformacionEnlace
 
     'INFOTOOL
-    Private TTLBPaletas As ToolTip
-    Private TTLBPatrones As ToolTip
-    Private TTLBSuperFormulas As ToolTip
-    Private TTSepararColores As ToolTip
-    Private TTUltimaIteracionPaleta, TTAlpha, TTSelectorPaleta, TTSelectorTrampa, TTSelectorForma As ToolTip
 
     'VISTA PREVIA DE TRAMPAS
     Private TrampaVistaPrevia As Trampa
 
     'ANCHOS Y ALTOS ILOGTAL DE LISTBOX
-    ''' <summary>
-    ''' These arrays are Nothing until filled, so indexing them before that throws
-    ''' NullReferenceException.
-    ''' </summary>
-    Private AnchoItemsLBFormas As Integer()
-    Private AnchoItemsLBPaletas As Integer()
-    Private AnchoItemsLBPatrones As Integer()
-    Private AnchoItemsLBSuperFormulas As Integer()
-    Private AnchoItemsCBFormulasEscape As Integer()
-    ''' <summary>
-    ''' Integers start at 0 until assigned.
-    ''' </summary>
-    Private AlturaOriginalLBTrampas, AlturaOriginalLBSuperFormulas, AlturaOriginalLBPatrones As Integer
 
 
-    Private RBSuperFormaEscapeChecked As Boolean
 End Class

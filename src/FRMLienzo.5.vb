@@ -297,7 +297,7 @@ Partial Friend Class FRMLienzo
                         End Select
                     ElseIf Not (X0 - X2 = 0 Or Y0 - Y2 = 0) Then
                         If Modo = ModoLienzo.NORMAL Then
-                            Icon = If(DesplazamientoRapido, Resources.FRMActivoNaranjaBlanco, Resources.FRMActivoNaranja)
+                            Icon = If(DesplazamientoRapido, My.Resources.FRMActivoNaranjaBlanco, My.Resources.FRMActivoNaranja)
                         End If
                         Dim Aviso As New ToolTip()
                         Aviso.Show(Comun.Recursos.GetString("FRMLienzo_LimiteDeZoom", Comun.CIRecursos), PBLienzo, 0, 0, 2000)

@@ -82,7 +82,7 @@ Friend Class FRMPitagoras
     End Sub
 
     Private Sub FRMPitagoras_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Icon = Resources.CuadradoSi
+        Icon = My.Resources.CuadradoSi
         HSBIteraciones.Value = 5
         CargaTamaños()
         HSBTamañoArbol.LargeChange = 10
@@ -95,7 +95,7 @@ Friend Class FRMPitagoras
         CalculaParametrosIniciales()
         PColorExterior.BackColor = ColorExterior
         PColorInterior.BackColor = ColorInterior
-        PBVistaPrevia.BackgroundImage = Resources.Transparencia
+        PBVistaPrevia.BackgroundImage = My.Resources.Transparencia
     End Sub
 
     ''' <summary>
@@ -518,7 +518,7 @@ Friend Class FRMPitagoras
             ColorExterior = CDColor.Color
         Else
             PColorExterior.BackColor = SystemColors.Control
-            PColorExterior.BackgroundImage = Resources.Transparencia
+            PColorExterior.BackgroundImage = My.Resources.Transparencia
             PColorExterior.Enabled = False
             ' Keeps the chosen colour so checking the box again restores it.
             UltimoColorExteriorSeleccionado = ColorExterior

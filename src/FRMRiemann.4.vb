@@ -63,7 +63,7 @@ Partial Friend Class FRMRiemann
                 If ColorAux.A = 255 Then
                     GRFX.Clear(ColorAux)
                 Else
-                    GRFX.FillRectangle(New TextureBrush(Resources.TransparenciaMini), New Rectangle(New Point(0, 0), MBConjuntoMini.Size))
+                    GRFX.FillRectangle(New TextureBrush(My.Resources.TransparenciaMini), New Rectangle(New Point(0, 0), MBConjuntoMini.Size))
                 End If
                 Dim RECS As Rectangle
                 If Not IsNothing(MBCarasEsfera(0)) Then
@@ -245,7 +245,7 @@ MostrarDialogoGuardar:
                 If ColorAux.A = 255 Then
                     GRFX.Clear(ColorAux)
                 Else
-                    GRFX.FillRectangle(New TextureBrush(Resources.TransparenciaMini), New Rectangle(New Point(0, 0), MBConjunto.Size))
+                    GRFX.FillRectangle(New TextureBrush(My.Resources.TransparenciaMini), New Rectangle(New Point(0, 0), MBConjunto.Size))
                 End If
                 Dim RECS As New Rectangle
                 If Not IsNothing(MBCarasEsfera(0)) Then
@@ -396,7 +396,7 @@ MostrarDialogoGuardar:
             If ColorAux.A = 255 Then
                 GRFX.Clear(ColorAux)
             Else
-                GRFX.FillRectangle(New TextureBrush(Resources.TransparenciaMini), New Rectangle(New Point(0, 0), MBConjunto.Size))
+                GRFX.FillRectangle(New TextureBrush(My.Resources.TransparenciaMini), New Rectangle(New Point(0, 0), MBConjunto.Size))
             End If
             Dim RECS As New Rectangle
             If Not IsNothing(MBCarasEsfera(0)) Then

@@ -159,14 +159,14 @@ Partial Friend Class MDIPrincipal
                 End If
             Next
             Hide()
-            Dim Mensaje As New DLGMensajes(Enumeraciones.TipoDialogo.ACTIVIDAD, Recursos.GetString("MDIPrincipal_Mensaje01", CIRecursos), Resources.FFExplorer.ToBitmap(), "", 0, False)
+            Dim Mensaje As New DLGMensajes(Enumeraciones.TipoDialogo.ACTIVIDAD, Recursos.GetString("MDIPrincipal_Mensaje01", CIRecursos), My.Resources.FFExplorer.ToBitmap(), "", 0, False)
             ' The session and the change history are written to the recycle file before Finalizar,
             ' so a failure here stops the program from ending.
             FRMArchivo.GuardarParametrosEnArchivo(Rutas.ArchivoReciclajeFF, HistorialRecuperar.Historial)
             Finalizar()
         Else ' Sí
             Hide()
-            Dim Mensaje As New DLGMensajes(Enumeraciones.TipoDialogo.ACTIVIDAD, Recursos.GetString("MDIPrincipal_Mensaje02", CIRecursos), Resources.FFExplorer.ToBitmap(), "", 0, False)
+            Dim Mensaje As New DLGMensajes(Enumeraciones.TipoDialogo.ACTIVIDAD, Recursos.GetString("MDIPrincipal_Mensaje02", CIRecursos), My.Resources.FFExplorer.ToBitmap(), "", 0, False)
             ' Closing is not finished in this branch. The window stays hidden, the close stays
             ' cancelled, and Temporizador is started, which makes the next close skip the
             ' question.
@@ -194,7 +194,7 @@ Partial Friend Class MDIPrincipal
                         If BajaArchivo(New Uri(URLDescarga & PaqueteDePaletas), Carpeta.FullName & "\" & PaqueteDePaletas) Then
                             ' The message is kept in a field rather than a local so that other
                             ' code can reach and close it while the import runs.
-                            MensajeImportacionArchivosJ = New DLGMensajes(Enumeraciones.TipoDialogo.ACTIVIDAD, Recursos.GetString("General_MensajeJ", CIRecursos), Resources.FFExplorer.ToBitmap(), "", 0, False)
+                            MensajeImportacionArchivosJ = New DLGMensajes(Enumeraciones.TipoDialogo.ACTIVIDAD, Recursos.GetString("General_MensajeJ", CIRecursos), My.Resources.FFExplorer.ToBitmap(), "", 0, False)
                             FRMArchivo.ImportarPaletas({Carpeta.FullName & "\" & PaqueteDePaletas}, Nothing)
                             MensajeImportacionArchivosJ.Close()
                         End If

@@ -3,27 +3,25 @@ Option Explicit On
 
 Imports System
 
+Namespace My.Resources
+
 
 '''<summary>
 '''  A strongly-typed resource class, for looking up localized strings, etc.
 '''</summary>
 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "17.0.0.0"),  _
  Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-Friend Class Resources
+Friend Module Resources
     
-    Private Shared resourceMan As Global.System.Resources.ResourceManager
+    Private resourceMan As Global.System.Resources.ResourceManager
     
-    Private Shared resourceCulture As Global.System.Globalization.CultureInfo
-    
-    Friend Sub New()
-        MyBase.New
-    End Sub
+    Private resourceCulture As Global.System.Globalization.CultureInfo
     
     '''<summary>
     '''  Returns the cached ResourceManager instance used by this class.
     '''</summary>
     <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-    Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+    Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
         Get
             If Object.ReferenceEquals(resourceMan, Nothing) Then
                 Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("FFExplorer.Resources", GetType(Resources).Assembly)
@@ -38,7 +36,7 @@ Friend Class Resources
     '''  resource lookups using this strongly typed resource class.
     '''</summary>
     <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-    Friend Shared Property Culture() As Global.System.Globalization.CultureInfo
+    Friend Property Culture() As Global.System.Globalization.CultureInfo
         Get
             Return resourceCulture
         End Get
@@ -50,7 +48,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Anillos() As System.Drawing.Bitmap
+    Friend ReadOnly Property Anillos() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Anillos", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -60,7 +58,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ASPA() As System.Drawing.Bitmap
+    Friend ReadOnly Property ASPA() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ASPA", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -70,7 +68,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property Beta() As String
+    Friend ReadOnly Property Beta() As String
         Get
             Return ResourceManager.GetString("Beta", resourceCulture)
         End Get
@@ -79,7 +77,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property BurningShip() As System.Drawing.Bitmap
+    Friend ReadOnly Property BurningShip() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("BurningShip", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -89,7 +87,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CAPSULA_000_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property CAPSULA_000_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CAPSULA_000_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -99,7 +97,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CAPSULA_000_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property CAPSULA_000_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CAPSULA_000_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -109,7 +107,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CAPSULA_025_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property CAPSULA_025_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CAPSULA_025_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -119,7 +117,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CAPSULA_025_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property CAPSULA_025_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CAPSULA_025_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -129,7 +127,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CAPSULA_050_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property CAPSULA_050_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CAPSULA_050_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -139,7 +137,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CAPSULA_050_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property CAPSULA_050_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CAPSULA_050_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -149,7 +147,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CAPSULA_075_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property CAPSULA_075_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CAPSULA_075_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -159,7 +157,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CAPSULA_075_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property CAPSULA_075_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CAPSULA_075_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -169,7 +167,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CAPSULA_100_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property CAPSULA_100_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CAPSULA_100_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -179,7 +177,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CAPSULA_100_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property CAPSULA_100_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CAPSULA_100_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -189,7 +187,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CARDIOIDE_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property CARDIOIDE_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CARDIOIDE_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -199,7 +197,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CARDIOIDE_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property CARDIOIDE_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CARDIOIDE_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -209,7 +207,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Chebyshev() As System.Drawing.Bitmap
+    Friend ReadOnly Property Chebyshev() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Chebyshev", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -219,7 +217,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CIRCULO_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property CIRCULO_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CIRCULO_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -229,7 +227,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CIRCULO_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property CIRCULO_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CIRCULO_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -239,7 +237,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property CirculoIndeterminado() As System.Drawing.Icon
+    Friend ReadOnly Property CirculoIndeterminado() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("CirculoIndeterminado", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -249,7 +247,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property CirculoNo() As System.Drawing.Icon
+    Friend ReadOnly Property CirculoNo() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("CirculoNo", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -259,7 +257,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property CirculoSi() As System.Drawing.Icon
+    Friend ReadOnly Property CirculoSi() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("CirculoSi", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -269,7 +267,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Collatz() As System.Drawing.Bitmap
+    Friend ReadOnly Property Collatz() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Collatz", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -279,7 +277,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ColoresContinuos() As System.Drawing.Bitmap
+    Friend ReadOnly Property ColoresContinuos() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ColoresContinuos", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -289,7 +287,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ColoresSeparados() As System.Drawing.Bitmap
+    Friend ReadOnly Property ColoresSeparados() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ColoresSeparados", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -299,7 +297,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CORAZON_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property CORAZON_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CORAZON_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -309,7 +307,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CORAZON_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property CORAZON_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CORAZON_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -319,7 +317,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CRUZ() As System.Drawing.Bitmap
+    Friend ReadOnly Property CRUZ() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CRUZ", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -329,7 +327,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CUADRADO_04_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property CUADRADO_04_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CUADRADO_04_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -339,7 +337,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CUADRADO_04_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property CUADRADO_04_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CUADRADO_04_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -349,7 +347,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property CuadradoNo() As System.Drawing.Icon
+    Friend ReadOnly Property CuadradoNo() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("CuadradoNo", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -359,7 +357,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property CuadradoSi() As System.Drawing.Icon
+    Friend ReadOnly Property CuadradoSi() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("CuadradoSi", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -369,7 +367,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CursorCentrado() As System.Drawing.Bitmap
+    Friend ReadOnly Property CursorCentrado() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CursorCentrado", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -379,7 +377,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CursorZoomIn() As System.Drawing.Bitmap
+    Friend ReadOnly Property CursorZoomIn() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CursorZoomIn", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -389,7 +387,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property CursorZoomOut() As System.Drawing.Bitmap
+    Friend ReadOnly Property CursorZoomOut() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("CursorZoomOut", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -399,7 +397,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property DECAGONO_10_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property DECAGONO_10_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("DECAGONO_10_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -409,7 +407,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property DECAGONO_10_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property DECAGONO_10_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("DECAGONO_10_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -419,7 +417,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Desencadenado() As System.Drawing.Bitmap
+    Friend ReadOnly Property Desencadenado() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Desencadenado", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -429,7 +427,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property DIAGONAL_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property DIAGONAL_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("DIAGONAL_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -439,7 +437,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property DIAGONAL_B() As System.Drawing.Bitmap
+    Friend ReadOnly Property DIAGONAL_B() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("DIAGONAL_B", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -449,7 +447,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property DODECAGONO_12_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property DODECAGONO_12_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("DODECAGONO_12_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -459,7 +457,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property DODECAGONO_12_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property DODECAGONO_12_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("DODECAGONO_12_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -469,7 +467,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property EficienciaA() As System.Drawing.Bitmap
+    Friend ReadOnly Property EficienciaA() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("EficienciaA", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -479,7 +477,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property EficienciaAa() As System.Drawing.Bitmap
+    Friend ReadOnly Property EficienciaAa() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("EficienciaAa", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -489,7 +487,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property EficienciaB() As System.Drawing.Bitmap
+    Friend ReadOnly Property EficienciaB() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("EficienciaB", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -499,7 +497,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property EficienciaC() As System.Drawing.Bitmap
+    Friend ReadOnly Property EficienciaC() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("EficienciaC", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -509,7 +507,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property EficienciaD() As System.Drawing.Bitmap
+    Friend ReadOnly Property EficienciaD() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("EficienciaD", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -519,7 +517,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property EficienciaE() As System.Drawing.Bitmap
+    Friend ReadOnly Property EficienciaE() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("EficienciaE", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -529,7 +527,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property EficienciaEN() As System.Drawing.Bitmap
+    Friend ReadOnly Property EficienciaEN() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("EficienciaEN", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -539,7 +537,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property EficienciaES() As System.Drawing.Bitmap
+    Friend ReadOnly Property EficienciaES() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("EficienciaES", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -549,7 +547,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property EficienciaF() As System.Drawing.Bitmap
+    Friend ReadOnly Property EficienciaF() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("EficienciaF", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -559,7 +557,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property EficienciaIndeterminada() As System.Drawing.Bitmap
+    Friend ReadOnly Property EficienciaIndeterminada() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("EficienciaIndeterminada", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -569,7 +567,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property EjeCoordenadas() As System.Drawing.Bitmap
+    Friend ReadOnly Property EjeCoordenadas() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("EjeCoordenadas", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -579,7 +577,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Encadenado() As System.Drawing.Bitmap
+    Friend ReadOnly Property Encadenado() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Encadenado", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -589,7 +587,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ENEAGONO_09_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ENEAGONO_09_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ENEAGONO_09_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -599,7 +597,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ENEAGONO_09_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ENEAGONO_09_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ENEAGONO_09_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -609,7 +607,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_02_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_02_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_02_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -619,7 +617,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_02_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_02_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_02_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -629,7 +627,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_03_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_03_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_03_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -639,7 +637,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_03_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_03_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_03_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -649,7 +647,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_04_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_04_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_04_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -659,7 +657,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_04_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_04_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_04_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -669,7 +667,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_05_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_05_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_05_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -679,7 +677,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_05_A_Slim() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_05_A_Slim() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_05_A_Slim", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -689,7 +687,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_05_A_Thick() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_05_A_Thick() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_05_A_Thick", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -699,7 +697,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_05_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_05_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_05_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -709,7 +707,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_05_S_Slim() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_05_S_Slim() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_05_S_Slim", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -719,7 +717,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_05_S_Thick() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_05_S_Thick() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_05_S_Thick", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -729,7 +727,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_06_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_06_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_06_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -739,7 +737,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_06_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_06_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_06_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -749,7 +747,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_07_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_07_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_07_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -759,7 +757,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_07_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_07_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_07_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -769,7 +767,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_08_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_08_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_08_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -779,7 +777,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_08_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_08_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_08_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -789,7 +787,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_09_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_09_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_09_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -799,7 +797,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_09_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_09_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_09_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -809,7 +807,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_10_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_10_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_10_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -819,7 +817,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_10_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_10_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_10_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -829,7 +827,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_11_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_11_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_11_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -839,7 +837,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_11_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_11_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_11_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -849,7 +847,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_12_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_12_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_12_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -859,7 +857,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ESTRELLA_12_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property ESTRELLA_12_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ESTRELLA_12_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -869,7 +867,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Fatou() As System.Drawing.Bitmap
+    Friend ReadOnly Property Fatou() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Fatou", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -879,7 +877,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property FFE() As System.Drawing.Bitmap
+    Friend ReadOnly Property FFE() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("FFE", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -889,7 +887,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property FFExplorer() As System.Drawing.Icon
+    Friend ReadOnly Property FFExplorer() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("FFExplorer", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -899,7 +897,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Fondo_azul() As System.Drawing.Bitmap
+    Friend ReadOnly Property Fondo_azul() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Fondo_azul", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -909,7 +907,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Fondo_sepia() As System.Drawing.Bitmap
+    Friend ReadOnly Property Fondo_sepia() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Fondo_sepia", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -919,7 +917,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property Formularios() As System.Drawing.Icon
+    Friend ReadOnly Property Formularios() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("Formularios", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -929,7 +927,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property FRMActivoAzul() As System.Drawing.Icon
+    Friend ReadOnly Property FRMActivoAzul() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("FRMActivoAzul", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -939,7 +937,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property FRMActivoAzulBlanco() As System.Drawing.Icon
+    Friend ReadOnly Property FRMActivoAzulBlanco() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("FRMActivoAzulBlanco", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -949,7 +947,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property FRMActivoGris() As System.Drawing.Icon
+    Friend ReadOnly Property FRMActivoGris() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("FRMActivoGris", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -959,7 +957,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property FRMActivoGrisBlanco() As System.Drawing.Icon
+    Friend ReadOnly Property FRMActivoGrisBlanco() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("FRMActivoGrisBlanco", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -969,7 +967,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property FRMActivoNaranja() As System.Drawing.Icon
+    Friend ReadOnly Property FRMActivoNaranja() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("FRMActivoNaranja", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -979,7 +977,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property FRMActivoNaranjaBlanco() As System.Drawing.Icon
+    Friend ReadOnly Property FRMActivoNaranjaBlanco() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("FRMActivoNaranjaBlanco", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -989,7 +987,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Halley() As System.Drawing.Bitmap
+    Friend ReadOnly Property Halley() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Halley", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -999,7 +997,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property HEPTAGONO_07_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property HEPTAGONO_07_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("HEPTAGONO_07_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1009,7 +1007,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property HEPTAGONO_07_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property HEPTAGONO_07_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("HEPTAGONO_07_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1019,7 +1017,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property Herramientas() As System.Drawing.Icon
+    Friend ReadOnly Property Herramientas() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("Herramientas", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -1029,7 +1027,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property HEXAGONO_06_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property HEXAGONO_06_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("HEXAGONO_06_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1039,7 +1037,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property HEXAGONO_06_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property HEXAGONO_06_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("HEXAGONO_06_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1049,7 +1047,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property HORIZONTAL() As System.Drawing.Bitmap
+    Friend ReadOnly Property HORIZONTAL() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("HORIZONTAL", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1059,7 +1057,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Householder() As System.Drawing.Bitmap
+    Friend ReadOnly Property Householder() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Householder", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1069,7 +1067,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property IconoEficienciaA() As System.Drawing.Bitmap
+    Friend ReadOnly Property IconoEficienciaA() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("IconoEficienciaA", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1079,7 +1077,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property IconoEficienciaAa() As System.Drawing.Bitmap
+    Friend ReadOnly Property IconoEficienciaAa() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("IconoEficienciaAa", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1089,7 +1087,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property IconoEficienciaB() As System.Drawing.Bitmap
+    Friend ReadOnly Property IconoEficienciaB() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("IconoEficienciaB", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1099,7 +1097,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property IconoEficienciaC() As System.Drawing.Bitmap
+    Friend ReadOnly Property IconoEficienciaC() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("IconoEficienciaC", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1109,7 +1107,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property IconoEficienciaD() As System.Drawing.Bitmap
+    Friend ReadOnly Property IconoEficienciaD() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("IconoEficienciaD", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1119,7 +1117,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property IconoEficienciaE() As System.Drawing.Bitmap
+    Friend ReadOnly Property IconoEficienciaE() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("IconoEficienciaE", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1129,7 +1127,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property IconoEficienciaF() As System.Drawing.Bitmap
+    Friend ReadOnly Property IconoEficienciaF() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("IconoEficienciaF", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1139,7 +1137,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property IconoEficienciaIndeterminada() As System.Drawing.Bitmap
+    Friend ReadOnly Property IconoEficienciaIndeterminada() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("IconoEficienciaIndeterminada", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1149,7 +1147,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property IFS() As System.Drawing.Bitmap
+    Friend ReadOnly Property IFS() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("IFS", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1159,7 +1157,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property InfoFF() As String
+    Friend ReadOnly Property InfoFF() As String
         Get
             Return ResourceManager.GetString("InfoFF", resourceCulture)
         End Get
@@ -1168,7 +1166,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property InfoFFE() As String
+    Friend ReadOnly Property InfoFFE() As String
         Get
             Return ResourceManager.GetString("InfoFFE", resourceCulture)
         End Get
@@ -1177,7 +1175,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Irregular() As System.Drawing.Bitmap
+    Friend ReadOnly Property Irregular() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Irregular", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -1187,7 +1185,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_ANTIBUDDHABROT() As String
+    Friend ReadOnly Property JSON_ANTIBUDDHABROT() As String
         Get
             Return ResourceManager.GetString("JSON_ANTIBUDDHABROT", resourceCulture)
         End Get
@@ -1196,7 +1194,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_ANTIBUDDHABROT_HOMOGENEO() As String
+    Friend ReadOnly Property JSON_ANTIBUDDHABROT_HOMOGENEO() As String
         Get
             Return ResourceManager.GetString("JSON_ANTIBUDDHABROT_HOMOGENEO", resourceCulture)
         End Get
@@ -1205,7 +1203,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BIFLOGISTICA() As String
+    Friend ReadOnly Property JSON_BIFLOGISTICA() As String
         Get
             Return ResourceManager.GetString("JSON_BIFLOGISTICA", resourceCulture)
         End Get
@@ -1214,7 +1212,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BIFLYAPUNOVL() As String
+    Friend ReadOnly Property JSON_BIFLYAPUNOVL() As String
         Get
             Return ResourceManager.GetString("JSON_BIFLYAPUNOVL", resourceCulture)
         End Get
@@ -1223,7 +1221,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BIFLYAPUNOVM() As String
+    Friend ReadOnly Property JSON_BIFLYAPUNOVM() As String
         Get
             Return ResourceManager.GetString("JSON_BIFLYAPUNOVM", resourceCulture)
         End Get
@@ -1232,7 +1230,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BIFMANDELBROT() As String
+    Friend ReadOnly Property JSON_BIFMANDELBROT() As String
         Get
             Return ResourceManager.GetString("JSON_BIFMANDELBROT", resourceCulture)
         End Get
@@ -1241,7 +1239,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BUDDHABROT() As String
+    Friend ReadOnly Property JSON_BUDDHABROT() As String
         Get
             Return ResourceManager.GetString("JSON_BUDDHABROT", resourceCulture)
         End Get
@@ -1250,7 +1248,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BUDDHABROT_HOMOGENEO() As String
+    Friend ReadOnly Property JSON_BUDDHABROT_HOMOGENEO() As String
         Get
             Return ResourceManager.GetString("JSON_BUDDHABROT_HOMOGENEO", resourceCulture)
         End Get
@@ -1259,7 +1257,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BURNINGSHIPJ() As String
+    Friend ReadOnly Property JSON_BURNINGSHIPJ() As String
         Get
             Return ResourceManager.GetString("JSON_BURNINGSHIPJ", resourceCulture)
         End Get
@@ -1268,7 +1266,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BURNINGSHIPJI() As String
+    Friend ReadOnly Property JSON_BURNINGSHIPJI() As String
         Get
             Return ResourceManager.GetString("JSON_BURNINGSHIPJI", resourceCulture)
         End Get
@@ -1277,7 +1275,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BURNINGSHIPJM() As String
+    Friend ReadOnly Property JSON_BURNINGSHIPJM() As String
         Get
             Return ResourceManager.GetString("JSON_BURNINGSHIPJM", resourceCulture)
         End Get
@@ -1286,7 +1284,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BURNINGSHIPM() As String
+    Friend ReadOnly Property JSON_BURNINGSHIPM() As String
         Get
             Return ResourceManager.GetString("JSON_BURNINGSHIPM", resourceCulture)
         End Get
@@ -1295,7 +1293,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BURNINGSHIPMI() As String
+    Friend ReadOnly Property JSON_BURNINGSHIPMI() As String
         Get
             Return ResourceManager.GetString("JSON_BURNINGSHIPMI", resourceCulture)
         End Get
@@ -1304,7 +1302,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_BURNINGSHIPMM() As String
+    Friend ReadOnly Property JSON_BURNINGSHIPMM() As String
         Get
             Return ResourceManager.GetString("JSON_BURNINGSHIPMM", resourceCulture)
         End Get
@@ -1313,7 +1311,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_CHEBYSHEV() As String
+    Friend ReadOnly Property JSON_CHEBYSHEV() As String
         Get
             Return ResourceManager.GetString("JSON_CHEBYSHEV", resourceCulture)
         End Get
@@ -1322,7 +1320,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_CHEBYSHEVI() As String
+    Friend ReadOnly Property JSON_CHEBYSHEVI() As String
         Get
             Return ResourceManager.GetString("JSON_CHEBYSHEVI", resourceCulture)
         End Get
@@ -1331,7 +1329,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_CHEBYSHEVM() As String
+    Friend ReadOnly Property JSON_CHEBYSHEVM() As String
         Get
             Return ResourceManager.GetString("JSON_CHEBYSHEVM", resourceCulture)
         End Get
@@ -1340,7 +1338,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_COLLATZ() As String
+    Friend ReadOnly Property JSON_COLLATZ() As String
         Get
             Return ResourceManager.GetString("JSON_COLLATZ", resourceCulture)
         End Get
@@ -1349,7 +1347,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_COLLATZI() As String
+    Friend ReadOnly Property JSON_COLLATZI() As String
         Get
             Return ResourceManager.GetString("JSON_COLLATZI", resourceCulture)
         End Get
@@ -1358,7 +1356,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_COLLATZM() As String
+    Friend ReadOnly Property JSON_COLLATZM() As String
         Get
             Return ResourceManager.GetString("JSON_COLLATZM", resourceCulture)
         End Get
@@ -1367,7 +1365,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_COPO_POR_DEFECTO() As String
+    Friend ReadOnly Property JSON_COPO_POR_DEFECTO() As String
         Get
             Return ResourceManager.GetString("JSON_COPO_POR_DEFECTO", resourceCulture)
         End Get
@@ -1376,7 +1374,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FATOU() As String
+    Friend ReadOnly Property JSON_FATOU() As String
         Get
             Return ResourceManager.GetString("JSON_FATOU", resourceCulture)
         End Get
@@ -1385,7 +1383,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FATOUI() As String
+    Friend ReadOnly Property JSON_FATOUI() As String
         Get
             Return ResourceManager.GetString("JSON_FATOUI", resourceCulture)
         End Get
@@ -1394,7 +1392,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FATOUM() As String
+    Friend ReadOnly Property JSON_FATOUM() As String
         Get
             Return ResourceManager.GetString("JSON_FATOUM", resourceCulture)
         End Get
@@ -1403,7 +1401,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA() As String
+    Friend ReadOnly Property JSON_FORMULA() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA", resourceCulture)
         End Get
@@ -1412,7 +1410,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_000_POR_DEFECTO() As String
+    Friend ReadOnly Property JSON_FORMULA_000_POR_DEFECTO() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_000_POR_DEFECTO", resourceCulture)
         End Get
@@ -1421,7 +1419,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_001_MANDELBROT() As String
+    Friend ReadOnly Property JSON_FORMULA_001_MANDELBROT() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_001_MANDELBROT", resourceCulture)
         End Get
@@ -1430,7 +1428,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_002_JULIA() As String
+    Friend ReadOnly Property JSON_FORMULA_002_JULIA() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_002_JULIA", resourceCulture)
         End Get
@@ -1439,7 +1437,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_004_FATOU() As String
+    Friend ReadOnly Property JSON_FORMULA_004_FATOU() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_004_FATOU", resourceCulture)
         End Get
@@ -1448,7 +1446,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_006_PHOENIX_M() As String
+    Friend ReadOnly Property JSON_FORMULA_006_PHOENIX_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_006_PHOENIX_M", resourceCulture)
         End Get
@@ -1457,7 +1455,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_008_PHOENIX_J() As String
+    Friend ReadOnly Property JSON_FORMULA_008_PHOENIX_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_008_PHOENIX_J", resourceCulture)
         End Get
@@ -1466,7 +1464,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_010_BURNING_SHIP_M() As String
+    Friend ReadOnly Property JSON_FORMULA_010_BURNING_SHIP_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_010_BURNING_SHIP_M", resourceCulture)
         End Get
@@ -1475,7 +1473,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_012_BURNING_SHIP_J() As String
+    Friend ReadOnly Property JSON_FORMULA_012_BURNING_SHIP_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_012_BURNING_SHIP_J", resourceCulture)
         End Get
@@ -1484,7 +1482,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_014_IRF_NEWTON() As String
+    Friend ReadOnly Property JSON_FORMULA_014_IRF_NEWTON() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_014_IRF_NEWTON", resourceCulture)
         End Get
@@ -1493,7 +1491,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_016_IRF_HALLEY() As String
+    Friend ReadOnly Property JSON_FORMULA_016_IRF_HALLEY() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_016_IRF_HALLEY", resourceCulture)
         End Get
@@ -1502,7 +1500,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_018_IRF_SECANT() As String
+    Friend ReadOnly Property JSON_FORMULA_018_IRF_SECANT() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_018_IRF_SECANT", resourceCulture)
         End Get
@@ -1511,7 +1509,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_020_IRF_HOUSEHOLDER() As String
+    Friend ReadOnly Property JSON_FORMULA_020_IRF_HOUSEHOLDER() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_020_IRF_HOUSEHOLDER", resourceCulture)
         End Get
@@ -1520,7 +1518,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_022_IRF_SCHRODER() As String
+    Friend ReadOnly Property JSON_FORMULA_022_IRF_SCHRODER() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_022_IRF_SCHRODER", resourceCulture)
         End Get
@@ -1529,7 +1527,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_024_IRF_STEFFENSEN() As String
+    Friend ReadOnly Property JSON_FORMULA_024_IRF_STEFFENSEN() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_024_IRF_STEFFENSEN", resourceCulture)
         End Get
@@ -1538,7 +1536,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_026_IRF_LAGUERRE() As String
+    Friend ReadOnly Property JSON_FORMULA_026_IRF_LAGUERRE() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_026_IRF_LAGUERRE", resourceCulture)
         End Get
@@ -1547,7 +1545,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_028_IRF_WHITTAKER() As String
+    Friend ReadOnly Property JSON_FORMULA_028_IRF_WHITTAKER() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_028_IRF_WHITTAKER", resourceCulture)
         End Get
@@ -1556,7 +1554,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_030_IRF_CHEBYSHEV() As String
+    Friend ReadOnly Property JSON_FORMULA_030_IRF_CHEBYSHEV() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_030_IRF_CHEBYSHEV", resourceCulture)
         End Get
@@ -1565,7 +1563,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_032_NOVA_N_M() As String
+    Friend ReadOnly Property JSON_FORMULA_032_NOVA_N_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_032_NOVA_N_M", resourceCulture)
         End Get
@@ -1574,7 +1572,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_034_NOVA_N_J() As String
+    Friend ReadOnly Property JSON_FORMULA_034_NOVA_N_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_034_NOVA_N_J", resourceCulture)
         End Get
@@ -1583,7 +1581,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_036_NOVA_H_M() As String
+    Friend ReadOnly Property JSON_FORMULA_036_NOVA_H_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_036_NOVA_H_M", resourceCulture)
         End Get
@@ -1592,7 +1590,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_038_NOVA_H_J() As String
+    Friend ReadOnly Property JSON_FORMULA_038_NOVA_H_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_038_NOVA_H_J", resourceCulture)
         End Get
@@ -1601,7 +1599,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_040_NOVA_HO_M() As String
+    Friend ReadOnly Property JSON_FORMULA_040_NOVA_HO_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_040_NOVA_HO_M", resourceCulture)
         End Get
@@ -1610,7 +1608,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_042_NOVA_HO_J() As String
+    Friend ReadOnly Property JSON_FORMULA_042_NOVA_HO_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_042_NOVA_HO_J", resourceCulture)
         End Get
@@ -1619,7 +1617,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_044_NOVA_SC_M() As String
+    Friend ReadOnly Property JSON_FORMULA_044_NOVA_SC_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_044_NOVA_SC_M", resourceCulture)
         End Get
@@ -1628,7 +1626,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_046_NOVA_SC_J() As String
+    Friend ReadOnly Property JSON_FORMULA_046_NOVA_SC_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_046_NOVA_SC_J", resourceCulture)
         End Get
@@ -1637,7 +1635,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_048_NOVA_W_M() As String
+    Friend ReadOnly Property JSON_FORMULA_048_NOVA_W_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_048_NOVA_W_M", resourceCulture)
         End Get
@@ -1646,7 +1644,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_050_NOVA_W_J() As String
+    Friend ReadOnly Property JSON_FORMULA_050_NOVA_W_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_050_NOVA_W_J", resourceCulture)
         End Get
@@ -1655,7 +1653,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_052_NOVA_C_M() As String
+    Friend ReadOnly Property JSON_FORMULA_052_NOVA_C_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_052_NOVA_C_M", resourceCulture)
         End Get
@@ -1664,7 +1662,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_054_NOVA_C_J() As String
+    Friend ReadOnly Property JSON_FORMULA_054_NOVA_C_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_054_NOVA_C_J", resourceCulture)
         End Get
@@ -1673,7 +1671,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_056_COLLATZ() As String
+    Friend ReadOnly Property JSON_FORMULA_056_COLLATZ() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_056_COLLATZ", resourceCulture)
         End Get
@@ -1682,7 +1680,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_089_MAGNET_1_M() As String
+    Friend ReadOnly Property JSON_FORMULA_089_MAGNET_1_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_089_MAGNET_1_M", resourceCulture)
         End Get
@@ -1691,7 +1689,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_091_MAGNET_1_J() As String
+    Friend ReadOnly Property JSON_FORMULA_091_MAGNET_1_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_091_MAGNET_1_J", resourceCulture)
         End Get
@@ -1700,7 +1698,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_093_MAGNET_2_M() As String
+    Friend ReadOnly Property JSON_FORMULA_093_MAGNET_2_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_093_MAGNET_2_M", resourceCulture)
         End Get
@@ -1709,7 +1707,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_095_MAGNET_2_J() As String
+    Friend ReadOnly Property JSON_FORMULA_095_MAGNET_2_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_095_MAGNET_2_J", resourceCulture)
         End Get
@@ -1718,7 +1716,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_097_SPIDER_M() As String
+    Friend ReadOnly Property JSON_FORMULA_097_SPIDER_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_097_SPIDER_M", resourceCulture)
         End Get
@@ -1727,7 +1725,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_099_SPIDER_J() As String
+    Friend ReadOnly Property JSON_FORMULA_099_SPIDER_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_099_SPIDER_J", resourceCulture)
         End Get
@@ -1736,7 +1734,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_101_MANOWAR_M() As String
+    Friend ReadOnly Property JSON_FORMULA_101_MANOWAR_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_101_MANOWAR_M", resourceCulture)
         End Get
@@ -1745,7 +1743,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_103_MANOWAR_J() As String
+    Friend ReadOnly Property JSON_FORMULA_103_MANOWAR_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_103_MANOWAR_J", resourceCulture)
         End Get
@@ -1754,7 +1752,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_105_LAMBDA_M() As String
+    Friend ReadOnly Property JSON_FORMULA_105_LAMBDA_M() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_105_LAMBDA_M", resourceCulture)
         End Get
@@ -1763,7 +1761,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_107_LAMBDA_J() As String
+    Friend ReadOnly Property JSON_FORMULA_107_LAMBDA_J() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_107_LAMBDA_J", resourceCulture)
         End Get
@@ -1772,7 +1770,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_109_IRF_MULLER() As String
+    Friend ReadOnly Property JSON_FORMULA_109_IRF_MULLER() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_109_IRF_MULLER", resourceCulture)
         End Get
@@ -1781,7 +1779,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_FORMULA_111_IRF_PARHALLEY() As String
+    Friend ReadOnly Property JSON_FORMULA_111_IRF_PARHALLEY() As String
         Get
             Return ResourceManager.GetString("JSON_FORMULA_111_IRF_PARHALLEY", resourceCulture)
         End Get
@@ -1790,7 +1788,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_HALLEY() As String
+    Friend ReadOnly Property JSON_HALLEY() As String
         Get
             Return ResourceManager.GetString("JSON_HALLEY", resourceCulture)
         End Get
@@ -1799,7 +1797,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_HALLEYI() As String
+    Friend ReadOnly Property JSON_HALLEYI() As String
         Get
             Return ResourceManager.GetString("JSON_HALLEYI", resourceCulture)
         End Get
@@ -1808,7 +1806,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_HALLEYM() As String
+    Friend ReadOnly Property JSON_HALLEYM() As String
         Get
             Return ResourceManager.GetString("JSON_HALLEYM", resourceCulture)
         End Get
@@ -1817,7 +1815,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_HOUSEHOLDER() As String
+    Friend ReadOnly Property JSON_HOUSEHOLDER() As String
         Get
             Return ResourceManager.GetString("JSON_HOUSEHOLDER", resourceCulture)
         End Get
@@ -1826,7 +1824,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_HOUSEHOLDERI() As String
+    Friend ReadOnly Property JSON_HOUSEHOLDERI() As String
         Get
             Return ResourceManager.GetString("JSON_HOUSEHOLDERI", resourceCulture)
         End Get
@@ -1835,7 +1833,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_HOUSEHOLDERM() As String
+    Friend ReadOnly Property JSON_HOUSEHOLDERM() As String
         Get
             Return ResourceManager.GetString("JSON_HOUSEHOLDERM", resourceCulture)
         End Get
@@ -1844,7 +1842,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_BARNSLEY_DRAGON() As String
+    Friend ReadOnly Property JSON_IFS_BARNSLEY_DRAGON() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_BARNSLEY_DRAGON", resourceCulture)
         End Get
@@ -1853,7 +1851,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_BARNSLEY_FERN() As String
+    Friend ReadOnly Property JSON_IFS_BARNSLEY_FERN() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_BARNSLEY_FERN", resourceCulture)
         End Get
@@ -1862,7 +1860,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_CANTOR_SET() As String
+    Friend ReadOnly Property JSON_IFS_CANTOR_SET() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_CANTOR_SET", resourceCulture)
         End Get
@@ -1871,7 +1869,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_CRABS_PROCESSION() As String
+    Friend ReadOnly Property JSON_IFS_CRABS_PROCESSION() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_CRABS_PROCESSION", resourceCulture)
         End Get
@@ -1880,7 +1878,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_DURER_PENTAGONS() As String
+    Friend ReadOnly Property JSON_IFS_DURER_PENTAGONS() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_DURER_PENTAGONS", resourceCulture)
         End Get
@@ -1889,7 +1887,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_FLOW_SNAKE() As String
+    Friend ReadOnly Property JSON_IFS_FLOW_SNAKE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_FLOW_SNAKE", resourceCulture)
         End Get
@@ -1898,7 +1896,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_FUDGEFLAKE() As String
+    Friend ReadOnly Property JSON_IFS_FUDGEFLAKE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_FUDGEFLAKE", resourceCulture)
         End Get
@@ -1907,7 +1905,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_GOLDEN_DRAGON() As String
+    Friend ReadOnly Property JSON_IFS_GOLDEN_DRAGON() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_GOLDEN_DRAGON", resourceCulture)
         End Get
@@ -1916,7 +1914,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_HEIGHWAY_DRAGON() As String
+    Friend ReadOnly Property JSON_IFS_HEIGHWAY_DRAGON() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_HEIGHWAY_DRAGON", resourceCulture)
         End Get
@@ -1925,7 +1923,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_KIESSWETTER_CURVE() As String
+    Friend ReadOnly Property JSON_IFS_KIESSWETTER_CURVE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_KIESSWETTER_CURVE", resourceCulture)
         End Get
@@ -1934,7 +1932,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_KOCH_ANTI_SNOWFLAKE() As String
+    Friend ReadOnly Property JSON_IFS_KOCH_ANTI_SNOWFLAKE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_KOCH_ANTI_SNOWFLAKE", resourceCulture)
         End Get
@@ -1943,7 +1941,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_KOCH_CURVE() As String
+    Friend ReadOnly Property JSON_IFS_KOCH_CURVE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_KOCH_CURVE", resourceCulture)
         End Get
@@ -1952,7 +1950,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_KOCH_SNOWFLAKE() As String
+    Friend ReadOnly Property JSON_IFS_KOCH_SNOWFLAKE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_KOCH_SNOWFLAKE", resourceCulture)
         End Get
@@ -1961,7 +1959,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_LEAF() As String
+    Friend ReadOnly Property JSON_IFS_LEAF() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_LEAF", resourceCulture)
         End Get
@@ -1970,7 +1968,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_LEVY_CURVE() As String
+    Friend ReadOnly Property JSON_IFS_LEVY_CURVE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_LEVY_CURVE", resourceCulture)
         End Get
@@ -1979,7 +1977,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_LEVY_CURVE_TREE() As String
+    Friend ReadOnly Property JSON_IFS_LEVY_CURVE_TREE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_LEVY_CURVE_TREE", resourceCulture)
         End Get
@@ -1988,7 +1986,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_LEVY_DIAMONDS() As String
+    Friend ReadOnly Property JSON_IFS_LEVY_DIAMONDS() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_LEVY_DIAMONDS", resourceCulture)
         End Get
@@ -1997,7 +1995,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_MAPLE_LEAF() As String
+    Friend ReadOnly Property JSON_IFS_MAPLE_LEAF() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_MAPLE_LEAF", resourceCulture)
         End Get
@@ -2006,7 +2004,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_MC_WORTER_PENTIGREE() As String
+    Friend ReadOnly Property JSON_IFS_MC_WORTER_PENTIGREE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_MC_WORTER_PENTIGREE", resourceCulture)
         End Get
@@ -2015,7 +2013,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_PENTADENDRITE() As String
+    Friend ReadOnly Property JSON_IFS_PENTADENDRITE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_PENTADENDRITE", resourceCulture)
         End Get
@@ -2024,7 +2022,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_SIERPINSKI_CARPET() As String
+    Friend ReadOnly Property JSON_IFS_SIERPINSKI_CARPET() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_SIERPINSKI_CARPET", resourceCulture)
         End Get
@@ -2033,7 +2031,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_SIERPINSKI_ITERATIONS() As String
+    Friend ReadOnly Property JSON_IFS_SIERPINSKI_ITERATIONS() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_SIERPINSKI_ITERATIONS", resourceCulture)
         End Get
@@ -2042,7 +2040,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_SIERPINSKI_PENTAGON() As String
+    Friend ReadOnly Property JSON_IFS_SIERPINSKI_PENTAGON() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_SIERPINSKI_PENTAGON", resourceCulture)
         End Get
@@ -2051,7 +2049,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_SIERPINSKI_TRIANGLE() As String
+    Friend ReadOnly Property JSON_IFS_SIERPINSKI_TRIANGLE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_SIERPINSKI_TRIANGLE", resourceCulture)
         End Get
@@ -2060,7 +2058,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_SPACE_FILLING_CURVE() As String
+    Friend ReadOnly Property JSON_IFS_SPACE_FILLING_CURVE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_SPACE_FILLING_CURVE", resourceCulture)
         End Get
@@ -2069,7 +2067,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_SYMMETRIC_BINARY_TREE() As String
+    Friend ReadOnly Property JSON_IFS_SYMMETRIC_BINARY_TREE() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_SYMMETRIC_BINARY_TREE", resourceCulture)
         End Get
@@ -2078,7 +2076,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_TERDRAGON() As String
+    Friend ReadOnly Property JSON_IFS_TERDRAGON() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_TERDRAGON", resourceCulture)
         End Get
@@ -2087,7 +2085,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_TREE_01() As String
+    Friend ReadOnly Property JSON_IFS_TREE_01() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_TREE_01", resourceCulture)
         End Get
@@ -2096,7 +2094,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_TREE_02() As String
+    Friend ReadOnly Property JSON_IFS_TREE_02() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_TREE_02", resourceCulture)
         End Get
@@ -2105,7 +2103,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_TREE_03() As String
+    Friend ReadOnly Property JSON_IFS_TREE_03() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_TREE_03", resourceCulture)
         End Get
@@ -2114,7 +2112,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_TREE_04() As String
+    Friend ReadOnly Property JSON_IFS_TREE_04() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_TREE_04", resourceCulture)
         End Get
@@ -2123,7 +2121,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_TWIG() As String
+    Friend ReadOnly Property JSON_IFS_TWIG() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_TWIG", resourceCulture)
         End Get
@@ -2132,7 +2130,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_TWIN_DRAGON() As String
+    Friend ReadOnly Property JSON_IFS_TWIN_DRAGON() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_TWIN_DRAGON", resourceCulture)
         End Get
@@ -2141,7 +2139,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_VEGETAL_TAPESTRY() As String
+    Friend ReadOnly Property JSON_IFS_VEGETAL_TAPESTRY() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_VEGETAL_TAPESTRY", resourceCulture)
         End Get
@@ -2150,7 +2148,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_Z2_GOLDEN_DRAGON() As String
+    Friend ReadOnly Property JSON_IFS_Z2_GOLDEN_DRAGON() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_Z2_GOLDEN_DRAGON", resourceCulture)
         End Get
@@ -2159,7 +2157,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_IFS_Z2_HEIGHWAY_DRAGON() As String
+    Friend ReadOnly Property JSON_IFS_Z2_HEIGHWAY_DRAGON() As String
         Get
             Return ResourceManager.GetString("JSON_IFS_Z2_HEIGHWAY_DRAGON", resourceCulture)
         End Get
@@ -2168,7 +2166,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_JULIA() As String
+    Friend ReadOnly Property JSON_JULIA() As String
         Get
             Return ResourceManager.GetString("JSON_JULIA", resourceCulture)
         End Get
@@ -2177,7 +2175,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_JULIAI() As String
+    Friend ReadOnly Property JSON_JULIAI() As String
         Get
             Return ResourceManager.GetString("JSON_JULIAI", resourceCulture)
         End Get
@@ -2186,7 +2184,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_JULIAM() As String
+    Friend ReadOnly Property JSON_JULIAM() As String
         Get
             Return ResourceManager.GetString("JSON_JULIAM", resourceCulture)
         End Get
@@ -2195,7 +2193,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_LAGUERRE() As String
+    Friend ReadOnly Property JSON_LAGUERRE() As String
         Get
             Return ResourceManager.GetString("JSON_LAGUERRE", resourceCulture)
         End Get
@@ -2204,7 +2202,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_LAGUERREI() As String
+    Friend ReadOnly Property JSON_LAGUERREI() As String
         Get
             Return ResourceManager.GetString("JSON_LAGUERREI", resourceCulture)
         End Get
@@ -2213,7 +2211,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_LAGUERREM() As String
+    Friend ReadOnly Property JSON_LAGUERREM() As String
         Get
             Return ResourceManager.GetString("JSON_LAGUERREM", resourceCulture)
         End Get
@@ -2222,7 +2220,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_LAMBDAJ() As String
+    Friend ReadOnly Property JSON_LAMBDAJ() As String
         Get
             Return ResourceManager.GetString("JSON_LAMBDAJ", resourceCulture)
         End Get
@@ -2231,7 +2229,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_LAMBDAJI() As String
+    Friend ReadOnly Property JSON_LAMBDAJI() As String
         Get
             Return ResourceManager.GetString("JSON_LAMBDAJI", resourceCulture)
         End Get
@@ -2240,7 +2238,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_LAMBDAJM() As String
+    Friend ReadOnly Property JSON_LAMBDAJM() As String
         Get
             Return ResourceManager.GetString("JSON_LAMBDAJM", resourceCulture)
         End Get
@@ -2249,7 +2247,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_LAMBDAM() As String
+    Friend ReadOnly Property JSON_LAMBDAM() As String
         Get
             Return ResourceManager.GetString("JSON_LAMBDAM", resourceCulture)
         End Get
@@ -2258,7 +2256,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_LAMBDAMI() As String
+    Friend ReadOnly Property JSON_LAMBDAMI() As String
         Get
             Return ResourceManager.GetString("JSON_LAMBDAMI", resourceCulture)
         End Get
@@ -2267,7 +2265,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_LAMBDAMM() As String
+    Friend ReadOnly Property JSON_LAMBDAMM() As String
         Get
             Return ResourceManager.GetString("JSON_LAMBDAMM", resourceCulture)
         End Get
@@ -2276,7 +2274,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_LORENZ_ATTRACTOR() As String
+    Friend ReadOnly Property JSON_LORENZ_ATTRACTOR() As String
         Get
             Return ResourceManager.GetString("JSON_LORENZ_ATTRACTOR", resourceCulture)
         End Get
@@ -2285,7 +2283,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET1J() As String
+    Friend ReadOnly Property JSON_MAGNET1J() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET1J", resourceCulture)
         End Get
@@ -2294,7 +2292,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET1JI() As String
+    Friend ReadOnly Property JSON_MAGNET1JI() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET1JI", resourceCulture)
         End Get
@@ -2303,7 +2301,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET1JM() As String
+    Friend ReadOnly Property JSON_MAGNET1JM() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET1JM", resourceCulture)
         End Get
@@ -2312,7 +2310,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET1M() As String
+    Friend ReadOnly Property JSON_MAGNET1M() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET1M", resourceCulture)
         End Get
@@ -2321,7 +2319,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET1MI() As String
+    Friend ReadOnly Property JSON_MAGNET1MI() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET1MI", resourceCulture)
         End Get
@@ -2330,7 +2328,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET1MM() As String
+    Friend ReadOnly Property JSON_MAGNET1MM() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET1MM", resourceCulture)
         End Get
@@ -2339,7 +2337,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET2J() As String
+    Friend ReadOnly Property JSON_MAGNET2J() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET2J", resourceCulture)
         End Get
@@ -2348,7 +2346,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET2JI() As String
+    Friend ReadOnly Property JSON_MAGNET2JI() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET2JI", resourceCulture)
         End Get
@@ -2357,7 +2355,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET2JM() As String
+    Friend ReadOnly Property JSON_MAGNET2JM() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET2JM", resourceCulture)
         End Get
@@ -2366,7 +2364,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET2M() As String
+    Friend ReadOnly Property JSON_MAGNET2M() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET2M", resourceCulture)
         End Get
@@ -2375,7 +2373,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET2MI() As String
+    Friend ReadOnly Property JSON_MAGNET2MI() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET2MI", resourceCulture)
         End Get
@@ -2384,7 +2382,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MAGNET2MM() As String
+    Friend ReadOnly Property JSON_MAGNET2MM() As String
         Get
             Return ResourceManager.GetString("JSON_MAGNET2MM", resourceCulture)
         End Get
@@ -2393,7 +2391,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANDELBOX2DORIGINAL() As String
+    Friend ReadOnly Property JSON_MANDELBOX2DORIGINAL() As String
         Get
             Return ResourceManager.GetString("JSON_MANDELBOX2DORIGINAL", resourceCulture)
         End Get
@@ -2402,7 +2400,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANDELBOX2DORIGINALXRAY() As String
+    Friend ReadOnly Property JSON_MANDELBOX2DORIGINALXRAY() As String
         Get
             Return ResourceManager.GetString("JSON_MANDELBOX2DORIGINALXRAY", resourceCulture)
         End Get
@@ -2411,7 +2409,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANDELBOX2DROUNDED() As String
+    Friend ReadOnly Property JSON_MANDELBOX2DROUNDED() As String
         Get
             Return ResourceManager.GetString("JSON_MANDELBOX2DROUNDED", resourceCulture)
         End Get
@@ -2420,7 +2418,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANDELBOX2DROUNDEDXRAY() As String
+    Friend ReadOnly Property JSON_MANDELBOX2DROUNDEDXRAY() As String
         Get
             Return ResourceManager.GetString("JSON_MANDELBOX2DROUNDEDXRAY", resourceCulture)
         End Get
@@ -2429,7 +2427,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANDELBOX2DSQUARED() As String
+    Friend ReadOnly Property JSON_MANDELBOX2DSQUARED() As String
         Get
             Return ResourceManager.GetString("JSON_MANDELBOX2DSQUARED", resourceCulture)
         End Get
@@ -2438,7 +2436,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANDELBOX2DSQUAREDXRAY() As String
+    Friend ReadOnly Property JSON_MANDELBOX2DSQUAREDXRAY() As String
         Get
             Return ResourceManager.GetString("JSON_MANDELBOX2DSQUAREDXRAY", resourceCulture)
         End Get
@@ -2447,7 +2445,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANDELBROT() As String
+    Friend ReadOnly Property JSON_MANDELBROT() As String
         Get
             Return ResourceManager.GetString("JSON_MANDELBROT", resourceCulture)
         End Get
@@ -2456,7 +2454,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANDELBROTI() As String
+    Friend ReadOnly Property JSON_MANDELBROTI() As String
         Get
             Return ResourceManager.GetString("JSON_MANDELBROTI", resourceCulture)
         End Get
@@ -2465,7 +2463,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANDELBROTM() As String
+    Friend ReadOnly Property JSON_MANDELBROTM() As String
         Get
             Return ResourceManager.GetString("JSON_MANDELBROTM", resourceCulture)
         End Get
@@ -2474,7 +2472,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANOWARJ() As String
+    Friend ReadOnly Property JSON_MANOWARJ() As String
         Get
             Return ResourceManager.GetString("JSON_MANOWARJ", resourceCulture)
         End Get
@@ -2483,7 +2481,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANOWARJI() As String
+    Friend ReadOnly Property JSON_MANOWARJI() As String
         Get
             Return ResourceManager.GetString("JSON_MANOWARJI", resourceCulture)
         End Get
@@ -2492,7 +2490,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANOWARJM() As String
+    Friend ReadOnly Property JSON_MANOWARJM() As String
         Get
             Return ResourceManager.GetString("JSON_MANOWARJM", resourceCulture)
         End Get
@@ -2501,7 +2499,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANOWARM() As String
+    Friend ReadOnly Property JSON_MANOWARM() As String
         Get
             Return ResourceManager.GetString("JSON_MANOWARM", resourceCulture)
         End Get
@@ -2510,7 +2508,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANOWARMI() As String
+    Friend ReadOnly Property JSON_MANOWARMI() As String
         Get
             Return ResourceManager.GetString("JSON_MANOWARMI", resourceCulture)
         End Get
@@ -2519,7 +2517,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MANOWARMM() As String
+    Friend ReadOnly Property JSON_MANOWARMM() As String
         Get
             Return ResourceManager.GetString("JSON_MANOWARMM", resourceCulture)
         End Get
@@ -2528,7 +2526,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MULLER() As String
+    Friend ReadOnly Property JSON_MULLER() As String
         Get
             Return ResourceManager.GetString("JSON_MULLER", resourceCulture)
         End Get
@@ -2537,7 +2535,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MULLERI() As String
+    Friend ReadOnly Property JSON_MULLERI() As String
         Get
             Return ResourceManager.GetString("JSON_MULLERI", resourceCulture)
         End Get
@@ -2546,7 +2544,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_MULLERM() As String
+    Friend ReadOnly Property JSON_MULLERM() As String
         Get
             Return ResourceManager.GetString("JSON_MULLERM", resourceCulture)
         End Get
@@ -2555,7 +2553,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NEWTON() As String
+    Friend ReadOnly Property JSON_NEWTON() As String
         Get
             Return ResourceManager.GetString("JSON_NEWTON", resourceCulture)
         End Get
@@ -2564,7 +2562,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NEWTONI() As String
+    Friend ReadOnly Property JSON_NEWTONI() As String
         Get
             Return ResourceManager.GetString("JSON_NEWTONI", resourceCulture)
         End Get
@@ -2573,7 +2571,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NEWTONM() As String
+    Friend ReadOnly Property JSON_NEWTONM() As String
         Get
             Return ResourceManager.GetString("JSON_NEWTONM", resourceCulture)
         End Get
@@ -2582,7 +2580,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJC() As String
+    Friend ReadOnly Property JSON_NOVAJC() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJC", resourceCulture)
         End Get
@@ -2591,7 +2589,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJCI() As String
+    Friend ReadOnly Property JSON_NOVAJCI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJCI", resourceCulture)
         End Get
@@ -2600,7 +2598,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJCM() As String
+    Friend ReadOnly Property JSON_NOVAJCM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJCM", resourceCulture)
         End Get
@@ -2609,7 +2607,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJH() As String
+    Friend ReadOnly Property JSON_NOVAJH() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJH", resourceCulture)
         End Get
@@ -2618,7 +2616,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJHI() As String
+    Friend ReadOnly Property JSON_NOVAJHI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJHI", resourceCulture)
         End Get
@@ -2627,7 +2625,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJHM() As String
+    Friend ReadOnly Property JSON_NOVAJHM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJHM", resourceCulture)
         End Get
@@ -2636,7 +2634,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJHO() As String
+    Friend ReadOnly Property JSON_NOVAJHO() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJHO", resourceCulture)
         End Get
@@ -2645,7 +2643,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJHOI() As String
+    Friend ReadOnly Property JSON_NOVAJHOI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJHOI", resourceCulture)
         End Get
@@ -2654,7 +2652,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJHOM() As String
+    Friend ReadOnly Property JSON_NOVAJHOM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJHOM", resourceCulture)
         End Get
@@ -2663,7 +2661,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJN() As String
+    Friend ReadOnly Property JSON_NOVAJN() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJN", resourceCulture)
         End Get
@@ -2672,7 +2670,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJNI() As String
+    Friend ReadOnly Property JSON_NOVAJNI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJNI", resourceCulture)
         End Get
@@ -2681,7 +2679,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJNM() As String
+    Friend ReadOnly Property JSON_NOVAJNM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJNM", resourceCulture)
         End Get
@@ -2690,7 +2688,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJSC() As String
+    Friend ReadOnly Property JSON_NOVAJSC() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJSC", resourceCulture)
         End Get
@@ -2699,7 +2697,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJSCI() As String
+    Friend ReadOnly Property JSON_NOVAJSCI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJSCI", resourceCulture)
         End Get
@@ -2708,7 +2706,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJSCM() As String
+    Friend ReadOnly Property JSON_NOVAJSCM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJSCM", resourceCulture)
         End Get
@@ -2717,7 +2715,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJW() As String
+    Friend ReadOnly Property JSON_NOVAJW() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJW", resourceCulture)
         End Get
@@ -2726,7 +2724,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJWI() As String
+    Friend ReadOnly Property JSON_NOVAJWI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJWI", resourceCulture)
         End Get
@@ -2735,7 +2733,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAJWM() As String
+    Friend ReadOnly Property JSON_NOVAJWM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAJWM", resourceCulture)
         End Get
@@ -2744,7 +2742,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMC() As String
+    Friend ReadOnly Property JSON_NOVAMC() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMC", resourceCulture)
         End Get
@@ -2753,7 +2751,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMCI() As String
+    Friend ReadOnly Property JSON_NOVAMCI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMCI", resourceCulture)
         End Get
@@ -2762,7 +2760,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMCM() As String
+    Friend ReadOnly Property JSON_NOVAMCM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMCM", resourceCulture)
         End Get
@@ -2771,7 +2769,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMH() As String
+    Friend ReadOnly Property JSON_NOVAMH() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMH", resourceCulture)
         End Get
@@ -2780,7 +2778,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMHI() As String
+    Friend ReadOnly Property JSON_NOVAMHI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMHI", resourceCulture)
         End Get
@@ -2789,7 +2787,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMHM() As String
+    Friend ReadOnly Property JSON_NOVAMHM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMHM", resourceCulture)
         End Get
@@ -2798,7 +2796,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMHO() As String
+    Friend ReadOnly Property JSON_NOVAMHO() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMHO", resourceCulture)
         End Get
@@ -2807,7 +2805,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMHOI() As String
+    Friend ReadOnly Property JSON_NOVAMHOI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMHOI", resourceCulture)
         End Get
@@ -2816,7 +2814,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMHOM() As String
+    Friend ReadOnly Property JSON_NOVAMHOM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMHOM", resourceCulture)
         End Get
@@ -2825,7 +2823,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMN() As String
+    Friend ReadOnly Property JSON_NOVAMN() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMN", resourceCulture)
         End Get
@@ -2834,7 +2832,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMNI() As String
+    Friend ReadOnly Property JSON_NOVAMNI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMNI", resourceCulture)
         End Get
@@ -2843,7 +2841,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMNM() As String
+    Friend ReadOnly Property JSON_NOVAMNM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMNM", resourceCulture)
         End Get
@@ -2852,7 +2850,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMSC() As String
+    Friend ReadOnly Property JSON_NOVAMSC() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMSC", resourceCulture)
         End Get
@@ -2861,7 +2859,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMSCI() As String
+    Friend ReadOnly Property JSON_NOVAMSCI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMSCI", resourceCulture)
         End Get
@@ -2870,7 +2868,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMSCM() As String
+    Friend ReadOnly Property JSON_NOVAMSCM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMSCM", resourceCulture)
         End Get
@@ -2879,7 +2877,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMW() As String
+    Friend ReadOnly Property JSON_NOVAMW() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMW", resourceCulture)
         End Get
@@ -2888,7 +2886,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMWI() As String
+    Friend ReadOnly Property JSON_NOVAMWI() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMWI", resourceCulture)
         End Get
@@ -2897,7 +2895,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_NOVAMWM() As String
+    Friend ReadOnly Property JSON_NOVAMWM() As String
         Get
             Return ResourceManager.GetString("JSON_NOVAMWM", resourceCulture)
         End Get
@@ -2906,7 +2904,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_PARHALLEY() As String
+    Friend ReadOnly Property JSON_PARHALLEY() As String
         Get
             Return ResourceManager.GetString("JSON_PARHALLEY", resourceCulture)
         End Get
@@ -2915,7 +2913,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_PARHALLEYI() As String
+    Friend ReadOnly Property JSON_PARHALLEYI() As String
         Get
             Return ResourceManager.GetString("JSON_PARHALLEYI", resourceCulture)
         End Get
@@ -2924,7 +2922,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_PARHALLEYM() As String
+    Friend ReadOnly Property JSON_PARHALLEYM() As String
         Get
             Return ResourceManager.GetString("JSON_PARHALLEYM", resourceCulture)
         End Get
@@ -2933,7 +2931,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_PHOENIXJ() As String
+    Friend ReadOnly Property JSON_PHOENIXJ() As String
         Get
             Return ResourceManager.GetString("JSON_PHOENIXJ", resourceCulture)
         End Get
@@ -2942,7 +2940,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_PHOENIXJI() As String
+    Friend ReadOnly Property JSON_PHOENIXJI() As String
         Get
             Return ResourceManager.GetString("JSON_PHOENIXJI", resourceCulture)
         End Get
@@ -2951,7 +2949,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_PHOENIXJM() As String
+    Friend ReadOnly Property JSON_PHOENIXJM() As String
         Get
             Return ResourceManager.GetString("JSON_PHOENIXJM", resourceCulture)
         End Get
@@ -2960,7 +2958,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_PHOENIXM() As String
+    Friend ReadOnly Property JSON_PHOENIXM() As String
         Get
             Return ResourceManager.GetString("JSON_PHOENIXM", resourceCulture)
         End Get
@@ -2969,7 +2967,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_PHOENIXMI() As String
+    Friend ReadOnly Property JSON_PHOENIXMI() As String
         Get
             Return ResourceManager.GetString("JSON_PHOENIXMI", resourceCulture)
         End Get
@@ -2978,7 +2976,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_PHOENIXMM() As String
+    Friend ReadOnly Property JSON_PHOENIXMM() As String
         Get
             Return ResourceManager.GetString("JSON_PHOENIXMM", resourceCulture)
         End Get
@@ -2987,7 +2985,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SCHRODER() As String
+    Friend ReadOnly Property JSON_SCHRODER() As String
         Get
             Return ResourceManager.GetString("JSON_SCHRODER", resourceCulture)
         End Get
@@ -2996,7 +2994,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SCHRODERI() As String
+    Friend ReadOnly Property JSON_SCHRODERI() As String
         Get
             Return ResourceManager.GetString("JSON_SCHRODERI", resourceCulture)
         End Get
@@ -3005,7 +3003,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SCHRODERM() As String
+    Friend ReadOnly Property JSON_SCHRODERM() As String
         Get
             Return ResourceManager.GetString("JSON_SCHRODERM", resourceCulture)
         End Get
@@ -3014,7 +3012,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SECANTE() As String
+    Friend ReadOnly Property JSON_SECANTE() As String
         Get
             Return ResourceManager.GetString("JSON_SECANTE", resourceCulture)
         End Get
@@ -3023,7 +3021,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SECANTEI() As String
+    Friend ReadOnly Property JSON_SECANTEI() As String
         Get
             Return ResourceManager.GetString("JSON_SECANTEI", resourceCulture)
         End Get
@@ -3032,7 +3030,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SECANTEM() As String
+    Friend ReadOnly Property JSON_SECANTEM() As String
         Get
             Return ResourceManager.GetString("JSON_SECANTEM", resourceCulture)
         End Get
@@ -3041,7 +3039,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SIMONE_ATTRACTOR() As String
+    Friend ReadOnly Property JSON_SIMONE_ATTRACTOR() As String
         Get
             Return ResourceManager.GetString("JSON_SIMONE_ATTRACTOR", resourceCulture)
         End Get
@@ -3050,7 +3048,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SPIDERJ() As String
+    Friend ReadOnly Property JSON_SPIDERJ() As String
         Get
             Return ResourceManager.GetString("JSON_SPIDERJ", resourceCulture)
         End Get
@@ -3059,7 +3057,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SPIDERJI() As String
+    Friend ReadOnly Property JSON_SPIDERJI() As String
         Get
             Return ResourceManager.GetString("JSON_SPIDERJI", resourceCulture)
         End Get
@@ -3068,7 +3066,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SPIDERJM() As String
+    Friend ReadOnly Property JSON_SPIDERJM() As String
         Get
             Return ResourceManager.GetString("JSON_SPIDERJM", resourceCulture)
         End Get
@@ -3077,7 +3075,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SPIDERM() As String
+    Friend ReadOnly Property JSON_SPIDERM() As String
         Get
             Return ResourceManager.GetString("JSON_SPIDERM", resourceCulture)
         End Get
@@ -3086,7 +3084,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SPIDERMI() As String
+    Friend ReadOnly Property JSON_SPIDERMI() As String
         Get
             Return ResourceManager.GetString("JSON_SPIDERMI", resourceCulture)
         End Get
@@ -3095,7 +3093,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SPIDERMM() As String
+    Friend ReadOnly Property JSON_SPIDERMM() As String
         Get
             Return ResourceManager.GetString("JSON_SPIDERMM", resourceCulture)
         End Get
@@ -3104,7 +3102,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_STEFFENSEN() As String
+    Friend ReadOnly Property JSON_STEFFENSEN() As String
         Get
             Return ResourceManager.GetString("JSON_STEFFENSEN", resourceCulture)
         End Get
@@ -3113,7 +3111,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_STEFFENSENI() As String
+    Friend ReadOnly Property JSON_STEFFENSENI() As String
         Get
             Return ResourceManager.GetString("JSON_STEFFENSENI", resourceCulture)
         End Get
@@ -3122,7 +3120,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_STEFFENSENM() As String
+    Friend ReadOnly Property JSON_STEFFENSENM() As String
         Get
             Return ResourceManager.GetString("JSON_STEFFENSENM", resourceCulture)
         End Get
@@ -3131,7 +3129,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_SUPERFORMULA_POR_DEFECTO() As String
+    Friend ReadOnly Property JSON_SUPERFORMULA_POR_DEFECTO() As String
         Get
             Return ResourceManager.GetString("JSON_SUPERFORMULA_POR_DEFECTO", resourceCulture)
         End Get
@@ -3140,7 +3138,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_WHITTAKER() As String
+    Friend ReadOnly Property JSON_WHITTAKER() As String
         Get
             Return ResourceManager.GetString("JSON_WHITTAKER", resourceCulture)
         End Get
@@ -3149,7 +3147,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_WHITTAKERI() As String
+    Friend ReadOnly Property JSON_WHITTAKERI() As String
         Get
             Return ResourceManager.GetString("JSON_WHITTAKERI", resourceCulture)
         End Get
@@ -3158,7 +3156,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property JSON_WHITTAKERM() As String
+    Friend ReadOnly Property JSON_WHITTAKERM() As String
         Get
             Return ResourceManager.GetString("JSON_WHITTAKERM", resourceCulture)
         End Get
@@ -3167,7 +3165,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Laguerre() As System.Drawing.Bitmap
+    Friend ReadOnly Property Laguerre() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Laguerre", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3177,7 +3175,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Lambda() As System.Drawing.Bitmap
+    Friend ReadOnly Property Lambda() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Lambda", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3187,7 +3185,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Logistica() As System.Drawing.Bitmap
+    Friend ReadOnly Property Logistica() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Logistica", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3197,7 +3195,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property LogisticaLyapunov() As System.Drawing.Bitmap
+    Friend ReadOnly Property LogisticaLyapunov() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("LogisticaLyapunov", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3207,7 +3205,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property LorenzAttractor() As System.Drawing.Bitmap
+    Friend ReadOnly Property LorenzAttractor() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("LorenzAttractor", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3217,7 +3215,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Magnet1() As System.Drawing.Bitmap
+    Friend ReadOnly Property Magnet1() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Magnet1", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3227,7 +3225,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Magnet2() As System.Drawing.Bitmap
+    Friend ReadOnly Property Magnet2() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Magnet2", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3237,7 +3235,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Mandelbox2D() As System.Drawing.Bitmap
+    Friend ReadOnly Property Mandelbox2D() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Mandelbox2D", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3247,7 +3245,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Mandelbrot() As System.Drawing.Bitmap
+    Friend ReadOnly Property Mandelbrot() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Mandelbrot", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3257,7 +3255,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property MandelbrotByN() As System.Drawing.Bitmap
+    Friend ReadOnly Property MandelbrotByN() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("MandelbrotByN", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3267,7 +3265,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property MandelbrotLyapunov() As System.Drawing.Bitmap
+    Friend ReadOnly Property MandelbrotLyapunov() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("MandelbrotLyapunov", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3277,7 +3275,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ManowarJulia() As System.Drawing.Bitmap
+    Friend ReadOnly Property ManowarJulia() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ManowarJulia", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3287,7 +3285,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ManowarMandelbrot() As System.Drawing.Bitmap
+    Friend ReadOnly Property ManowarMandelbrot() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ManowarMandelbrot", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3297,7 +3295,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Mapamundi() As System.Drawing.Bitmap
+    Friend ReadOnly Property Mapamundi() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Mapamundi", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3307,7 +3305,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property MINI_ASPA() As System.Drawing.Bitmap
+    Friend ReadOnly Property MINI_ASPA() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("MINI_ASPA", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3317,7 +3315,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property MINI_CRUZ() As System.Drawing.Bitmap
+    Friend ReadOnly Property MINI_CRUZ() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("MINI_CRUZ", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3327,7 +3325,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Muller() As System.Drawing.Bitmap
+    Friend ReadOnly Property Muller() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Muller", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3337,7 +3335,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Newton() As System.Drawing.Bitmap
+    Friend ReadOnly Property Newton() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Newton", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3347,7 +3345,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property NovaChebyshev() As System.Drawing.Bitmap
+    Friend ReadOnly Property NovaChebyshev() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("NovaChebyshev", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3357,7 +3355,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property NovaHalley() As System.Drawing.Bitmap
+    Friend ReadOnly Property NovaHalley() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("NovaHalley", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3367,7 +3365,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property NovaHouseholder() As System.Drawing.Bitmap
+    Friend ReadOnly Property NovaHouseholder() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("NovaHouseholder", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3377,7 +3375,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property NovaNewton() As System.Drawing.Bitmap
+    Friend ReadOnly Property NovaNewton() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("NovaNewton", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3387,7 +3385,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property NovaSchroder() As System.Drawing.Bitmap
+    Friend ReadOnly Property NovaSchroder() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("NovaSchroder", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3397,7 +3395,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property NovaWhittaker() As System.Drawing.Bitmap
+    Friend ReadOnly Property NovaWhittaker() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("NovaWhittaker", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3407,7 +3405,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property OCTOGONO_08_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property OCTOGONO_08_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("OCTOGONO_08_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3417,7 +3415,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property OCTOGONO_08_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property OCTOGONO_08_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("OCTOGONO_08_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3427,7 +3425,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaAleatoria() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaAleatoria() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaAleatoria", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3437,7 +3435,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaAleatoria_64() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaAleatoria_64() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaAleatoria_64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3447,7 +3445,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaAleatoriaB() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaAleatoriaB() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaAleatoriaB", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3457,7 +3455,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaAleatoriaB_64() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaAleatoriaB_64() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaAleatoriaB_64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3467,7 +3465,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaAleatoriaBYN() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaAleatoriaBYN() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaAleatoriaBYN", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3477,7 +3475,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaAleatoriaBYN_64() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaAleatoriaBYN_64() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaAleatoriaBYN_64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3487,7 +3485,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaAleatoriaG() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaAleatoriaG() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaAleatoriaG", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3497,7 +3495,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaAleatoriaG_64() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaAleatoriaG_64() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaAleatoriaG_64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3507,7 +3505,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaAleatoriaR() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaAleatoriaR() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaAleatoriaR", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3517,7 +3515,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaAleatoriaR_64() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaAleatoriaR_64() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaAleatoriaR_64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3527,7 +3525,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaArcoiris() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaArcoiris() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaArcoiris", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3537,7 +3535,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaArcoiris_64() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaArcoiris_64() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaArcoiris_64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3547,7 +3545,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaBandeada() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaBandeada() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaBandeada", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3557,7 +3555,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaBandeada_64() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaBandeada_64() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaBandeada_64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3567,7 +3565,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaBandeadaV0() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaBandeadaV0() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaBandeadaV0", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3577,7 +3575,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaBandeadaV0_64() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaBandeadaV0_64() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaBandeadaV0_64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3587,7 +3585,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaBasica() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaBasica() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaBasica", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3597,7 +3595,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaContinua() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaContinua() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaContinua", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3607,7 +3605,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaContinua_64() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaContinua_64() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaContinua_64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3617,7 +3615,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaContinuaV0() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaContinuaV0() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaContinuaV0", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3627,7 +3625,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaContinuaV0_64() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaContinuaV0_64() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaContinuaV0_64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3637,7 +3635,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaPorDefecto() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaPorDefecto() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaPorDefecto", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3647,7 +3645,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PaletaPorDefecto_64() As System.Drawing.Bitmap
+    Friend ReadOnly Property PaletaPorDefecto_64() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PaletaPorDefecto_64", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3657,7 +3655,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property PaqueteDePaletas() As String
+    Friend ReadOnly Property PaqueteDePaletas() As String
         Get
             Return ResourceManager.GetString("PaqueteDePaletas", resourceCulture)
         End Get
@@ -3666,7 +3664,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Parhalley() As System.Drawing.Bitmap
+    Friend ReadOnly Property Parhalley() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Parhalley", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3676,7 +3674,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Patrones() As System.Drawing.Bitmap
+    Friend ReadOnly Property Patrones() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Patrones", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3686,7 +3684,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PENTAGONO_05_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property PENTAGONO_05_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PENTAGONO_05_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3696,7 +3694,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PENTAGONO_05_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property PENTAGONO_05_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PENTAGONO_05_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3706,7 +3704,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Phoenix() As System.Drawing.Bitmap
+    Friend ReadOnly Property Phoenix() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Phoenix", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3716,7 +3714,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property PuntosCardinales() As System.Drawing.Bitmap
+    Friend ReadOnly Property PuntosCardinales() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("PuntosCardinales", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3726,7 +3724,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property RECTANGULO_025_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property RECTANGULO_025_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("RECTANGULO_025_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3736,7 +3734,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property RECTANGULO_025_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property RECTANGULO_025_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("RECTANGULO_025_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3746,7 +3744,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property RECTANGULO_050_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property RECTANGULO_050_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("RECTANGULO_050_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3756,7 +3754,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property RECTANGULO_050_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property RECTANGULO_050_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("RECTANGULO_050_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3766,7 +3764,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property RECTANGULO_075_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property RECTANGULO_075_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("RECTANGULO_075_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3776,7 +3774,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property RECTANGULO_075_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property RECTANGULO_075_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("RECTANGULO_075_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3786,7 +3784,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property RECTANGULO_PHI_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property RECTANGULO_PHI_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("RECTANGULO_PHI_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3796,7 +3794,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property RECTANGULO_PHI_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property RECTANGULO_PHI_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("RECTANGULO_PHI_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3806,7 +3804,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Regular() As System.Drawing.Bitmap
+    Friend ReadOnly Property Regular() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Regular", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3816,7 +3814,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Schroder() As System.Drawing.Bitmap
+    Friend ReadOnly Property Schroder() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Schroder", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3826,7 +3824,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Secante() As System.Drawing.Bitmap
+    Friend ReadOnly Property Secante() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Secante", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3836,7 +3834,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property SimoneAttractor() As System.Drawing.Bitmap
+    Friend ReadOnly Property SimoneAttractor() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("SimoneAttractor", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3846,7 +3844,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Smile() As System.Drawing.Bitmap
+    Friend ReadOnly Property Smile() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Smile", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3856,7 +3854,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property SpiderJulia() As System.Drawing.Bitmap
+    Friend ReadOnly Property SpiderJulia() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("SpiderJulia", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3866,7 +3864,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property SpiderMandelbrot() As System.Drawing.Bitmap
+    Friend ReadOnly Property SpiderMandelbrot() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("SpiderMandelbrot", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3876,7 +3874,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Steffensen() As System.Drawing.Bitmap
+    Friend ReadOnly Property Steffensen() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Steffensen", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3886,7 +3884,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalAspa_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalAspa_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalAspa_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3896,7 +3894,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCapsula000_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCapsula000_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCapsula000_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3906,7 +3904,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCapsula000H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCapsula000H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCapsula000H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3916,7 +3914,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCapsula025_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCapsula025_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCapsula025_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3926,7 +3924,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCapsula025H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCapsula025H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCapsula025H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3936,7 +3934,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCapsula050_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCapsula050_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCapsula050_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3946,7 +3944,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCapsula050H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCapsula050H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCapsula050H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3956,7 +3954,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCapsula075_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCapsula075_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCapsula075_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3966,7 +3964,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCapsula075H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCapsula075H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCapsula075H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3976,7 +3974,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCapsula100_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCapsula100_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCapsula100_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3986,7 +3984,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCapsula100H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCapsula100H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCapsula100H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -3996,7 +3994,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCardioide_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCardioide_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCardioide_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4006,7 +4004,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCardioideH_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCardioideH_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCardioideH_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4016,7 +4014,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCirculo_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCirculo_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCirculo_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4026,7 +4024,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCorazon_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCorazon_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCorazon_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4036,7 +4034,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCorazonH_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCorazonH_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCorazonH_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4046,7 +4044,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCruz_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCruz_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCruz_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4056,7 +4054,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalCuadrado_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalCuadrado_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalCuadrado_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4066,7 +4064,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalDiagonalA_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalDiagonalA_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalDiagonalA_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4076,7 +4074,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalDiagonalB_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalDiagonalB_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalDiagonalB_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4086,7 +4084,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella10_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella10_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella10_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4096,7 +4094,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella10H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella10H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella10H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4106,7 +4104,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella11_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella11_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella11_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4116,7 +4114,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella11H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella11H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella11H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4126,7 +4124,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella12_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella12_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella12_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4136,7 +4134,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella12H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella12H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella12H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4146,7 +4144,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella2_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella2_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella2_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4156,7 +4154,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella2H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella2H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella2H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4166,7 +4164,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella3_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella3_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella3_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4176,7 +4174,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella3H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella3H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella3H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4186,7 +4184,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella4_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella4_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella4_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4196,7 +4194,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella4H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella4H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella4H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4206,7 +4204,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella5_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella5_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella5_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4216,7 +4214,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella5H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella5H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella5H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4226,7 +4224,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella5HSlim_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella5HSlim_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella5HSlim_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4236,7 +4234,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella5HThick_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella5HThick_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella5HThick_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4246,7 +4244,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella5Slim_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella5Slim_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella5Slim_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4256,7 +4254,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella5Thick_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella5Thick_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella5Thick_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4266,7 +4264,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella6_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella6_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella6_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4276,7 +4274,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella6H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella6H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella6H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4286,7 +4284,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella7_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella7_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella7_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4296,7 +4294,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella7H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella7H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella7H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4306,7 +4304,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella8_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella8_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella8_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4316,7 +4314,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella8H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella8H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella8H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4326,7 +4324,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella9_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella9_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella9_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4336,7 +4334,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalEstrella9H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalEstrella9H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalEstrella9H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4346,7 +4344,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalHipercubo_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalHipercubo_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalHipercubo_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4356,7 +4354,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalHorizontal_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalHorizontal_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalHorizontal_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4366,7 +4364,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalMiniAspa_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalMiniAspa_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalMiniAspa_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4376,7 +4374,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalMiniCruz_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalMiniCruz_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalMiniCruz_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4386,7 +4384,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono10_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono10_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono10_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4396,7 +4394,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono10H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono10H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono10H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4406,7 +4404,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono11_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono11_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono11_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4416,7 +4414,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono11H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono11H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono11H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4426,7 +4424,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono12_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono12_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono12_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4436,7 +4434,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono12H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono12H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono12H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4446,7 +4444,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono3_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono3_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono3_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4456,7 +4454,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono3H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono3H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono3H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4466,7 +4464,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono5_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono5_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono5_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4476,7 +4474,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono5H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono5H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono5H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4486,7 +4484,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono6_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono6_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono6_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4496,7 +4494,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono6H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono6H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono6H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4506,7 +4504,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono7_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono7_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono7_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4516,7 +4514,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono7H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono7H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono7H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4526,7 +4524,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono8_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono8_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono8_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4536,7 +4534,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono8H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono8H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono8H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4546,7 +4544,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono9_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono9_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono9_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4556,7 +4554,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalPoligono9H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalPoligono9H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalPoligono9H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4566,7 +4564,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalRectangulo025_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalRectangulo025_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalRectangulo025_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4576,7 +4574,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalRectangulo025H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalRectangulo025H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalRectangulo025H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4586,7 +4584,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalRectangulo050_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalRectangulo050_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalRectangulo050_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4596,7 +4594,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalRectangulo050H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalRectangulo050H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalRectangulo050H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4606,7 +4604,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalRectangulo075_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalRectangulo075_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalRectangulo075_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4616,7 +4614,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalRectangulo075H_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalRectangulo075H_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalRectangulo075H_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4626,7 +4624,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalRectanguloPHI_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalRectanguloPHI_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalRectanguloPHI_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4636,7 +4634,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalRectanguloPHIH_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalRectanguloPHIH_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalRectanguloPHIH_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4646,7 +4644,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalToroide_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalToroide_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalToroide_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4656,7 +4654,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TrampaOrbitalVertical_Mini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TrampaOrbitalVertical_Mini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TrampaOrbitalVertical_Mini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4666,7 +4664,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Transparencia() As System.Drawing.Bitmap
+    Friend ReadOnly Property Transparencia() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Transparencia", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4676,7 +4674,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TransparenciaMini() As System.Drawing.Bitmap
+    Friend ReadOnly Property TransparenciaMini() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TransparenciaMini", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4686,7 +4684,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TRIANGULO_03_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property TRIANGULO_03_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TRIANGULO_03_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4696,7 +4694,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property TRIANGULO_03_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property TRIANGULO_03_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("TRIANGULO_03_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4706,7 +4704,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property UNDECAGONO_11_A() As System.Drawing.Bitmap
+    Friend ReadOnly Property UNDECAGONO_11_A() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("UNDECAGONO_11_A", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4716,7 +4714,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property UNDECAGONO_11_S() As System.Drawing.Bitmap
+    Friend ReadOnly Property UNDECAGONO_11_S() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("UNDECAGONO_11_S", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4726,7 +4724,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca una cadena adaptada del tipo System.String.
     '''</summary>
-    Friend Shared ReadOnly Property URLDescarga() As String
+    Friend ReadOnly Property URLDescarga() As String
         Get
             Return ResourceManager.GetString("URLDescarga", resourceCulture)
         End Get
@@ -4735,7 +4733,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ValidadoGris() As System.Drawing.Bitmap
+    Friend ReadOnly Property ValidadoGris() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ValidadoGris", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4745,7 +4743,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ValidadoRojo() As System.Drawing.Bitmap
+    Friend ReadOnly Property ValidadoRojo() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ValidadoRojo", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4755,7 +4753,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property ValidadoVerde() As System.Drawing.Bitmap
+    Friend ReadOnly Property ValidadoVerde() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("ValidadoVerde", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4765,7 +4763,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property VERTICAL() As System.Drawing.Bitmap
+    Friend ReadOnly Property VERTICAL() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("VERTICAL", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4775,7 +4773,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Icon similar a (Icono).
     '''</summary>
-    Friend Shared ReadOnly Property Web() As System.Drawing.Icon
+    Friend ReadOnly Property Web() As System.Drawing.Icon
         Get
             Dim obj As Object = ResourceManager.GetObject("Web", resourceCulture)
             Return CType(obj,System.Drawing.Icon)
@@ -4785,7 +4783,7 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property Whittaker() As System.Drawing.Bitmap
+    Friend ReadOnly Property Whittaker() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("Whittaker", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
@@ -4795,10 +4793,12 @@ Friend Class Resources
     '''<summary>
     '''  Busca un recurso adaptado de tipo System.Drawing.Bitmap.
     '''</summary>
-    Friend Shared ReadOnly Property x() As System.Drawing.Bitmap
+    Friend ReadOnly Property x() As System.Drawing.Bitmap
         Get
             Dim obj As Object = ResourceManager.GetObject("x", resourceCulture)
             Return CType(obj,System.Drawing.Bitmap)
         End Get
     End Property
-End Class
+End Module
+
+End Namespace
