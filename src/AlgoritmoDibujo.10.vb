@@ -44,7 +44,7 @@ Partial Friend Class AlgoritmoDibujo
         Dim ZAnterior As Complex = Complex.Zero
 
         Select Case plano
-            Case TipoPlano.I
+            Case TipoPlano.NORMAL
             Case TipoPlano.INVERSO : ZPunto = Complex.Reciprocal(ZPunto)
             Case TipoPlano.MIRROR : ZPunto = Complex.Reciprocal(ZPunto) + ZPunto
         End Select
@@ -66,7 +66,7 @@ Partial Friend Class AlgoritmoDibujo
             ' offset is added before the rotation, so they stay one pixel to the right and one
             ' below on screen whatever the rotation.
             Select Case plano
-                Case TipoPlano.I
+                Case TipoPlano.NORMAL
                 Case TipoPlano.INVERSO
                     ZPuntoAncDer = Complex.Reciprocal(ZPuntoAncDer)
                     ZPuntoAbjDer = Complex.Reciprocal(ZPuntoAbjDer)

@@ -154,15 +154,15 @@ Partial Friend Class AlgoritmoDibujo
                     End If
                 End While
                 ' This is a point that never escaped, with last-iteration colouring on
-                ' (anything above NINGUNO, so enum order matters). It takes the base colour if
+                ' (anything above POR_DEFECTO, so enum order matters). It takes the base colour if
                 ' no trap caught its orbit, or if it is drawn over the trap.
-                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.NINGUNO Then
+                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If CapturaOrbital.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorBase
                     End If
                 End If
 
-                ' Here the last-iteration origin is NINGUNO but the point is drawn over the
+                ' Here the last-iteration origin is POR_DEFECTO but the point is drawn over the
                 ' trap, so it gets a palette entry. For example, 1000 iterations and a
                 ' 256-colour palette give entry 1000 Mod 256 = 232.
                 If i = MaxIteraciones AndAlso auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
@@ -241,7 +241,7 @@ Partial Friend Class AlgoritmoDibujo
                         PuntoY = ConstanteJ
                     End If
                 End While
-                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.NINGUNO Then
+                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO Then
                     ' Captura.X of -1 means the single trap never caught this orbit.
                     If Captura.X = -1.0F OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorBase
@@ -303,7 +303,7 @@ Partial Friend Class AlgoritmoDibujo
                 End While
                 ' Without traps, any point that reached the limit takes the base colour while
                 ' last-iteration colouring is on.
-                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.NINGUNO Then
+                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO Then
                     Return ColorBase
                 End If
                 ' FUNCION DEL BUCLE (COLOR FINAL A DEVOLVER)
@@ -355,7 +355,7 @@ Partial Friend Class AlgoritmoDibujo
                         Punto2 = ConstanteJ
                     End If
                 End While
-                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.NINGUNO Then
+                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If CapturaOrbital.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorBase
                     End If
@@ -407,7 +407,7 @@ Partial Friend Class AlgoritmoDibujo
                     End If
                 End While
 
-                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.NINGUNO Then
+                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If Captura.X = -1.0F OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorBase
                     End If
@@ -448,7 +448,7 @@ Partial Friend Class AlgoritmoDibujo
                         Punto2 = ConstanteJ
                     End If
                 End While
-                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.NINGUNO Then
+                If i = MaxIteraciones AndAlso auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO Then
                     Return ColorBase
                 End If
                 ' FUNCION DEL BUCLE (COLOR FINAL A DEVOLVER)

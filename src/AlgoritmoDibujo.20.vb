@@ -115,10 +115,10 @@ Partial Friend Class AlgoritmoDibujo
                 ' At the iteration limit with a last-iteration colour source set, the point takes
                 ' the configured colour if it was never captured. When the position is
                 ' SOBRE_TRAMPA, every such point takes it.
-                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NONE Then
+                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If Capturas.NumeroCapturas = 0 OrElse Me.auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then Return ColorTrayectoria
                 End If
-                ' This is only reached when the colour source is NONE. The palette wraps, so 1000
+                ' This is only reached when the colour source is POR_DEFECTO. The palette wraps, so 1000
                 ' iterations on 256 colours gives index 232.
                 If Iteracion = Iteraciones AndAlso Me.auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then Return Paleta.DameColor(Iteracion Mod Paleta.Longitud)
                 ' Escape shaping replaces the accumulated minimum distances with the escape trap
@@ -162,7 +162,7 @@ Partial Friend Class AlgoritmoDibujo
                     End If
                     Iteracion += 1
                 End While
-                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NONE Then
+                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If PrimeraCaptura.X = -1 OrElse Me.auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then Return ColorTrayectoria
                 End If
                 If Iteracion = Iteraciones AndAlso Me.auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then Return Paleta.DameColor(Iteracion Mod Paleta.Longitud)
@@ -202,7 +202,7 @@ Partial Friend Class AlgoritmoDibujo
             End While
             ' Without traps, a point that never escapes takes ColorTrayectoria whenever a colour
             ' source is set. Otherwise it is coloured and lit like an escaped point.
-            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NONE Then Return ColorTrayectoria
+            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then Return ColorTrayectoria
             If DirigirCaosEscape Then
                 DistanciaTrampa = CompruebaTrampaMonocapa(PosicionUltimaIteracion2, Enumeraciones.UsoTrampa.ESCAPE).X
                 DistanciaTrampaExtra = CompruebaTrampaMonocapa(PuntoMasAux, Enumeraciones.UsoTrampa.ESCAPE).X
@@ -226,7 +226,7 @@ Partial Friend Class AlgoritmoDibujo
                     End If
                     Iteracion += 1
                 End While
-                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NONE Then
+                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If Capturas.NumeroCapturas = 0 OrElse Me.auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then Return ColorTrayectoria
                 End If
                 If Iteracion = Iteraciones AndAlso Me.auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then Return Paleta.DameColor(Iteracion Mod Paleta.Longitud)
@@ -251,7 +251,7 @@ Partial Friend Class AlgoritmoDibujo
                     End If
                     Iteracion += 1
                 End While
-                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NONE Then
+                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If PrimeraCaptura.X = -1 OrElse Me.auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then Return ColorTrayectoria
                 End If
                 If Iteracion = Iteraciones AndAlso Me.auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then Return Paleta.DameColor(Iteracion Mod Paleta.Longitud)
@@ -269,7 +269,7 @@ Partial Friend Class AlgoritmoDibujo
                 End If
                 Iteracion += 1
             End While
-            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NONE Then
+            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then
                 Return ColorTrayectoria
             Else
                 Return DameColorBase(Iteracion, Iteraciones, Coloracion, DistanciaTrampa, Punto0, B)

@@ -1202,4 +1202,18 @@ Partial Friend Class AlgoritmoDibujo
 
    End Function
 
+   ''' <summary>
+   ''' Posición en la paleta de la forma de distancia para el punto (X, Y), tras Iteraciones pasos
+   ''' en los que se guarda la menor distancia a la forma.
+   ''' </summary>
+   Friend Function Radio2D(X As Double, Y As Double, Iteraciones As Integer) As Double
+      Dim Z As New Complex(X, Y)
+      Dim Resultado As Double = CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X
+      For i As Integer = 2 To Iteraciones
+         Z = Z * Z + New Complex(X, Y)
+         Resultado = Math.Min(Resultado, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
+      Next
+      Return Resultado
+   End Function
+
 End Class

@@ -156,10 +156,10 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                     End While
 
                     ' This applies only when the iteration limit was reached, meaning the orbit
-                    ' did not converge and no step was rejected. The test relies on NINGUNO being
+                    ' did not converge and no step was rejected. The test relies on POR_DEFECTO being
                     ' the lowest value of the enumeration. With multiple traps, an orbit with
                     ' captures keeps its trap colour unless the position is SOBRE_TRAMPA.
-                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then
+                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then
                         If Capturas.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
                             Return ColorUltimaIteracion
                         End If
@@ -249,7 +249,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                     End While
 
-                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then
+                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then
                         ' A PuntoTrampa.X still at -1 means no step of the orbit was captured by
                         ' the trap.
                         If PuntoTrampa.X = -1 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
@@ -320,7 +320,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                     ' Without a trap there is no capture check. Any orbit that reaches the limit
                     ' takes the last-iteration colour when a source is set.
-                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then Return ColorUltimaIteracion
+                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then Return ColorUltimaIteracion
 
                     If ColoracionJ = Enumeraciones.EstadosColoracionJ.ACTIVADO AndAlso i > IteracionJ Then
                         i -= IteracionJ
@@ -366,7 +366,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                     End While
 
-                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then
+                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then
                         If Capturas.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
                             Return ColorUltimaIteracion
                         End If
@@ -422,7 +422,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                     End While
 
 
-                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then
+                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then
                         If PuntoTrampa.X = -1 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
                             Return ColorUltimaIteracion
                         End If
@@ -466,7 +466,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                         'Tras Iteracion J------------------------------------------------------------------------
                     End While
 
-                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then Return ColorUltimaIteracion
+                    If i = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then Return ColorUltimaIteracion
 
                     If ColoracionJ = Enumeraciones.EstadosColoracionJ.ACTIVADO AndAlso i > IteracionJ Then
                         i -= IteracionJ

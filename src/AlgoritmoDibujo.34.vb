@@ -143,11 +143,11 @@ Partial Friend Class AlgoritmoDibujo
                         i += 1
                     Loop
 
-                    ' At the iteration limit, with the last-iteration colour source above BASICA,
+                    ' At the iteration limit, with the last-iteration colour source above POR_DEFECTO,
                     ' the fixed colour is returned in two cases: the orbit never hit a trap, or
                     ' the position is SOBRE_TRAMPA.
                     If (i = Iteraciones) Then
-                        If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.BASICA) Then
+                        If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO) Then
                             If ((Traza.NumeroCapturas = 0) OrElse (auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA)) Then
                                 Return ColorUltimaIteracion
                             End If
@@ -155,7 +155,7 @@ Partial Friend Class AlgoritmoDibujo
                     End If
 
                     ' When the limit is reached, this branch runs only if the check above did not
-                    ' return, i.e. the source is not above BASICA. The palette index is the count
+                    ' return, i.e. the source is not above POR_DEFECTO. The palette index is the count
                     ' wrapped around the palette: 500 passes with 256 colours give index 244.
                     If (i = Iteraciones AndAlso auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA) Then
                         Return PaletaEnUso.DameColor(i Mod PaletaEnUso.Longitud)
@@ -218,9 +218,9 @@ Partial Friend Class AlgoritmoDibujo
 
 
                     ' Same rule as the multiple trap: no first capture, or SOBRE_TRAMPA, gives the
-                    ' fixed colour when the source is above BASICA.
+                    ' fixed colour when the source is above POR_DEFECTO.
                     If (i = Iteraciones) Then
-                        If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.BASICA) Then
+                        If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO) Then
                             If (Traza.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA) Then
                                 Return ColorUltimaIteracion
                             End If
@@ -275,9 +275,9 @@ Partial Friend Class AlgoritmoDibujo
                     Loop
 
                     ' Without a trap, reaching the limit gives the fixed colour whenever the
-                    ' source is above BASICA.
+                    ' source is above POR_DEFECTO.
                     If (i = Iteraciones) Then
-                        If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.BASICA) Then
+                        If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO) Then
                             Return ColorUltimaIteracion
                         End If
                     End If
@@ -316,7 +316,7 @@ Partial Friend Class AlgoritmoDibujo
                     Loop
 
                     If (i = Iteraciones) Then
-                        If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.BASICA) Then
+                        If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO) Then
                             If ((Traza.NumeroCapturas = 0) OrElse (auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA)) Then
                                 Return ColorUltimaIteracion
                             End If
@@ -363,7 +363,7 @@ Partial Friend Class AlgoritmoDibujo
                     Loop
 
                     If (i = Iteraciones) Then
-                        If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.BASICA) Then
+                        If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO) Then
                             If (Traza.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA) Then
                                 Return ColorUltimaIteracion
                             End If
@@ -408,7 +408,7 @@ Partial Friend Class AlgoritmoDibujo
 
             ' Same last-iteration rule as the no-trap relief path.
             If (i = Iteraciones) Then
-                If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.BASICA) Then
+                If (auxOrigenColorUltimaIteracion > OrigenColorUltimaIteracion.POR_DEFECTO) Then
                     Return ColorUltimaIteracion
                 End If
             End If

@@ -138,15 +138,15 @@ Partial Class AlgoritmoDibujo
                     OtraDerivada1 = Derivada1
                     OtraDerivada2 = Derivada2
 
-                    ProductoDerivadas = Pow(ZInicial, ExponenteDeZ) - 1
-                    DerivadaPrima = Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
+                    DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
                     ' The step is p/p' scaled by (1 + p·q/(2·p'²)), times ConstanteR, plus ValorZ.
                     ' Here p = z^n − 1, p' = n·z^(n−1) and q is as computed above. For n = 2 and z
                     ' = 2: p = 3, p' = 4, q = 3, so the step is 0.75 · (1 + 9/32) = 0.9609375
                     ' times ConstanteR, plus ValorZ.
-                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
+                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
                     ' When IsNotValid rejects the step, it is replaced by zero so the colouring
                     ' receives a finite value. The loop then exits without counting this iteration
                     ' and without moving ZInicial.
@@ -160,19 +160,19 @@ Partial Class AlgoritmoDibujo
                     ' update.
                     ZInicial = ZInicial - Derivada
 
-                    OtraDerivadaPrima1 = Pow(ValorZa, ExponenteDeZ) - 1
-                    OtraDerivadaPrimaPrima1 = Pow(ValorZa, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada1 = Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraDerivadaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ) - 1
+                    OtraDerivadaPrimaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ - 1) * ExponenteDeZ
+                    OtraSegundaDerivada1 = Complex.Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
-                    Derivada1 = OtraDerivadaPrima1 / OtraDerivadaPrimaPrima1 * (1 + OtraDerivadaPrima1 * OtraSegundaDerivada1 / (2 * Pow(OtraDerivadaPrimaPrima1, 2))) * ConstanteR + ValorZ1
+                    Derivada1 = OtraDerivadaPrima1 / OtraDerivadaPrimaPrima1 * (1 + OtraDerivadaPrima1 * OtraSegundaDerivada1 / (2 * Complex.Pow(OtraDerivadaPrimaPrima1, 2))) * ConstanteR + ValorZ1
 
                     ValorZa = ValorZa - Derivada1
 
-                    OtraDerivadaPrima2 = Pow(ValorZb, ExponenteDeZ) - 1
-                    OtraDerivadaPrimaPrima2 = Pow(ValorZb, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada2 = Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraDerivadaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ) - 1
+                    OtraDerivadaPrimaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ - 1) * ExponenteDeZ
+                    OtraSegundaDerivada2 = Complex.Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
-                    Derivada2 = OtraDerivadaPrima2 / OtraDerivadaPrimaPrima2 * (1 + OtraDerivadaPrima2 * OtraSegundaDerivada2 / (2 * Pow(OtraDerivadaPrimaPrima2, 2))) * ConstanteR + ValorZ2
+                    Derivada2 = OtraDerivadaPrima2 / OtraDerivadaPrimaPrima2 * (1 + OtraDerivadaPrima2 * OtraSegundaDerivada2 / (2 * Complex.Pow(OtraDerivadaPrimaPrima2, 2))) * ConstanteR + ValorZ2
 
                     ValorZb = ValorZb - Derivada2
 
@@ -245,11 +245,11 @@ Partial Class AlgoritmoDibujo
                     OtraDerivada1 = Derivada1
                     OtraDerivada2 = Derivada2
 
-                    ProductoDerivadas = Pow(ZInicial, ExponenteDeZ) - 1
-                    DerivadaPrima = Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
+                    DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
-                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
+                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
                     If IsNotValid(Derivada) Then
                         Derivada = New Complex(0, 0)
                         Exit Do
@@ -258,19 +258,19 @@ Partial Class AlgoritmoDibujo
 
                     ZInicial = ZInicial - Derivada
 
-                    OtraDerivadaPrima1 = Pow(ValorZa, ExponenteDeZ) - 1
-                    OtraDerivadaPrimaPrima1 = Pow(ValorZa, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada1 = Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraDerivadaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ) - 1
+                    OtraDerivadaPrimaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ - 1) * ExponenteDeZ
+                    OtraSegundaDerivada1 = Complex.Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
-                    Derivada1 = OtraDerivadaPrima1 / OtraDerivadaPrimaPrima1 * (1 + OtraDerivadaPrima1 * OtraSegundaDerivada1 / (2 * Pow(OtraDerivadaPrimaPrima1, 2))) * ConstanteR + ValorZ1
+                    Derivada1 = OtraDerivadaPrima1 / OtraDerivadaPrimaPrima1 * (1 + OtraDerivadaPrima1 * OtraSegundaDerivada1 / (2 * Complex.Pow(OtraDerivadaPrimaPrima1, 2))) * ConstanteR + ValorZ1
 
                     ValorZa = ValorZa - Derivada1
 
-                    OtraDerivadaPrima2 = Pow(ValorZb, ExponenteDeZ) - 1
-                    OtraDerivadaPrimaPrima2 = Pow(ValorZb, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada2 = Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraDerivadaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ) - 1
+                    OtraDerivadaPrimaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ - 1) * ExponenteDeZ
+                    OtraSegundaDerivada2 = Complex.Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
-                    Derivada2 = OtraDerivadaPrima2 / OtraDerivadaPrimaPrima2 * (1 + OtraDerivadaPrima2 * OtraSegundaDerivada2 / (2 * Pow(OtraDerivadaPrimaPrima2, 2))) * ConstanteR + ValorZ2
+                    Derivada2 = OtraDerivadaPrima2 / OtraDerivadaPrimaPrima2 * (1 + OtraDerivadaPrima2 * OtraSegundaDerivada2 / (2 * Complex.Pow(OtraDerivadaPrimaPrima2, 2))) * ConstanteR + ValorZ2
 
                     ValorZb = ValorZb - Derivada2
 
@@ -325,11 +325,11 @@ Partial Class AlgoritmoDibujo
                     OtraDerivada1 = Derivada1
                     OtraDerivada2 = Derivada2
 
-                    ProductoDerivadas = Pow(ZInicial, ExponenteDeZ) - 1
-                    DerivadaPrima = Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
+                    DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
-                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
+                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
                     If IsNotValid(Derivada) Then
                         Derivada = New Complex(0, 0)
                         Exit Do
@@ -338,19 +338,19 @@ Partial Class AlgoritmoDibujo
 
                     ZInicial = ZInicial - Derivada
 
-                    OtraDerivadaPrima1 = Pow(ValorZa, ExponenteDeZ) - 1
-                    OtraDerivadaPrimaPrima1 = Pow(ValorZa, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada1 = Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraDerivadaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ) - 1
+                    OtraDerivadaPrimaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ - 1) * ExponenteDeZ
+                    OtraSegundaDerivada1 = Complex.Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
-                    Derivada1 = OtraDerivadaPrima1 / OtraDerivadaPrimaPrima1 * (1 + OtraDerivadaPrima1 * OtraSegundaDerivada1 / (2 * Pow(OtraDerivadaPrimaPrima1, 2))) * ConstanteR + ValorZ1
+                    Derivada1 = OtraDerivadaPrima1 / OtraDerivadaPrimaPrima1 * (1 + OtraDerivadaPrima1 * OtraSegundaDerivada1 / (2 * Complex.Pow(OtraDerivadaPrimaPrima1, 2))) * ConstanteR + ValorZ1
 
                     ValorZa = ValorZa - Derivada1
 
-                    OtraDerivadaPrima2 = Pow(ValorZb, ExponenteDeZ) - 1
-                    OtraDerivadaPrimaPrima2 = Pow(ValorZb, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada2 = Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraDerivadaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ) - 1
+                    OtraDerivadaPrimaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ - 1) * ExponenteDeZ
+                    OtraSegundaDerivada2 = Complex.Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
-                    Derivada2 = OtraDerivadaPrima2 / OtraDerivadaPrimaPrima2 * (1 + OtraDerivadaPrima2 * OtraSegundaDerivada2 / (2 * Pow(OtraDerivadaPrimaPrima2, 2))) * ConstanteR + ValorZ2
+                    Derivada2 = OtraDerivadaPrima2 / OtraDerivadaPrimaPrima2 * (1 + OtraDerivadaPrima2 * OtraSegundaDerivada2 / (2 * Complex.Pow(OtraDerivadaPrimaPrima2, 2))) * ConstanteR + ValorZ2
 
                     ValorZb = ValorZb - Derivada2
                     If UsarFormDist Then
@@ -399,11 +399,11 @@ Partial Class AlgoritmoDibujo
 
                     ProductoDerivadas0 = Derivada
 
-                    ProductoDerivadas = Pow(ZInicial, ExponenteDeZ) - 1
-                    DerivadaPrima = Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
+                    DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
-                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
+                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
 
                     If IsNotValid(Derivada) Then
                         Derivada = New Complex(0, 0)
@@ -456,11 +456,11 @@ Partial Class AlgoritmoDibujo
 
                     ProductoDerivadas0 = Derivada
 
-                    ProductoDerivadas = Pow(ZInicial, ExponenteDeZ) - 1
-                    DerivadaPrima = Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
+                    DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
-                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
+                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
 
                     If IsNotValid(Derivada) Then
                         Derivada = New Complex(0, 0)
@@ -513,11 +513,11 @@ Partial Class AlgoritmoDibujo
 
                     ProductoDerivadas0 = Derivada
 
-                    ProductoDerivadas = Pow(ZInicial, ExponenteDeZ) - 1
-                    DerivadaPrima = Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
+                    DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
 
-                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
+                    Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
 
                     If IsNotValid(Derivada) Then
                         Derivada = New Complex(0, 0)

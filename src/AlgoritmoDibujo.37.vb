@@ -114,10 +114,10 @@ Partial Friend Class AlgoritmoDibujo
                     End While
                     ' The point reached the iteration limit. The fixed colour is used when nothing
                     ' was captured or when SOBRE_TRAMPA is set.
-                    If (i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.Ninguna) Then
+                    If (i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.POR_DEFECTO) Then
                         If TrapCaptures.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then Return ColorUltimaIteracion
                     End If
-                    ' This is reached only when the last-iteration colour origin is Ninguna. With
+                    ' This is reached only when the last-iteration colour origin is POR_DEFECTO. With
                     ' 300 iterations and 256 colours, it picks palette index 44.
                     If i = Iteraciones AndAlso auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return PaletaPrincipal.DameColor(i Mod PaletaPrincipal.Longitud)
@@ -169,7 +169,7 @@ Partial Friend Class AlgoritmoDibujo
                         i += 1
                     End While
 
-                    If (i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.Ninguna) Then
+                    If (i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.POR_DEFECTO) Then
                         If CapturasTrampaSimple.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then Return ColorUltimaIteracion
                     End If
                     If i = Iteraciones AndAlso auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
@@ -213,8 +213,8 @@ Partial Friend Class AlgoritmoDibujo
 
 
                     ' Without a trap, every point that reaches the limit gets the fixed colour
-                    ' unless the origin is Ninguna.
-                    If (i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.Ninguna) Then Return ColorUltimaIteracion
+                    ' unless the origin is POR_DEFECTO.
+                    If (i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.POR_DEFECTO) Then Return ColorUltimaIteracion
                     Return IluminaColor(DameColorBase(i, Iteraciones, eColoracion, DistMin, zAct, zAv), DameLuzToleranciaDif(i, DistMin, DistMinX, DistMinY, Rz, Rx, Ry, zAv, zAuxRefX, zAuxRefY, Iteraciones))
                 End If
             Else
@@ -239,7 +239,7 @@ Partial Friend Class AlgoritmoDibujo
                         CompruebaTrampaMulticapa(Rz, i, TrapCaptures)
                         i += 1
                     End While
-                    If (i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.Ninguna) Then
+                    If (i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.POR_DEFECTO) Then
                         If TrapCaptures.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then Return ColorUltimaIteracion
                     End If
                     If i = Iteraciones AndAlso auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
@@ -274,7 +274,7 @@ Partial Friend Class AlgoritmoDibujo
                         i += 1
                     End While
 
-                    If (i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.Ninguna) Then
+                    If (i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.POR_DEFECTO) Then
                         If CapturasTrampaSimple.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then Return ColorUltimaIteracion
                     End If
                     If i = Iteraciones AndAlso auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
@@ -303,8 +303,8 @@ Partial Friend Class AlgoritmoDibujo
                     End While
 
                     ' With RETRATO_FASE, every point without an invalid step reaches the limit. So
-                    ' here all such points take the fixed colour unless the origin is Ninguna.
-                    If i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.Ninguna Then Return ColorUltimaIteracion
+                    ' here all such points take the fixed colour unless the origin is POR_DEFECTO.
+                    If i = Iteraciones AndAlso Not auxOrigenColorUltimaIteracion = OrigenColorUltimaIteracion.POR_DEFECTO Then Return ColorUltimaIteracion
                     Return DameColorBase(i, Iteraciones, eColoracion, DistMin, zAct, zAv)
                 End If
             End If

@@ -19,7 +19,7 @@ Partial Friend Class AlgoritmoDibujo
 		Dim UsarFormaDistancia As Boolean = Parametros.auxUsarFormaDistancia
 		Dim FormulaFractal As FormulaPortable = Parametros.Formula
 
-		If Coloracion = AlgoritmoColoracion.ITERACIONES Then
+		If Coloracion = AlgoritmoColoracion.TIEMPOESCAPE Then
 
 			'Iteraciones búsqueda frontera
 			If ModoColoracion = ModoColoracionBase.SUAVE Then

@@ -105,15 +105,15 @@ Partial Class AlgoritmoDibujo
                     End If
                 End While
                 ' An interior pixel has used every iteration. When its colour source is not
-                ' EN_TRAMPA, it gets the last-iteration colour if the orbit was never caught or
+                ' POR_DEFECTO, it gets the last-iteration colour if the orbit was never caught or
                 ' the position is SOBRE_TRAMPA. Otherwise a caught orbit falls through and is
                 ' coloured by its captures.
-                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If CapturaTrampa.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
                     End If
                 End If
-                ' Only reachable with colour source EN_TRAMPA, because the other interior
+                ' Only reachable with colour source POR_DEFECTO, because the other interior
                 ' SOBRE_TRAMPA cases already returned above. The index wraps on the palette
                 ' length: 500 iterations on a 256-colour palette gives colour 244.
                 If Iteracion = Iteraciones AndAlso auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
@@ -163,7 +163,7 @@ Partial Class AlgoritmoDibujo
                         ZEstandardY = ConstanteJ
                     End If
                 End While
-                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     ' An orbit that was never caught still has X = -1 here.
                     If DistanciaCapturaTrampa.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
@@ -204,8 +204,8 @@ Partial Class AlgoritmoDibujo
                     End If
                 End While
                 ' Without a trap, an interior pixel always takes the last-iteration colour unless
-                ' the colour source is EN_TRAMPA.
-                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+                ' the colour source is POR_DEFECTO.
+                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     ColorResultado = ColorUltimaIteracion
                 Else
                     If ColoracionJ = EstadosColoracionJ.ACTIVADO AndAlso Iteracion > IteracionJ Then
@@ -239,8 +239,8 @@ Partial Class AlgoritmoDibujo
                 End If
             End While
             ' Same interior rule as in the lighting branch: uncaught or SOBRE_TRAMPA gives the
-            ' last-iteration colour unless the source is EN_TRAMPA.
-            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+            ' last-iteration colour unless the source is POR_DEFECTO.
+            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                 If CapturaTrampa.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                     Return ColorUltimaIteracion
                 End If
@@ -277,7 +277,7 @@ Partial Class AlgoritmoDibujo
                     ZEstandard = ConstanteJ
                 End If
             End While
-            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                 If DistanciaCapturaTrampa.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                     Return ColorUltimaIteracion
                 End If
@@ -307,7 +307,7 @@ Partial Class AlgoritmoDibujo
                     ZEstandard = ConstanteJ
                 End If
             End While
-            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                 ColorResultado = ColorUltimaIteracion
             Else
                 If ColoracionJ = EstadosColoracionJ.ACTIVADO AndAlso Iteracion > IteracionJ Then
@@ -410,7 +410,7 @@ Partial Class AlgoritmoDibujo
                         ZEstandardY = ConstanteJ
                     End If
                 End While
-                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If CapturaTrampa.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
                     End If
@@ -452,7 +452,7 @@ Partial Class AlgoritmoDibujo
                         ZEstandardY = ConstanteJ
                     End If
                 End While
-                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If DistanciaCapturaTrampa.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
                     End If
@@ -488,7 +488,7 @@ Partial Class AlgoritmoDibujo
                         ZEstandardY = ConstanteJ
                     End If
                 End While
-                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+                If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     ColorResultado = ColorUltimaIteracion
                 Else
                     If ColoracionJ = EstadosColoracionJ.ACTIVADO AndAlso Iteracion > IteracionJ Then
@@ -516,8 +516,8 @@ Partial Class AlgoritmoDibujo
                 End If
             End While
             ' Same interior rule as in the lighting branch: uncaught or SOBRE_TRAMPA gives the
-            ' last-iteration colour unless the source is EN_TRAMPA.
-            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+            ' last-iteration colour unless the source is POR_DEFECTO.
+            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                 If CapturaTrampa.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                     Return ColorUltimaIteracion
                 End If
@@ -552,7 +552,7 @@ Partial Class AlgoritmoDibujo
                     ZEstandard = ConstanteJ
                 End If
             End While
-            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                 If DistanciaCapturaTrampa.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                     Return ColorUltimaIteracion
                 End If
@@ -580,7 +580,7 @@ Partial Class AlgoritmoDibujo
                     ZEstandard = ConstanteJ
                 End If
             End While
-            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.EN_TRAMPA Then
+            If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                 ColorResultado = ColorUltimaIteracion
             Else
                 If ColoracionJ = EstadosColoracionJ.ACTIVADO AndAlso Iteracion > IteracionJ Then

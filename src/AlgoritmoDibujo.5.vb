@@ -74,7 +74,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
         ' not be Esc or Tol, which are added after this loop. Dictionary.Add throws
         ' ArgumentException on a repeated key.
         For Each V In Variables
-            If V.Uso = Enumeraciones.UsoVariable.BASE Then
+            If V.Uso = Enumeraciones.UsoVariable.ITERACION Then
                 Argumentos.Add(V.Letra, ZInicial)
 
             ElseIf V.Uso = Enumeraciones.UsoVariable.PIXEL Then
@@ -114,7 +114,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
             Dim ArgumentosPunto3 As New Dictionary(Of String, Object)
 
             For Each V In Variables
-                If V.Uso = Enumeraciones.UsoVariable.BASE Then
+                If V.Uso = Enumeraciones.UsoVariable.ITERACION Then
                     ArgumentosPunto2.Add(V.Letra, ZInicial)
                     ArgumentosPunto3.Add(V.Letra, ZInicial)
 
@@ -211,7 +211,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                 ' The early returns skip POST entirely. With multiple traps, the fixed colour is
                 ' used when nothing was captured or when the last-iteration position is
                 ' SOBRE_TRAMPA.
-                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
+                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
                     If Capturas.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
                     End If
@@ -297,7 +297,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                 Loop
 
                 ' With a single trap, X still at -1 means no iteration was ever captured.
-                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
+                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
                     If MinTrampaMonocapa.X = -1 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
                     End If
@@ -363,7 +363,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                 ' Without traps, any pixel that reaches ITER takes the fixed colour whenever a
                 ' colour source is set.
-                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
+                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
                     Return ColorUltimaIteracion
                 End If
 
@@ -416,7 +416,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                     End If
                 Loop
 
-                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
+                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
                     If Capturas.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
                     End If
@@ -464,7 +464,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                     End If
                 Loop
 
-                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
+                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
                     If MinTrampaMonocapa.X = -1 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
                     End If
@@ -504,7 +504,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                     End If
                 Loop
 
-                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.NINGUNO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
+                If IteracionActual = ITER AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then 'COMPROBAMOS SI NO SE HA LLEGADO AL NÚMERO MÁXIMO DE ITERACIONES
                     Return ColorUltimaIteracion
                 End If
 

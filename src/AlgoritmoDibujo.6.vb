@@ -46,9 +46,9 @@ Partial Friend Class AlgoritmoDibujo
 
             ' Letters are dictionary keys, and Add throws on a duplicate. So each letter must be
             ' unique and must not be "Esc" or "Tol".
-            For Each fv In Variables
+            For Each fv As FormulaVariable In Variables
 
-                If fv.Uso = Enumeraciones.UsoVariable.COORDENADAS Or fv.Uso = Enumeraciones.UsoVariable.PIXEL Then
+                If fv.Uso = Enumeraciones.UsoVariable.ITERACION Or fv.Uso = Enumeraciones.UsoVariable.PIXEL Then
 
                     ' Rotation is applied before the plane transform. INVERSO maps 2 to 0.5 and
                     ' MIRROR maps 2 to 2.5. Complex.Reciprocal of zero returns zero, so the origin
@@ -94,9 +94,9 @@ Partial Friend Class AlgoritmoDibujo
                 Dim ArgumentosFX As New System.Collections.Generic.Dictionary(Of String, Object)
                 Dim ArgumentosFY As New System.Collections.Generic.Dictionary(Of String, Object)
 
-                For Each fv In Variables
+                For Each fv As FormulaVariable In Variables
 
-                    If fv.Uso = Enumeraciones.UsoVariable.COORDENADAS Or fv.Uso = Enumeraciones.UsoVariable.PIXEL Then
+                    If fv.Uso = Enumeraciones.UsoVariable.ITERACION Or fv.Uso = Enumeraciones.UsoVariable.PIXEL Then
 
                         ' The neighbour offsets are added before rotation, so they follow the
                         ' unrotated pixel axes. SaltoX is widened to a complex value with zero

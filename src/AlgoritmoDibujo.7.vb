@@ -56,7 +56,7 @@ Partial Friend Class AlgoritmoDibujo
             ' Dictionary.Add throws ArgumentException on a repeated key. Every Letra must
             ' therefore be unique, and none may be "Esc" or "Tol", which are added after this
             ' loop.
-            If Variable.Uso = UsoVariable.ZINICIAL_AUTO Then
+            If Variable.Uso = UsoVariable.ITERACION Then
                 DiccionarioDeVariables.Add(Variable.Letra, ZInicial)
             ElseIf Variable.Uso = UsoVariable.PIXEL Then
                 ' The pixel is rotated first and only then mapped by the plane: INVERSO takes 1/z
@@ -68,7 +68,7 @@ Partial Friend Class AlgoritmoDibujo
                     DiccionarioDeVariables(Variable.Letra) = Complex.Reciprocal(CType(DiccionarioDeVariables(Variable.Letra), Complex)) + CType(DiccionarioDeVariables(Variable.Letra), Complex)
                 End If
             Else
-                If Variable.Tipo = TipoDato.COMPLEJO Then
+                If Variable.Tipo = TipoVariable.COMPLEJO Then
                     DiccionarioDeVariables.Add(Variable.Letra, Variable.Valor)
                 Else
                     ' Non-complex variables are stored as a boxed Double holding only the real
@@ -100,7 +100,7 @@ Partial Friend Class AlgoritmoDibujo
             Dim ZPrev2, ZPrev3 As Complex
 
             For Each Variable As FormulaVariable In Variables
-                If Variable.Uso = UsoVariable.ZINICIAL_AUTO Then
+                If Variable.Uso = UsoVariable.ITERACION Then
                     DiccionarioDeVariables2.Add(Variable.Letra, ZInicial)
                     DiccionarioDeVariables3.Add(Variable.Letra, ZInicial)
                 ElseIf Variable.Uso = UsoVariable.PIXEL Then
@@ -118,7 +118,7 @@ Partial Friend Class AlgoritmoDibujo
                         DiccionarioDeVariables3(Variable.Letra) = Complex.Reciprocal(CType(DiccionarioDeVariables3(Variable.Letra), Complex)) + CType(DiccionarioDeVariables3(Variable.Letra), Complex)
                     End If
                 Else
-                    If Variable.Tipo = TipoDato.COMPLEJO Then
+                    If Variable.Tipo = TipoVariable.COMPLEJO Then
                         DiccionarioDeVariables2.Add(Variable.Letra, Variable.Valor)
                         DiccionarioDeVariables3.Add(Variable.Letra, Variable.Valor)
                     Else

@@ -63,9 +63,9 @@ Partial Friend Class AlgoritmoDibujo
 
         ' Pixel variables get the rotated point. INVERSO maps it to 1/z and MIRROR to 1/z + z;
         ' for example 2 becomes 0.5 and 2.5 respectively. Other variables keep their value, as
-        ' a Complex for type C or as the real part only otherwise.
+        ' a Complex for type COMPLEJO or as the real part only otherwise.
         For Each v In Variables
-            If v.Uso = UsoVariable.P_ESTANDAR OrElse v.Uso = UsoVariable.PIXEL Then
+            If v.Uso = UsoVariable.ITERACION OrElse v.Uso = UsoVariable.PIXEL Then
                 VectorVariablesSalida.Add(v.Letra, ComplexPlugin.Rotar(Punto, Rotacion))
 
                 If aux_Plano = TipoPlano.INVERSO Then
@@ -74,7 +74,7 @@ Partial Friend Class AlgoritmoDibujo
                     VectorVariablesSalida(v.Letra) = Complex.Reciprocal(VectorVariablesSalida(v.Letra)) + VectorVariablesSalida(v.Letra)
                 End If
             Else
-                If v.Tipo = TipoVariable.C Then
+                If v.Tipo = TipoVariable.COMPLEJO Then
                     VectorVariablesSalida.Add(v.Letra, v.Valor)
                 Else
                     VectorVariablesSalida.Add(v.Letra, v.Valor.Real)
@@ -105,7 +105,7 @@ Partial Friend Class AlgoritmoDibujo
 
             For Each v In Variables
 
-                If v.Uso = UsoVariable.P_ESTANDAR OrElse v.Uso = UsoVariable.PIXEL Then
+                If v.Uso = UsoVariable.ITERACION OrElse v.Uso = UsoVariable.PIXEL Then
                     ' The step is added before rotation, so the neighbour samples are offset
                     ' along the unrotated axes: SaltoX on the real part, SaltoY on the
                     ' imaginary part.
@@ -120,7 +120,7 @@ Partial Friend Class AlgoritmoDibujo
                         VectorVariablesSalidaDY(v.Letra) = Complex.Reciprocal(VectorVariablesSalidaDY(v.Letra)) + VectorVariablesSalidaDY(v.Letra)
                     End If
                 Else
-                    If v.Tipo = TipoVariable.C Then
+                    If v.Tipo = TipoVariable.COMPLEJO Then
                         VectorVariablesSalidaDX.Add(v.Letra, v.Valor)
                         VectorVariablesSalidaDY.Add(v.Letra, v.Valor)
                     Else
@@ -195,7 +195,7 @@ Partial Friend Class AlgoritmoDibujo
                 Loop
 
                 'We have reached Max Iterations or Z NOT INVALID
-                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.BASE Then
+                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     ' At the limit, no captures or colouring on the trap both give the colour
                     ' for points that never escape.
                     If TodasCapturas.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
@@ -204,7 +204,7 @@ Partial Friend Class AlgoritmoDibujo
                 End If
 
                 ' With SOBRE_TRAMPA this is reached at the limit only when the colour origin
-                ' is BASE, because any other origin has already returned above. Example: 1000
+                ' is POR_DEFECTO, because any other origin has already returned above. Example: 1000
                 ' iterations with a 256-entry palette gives index 1000 Mod 256 = 232.
                 If IteracionActual = aux_Iteraciones AndAlso auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                     Return PaletaColor.DameColor(IteracionActual Mod PaletaColor.Longitud)
@@ -276,7 +276,7 @@ Partial Friend Class AlgoritmoDibujo
                 End While
 
 
-                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.BASE Then
+                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     ' X still -1 after the loop means the orbit never hit the trap.
                     If MierdaSimple.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
@@ -338,9 +338,9 @@ Partial Friend Class AlgoritmoDibujo
                 End While
 
                 'We have reached Max Iterations or Z NOT INVALID
-                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.BASE Then
+                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     ' Without a trap, the only decision at the limit is the colour origin.
-                    ' BASE falls through to palette colouring even for points that never
+                    ' POR_DEFECTO falls through to palette colouring even for points that never
                     ' escaped.
                     Return ColorUltimaIteracion
                 Else
@@ -393,7 +393,7 @@ Partial Friend Class AlgoritmoDibujo
                 Loop
 
                 'We have reached Max Iterations or Z NOT INVALID
-                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.BASE Then
+                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If TodasCapturas.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
                     End If
@@ -440,7 +440,7 @@ Partial Friend Class AlgoritmoDibujo
                 End While
 
 
-                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.BASE Then
+                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     If MierdaSimple.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
                     End If
@@ -480,7 +480,7 @@ Partial Friend Class AlgoritmoDibujo
 
 
                 'We have reached Max Iterations or Z NOT INVALID
-                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.BASE Then
+                If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     Return ColorUltimaIteracion
                 Else
 

@@ -1,6 +1,7 @@
 Imports System.Drawing.Imaging
 Imports System.Numerics
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
+Imports FFExplorer.TrampaOrbital
 
 Partial Friend Class AlgoritmoDibujo
     Implements IDisposable

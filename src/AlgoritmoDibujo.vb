@@ -113,7 +113,7 @@ Partial Friend Class AlgoritmoDibujo
         '*************************************************************************
         '                OPTIMIZACIONES PARA LA ÚLTIMA ITERACIÓN
         '*************************************************************************
-        If Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.NINGUNA OrElse Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.POR_DEFECTO_SOBRE_TRAMPA Then
+        If Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.POR_DEFECTO OrElse Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.POR_DEFECTO_SOBRE_TRAMPA Then
             ' Each mode maps to a colour source and a position. A mode outside these lists
             ' leaves both fields at their enum default.
             auxOrigenColorUltimaIteracion = Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO
@@ -122,7 +122,7 @@ Partial Friend Class AlgoritmoDibujo
         ElseIf Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.PALETA OrElse Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.PALETA_SOBRE_TRAMPA Then
             auxOrigenColorUltimaIteracion = Enumeraciones.OrigenColorUltimaIteracion.PALETA
         End If
-        If Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.NINGUNA OrElse Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.PERSONALIZADA OrElse Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.PALETA Then
+        If Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.POR_DEFECTO OrElse Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.PERSONALIZADA OrElse Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.PALETA Then
             auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.POR_DEFECTO
         ElseIf Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.POR_DEFECTO_SOBRE_TRAMPA OrElse Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.PERSONALIZADA_SOBRE_TRAMPA OrElse Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.PALETA_SOBRE_TRAMPA Then
             auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA
@@ -223,7 +223,7 @@ Partial Friend Class AlgoritmoDibujo
         Dim ValorDefectoLuz As Double = 0
         'dependiendo de la fórmula y algoritmo utilizado
         Select Case Parametros.Coloracion
-            Case Enumeraciones.AlgoritmoColoracion.RADIO_DE_ESCAPE
+            Case Enumeraciones.AlgoritmoColoracion.TIEMPOESCAPE
                 ' The escape-radius shape smooths with the Z values and defaults to 0. The
                 ' distance shape uses D, Dx and Dy and defaults to 0.5.
                 If Parametros.auxUsarFormaEscape = False Then
@@ -269,7 +269,7 @@ Partial Friend Class AlgoritmoDibujo
         Dim ValorDefectoLuz As Double = 0
         'dependiendo de la fórmula y algoritmo utilizado
         Select Case Parametros.Coloracion
-            Case Enumeraciones.AlgoritmoColoracion.TOLERANCIA
+            Case Enumeraciones.AlgoritmoColoracion.TIEMPOESCAPE
                 IteracionMenosSaltoAcumulado = DameIteracionSuaveTolerancia(Z, ZAnterior, Iteracion, Iteraciones)
                 IteracionMenosSaltoAcumuladoXM1 = DameIteracionSuaveTolerancia(Zx, ZxAnterior, Iteracion, Iteraciones)
                 IteracionMenosSaltoAcumuladoYM1 = DameIteracionSuaveTolerancia(Zy, ZyAnterior, Iteracion, Iteraciones)

@@ -59,6 +59,39 @@ Class Atractores
     End Function
 
     ''' <summary>
+    ''' Una etapa de cálculo: parte de un punto al azar del cubo ±rectangulo, pasa por alto las
+    ''' primeras 'descartes' iteraciones y suma en la matriz un acierto por cada una de las 'saltos'
+    ''' siguientes que cae en el lienzo (la fila 0 es FYmin). Simone: x' = sin(x² - y² + A),
+    ''' y' = cos(2xy + B). Lorenz: dx = A(y - x), dy = x(B - z) - y, dz = xy - Cz, con paso D, visto
+    ''' en el plano XZ.
+    ''' </summary>
+    Friend Sub CalculaEtapa(matriz As Integer(,), saltos As Integer, descartes As Integer, rectangulo As Double, lorenz As Boolean)
+        Dim x As Double = rectangulo * RandomMenosUnoAUno()
+        Dim y As Double = rectangulo * RandomMenosUnoAUno()
+        Dim z As Double = rectangulo * RandomMenosUnoAUno()
+        Dim dx, dy, dz As Double
+        Dim seno As Double = Math.Sin(rotacion), coseno As Double = Math.Cos(rotacion)
+        For i As Integer = 1 To descartes + saltos
+            If lorenz Then
+                dx = A * (y - x) : dy = x * (B - z) - y : dz = x * y - C * z
+                x += dx * D : y += dy * D : z += dz * D
+            Else
+                dx = Math.Sin(x * x - y * y + A)
+                y = Math.Cos(2 * x * y + B)
+                x = dx
+            End If
+            If i > descartes Then
+                Dim v As Double = If(lorenz, z, y)
+                Dim columna As Double = (x * coseno + v * seno - FXmin) / RepartoXSeleccion
+                Dim fila As Double = (-x * seno + v * coseno - FYmin) / RepartoYSeleccion
+                If columna >= 0 AndAlso columna < width AndAlso fila >= 0 AndAlso fila < height Then
+                    matriz(CInt(Math.Floor(columna)), CInt(Math.Floor(fila))) += 1
+                End If
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Alternativa: Normalizar por rango constante el recuento de Hits. 
     ''' Reparto uniforme de colores
     ''' </summary>

@@ -1,13 +1,14 @@
 Imports System.Numerics
+Imports System.Runtime.CompilerServices
 
 Friend Module ComplexPlugin
 
-    Friend Function Norma(ByVal Complejo As Complex) As Double
+    <Extension> Friend Function Norma(ByVal Complejo As Complex) As Double
         ' This is the squared modulus, with no square root. For (3, 4) it gives 25.
         Return Complejo.Real * Complejo.Real + Complejo.Imaginary * Complejo.Imaginary
     End Function
 
-    Friend Function Phase360(ByVal Complejo As Complex) As Double
+    <Extension> Friend Function Phase360(ByVal Complejo As Complex) As Double
         Dim rad = Math.Atan2(Complejo.Imaginary, Complejo.Real)
         ' Atan2 returns NaN only for a NaN component, and 0 is used in that case.
         If Double.IsNaN(rad) Then rad = 0
@@ -133,7 +134,7 @@ Friend Module ComplexPlugin
     ''' <param name="Complejo">Punto que se quiere rotar.</param>
     ''' <param name="Radianes">Ángulo de rotación en radianes.</param>
     ''' <returns>El punto rotado.</returns>
-    Friend Function Rotar(ByVal Complejo As Complex, ByVal Radianes As Double) As Complex
+    <Extension> Friend Function Rotar(ByVal Complejo As Complex, ByVal Radianes As Double) As Complex
         Dim d, c As Double
 
         d = Math.Sin(Radianes)
@@ -150,7 +151,7 @@ Friend Module ComplexPlugin
     ''' <param name="Radianes">Ángulo de rotación en radianes.</param>
     ''' <param name="Centro">Punto que representa el centro de rotación.</param>
     ''' <returns>El punto rotado.</returns>
-    Friend Function Rotar(ByVal Complejo As Complex, ByVal Radianes As Double, ByVal Centro As Complex) As Complex
+    <Extension> Friend Function Rotar(ByVal Complejo As Complex, ByVal Radianes As Double, ByVal Centro As Complex) As Complex
         Dim d, c, r, i As Double
 
         ' This shortcut returns the same value the general formula would give with a zero

@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports System.IO
 Imports System.Text
+Imports FFExplorer.Serializador
 
 ''' <summary>
 ''' Lists the files of an older installation, converts the selected ones to the current formats and

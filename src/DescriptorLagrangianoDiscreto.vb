@@ -1225,7 +1225,7 @@ Friend Class DescriptorLagrangianoDiscreto
                         ' The dictionary is keyed by variable letter. A repeated letter, or a
                         ' variable lettered "Esc" or "Tol", makes Add throw ArgumentException.
                         For Each variable As FormulaVariable In variables
-                            If variable.Uso = Enumeraciones.UsoVariable.Z Then
+                            If variable.Uso = Enumeraciones.UsoVariable.ITERACION Then
                                 ' In Mandelbrot mode the Z variable gets the start value and the
                                 ' PIXEL variable gets the pixel. Only the pixel receives the plane
                                 ' transform below.
@@ -1283,7 +1283,7 @@ Friend Class DescriptorLagrangianoDiscreto
                         For Each variable As FormulaVariable In variables
                             ' In the non-Mandelbrot case both the Z variable and the PIXEL
                             ' variable start from the point, transformed by the plane setting.
-                            If variable.Uso = Enumeraciones.UsoVariable.Z OrElse variable.Uso = Enumeraciones.UsoVariable.PIXEL Then
+                            If variable.Uso = Enumeraciones.UsoVariable.ITERACION OrElse variable.Uso = Enumeraciones.UsoVariable.PIXEL Then
                                 diccionarioOperacionInicial.Add(variable.Letra, z)
                                 Select Case PlanoComplejo
                                     Case Enumeraciones.TipoPlano.INVERSO
@@ -1333,7 +1333,7 @@ Friend Class DescriptorLagrangianoDiscreto
                     If Consultas.EsModoMandelbrot(modo) Then
                         Dim diccionarioOperacionInicial As New Dictionary(Of String, Object)
                         For Each variable As FormulaVariable In variables
-                            If variable.Uso = Enumeraciones.UsoVariable.Z Then
+                            If variable.Uso = Enumeraciones.UsoVariable.ITERACION Then
                                 diccionarioOperacionInicial.Add(variable.Letra, z)
                             ElseIf variable.Uso = Enumeraciones.UsoVariable.PIXEL Then
                                 diccionarioOperacionInicial.Add(variable.Letra, c)
@@ -1388,7 +1388,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         Dim diccionarioOperacionInicial As New Dictionary(Of String, Object)
                         For Each variable As FormulaVariable In variables
-                            If variable.Uso = Enumeraciones.UsoVariable.Z OrElse variable.Uso = Enumeraciones.UsoVariable.PIXEL Then
+                            If variable.Uso = Enumeraciones.UsoVariable.ITERACION OrElse variable.Uso = Enumeraciones.UsoVariable.PIXEL Then
                                 diccionarioOperacionInicial.Add(variable.Letra, z)
                                 Select Case PlanoComplejo
                                     Case Enumeraciones.TipoPlano.INVERSO

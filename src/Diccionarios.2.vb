@@ -494,87 +494,87 @@ Partial Module Diccionarios
         '[9] En el caso de algoritmos de 4-5 dimensiones (tipo NOVA) solo se verifica el plano Z0=0+Ci()
 
         'Originales de Mandelbrot set Viewer
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Nada, "NINGUNA")
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.NINGUNA, "NINGUNA")
         ' Literal names are not localized. DameClaveTipoTrampaNombre matches them exactly and by
         ' case, so "horizontal" is not found.
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Horizontal01, "HORIZONTAL") 'G(0;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Horizontal02, "VERTICAL") 'G(0;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Cruz01, Recursos.GetString("Trampa_Cruz", CIRecursos)) 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.HORIZONTAL, "HORIZONTAL") 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.VERTICAL, "VERTICAL") 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CRUZ, Recursos.GetString("Trampa_Cruz", CIRecursos)) 'G(0;0)
         ' The mini variant reuses the base resource with a literal "MINI-" prefix: if Trampa_Cruz
         ' reads X, this name is "MINI-X". The two names stay distinct only while the prefix is
         ' kept.
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Cruz03, "MINI-" + Recursos.GetString("Trampa_Cruz", CIRecursos)) 'G(0;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.DiagonalA01, "DIAGONAL-A") 'G(0;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.DiagonalB01, "DIAGONAL-B") 'G(0;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Diagonales01, Recursos.GetString("Trampa_Aspa", CIRecursos)) 'G(0;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Diagonales03, "MINI-" + Recursos.GetString("Trampa_Aspa", CIRecursos)) 'G(0;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Heart01, Recursos.GetString("Trampa_Corazon", CIRecursos)) 'G(0;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Heart02, Recursos.GetString("Trampa_CorazonH", CIRecursos)) 'G(0;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Cardioid01, Recursos.GetString("Trampa_Cardioide", CIRecursos)) 'G(0;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Cardioid02, Recursos.GetString("Trampa_CardioideH", CIRecursos)) 'G(0;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star02, Recursos.GetString("Trampa_Estrella02", CIRecursos)) 'G(2;0) ' + 300
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star02H, Recursos.GetString("Trampa_Estrella02H", CIRecursos)) 'G(2;0) ' + 300
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star03, Recursos.GetString("Trampa_Estrella03", CIRecursos)) 'G(3;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star03H, Recursos.GetString("Trampa_Estrella03H", CIRecursos)) 'G(3;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star04, Recursos.GetString("Trampa_Estrella04", CIRecursos)) 'G(4;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star04H, Recursos.GetString("Trampa_Estrella04H", CIRecursos)) 'G(4;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star05, Recursos.GetString("Trampa_Estrella05", CIRecursos)) 'G(5;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star05H, Recursos.GetString("Trampa_Estrella05H", CIRecursos)) 'G(5;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star05T, Recursos.GetString("Trampa_Estrella05Thick", CIRecursos)) 'G(5;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star05HT, Recursos.GetString("Trampa_Estrella05HThick", CIRecursos)) 'G(5;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star05S, Recursos.GetString("Trampa_Estrella05Slim", CIRecursos)) 'G(5;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star05HS, Recursos.GetString("Trampa_Estrella05HSlim", CIRecursos)) 'G(5;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star06, Recursos.GetString("Trampa_Estrella06", CIRecursos)) 'G(6;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star06H, Recursos.GetString("Trampa_Estrella06H", CIRecursos)) 'G(6;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star07, Recursos.GetString("Trampa_Estrella07", CIRecursos)) 'G(7;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star07H, Recursos.GetString("Trampa_Estrella07H", CIRecursos)) 'G(7;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star08, Recursos.GetString("Trampa_Estrella08", CIRecursos)) 'G(8;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star08H, Recursos.GetString("Trampa_Estrella08H", CIRecursos)) 'G(8;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star09, Recursos.GetString("Trampa_Estrella09", CIRecursos)) 'G(9;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star09H, Recursos.GetString("Trampa_Estrella09H", CIRecursos)) 'G(9;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star10, Recursos.GetString("Trampa_Estrella10", CIRecursos)) 'G(10;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star10H, Recursos.GetString("Trampa_Estrella10H", CIRecursos)) 'G(10;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star11, Recursos.GetString("Trampa_Estrella11", CIRecursos)) 'G(11;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star11H, Recursos.GetString("Trampa_Estrella11H", CIRecursos)) 'G(11;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star12, Recursos.GetString("Trampa_Estrella12", CIRecursos)) 'G(12;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Star12H, Recursos.GetString("Trampa_Estrella12H", CIRecursos)) 'G(12;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Box, Recursos.GetString("Trampa_Cuadrado", CIRecursos)) 'G(0;1)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.NEXusSphere, Recursos.GetString("Trampa_Hipercubo", CIRecursos)) 'G(0;5)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Circle, Recursos.GetString("Trampa_Circulo", CIRecursos)) 'G(1;0)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Target, Recursos.GetString("Trampa_Toroide", CIRecursos)) 'G(1;1)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Mandel, Recursos.GetString("Trampa_Patron", CIRecursos)) 'G(9;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.MINICRUZ, "MINI-" + Recursos.GetString("Trampa_Cruz", CIRecursos)) 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.DIAGONALA, "DIAGONAL-A") 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.DIAGONALB, "DIAGONAL-B") 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ASPA, Recursos.GetString("Trampa_Aspa", CIRecursos)) 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.MINIASPA, "MINI-" + Recursos.GetString("Trampa_Aspa", CIRecursos)) 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CORAZON, Recursos.GetString("Trampa_Corazon", CIRecursos)) 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CORAZONH, Recursos.GetString("Trampa_CorazonH", CIRecursos)) 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CARDIOIDE, Recursos.GetString("Trampa_Cardioide", CIRecursos)) 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CARDIOIDEH, Recursos.GetString("Trampa_CardioideH", CIRecursos)) 'G(0;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA02, Recursos.GetString("Trampa_Estrella02", CIRecursos)) 'G(2;0) ' + 300
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA02H, Recursos.GetString("Trampa_Estrella02H", CIRecursos)) 'G(2;0) ' + 300
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA03, Recursos.GetString("Trampa_Estrella03", CIRecursos)) 'G(3;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA03H, Recursos.GetString("Trampa_Estrella03H", CIRecursos)) 'G(3;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA04, Recursos.GetString("Trampa_Estrella04", CIRecursos)) 'G(4;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA04H, Recursos.GetString("Trampa_Estrella04H", CIRecursos)) 'G(4;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA05, Recursos.GetString("Trampa_Estrella05", CIRecursos)) 'G(5;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA05H, Recursos.GetString("Trampa_Estrella05H", CIRecursos)) 'G(5;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA05Thick, Recursos.GetString("Trampa_Estrella05Thick", CIRecursos)) 'G(5;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA05HThick, Recursos.GetString("Trampa_Estrella05HThick", CIRecursos)) 'G(5;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA05Slim, Recursos.GetString("Trampa_Estrella05Slim", CIRecursos)) 'G(5;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA05HSlim, Recursos.GetString("Trampa_Estrella05HSlim", CIRecursos)) 'G(5;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA06, Recursos.GetString("Trampa_Estrella06", CIRecursos)) 'G(6;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA06H, Recursos.GetString("Trampa_Estrella06H", CIRecursos)) 'G(6;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA07, Recursos.GetString("Trampa_Estrella07", CIRecursos)) 'G(7;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA07H, Recursos.GetString("Trampa_Estrella07H", CIRecursos)) 'G(7;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA08, Recursos.GetString("Trampa_Estrella08", CIRecursos)) 'G(8;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA08H, Recursos.GetString("Trampa_Estrella08H", CIRecursos)) 'G(8;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA09, Recursos.GetString("Trampa_Estrella09", CIRecursos)) 'G(9;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA09H, Recursos.GetString("Trampa_Estrella09H", CIRecursos)) 'G(9;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA10, Recursos.GetString("Trampa_Estrella10", CIRecursos)) 'G(10;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA10H, Recursos.GetString("Trampa_Estrella10H", CIRecursos)) 'G(10;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA11, Recursos.GetString("Trampa_Estrella11", CIRecursos)) 'G(11;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA11H, Recursos.GetString("Trampa_Estrella11H", CIRecursos)) 'G(11;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA12, Recursos.GetString("Trampa_Estrella12", CIRecursos)) 'G(12;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.ESTRELLA12H, Recursos.GetString("Trampa_Estrella12H", CIRecursos)) 'G(12;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CUADRADO, Recursos.GetString("Trampa_Cuadrado", CIRecursos)) 'G(0;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.HIPERCUBO, Recursos.GetString("Trampa_Hipercubo", CIRecursos)) 'G(0;5)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CIRCULO, Recursos.GetString("Trampa_Circulo", CIRecursos)) 'G(1;0)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.TOROIDE, Recursos.GetString("Trampa_Toroide", CIRecursos)) 'G(1;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.PATRON, Recursos.GetString("Trampa_Patron", CIRecursos)) 'G(9;0)
         'Original (aún con algún posible bug y fórmula poco optimizada, pues CPU * 10)
         TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.SuperFormula, Recursos.GetString("Trampa_SuperFormula", CIRecursos)) 'G(0;0)
         'Diferencias con MandelVu y otros programas
         '[-6-9]='Falta documentación y no funciona bien
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon03, Recursos.GetString("Trampa_Poligono03", CIRecursos)) 'G(3;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon03H, Recursos.GetString("Trampa_Poligono03H", CIRecursos)) 'G(3;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon05, Recursos.GetString("Trampa_Poligono05", CIRecursos)) 'G(5;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon05H, Recursos.GetString("Trampa_Poligono05H", CIRecursos)) 'G(5;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon06, Recursos.GetString("Trampa_Poligono06", CIRecursos)) 'G(6;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon06H, Recursos.GetString("Trampa_Poligono06H", CIRecursos)) 'G(6;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon07, Recursos.GetString("Trampa_Poligono07", CIRecursos)) 'G(7;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon07H, Recursos.GetString("Trampa_Poligono07H", CIRecursos)) 'G(7;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon08, Recursos.GetString("Trampa_Poligono08", CIRecursos)) 'G(8;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon08H, Recursos.GetString("Trampa_Poligono08H", CIRecursos)) 'G(8;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon09, Recursos.GetString("Trampa_Poligono09", CIRecursos)) 'G(9;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon09H, Recursos.GetString("Trampa_Poligono09H", CIRecursos)) 'G(9;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon10, Recursos.GetString("Trampa_Poligono10", CIRecursos)) 'G(10;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon10H, Recursos.GetString("Trampa_Poligono10H", CIRecursos)) 'G(10;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon11, Recursos.GetString("Trampa_Poligono11", CIRecursos)) 'G(11;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon11H, Recursos.GetString("Trampa_Poligono11H", CIRecursos)) 'G(11;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon12, Recursos.GetString("Trampa_Poligono12", CIRecursos)) 'G(12;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Pigon12H, Recursos.GetString("Trampa_Poligono12H", CIRecursos)) 'G(12;1) ' + 350
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Capsule10, Recursos.GetString("Trampa_Capsula100", CIRecursos)) 'G(2;1)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Capsule10H, Recursos.GetString("Trampa_Capsula100H", CIRecursos)) 'G(2;1)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Capsule075, Recursos.GetString("Trampa_Capsula075", CIRecursos)) 'G(2;1)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Capsule075H, Recursos.GetString("Trampa_Capsula075H", CIRecursos)) 'G(2;1)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Capsule050, Recursos.GetString("Trampa_Capsula050", CIRecursos)) 'G(2;1)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Capsule050H, Recursos.GetString("Trampa_Capsula050H", CIRecursos)) 'G(2;1)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Capsule025, Recursos.GetString("Trampa_Capsula025", CIRecursos)) 'G(2;1)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Capsule025H, Recursos.GetString("Trampa_Capsula025H", CIRecursos)) 'G(2;1)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Capsule000, Recursos.GetString("Trampa_Capsula000", CIRecursos)) 'G(2;1)
-        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Capsule000H, Recursos.GetString("Trampa_Capsula000H", CIRecursos)) 'G(2;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO03, Recursos.GetString("Trampa_Poligono03", CIRecursos)) 'G(3;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO03H, Recursos.GetString("Trampa_Poligono03H", CIRecursos)) 'G(3;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO05, Recursos.GetString("Trampa_Poligono05", CIRecursos)) 'G(5;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO05H, Recursos.GetString("Trampa_Poligono05H", CIRecursos)) 'G(5;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO06, Recursos.GetString("Trampa_Poligono06", CIRecursos)) 'G(6;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO06H, Recursos.GetString("Trampa_Poligono06H", CIRecursos)) 'G(6;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO07, Recursos.GetString("Trampa_Poligono07", CIRecursos)) 'G(7;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO07H, Recursos.GetString("Trampa_Poligono07H", CIRecursos)) 'G(7;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO08, Recursos.GetString("Trampa_Poligono08", CIRecursos)) 'G(8;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO08H, Recursos.GetString("Trampa_Poligono08H", CIRecursos)) 'G(8;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO09, Recursos.GetString("Trampa_Poligono09", CIRecursos)) 'G(9;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO09H, Recursos.GetString("Trampa_Poligono09H", CIRecursos)) 'G(9;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO10, Recursos.GetString("Trampa_Poligono10", CIRecursos)) 'G(10;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO10H, Recursos.GetString("Trampa_Poligono10H", CIRecursos)) 'G(10;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO11, Recursos.GetString("Trampa_Poligono11", CIRecursos)) 'G(11;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO11H, Recursos.GetString("Trampa_Poligono11H", CIRecursos)) 'G(11;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO12, Recursos.GetString("Trampa_Poligono12", CIRecursos)) 'G(12;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.POLIGONO12H, Recursos.GetString("Trampa_Poligono12H", CIRecursos)) 'G(12;1) ' + 350
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CAPSULA100, Recursos.GetString("Trampa_Capsula100", CIRecursos)) 'G(2;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CAPSULA100H, Recursos.GetString("Trampa_Capsula100H", CIRecursos)) 'G(2;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CAPSULA075, Recursos.GetString("Trampa_Capsula075", CIRecursos)) 'G(2;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CAPSULA075H, Recursos.GetString("Trampa_Capsula075H", CIRecursos)) 'G(2;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CAPSULA050, Recursos.GetString("Trampa_Capsula050", CIRecursos)) 'G(2;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CAPSULA050H, Recursos.GetString("Trampa_Capsula050H", CIRecursos)) 'G(2;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CAPSULA025, Recursos.GetString("Trampa_Capsula025", CIRecursos)) 'G(2;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CAPSULA025H, Recursos.GetString("Trampa_Capsula025H", CIRecursos)) 'G(2;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CAPSULA000, Recursos.GetString("Trampa_Capsula000", CIRecursos)) 'G(2;1)
+        TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.CAPSULA000H, Recursos.GetString("Trampa_Capsula000H", CIRecursos)) 'G(2;1)
         TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Rectangulo075, Recursos.GetString("Trampa_Rectangulo075", CIRecursos)) 'G(4;1)
         TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.Rectangulo075H, Recursos.GetString("Trampa_Rectangulo075H", CIRecursos)) 'G(4;1)
         TipoTrampaNombre.Add(AlgoritmoTrampaOrbital.RectanguloPHI, Recursos.GetString("Trampa_RectanguloPHI", CIRecursos)) 'G(4;1)

@@ -426,7 +426,7 @@ Friend Class FRMAgregado
             'Almacena las resoluciones que se pueden mostrar en ListBox
             Dim MisTamaños() As Size = {}
             'Obtiene un array con la resoluciones para la relación de aspecto seleccionada
-            If DLGAcercaDe.EstadoFirma = DLGAcercaDe.EstadoFirmas.CLAVE_VALIDA Then
+            If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.VALIDADA Then
                 ' The size list depends on the signature state. LBTamaños_SelectedIndexChanged
                 ' must read the same list, because it indexes it by SelectedIndex.
                 MisTamaños = FRMTamaño.DameResoluciones(CBRelacionesDeAspecto.SelectedItem.ToString())
@@ -445,7 +445,7 @@ Friend Class FRMAgregado
                 ' The index is a Double, rounded half to even. With a valid key, 12 items give 12
                 ' / 4 - 1 = 2 and 10 items give 1.5, rounded to 2. An empty list gives -1 and no
                 ' selection.
-                LBTamaños.SelectedIndex = (LBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = DLGAcercaDe.EstadoFirmas.CLAVE_VALIDA, 4, 2)) - 1
+                LBTamaños.SelectedIndex = (LBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.VALIDADA, 4, 2)) - 1
             Else
                 ' The previous choice is kept, clamped to the new list length.
                 LBTamaños.SelectedIndex = Math.Min(MiTamaño, LBTamaños.Items.Count - 1)
@@ -494,7 +494,7 @@ Friend Class FRMAgregado
 
             'Establece la configuración de salida
             Dim Tamaños() As Size = {}
-            If DLGAcercaDe.EstadoFirma = DLGAcercaDe.EstadoFirmas.CLAVE_VALIDA Then
+            If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.VALIDADA Then
                 Tamaños = FRMTamaño.DameResoluciones(CBRelacionesDeAspecto.SelectedItem.ToString())
                 ' The canvas size is the output size, because the aggregate is cloned from this
                 ' canvas.
@@ -803,8 +803,8 @@ Friend Class FRMAgregado
         ' The selected index of LBMetodosColoracion is passed as TiposColoracionAgregado, so the
         ' list order is treated as the enum order.
         Select Case TipoColoracion
-            Case Enumeraciones.TiposColoracionAgregado.AGREGADO
-                ' AGREGADO walks outward until the point leaves the bitmap, so the end point lies
+            Case Enumeraciones.TiposColoracionAgregado.BORDE
+                ' BORDE walks outward until the point leaves the bitmap, so the end point lies
                 ' on the canvas border along the ray.
                 Do
                     mPunto.X -= mDX

@@ -179,14 +179,14 @@ Partial Friend Class FRMArchivo
 
             MainFormInstance.SubmenuBorrarPatron.DropDown.Items.Add(New ToolStripMenuItem(NombreItem, ResultadoPequeño, ManejadorBorrar, NombreItem))
             MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreItem).ToolTipText = ToolTipPatron
-            AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreItem).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-            AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreItem).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+            AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreItem).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+            AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreItem).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
 
             MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items.Add(New ToolStripMenuItem(NombreItem, ResultadoPequeño, ManejadorAplicaTrampa, NombreItem))
             MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreItem).ToolTipText = ToolTipPatron
-            AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreItem).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-            AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreItem).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+            AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreItem).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+            AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreItem).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
             DLGSelector.ILMiniaturasPatrones.Images.Add(NombreItem, ResultadoGrande)
             ILMiniaturasPatrones.Images.Add(NombreItem, ResultadoPequeño)
@@ -312,14 +312,14 @@ Partial Friend Class FRMArchivo
 
                     MainFormInstance.SubmenuBorrarPatron.DropDown.Items.Add(New ToolStripMenuItem(NombreUnataponido, ResultadoPequeño, ManejadorBorrar, NombreUnataponido))
                     MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreUnataponido).ToolTipText = ToolTipPatron
-                    AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreUnataponido).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                    AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreUnataponido).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                    AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreUnataponido).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                    AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreUnataponido).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                     MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items.Add(New ToolStripMenuItem(NombreUnataponido, ResultadoPequeño, ManejadorAplicaTrampa, NombreUnataponido))
                     MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreUnataponido).ToolTipText = ToolTipPatron
                     MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreUnataponido).Tag = ArchivoDestino
-                    AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreUnataponido).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                    AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreUnataponido).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                    AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreUnataponido).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                    AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreUnataponido).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
 
                     DLGSelector.ILMiniaturasPatrones.Images.Add(NombreUnataponido, ResultadoGrande)

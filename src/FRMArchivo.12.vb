@@ -4,6 +4,7 @@ Imports System.IO
 Imports System.Numerics
 Imports System.Text
 Imports FFExplorer.Enumeraciones
+Imports FFExplorer.Serializador
 
 Partial Friend Class FRMArchivo
     Inherits System.Windows.Forms.Form

@@ -3,6 +3,7 @@ Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
 Imports System.Globalization
 Imports System.IO
+Imports FFExplorer.Serializador
 
 Partial Friend Class FRMArchivo
     Inherits System.Windows.Forms.Form
@@ -264,7 +265,7 @@ Partial Friend Class FRMArchivo
                         End If
 
                         ' Preguntamos para sobrescribir la paleta existente
-                        Select Case New DLGMensajes(If(iIndice = Origen.Length - 1, TipoDialogo.SI_NO_CANCELAR, TipoDialogo.SI_NO), Replace(Recursos.GetString("General_MensajeO", CIRecursos), "###", UCase(Replace(ArchivoActual.Name, ArchivoActual.Extension, Nothing))), BMPColores, If(NombreArchivo <> Nothing, Recursos.GetString("General_Importando", CIRecursos) + ": " + NombreArchivo, Nothing), 0, False).DialogResult
+                        Select Case New DLGMensajes(If(iIndice = Origen.Length - 1, TipoDialogo.SI_NO_DESCARTAR, TipoDialogo.SI_NO), Replace(Recursos.GetString("General_MensajeO", CIRecursos), "###", UCase(Replace(ArchivoActual.Name, ArchivoActual.Extension, Nothing))), BMPColores, If(NombreArchivo <> Nothing, Recursos.GetString("General_Importando", CIRecursos) + ": " + NombreArchivo, Nothing), 0, False).DialogResult
                             ' Abort stops the whole import. Retry overwrites this and every later
                             ' conflict, and Ignore skips this and every later conflict.
                             Case System.Windows.Forms.DialogResult.Abort
@@ -344,7 +345,7 @@ Partial Friend Class FRMArchivo
             If Not DI_TMP.Exists Then DI_TMP.Create()
 
             Using bmpx As New Bitmap(WebPDecoder.DecodeWebPToBitmap(Archivo))
-                Dim Salida As String = DI_TMP.FullName + "\" + UCase(Mid(Archivo, InStrRev(Archivo, "\") + 1))
+                Dim Salida As String = Path.Combine(DI_TMP.FullName, UCase(Path.GetFileName(Archivo)))
                 Salida = Microsoft.VisualBasic.Left(Salida, InStrRev(Salida, ".") - 1) + ".TMP"
                 Using BMPRecortado As Bitmap = RecortaBordesImagen(bmpx)
                     BMPRecortado.Save(Salida, System.Drawing.Imaging.ImageFormat.Png)
@@ -365,7 +366,7 @@ Partial Friend Class FRMArchivo
 
             ' TamañoSVG sets the rasterisation size of the SVG.
             Using bmpx As New Bitmap(SvgDecoder.DecodeSvgToBitmap(Archivo, TamañoSVG))
-                Dim Salida As String = DI_TMP.FullName + "\" + UCase(Mid(Archivo, InStrRev(Archivo, "\") + 1))
+                Dim Salida As String = Path.Combine(DI_TMP.FullName, UCase(Path.GetFileName(Archivo)))
                 Salida = Microsoft.VisualBasic.Left(Salida, InStrRev(Salida, ".") - 1) + ".TMP"
                 Using BMPRecortado As Bitmap = RecortaBordesImagen(bmpx)
                     BMPRecortado.Save(Salida, System.Drawing.Imaging.ImageFormat.Png)

@@ -42,7 +42,7 @@ Partial Friend Class FRMArchivo
     ' A .F2BZ package is unpacked into a temp subfolder named after the package. Only image
     ' extensions are kept, and any GIF inside it is split into frames like a loose GIF.
     Dim CarpetaSuperFormula As New DirectoryInfo($"{Rutas.CarpetaTemporalPatronesFF}\{System.IO.Path.GetFileNameWithoutExtension(Patron)}")
-    Dim PaqueteFF As New clases.Empaquetado(Patron)
+    Dim PaqueteFF As New Empaquetado(Patron)
     PaqueteFF.Descomprimir(CarpetaSuperFormula.FullName)
     Dim ListaFotogramas = System.IO.Directory.GetFiles(CarpetaSuperFormula.FullName, "*.*") _
                           .Where(Function(file) {".GIF", ".PNG", ".JPG", ".JPEG", ".BMP"}.Contains(IO.Path.GetExtension(file).ToUpper)).ToArray
@@ -149,7 +149,7 @@ Partial Friend Class FRMArchivo
 
       ' Uses the singular dialog type for the last item in the list and the plural type otherwise.
       ' Array.IndexOf finds the first match, so a repeated path counts by its first position.
-      With New DLGMensajes(If(Array.IndexOf(FotogramasPatron, Patron) = FotogramasPatron.Length - 1, Enumeraciones.TipoDialogo.EXISTENCIA, Enumeraciones.TipoDialogo.EXISTENCIAPLURAL),
+      With New DLGMensajes(If(Array.IndexOf(FotogramasPatron, Patron) = FotogramasPatron.Length - 1, Enumeraciones.TipoDialogo.SI_NO, Enumeraciones.TipoDialogo.SI_NO_SITODO_NOTODO_CANCELAR),
                         Replace(Recursos.GetString("FRMArchivo_Mensaje09", CIRecursos), "###", UCase(Replace(ArchivoExistente.Name, ArchivoExistente.Extension, Nothing))),
                         ImgPatronExistente,
                         If(NombreArchivo <> Nothing, $"{Recursos.GetString("General_Importando", CIRecursos)}: {NombreArchivo}", Nothing))
@@ -217,15 +217,15 @@ Partial Friend Class FRMArchivo
   ' of an outer file (NombreArchivo).
   If PatronesCopiados > 0 And PatronesError.Length = 0 Then
    If NombreArchivo = Nothing Then
-    Call New DLGMensajes(Enumeraciones.TipoDialogo.INFORMACION, Recursos.GetString("FRMArchivo_Mensaje10", CIRecursos), SystemIcons.Information.ToBitmap, Recursos.GetString("General_Atencion", CIRecursos), 3)
+    Dim Aviso As New DLGMensajes(Enumeraciones.TipoDialogo.INFORMACION, Recursos.GetString("FRMArchivo_Mensaje10", CIRecursos), SystemIcons.Information.ToBitmap, Recursos.GetString("General_Atencion", CIRecursos), 3)
    End If
   Else
    If PatronesError.Length > 0 Then
-    Call New DLGInformacionEnlace(Recursos.GetString("General_Atencion", CIRecursos),
+    Dim Aviso As New DLGInformacionEnlace(Recursos.GetString("General_Atencion", CIRecursos),
                                 Recursos.GetString("FRMArchivo_Mensaje08_Texto", CIRecursos),
                                 Recursos.GetString("FRMArchivo_Mensaje08_TextoEnlace", CIRecursos),
                                 Join(PatronesError, ", "),
-                                SystemIcons.Information)
+                                SystemIcons.Information, True)
    End If
   End If
 
@@ -289,7 +289,7 @@ Partial Friend Class FRMArchivo
    Extension = UCase(System.IO.Path.GetExtension(File))
    If Extension = ".F2SZ" Then
     Dim CarpetaSuperFormula As New System.IO.DirectoryInfo(Rutas.CarpetaTemporalSuperFormulasFF & "\" & System.IO.Path.GetFileNameWithoutExtension(File))
-    Dim PaqueteFF As New clases.Empaquetado(File)
+    Dim PaqueteFF As New Empaquetado(File)
     PaqueteFF.Descomprimir(CarpetaSuperFormula.FullName)
 
     Dim ListaSuperFormulas = System.IO.Directory.GetFiles(CarpetaSuperFormula.FullName, "*.F2S")
@@ -364,7 +364,7 @@ Partial Friend Class FRMArchivo
       GraphSuperFormExist.DrawImage(ImgFileSuperFormula, RectImagOriginal)
       GraphSuperFormExist.DrawRectangle(Pens.LimeGreen, RectImagOriginal)
 
-      With New DLGMensajes(If(Array.IndexOf(SuperFormulas, File) = SuperFormulas.Length - 1, Enumeraciones.TipoDialogo.EXISTENCIA, Enumeraciones.TipoDialogo.EXISTENCIAPLURAL),
+      With New DLGMensajes(If(Array.IndexOf(SuperFormulas, File) = SuperFormulas.Length - 1, Enumeraciones.TipoDialogo.SI_NO, Enumeraciones.TipoDialogo.SI_NO_SITODO_NOTODO_CANCELAR),
                         Replace(Recursos.GetString("FRMArchivo_Mensaje23", CIRecursos), "###", UCase(Replace(ArchivoExistente.Name, ArchivoExistente.Extension, Nothing))),
                         ImgFileSuperFormExist,
                         If(NombreArchivo <> Nothing, Recursos.GetString("General_Importando", CIRecursos) & ": " & NombreArchivo, Nothing),
@@ -424,11 +424,11 @@ Partial Friend Class FRMArchivo
 
   If SuperFormulasCopiadas > 0 And SuperFormulasError.Length = 0 Then
    If NombreArchivo = Nothing Then
-    Call New DLGMensajes(Enumeraciones.TipoDialogo.INFORMACION, Recursos.GetString("FRMArchivo_Mensaje20", CIRecursos), SystemIcons.Information.ToBitmap, Recursos.GetString("General_Atencion", CIRecursos), 3, True)
+    Dim Aviso As New DLGMensajes(Enumeraciones.TipoDialogo.INFORMACION, Recursos.GetString("FRMArchivo_Mensaje20", CIRecursos), SystemIcons.Information.ToBitmap, Recursos.GetString("General_Atencion", CIRecursos), 3, True)
    End If
   Else
    If SuperFormulasError.Length > 0 Then
-    Call New DLGInformacionEnlace(Recursos.GetString("General_Atencion", CIRecursos),
+    Dim Aviso As New DLGInformacionEnlace(Recursos.GetString("General_Atencion", CIRecursos),
                                 Recursos.GetString("FRMArchivo_Mensaje21_Texto", CIRecursos),
                                 Recursos.GetString("FRMArchivo_Mensaje21_TextoEnlace", CIRecursos),
                                 Join(SuperFormulasError, ", "),

@@ -252,7 +252,7 @@ Partial Friend Class FRMArchivo
               ' The single-answer dialog is used only when Formula is the last entry of Formulas.
               ' Paths extracted from a package are not in Formulas, so IndexOf gives -1 and they
               ' always get the multiple-choice form.
-              Dim rSOF As DialogResult = New DLGMensajes(If(Array.IndexOf(Formulas, Formula) = Formulas.Length - 1, TipoDialogo.PREGUNTA, TipoDialogo.PREGUNTA_MULTIPLE), Replace(Recursos.GetString("FRMArchivo_Mensaje24", CIRecursos), "###", UCase(Replace(ArchivoExistente.Name, ArchivoExistente.Extension, Nothing))), MiniaturaFormula, If(NombreArchivo <> Nothing, Recursos.GetString("General_Importando", CIRecursos) & ": " & NombreArchivo, Nothing), 0, False).DialogResult
+              Dim rSOF As DialogResult = New DLGMensajes(If(Array.IndexOf(Formulas, Formula) = Formulas.Length - 1, TipoDialogo.SI_NO, TipoDialogo.SI_NO_SITODO_NOTODO_CANCELAR), Replace(Recursos.GetString("FRMArchivo_Mensaje24", CIRecursos), "###", UCase(Replace(ArchivoExistente.Name, ArchivoExistente.Extension, Nothing))), MiniaturaFormula, If(NombreArchivo <> Nothing, Recursos.GetString("General_Importando", CIRecursos) & ": " & NombreArchivo, Nothing), 0, False).DialogResult
 
               Select Case rSOF
                 Case DialogResult.Yes

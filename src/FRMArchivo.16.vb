@@ -59,7 +59,7 @@ Partial Friend Class FRMArchivo
                 Lienzo.DrawImage(SystemIcons.Question.ToBitmap, PosMsgBox)
 
                 'pedimos confirmación de borrado
-                Dim DLGResultado As DialogResult = New DLGMensajes(If(ParametrosABorrar.Length = 1, Enumeraciones.TipoDialogo.SimpleSINO_1, Enumeraciones.TipoDialogo.TripleOpción), Replace(Recursos.GetString("General_MensajeB", CIRecursos), "###", UCase(ParametrosABorrar(0))), Miniatura, "", 0, False).DialogResult
+                Dim DLGResultado As DialogResult = New DLGMensajes(If(ParametrosABorrar.Length = 1, Enumeraciones.TipoDialogo.SI_NO, Enumeraciones.TipoDialogo.SI_NO_SITODO_CANCELAR), Replace(Recursos.GetString("General_MensajeB", CIRecursos), "###", UCase(ParametrosABorrar(0))), Miniatura, "", 0, False).DialogResult
 
                 'en función del valor de salida del formulario...
                 Select Case DLGResultado
@@ -338,7 +338,7 @@ Partial Friend Class FRMArchivo
                 Lienzo.DrawImage(SystemIcons.Question.ToBitmap, PosMsgBox)
 
                 'pedimos confirmación de borrado
-                Dim DLGResultado As DialogResult = New DLGMensajes(If(PaletasABorrar.Length = 1, Enumeraciones.TipoDialogo.SimpleSINO_1, Enumeraciones.TipoDialogo.TripleOpción), Replace(Recursos.GetString("General_MensajeA", CIRecursos), "###", UCase(PaletasABorrar(0))), Miniatura, "", 0, False).DialogResult
+                Dim DLGResultado As DialogResult = New DLGMensajes(If(PaletasABorrar.Length = 1, Enumeraciones.TipoDialogo.SI_NO, Enumeraciones.TipoDialogo.SI_NO_SITODO_CANCELAR), Replace(Recursos.GetString("General_MensajeA", CIRecursos), "###", UCase(PaletasABorrar(0))), Miniatura, "", 0, False).DialogResult
 
                 'en función del valor de salida del formulario...
                 Select Case DLGResultado

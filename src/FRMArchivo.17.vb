@@ -77,7 +77,7 @@ Partial Friend Class FRMArchivo
                 MainFormInstance.SubmenuImportarPaletasColor.Enabled = True
                 ' Applying a palette needs a visible, idle, non-calculating canvas whose algorithm
                 ' has no special handling and no built-in colouring.
-                MainFormInstance.SubmenuAplicarPaleta.Enabled = MainFormInstance.FRMActivo.Visible AndAlso MainFormInstance.FRMActivo.Tarea = TareasAsincronas.NINGUNA AndAlso
+                MainFormInstance.SubmenuAplicarPaleta.Enabled = MainFormInstance.FRMActivo.Visible AndAlso MainFormInstance.FRMActivo.Tarea = Enumeraciones.TipoTarea.NINGUNA AndAlso
                                                                 Not MainFormInstance.FRMActivo.CalculandoFractal AndAlso Not EsAlgoritmoEspecial(MainFormInstance.FRMActivo._Parametros.Algoritmo) AndAlso
                                                                 Not TieneColoracionIntegrada(MainFormInstance.FRMActivo._Parametros.Algoritmo)
                 MainFormInstance.SubmenuLinealesColorearLineaDePaleta.Enabled = True
@@ -87,8 +87,8 @@ Partial Friend Class FRMArchivo
 
                 Dim Trampa As String = FRMEdicion.DameNombreTrampaConfigurada
                 ' The trap palette type is locked for the two trap kinds named here.
-                FRMEdicion.CBTipoPaletaTrampa.Enabled = If((Trampa <> TipoTrampaNombre(AlgoritmoTrampaOrbital.ORBIGEN_LINEAVERTICAL_Y_CIRCULOS_CONCENTRICOS) AndAlso _
-                                                            Trampa <> TipoTrampaNombre(AlgoritmoTrampaOrbital.FILMAPA_DE_COLORES_CON_ANIMACION)), True, False)
+                FRMEdicion.CBTipoPaletaTrampa.Enabled = If((Trampa <> TipoTrampaNombre(AlgoritmoTrampaOrbital.NINGUNA) AndAlso _
+                                                            Trampa <> TipoTrampaNombre(AlgoritmoTrampaOrbital.PATRON)), True, False)
                 FRMEdicion.CBPaletas.Enabled = If(FRMEdicion.CBTipoPaletaTrampa.Enabled AndAlso FRMEdicion.CBPaletas.Items.Count > 0, True, False)
                 FRMEdicion.PBVistaPreviaTiraColor.Enabled = FRMEdicion.CBPaletas.Enabled
                 ' And does not short-circuit, so the last two checks always run, even when an
@@ -374,9 +374,9 @@ Partial Friend Class FRMArchivo
                 G.DrawImage(ILMiniaturasPatrones.Images(ArrayPatrones(0)), RectPatron)
                 G.DrawImage(SystemIcons.Question.ToBitmap, RectAviso)
 
-                ' When only one name is left, the dialog offers OK or Cancel. Otherwise it offers
+                ' When only one name is left, the dialog offers Yes or No. Otherwise it offers
                 ' Yes, No, All and Cancel. Cancel and No both skip only the current name.
-                Select Case New DLGMensajes(If(ArrayPatrones.Length = 1, TipoDialogo.INFORMACION_CON_OK_CANCEL, TipoDialogo.INFORMACION_CON_SI_NO_TODOS_Y_CANCELAR),
+                Select Case New DLGMensajes(If(ArrayPatrones.Length = 1, TipoDialogo.SI_NO, TipoDialogo.SI_NO_SITODO_CANCELAR),
                                             Replace(Recursos.GetString("General_MensajeC", CIRecursos), "###", UCase(ArrayPatrones(0))), Icono).DialogResult
                     Case DialogResult.Cancel
                         Exit Select

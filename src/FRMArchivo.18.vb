@@ -114,7 +114,7 @@ Partial Class FRMArchivo
                 GraficosImagen.DrawImage(ILMiniaturasSuperFormulas.Images(SuperFormulasABorrar(0)), RectangulodestinoIMagen)
                 GraficosImagen.DrawImage(SystemIcons.Question.ToBitmap, RectanguloInterrogacion)
                 ' The dialog type depends on whether this is the last queued item.
-                Select Case New DLGMensajes(If(SuperFormulasABorrar.Length = 1, TipoDialogo.SIAL_NONO, TipoDialogo.SIAL_NOCAB),
+                Select Case New DLGMensajes(If(SuperFormulasABorrar.Length = 1, TipoDialogo.SI_NO, TipoDialogo.SI_NO_SITODO_CANCELAR),
                                             Replace(Recursos.GetString("General_MensajeV", CIRecursos),
                                                     "###",
                                                     UCase(SuperFormulasABorrar(0))),
@@ -240,7 +240,7 @@ Partial Class FRMArchivo
 
     Private Sub FRMArchivo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The benchmark button exists only in DEBUG builds.
-        BTNTestEficiencia.Enabled = BuildFind.GetBuildType(Nothing) = Build.DEBUG
+        BTNTestEficiencia.Enabled = BuildFind.GetBuildType(Nothing) = BuildFind.ModosCompilacion.DEBUG
         BTNTestEficiencia.Visible = BTNTestEficiencia.Enabled
         With Me
             ' The publishing controls start hidden.

@@ -6,6 +6,7 @@ Imports System.Xml.Serialization
 Imports FFExplorer.Capa_de_dispositivo
 Imports FFExplorer.Capa_de_presentación
 Imports FFExplorer.Capa_de_servicios
+Imports FFExplorer.Serializador
 
 Partial Friend Class FRMArchivo
     Inherits System.Windows.Forms.Form
@@ -83,7 +84,7 @@ Partial Friend Class FRMArchivo
                 Dim lienzo As FRMLienzo = CType(frm, FRMLienzo)
                 ' Only idle canvases that are still calculating and have made some progress are
                 ' saved. A failure is reported per canvas, and the loop goes on to the rest.
-                If lienzo.Tarea = Enumeraciones.Tareas.NINGUNO Then
+                If lienzo.Tarea = Enumeraciones.TipoTarea.NINGUNA Then
                     If lienzo.CalculandoFractal And lienzo.Interrupcion > 0 Then
                         Try
                             FRMExportarParametros.ExportarParametros(lienzo, Enumeraciones.TipoExportacion.HIBERNAR_CIERRE_FFE, Nothing, Nothing)
@@ -352,8 +353,8 @@ Partial Friend Class FRMArchivo
                 ElseIf item.GetType.Name = GetType(ToolStripMenuItem).Name Then
                     Dim SubMenu = CType(item, ToolStripMenuItem)
                     If Not IsNothing(SubMenu.Tag) AndAlso Not String.IsNullOrEmpty(SubMenu.Tag.ToString) Then
-                        AddHandler SubMenu.MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                        AddHandler SubMenu.MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                        AddHandler SubMenu.MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                        AddHandler SubMenu.MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                         ReDim Preserve InfoAlgoritmos(InfoAlgoritmos.Length)
                         'agregamos la imagen del algoritmo en el array

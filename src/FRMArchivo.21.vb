@@ -182,22 +182,22 @@ Partial Friend Class FRMArchivo
             MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items.Add(New ToolStripMenuItem(NombreSuperFormula, Nothing, EventoBorrarSuperFormula, MainFormInstance.SuperFormulas(i).Nombre.ToUpper))
             MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(MainFormInstance.SuperFormulas(i).Nombre.ToUpper).ToolTipText = ToolTipSuperFormula
             MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(MainFormInstance.SuperFormulas(i).Nombre.ToUpper).Image = cachedImage
-            AddHandler MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(MainFormInstance.SuperFormulas(i).Nombre.ToUpper).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-            AddHandler MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(MainFormInstance.SuperFormulas(i).Nombre.ToUpper).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+            AddHandler MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(MainFormInstance.SuperFormulas(i).Nombre.ToUpper).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+            AddHandler MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(MainFormInstance.SuperFormulas(i).Nombre.ToUpper).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
             MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items.Add(New ToolStripMenuItem(NombreSuperFormula, Nothing, EventoAplicarTrampaOrbitalSuperFormula, MainFormInstance.SuperFormulas(i).Nombre.ToUpper))
             MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(MainFormInstance.SuperFormulas(i).Nombre.ToUpper).ToolTipText = ToolTipSuperFormula
             MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(MainFormInstance.SuperFormulas(i).Nombre.ToUpper).Image = cachedImage
             ' The item was named with Nombre.ToUpper, but ToolStripItemCollection looks names up
             ' without regard to case, so the unconverted name finds the same item.
-            AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(NombreSuperFormula).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-            AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(NombreSuperFormula).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+            AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(NombreSuperFormula).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+            AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(NombreSuperFormula).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
             MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items.Add(New ToolStripMenuItem(NombreSuperFormula, Nothing, EventoAplicarDistanciaSuperFormula, MainFormInstance.SuperFormulas(i).Nombre.ToUpper))
             MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(MainFormInstance.SuperFormulas(i).Nombre.ToUpper).ToolTipText = ToolTipSuperFormula
             MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(MainFormInstance.SuperFormulas(i).Nombre.ToUpper).Image = cachedImage
-            AddHandler MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(NombreSuperFormula).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-            AddHandler MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(NombreSuperFormula).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+            AddHandler MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(NombreSuperFormula).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+            AddHandler MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(NombreSuperFormula).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
             FRMEdicion.LBSuperFormulas.Items.Add(MainFormInstance.SuperFormulas(i).Nombre)
             FRMEdicion.LBFormulas.Items.Add(MainFormInstance.SuperFormulas(i).Nombre)
@@ -304,20 +304,20 @@ Partial Friend Class FRMArchivo
                 MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items.Add(New ToolStripMenuItem(NombreSuperFormula, Nothing, EventoBorrarSuperFormula, VSF3rdParty.Nombre.ToUpper))
                 MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(VSF3rdParty.Nombre.ToUpper).ToolTipText = ToolTipSuperFormula
                 MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(VSF3rdParty.Nombre.ToUpper).Image = VMiniaturaReducidaEscala
-                AddHandler MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(NombreSuperFormula).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                AddHandler MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(NombreSuperFormula).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                AddHandler MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(NombreSuperFormula).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                AddHandler MainFormInstance.SubmenuBorrarSuperFormula.DropDown.Items(NombreSuperFormula).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                 MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items.Add(New ToolStripMenuItem(NombreSuperFormula, Nothing, EventoAplicarTrampaOrbitalSuperFormula, VSF3rdParty.Nombre.ToUpper))
                 MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(VSF3rdParty.Nombre.ToUpper).ToolTipText = ToolTipSuperFormula
                 MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(VSF3rdParty.Nombre.ToUpper).Image = VMiniaturaReducidaEscala
-                AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(NombreSuperFormula).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(NombreSuperFormula).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(NombreSuperFormula).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalSuperForma.DropDown.Items(NombreSuperFormula).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                 MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items.Add(New ToolStripMenuItem(NombreSuperFormula, Nothing, EventoAplicarDistanciaSuperFormula, VSF3rdParty.Nombre.ToUpper))
                 MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(VSF3rdParty.Nombre.ToUpper).ToolTipText = ToolTipSuperFormula
                 MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(VSF3rdParty.Nombre.ToUpper).Image = VMiniaturaReducidaEscala
-                AddHandler MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(NombreSuperFormula).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                AddHandler MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(NombreSuperFormula).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                AddHandler MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(NombreSuperFormula).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                AddHandler MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(NombreSuperFormula).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                 FRMEdicion.LBSuperFormulas.Items.Add(VSF3rdParty.Nombre)
                 FRMEdicion.LBFormulas.Items.Add(VSF3rdParty.Nombre)

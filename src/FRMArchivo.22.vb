@@ -53,8 +53,8 @@ Partial Friend Class FRMArchivo
         ' The built-in tooltip is turned off. ToolTipText is still filled, and the hover and leave
         ' handlers attached below are added to the item.
         SubMenuFormulaPorDefecto.DropDown.ShowItemToolTips = False
-        AddHandler SubMenuFormulaPorDefecto.DropDown.Items(StringAlgoritmoJSON_POr_Defecto).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-        AddHandler SubMenuFormulaPorDefecto.DropDown.Items(StringAlgoritmoJSON_POr_Defecto).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+        AddHandler SubMenuFormulaPorDefecto.DropDown.Items(StringAlgoritmoJSON_POr_Defecto).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+        AddHandler SubMenuFormulaPorDefecto.DropDown.Items(StringAlgoritmoJSON_POr_Defecto).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
         MainFormInstance.SubmenuFormulasEjemplo.DropDown.Items.Add(SubMenuFormulaPorDefecto)
         MainFormInstance.SubmenuFormulasEjemplo.DropDown.Items.Add(New Windows.Forms.ToolStripSeparator())
         FormulaPorDefecto = Nothing
@@ -160,8 +160,8 @@ Partial Friend Class FRMArchivo
                     Submenu.DropDown.Items(FormulaPorEjemplo.Nombre).ToolTipText = Join(StringsOperacionIter, vbNewLine)
                     Submenu.DropDown.ShowItemToolTips = False
 
-                    AddHandler Submenu.DropDown.Items(FormulaPorEjemplo.Nombre).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                    AddHandler Submenu.DropDown.Items(FormulaPorEjemplo.Nombre).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                    AddHandler Submenu.DropDown.Items(FormulaPorEjemplo.Nombre).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                    AddHandler Submenu.DropDown.Items(FormulaPorEjemplo.Nombre).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
                 End If
 
             End If

@@ -242,8 +242,8 @@ Partial Class FRMArchivo
                     tsmAuxCategoriaB.DropDown.ShowItemToolTips = False
                     tsmAuxCategoriaB.DropDown.Items(fpfFormula.Nombre).Image = auxImagenMed
                     tsmAuxCategoriaB.DropDown.Items(fpfFormula.Nombre).ImageScaling = ToolStripItemImageScaling.None
-                    AddHandler tsmAuxCategoriaB.DropDown.Items(fpfFormula.Nombre).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                    AddHandler tsmAuxCategoriaB.DropDown.Items(fpfFormula.Nombre).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                    AddHandler tsmAuxCategoriaB.DropDown.Items(fpfFormula.Nombre).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                    AddHandler tsmAuxCategoriaB.DropDown.Items(fpfFormula.Nombre).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                     Dim strAuxNombreAlgoritmo As String = ("~Formula_" & FRMFormula.DameNombreArchivoFormula(fpfFormula, True)).ToLower
                     ' Dictionary.Add throws on a key that is already present. This relies on the
@@ -404,8 +404,8 @@ Partial Class FRMArchivo
                 gd.DrawImage(ILMiniaturasHibernaciones.Images(strLstHibernDesc(0)), rec1)
                 gd.DrawImage(SystemIcons.Question.ToBitmap, rec2)
 
-                ' A single item gets Yes/No only. Several items add yes-to-all and no-to-all.
-                Select Case New DLGMensajes(CType(If(strLstHibernDesc.Length = 1, Enumeraciones.TipoDialogo.YesNo, Enumeraciones.TipoDialogo.YesNoYToTodoNoToTodo), Enumeraciones.TipoDialogo), _
+                ' A single item gets Yes/No only. Several items add yes-to-all and cancel, which answers no to all.
+                Select Case New DLGMensajes(CType(If(strLstHibernDesc.Length = 1, Enumeraciones.TipoDialogo.SI_NO, Enumeraciones.TipoDialogo.SI_NO_SITODO_CANCELAR), Enumeraciones.TipoDialogo), _
                                             Replace(Recursos.GetString("FRMArchivo_Mensaje18", CIRecursos), "###", UCase(Replace(UCase(strLstHibernDesc(0)), ".F2ZH", Nothing))) & "" & _
                                             vbNewLine & vbNewLine _
                                             & LVHibernaciones.Columns(1).Text & ": " & LVHibernaciones.Items(LVHibernaciones.Items.IndexOfKey(strLstHibernDesc(0))).SubItems(1).Text & ", " _

@@ -142,7 +142,7 @@ Partial Friend Class FRMArchivo
                 GraphFormula.DrawImage(SystemIcons.Question.ToBitmap, IconAreaFormula)
 
                 ' For the last remaining name the dialog offers no yes-to-all choice.
-                Select Case New DLGMensajes(If(ListaDeleteFormulas.Length = 1, Enumeraciones.TipoDialogo.CHK_SINO_CANCELAR, Enumeraciones.TipoDialogo.CHK_SINO_TODOS_CANCELAR), Replace(Recursos.GetString("General_MensajeY", CIRecursos), "###", UCase(ListaDeleteFormulas(0))), MiniaturaFormula, "", 0, False).DialogResult
+                Select Case New DLGMensajes(If(ListaDeleteFormulas.Length = 1, Enumeraciones.TipoDialogo.SI_NO, Enumeraciones.TipoDialogo.SI_NO_SITODO_CANCELAR), Replace(Recursos.GetString("General_MensajeY", CIRecursos), "###", UCase(ListaDeleteFormulas(0))), MiniaturaFormula, "", 0, False).DialogResult
 
                     ' Cancel skips only this name. Abort stops the whole batch.
                     Case DialogResult.Cancel

@@ -160,8 +160,8 @@ Partial Friend Class FRMArchivo
                         Dim NombreCarpeta As String
                         NombreCarpeta = Resultado2(0)
                         Select Case Hibernado.Evento
-                            Case Enumeraciones.TipoExportacion.BACKUP,
-                                Enumeraciones.TipoExportacion.BACKUP_PNG
+                            Case Enumeraciones.TipoExportacion.HIBERNAR_CIERRE_LIENZO, Enumeraciones.TipoExportacion.HIBERNAR_CIERRE_FFE,
+                                Enumeraciones.TipoExportacion.BACKUP_LIENZO
                                 Parametros = Serializador.DeserializaParametrosPortables(Resultado2(2)) 'PropiedadJSON
                                 If IsNothing(Parametros) Then Exit Select
                                 RestauraLienzo = New FRMLienzo

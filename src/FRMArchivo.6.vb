@@ -71,7 +71,7 @@ Partial Friend Class FRMArchivo
                     p.Formula = DameFormulaPorNombre(Datos.Fractal.ParametrosFormula.Nombre)
                 End If
                 If IsNothing(p.Formula) Then
-                    Call New DLGMensajes(TipoDialogo.INFORMACION,
+                    Dim Aviso As New DLGMensajes(TipoDialogo.INFORMACION,
                                          Replace(Recursos.GetString("FRMArchivo_Mensaje27", CIRecursos),
                                                  "###",
                                                  Datos.Fractal.ParametrosFormula.Nombre, 1, 1),
@@ -81,7 +81,7 @@ Partial Friend Class FRMArchivo
                     p.Formula = DameFormulaPorNombre(Recursos.GetString("General_STRPorDefecto", CIGuardar))
                 End If
             Else
-                Call New DLGMensajes(TipoDialogo.INFORMACION,
+                Dim Aviso As New DLGMensajes(TipoDialogo.INFORMACION,
                                      Replace(Recursos.GetString("FRMArchivo_Mensaje27", CIRecursos),
                                              "###",
                                              Datos.Fractal.ParametrosFormula.Nombre, 1, 1),
@@ -349,7 +349,7 @@ Partial Friend Class FRMArchivo
                 ' and c".
                 If InStr(StrP, ", ") Then StrP = Strings.Left(StrP, InStrRev(StrP, ", ") - 1) & Replace(StrP, ", ", " " & Recursos.GetString("General_Y", CIRecursos) & " ", InStrRev(StrP, ", "), 1)
                 ' Plural and singular messages use different resource keys.
-                Call New DLGMensajes(TipoDialogo.INFORMACION,
+                Dim Aviso As New DLGMensajes(TipoDialogo.INFORMACION,
                                      Replace(Recursos.GetString(If(StrPatronesNoDisponibles.Length > 1, "FRMArchivo_Mensaje14", "General_MensajeQ"), CIRecursos), "###", StrP, 1, 1),
                                      SystemIcons.Exclamation.ToBitmap,
                                      Recursos.GetString("General_Atencion", CIRecursos),
@@ -359,7 +359,7 @@ Partial Friend Class FRMArchivo
             If StrFormulasNoDisponibles.Length > 0 Then
                 Dim StrP As String = Join(StrFormulasNoDisponibles, ", ")
                 If InStr(StrP, ", ") Then StrP = Strings.Left(StrP, InStrRev(StrP, ", ") - 1) & Replace(StrP, ", ", " " & Recursos.GetString("General_Y", CIRecursos) & " ", InStrRev(StrP, ", "), 1)
-                Call New DLGMensajes(TipoDialogo.INFORMACION,
+                Dim Aviso As New DLGMensajes(TipoDialogo.INFORMACION,
                                      Replace(Recursos.GetString(If(StrFormulasNoDisponibles.Length > 1, "FRMArchivo_Mensaje22", "General_MensajeU"), CIRecursos), "###", StrP, 1, 1),
                                      SystemIcons.Exclamation.ToBitmap,
                                      Recursos.GetString("General_Atencion", CIRecursos),
@@ -369,7 +369,7 @@ Partial Friend Class FRMArchivo
             If StrPaletasNoDisponibles.Length > 0 Then
                 Dim StrP As String = Join(StrPaletasNoDisponibles, ", ")
                 If InStr(StrP, ", ") Then StrP = Strings.Left(StrP, InStrRev(StrP, ", ") - 1) & Replace(StrP, ", ", " " & Recursos.GetString("General_Y", CIRecursos) & " ", InStrRev(StrP, ", "), 1)
-                Call New DLGMensajes(TipoDialogo.INFORMACION,
+                Dim Aviso As New DLGMensajes(TipoDialogo.INFORMACION,
                                      Replace(Recursos.GetString(If(StrPaletasNoDisponibles.Length > 1, "FRMArchivo_Mensaje12", "FRMArchivo_Mensaje13"), CIRecursos), "###", StrP, 1, 1),
                                      SystemIcons.Exclamation.ToBitmap,
                                      Recursos.GetString("General_Atencion", CIRecursos),

@@ -346,20 +346,20 @@ Partial Friend Class FRMArchivo
             MainFormInstance.SubmenuCargarPunto.DropDown.Items(sNombreParametros).Image = bmMiniaturaFractal
             ' Handlers are attached to new items on every reload. The submenus were cleared at
             ' 204-206, so handlers do not pile up on old items.
-            AddHandler MainFormInstance.SubmenuCargarPunto.DropDown.Items(sNombreParametros).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-            AddHandler MainFormInstance.SubmenuCargarPunto.DropDown.Items(sNombreParametros).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+            AddHandler MainFormInstance.SubmenuCargarPunto.DropDown.Items(sNombreParametros).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+            AddHandler MainFormInstance.SubmenuCargarPunto.DropDown.Items(sNombreParametros).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
             MainFormInstance.SubmenuRenombrarPunto.DropDown.Items.Add(New ToolStripMenuItem(If(Consultas.TienePaletaEditor(ParPort.Coloracion), C_PALETTEEDITOR_MARK & C_ESPACIO, Nothing) & sNombreParametros, Nothing, ManejadorEventoMenuItemRenombrar, sNombreParametros))
             MainFormInstance.SubmenuRenombrarPunto.DropDown.Items(sNombreParametros).ToolTipText = sComentariosJuntos
             MainFormInstance.SubmenuRenombrarPunto.DropDown.Items(sNombreParametros).Image = bmMiniaturaFractal
-            AddHandler MainFormInstance.SubmenuRenombrarPunto.DropDown.Items(sNombreParametros).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-            AddHandler MainFormInstance.SubmenuRenombrarPunto.DropDown.Items(sNombreParametros).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+            AddHandler MainFormInstance.SubmenuRenombrarPunto.DropDown.Items(sNombreParametros).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+            AddHandler MainFormInstance.SubmenuRenombrarPunto.DropDown.Items(sNombreParametros).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
             MainFormInstance.SubmenuBorrarPunto.DropDown.Items.Add(New ToolStripMenuItem(If(Consultas.TienePaletaEditor(ParPort.Coloracion), C_PALETTEEDITOR_MARK & C_ESPACIO, Nothing) & sNombreParametros, Nothing, ManejadorEventoMenuItemBorrar, sNombreParametros))
             MainFormInstance.SubmenuBorrarPunto.DropDown.Items(sNombreParametros).ToolTipText = sComentariosJuntos
             MainFormInstance.SubmenuBorrarPunto.DropDown.Items(sNombreParametros).Image = bmMiniaturaFractal
-            AddHandler MainFormInstance.SubmenuBorrarPunto.DropDown.Items(sNombreParametros).MouseHover, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-            AddHandler MainFormInstance.SubmenuBorrarPunto.DropDown.Items(sNombreParametros).MouseLeave, AddressOf MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+            AddHandler MainFormInstance.SubmenuBorrarPunto.DropDown.Items(sNombreParametros).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+            AddHandler MainFormInstance.SubmenuBorrarPunto.DropDown.Items(sNombreParametros).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
             ' Agrega los elementos a las miniaturas y al Listview
             ILMiniaturasPuntos.Images.Add(sNombreParametros, bmMiniaturaFractal)

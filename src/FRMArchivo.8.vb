@@ -5,6 +5,7 @@ Imports System.Security.Cryptography
 Imports System.Text
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports FFExplorer.Dialogos
+Imports FFExplorer.Serializador
 
 Partial Friend Class FRMArchivo
     Inherits System.Windows.Forms.Form

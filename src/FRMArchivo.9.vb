@@ -187,20 +187,20 @@ Partial Friend Class FRMArchivo
             ' The Tag tells the handlers, which are shared across groups, which palette type the
             ' item belongs to.
             Comun.MainFormInstance.SubmenuAplicarPaletaIntegrada.DropDown.Items.Item(PaletaActual).Tag = Enumeraciones.TipoPaleta.INTEGRADA
-            AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseHover, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-            AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseLeave, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+            AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+            AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
             Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaIntegrada.DropDown.Items.Add(New ToolStripMenuItem(PaletaActual, ImagenPequeña, ManejadorEventoAplicaPaletaALineal, PaletaActual))
             Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).ToolTipText = Internet & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
             Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).Tag = Enumeraciones.TipoPaleta.INTEGRADA
-            AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseHover, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-            AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseLeave, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+            AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+            AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
             Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaIntegrada.DropDown.Items.Add(New ToolStripMenuItem(PaletaActual, ImagenPequeña, ManejadorEventoAplicaPaletaAAutomata, PaletaActual))
             Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).ToolTipText = Internet & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
             Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).Tag = Enumeraciones.TipoPaleta.INTEGRADA
-            AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseHover, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-            AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseLeave, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+            AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+            AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaIntegrada.DropDown.Items.Item(PaletaActual).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
             ' The 64-pixel image goes to DLGSelector and the small one to this form, both keyed by
             ' palette name.
@@ -355,26 +355,26 @@ Partial Friend Class FRMArchivo
                 ' The count shown is the number of colours actually read from the file.
                 Comun.MainFormInstance.SubmenuBorrarPaletaExterna.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuBorrarPaletaExterna.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.EXTERNA
-                AddHandler Comun.MainFormInstance.SubmenuBorrarPaletaExterna.DropDown.Items.Item(NombreArchivo).MouseHover, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                AddHandler Comun.MainFormInstance.SubmenuBorrarPaletaExterna.DropDown.Items.Item(NombreArchivo).MouseLeave, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                AddHandler Comun.MainFormInstance.SubmenuBorrarPaletaExterna.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                AddHandler Comun.MainFormInstance.SubmenuBorrarPaletaExterna.DropDown.Items.Item(NombreArchivo).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                 Comun.MainFormInstance.SubmenuAplicarPaletaExterna.DropDown.Items.Add(New ToolStripMenuItem(Nombre, OBJIMGP, ManejadorEventoAplicaPaleta, NombreArchivo))
                 Comun.MainFormInstance.SubmenuAplicarPaletaExterna.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuAplicarPaletaExterna.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.EXTERNA
-                AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaExterna.DropDown.Items.Item(NombreArchivo).MouseHover, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaExterna.DropDown.Items.Item(NombreArchivo).MouseLeave, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaExterna.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaExterna.DropDown.Items.Item(NombreArchivo).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                 Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaExterna.DropDown.Items.Add(New ToolStripMenuItem(Nombre, OBJIMGP, ManejadorEventoAplicaPaletaALineal, NombreArchivo))
                 Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaExterna.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaExterna.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.EXTERNA
-                AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaExterna.DropDown.Items.Item(NombreArchivo).MouseHover, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaExterna.DropDown.Items.Item(NombreArchivo).MouseLeave, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaExterna.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaExterna.DropDown.Items.Item(NombreArchivo).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                 Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaExterna.DropDown.Items.Add(New ToolStripMenuItem(Nombre, OBJIMGP, ManejadorEventoAplicaPaletaAAutomata, NombreArchivo))
                 Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaExterna.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaExterna.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.EXTERNA
-                AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaExterna.DropDown.Items.Item(NombreArchivo).MouseHover, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaExterna.DropDown.Items.Item(NombreArchivo).MouseLeave, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaExterna.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaExterna.DropDown.Items.Item(NombreArchivo).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                 DLGSelector.ILMiniaturasPaletasExternas.Images.Add(NombreArchivo, OBJIMGG)
                 ILMiniaturasPaletasExternas.Images.Add(NombreArchivo, OBJIMGP)
@@ -482,26 +482,26 @@ Partial Friend Class FRMArchivo
                 Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(NombreArchivo, OBJIMGP, ManejadorEventoBorrarPaleta, NombreArchivo))
                 Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.PERSONALIZADA
-                AddHandler Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                AddHandler Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseLeave, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                AddHandler Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                AddHandler Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                 Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(NombreArchivo, OBJIMGP, ManejadorEventoAplicaPaleta, NombreArchivo))
                 Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.PERSONALIZADA
-                AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseLeave, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                 Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(NombreArchivo, OBJIMGP, ManejadorEventoAplicaPaletaALineal, NombreArchivo))
                 Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.PERSONALIZADA
-                AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseLeave, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                 Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(NombreArchivo, OBJIMGP, ManejadorEventoAplicaPaletaAAutomata, NombreArchivo))
                 Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.PERSONALIZADA
-                AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseLeave, AddressOf Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
                 DLGSelector.ILMiniaturasPaletasPersonalizadas.Images.Add(NombreArchivo, ObjetoIcono)
                 ILMiniaturasPaletasPersonalizadas.Images.Add(NombreArchivo, OBJIMGP)

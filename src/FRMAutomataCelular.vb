@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Numerics
+Imports FFExplorer.Serializador
 
 Friend Class FRMAutomataCelular
 

@@ -133,9 +133,9 @@ TAMAÑO:
 
                     BTNGuardarCaleidoscopio.Enabled = True
                     BTNGuardarTextura.Enabled = True
-                Case Enumeraciones.ModoConfiguracionFormularios.DESHABILITADO, Enumeraciones.ModoConfiguracionFormularios.PROCESANDO, Enumeraciones.ModoConfiguracionFormularios.SUSPENDIDO
+                Case Enumeraciones.ModoConfiguracionFormularios.DESHABILITADO, Enumeraciones.ModoConfiguracionFormularios.PROCESANDO, Enumeraciones.ModoConfiguracionFormularios.CALCULANDO
                     ' Clearing Datos forces the next update to rebuild. Only DESHABILITADO and
-                    ' PROCESANDO drop the previews and the position; SUSPENDIDO keeps them.
+                    ' PROCESANDO drop the previews and the position; CALCULANDO keeps them.
                     Datos = ""
 
                     GBPatron.Enabled = False
@@ -685,7 +685,7 @@ TAMAÑO:
             Dim Resoluciones(-1) As Size
             ' With a valid signature state the full resolution list is offered; otherwise only the
             ' supported subset.
-            If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.Válida Then
+            If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.VALIDADA Then
                 Resoluciones = FRMTamaño.DameResoluciones(CBRelacionesDeAspecto.SelectedItem.ToString)
             Else
                 Resoluciones = FRMTamaño.DameResolucionesSoportadas(CBRelacionesDeAspecto.SelectedItem.ToString)
@@ -705,7 +705,7 @@ TAMAÑO:
     Private Sub LBTamaños_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles LBTamaños.SelectedIndexChanged
         If LBTamaños.SelectedIndex > -1 AndAlso CBRelacionesDeAspecto.SelectedIndex > -1 Then
             Dim Resoluciones(-1) As Size
-            If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.Válida Then
+            If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.VALIDADA Then
                 ' SelectedIndex indexes this array, so the list must be built from the same call
                 ' for the same aspect and signature state.
                 Resoluciones = FRMTamaño.DameResoluciones(CBRelacionesDeAspecto.SelectedItem.ToString)

@@ -620,7 +620,7 @@ Public Class FRMCopos
 
         CBTamaños.Items.Clear()
 
-        If DLGAcercaDe.EstadoFirma = DLGAcercaDe.Estados.F_Completa Then
+        If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.VALIDADA Then
             'agrega en el combobox una cadena de texto para cada valor de la matriz
             For Each Resolucion In FRMTamaño.Resoluciones100
                 CBTamaños.Items.Add(Resolucion.Width.ToString & " x " & Resolucion.Height.ToString)
@@ -635,7 +635,7 @@ Public Class FRMCopos
         If IndiceTamañoSeleccionado = -1 Then
             ' Default selection: Count/4 - 1 for the full list, Count/2 - 1 otherwise. For
             ' example, 20 items give index 4.
-            CBTamaños.SelectedIndex = CInt(CBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = DLGAcercaDe.Estados.F_Completa, 4, 2) - 1)
+            CBTamaños.SelectedIndex = CInt(CBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.VALIDADA, 4, 2) - 1)
         Else
             ' A previous choice is kept, clamped when the list is shorter.
             CBTamaños.SelectedIndex = Math.Min(IndiceTamañoSeleccionado, CBTamaños.Items.Count - 1)

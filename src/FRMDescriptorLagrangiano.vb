@@ -94,7 +94,7 @@ Public Class FRMDescriptorLagrangiano
 
         Select Case Modo
 
-            Case ModoConfiguracionFormularios.ACTIVADO
+            Case ModoConfiguracionFormularios.ACTUALIZADO
 
                 If FinBGW = True AndAlso MainFormInstance.FRMLienzoDisponible(MainFormInstance.FRMActivo) = True Then
 
@@ -154,7 +154,7 @@ Public Class FRMDescriptorLagrangiano
                     ConfiguraFormulario(ModoConfiguracionFormularios.DESHABILITADO)
                 End If
 
-            Case ModoConfiguracionFormularios.DESHABILITADO, ModoConfiguracionFormularios.CERRANDO, ModoConfiguracionFormularios.CAMBIO_ENTRE_LIENZOS
+            Case ModoConfiguracionFormularios.DESHABILITADO, ModoConfiguracionFormularios.CALCULANDO, ModoConfiguracionFormularios.PROCESANDO
 
                 If BTNIniciar.Text <> Recursos.GetString("General_Detener", CIRecursos) Then
 

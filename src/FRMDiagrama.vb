@@ -43,7 +43,7 @@ Friend Class FRMDiagrama
         Dim IndiceDefault As Integer = 0
 
         CBTamaños.Items.Clear()
-        If DLGAcercaDe.EstadoFirma = ResultadoComprobacionDll.FirmaNoValida Then
+        If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
             For Each Resolucion In FRMTamaño.Resoluciones100
                 CBTamaños.Items.Add(Resolucion.Width.ToString & " x " & Resolucion.Height.ToString)
                 ' The default is the first size at least as wide as the picture box. Zero doubles
@@ -501,7 +501,7 @@ Friend Class FRMDiagrama
     ''' handler is called directly. Each size change draws once.
     ''' </summary>
     Private Sub CBTamaños_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CBTamaños.SelectedIndexChanged
-        If DLGAcercaDe.EstadoFirma = ResultadoComprobacionDll.FirmaNoValida Then
+        If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
             MBDiagrama = New Bitmap(FRMTamaño.Resoluciones100(CBTamaños.SelectedIndex).Width, FRMTamaño.Resoluciones100(CBTamaños.SelectedIndex).Height)
         Else
             MBDiagrama = New Bitmap(FRMTamaño.ResolucionesSoportadas100(CBTamaños.SelectedIndex).Width, FRMTamaño.ResolucionesSoportadas100(CBTamaños.SelectedIndex).Height)
@@ -796,7 +796,7 @@ Friend Class FRMDiagrama
         Dim MBRedimensionado As Bitmap = Nothing
 
         ' Uses the same list as CargaTamaños, since the combo's index is read against it.
-        If DLGAcercaDe.EstadoFirma = ResultadoComprobacionDll.FirmaNoValida Then
+        If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
             MBRedimensionado = New Bitmap(MBDiagrama, FRMTamaño.Resoluciones100(CBTamaños.SelectedIndex).Width, FRMTamaño.Resoluciones100(CBTamaños.SelectedIndex).Height)
         Else
             MBRedimensionado = New Bitmap(MBDiagrama, FRMTamaño.ResolucionesSoportadas100(CBTamaños.SelectedIndex).Width, FRMTamaño.ResolucionesSoportadas100(CBTamaños.SelectedIndex).Height)

@@ -329,15 +329,15 @@ Partial Class FRMEdicion
 
             Dim pvHanCambiadoLasTrampas As Boolean = False
 
-            ' SIMPLE-algorithm traps are stored as TipoTrampa.NORMAL, and every other algorithm as
+            ' The NINGUNA trap is stored as TipoTrampa.SIN_TRAMPA, and every other algorithm as
             ' TipoTrampa.SIMPLE. The set is only rebuilt when it differs, and the old one is
             ' disposed first.
-            If pvTrampaPreAplicar.Tipo = AlgoritmoTrampaOrbital.SIMPLE Then
+            If pvTrampaPreAplicar.Tipo = AlgoritmoTrampaOrbital.NINGUNA Then
 
                 If Not Trampa.Equals(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas, {pvTrampaPreAplicar}) OrElse
-                    MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa <> TipoTrampa.NORMAL Then
+                    MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa <> TipoTrampa.SIN_TRAMPA Then
                     MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Dispose()
-                    MainFormInstance.FRMActivo._Parametros.TrampaOrbital = New TrampaOrbital({pvTrampaPreAplicar}, TipoTrampa.NORMAL)
+                    MainFormInstance.FRMActivo._Parametros.TrampaOrbital = New TrampaOrbital({pvTrampaPreAplicar}, TipoTrampa.SIN_TRAMPA)
                     pvHanCambiadoLasTrampas = True
                 End If
 

@@ -118,7 +118,7 @@ Partial Friend Class FRMEdicion
 
     ''' <summary>
     ''' Enables the trap controls for the configured trap type and re-syncs their sliders.
-    ''' Everything follows HSBTamañoTrampa.Enabled, which is off for NORMAL; the divisor is also off
+    ''' Everything follows HSBTamañoTrampa.Enabled, which is off for NINGUNA; the divisor is also off
     ''' for PATRON, and the palette controls follow the divisor, so patterns get no palette.
     ''' </summary>
     Private Sub ConfiguraPestañaTrampa()
@@ -127,7 +127,7 @@ Partial Friend Class FRMEdicion
         End If
 
         Dim TipoTrampa As AlgoritmoTrampaOrbital = DameClaveTipoTrampaNombre(DameNombreTrampaConfigurada)
-        If TipoTrampa <> AlgoritmoTrampaOrbital.NORMAL Then
+        If TipoTrampa <> AlgoritmoTrampaOrbital.NINGUNA Then
             PBVistaPreviaTrampa.Cursor = Cursors.NoMove2D
             PBordeVistaPreviaTrampa.BackColor = Color.FromArgb(0, 102, 204)
         Else
@@ -135,7 +135,7 @@ Partial Friend Class FRMEdicion
             PBordeVistaPreviaTrampa.BackColor = Color.FromArgb(230, 45, 45)
         End If
 
-        HSBTamañoTrampa.Enabled = TipoTrampa <> AlgoritmoTrampaOrbital.NORMAL
+        HSBTamañoTrampa.Enabled = TipoTrampa <> AlgoritmoTrampaOrbital.NINGUNA
         LBLTamañoTrampaDec.Enabled = HSBTamañoTrampa.Enabled
         HSBOpacidadTrampa.Enabled = HSBTamañoTrampa.Enabled
         HSBRotacionTrampa.Enabled = HSBTamañoTrampa.Enabled
@@ -254,7 +254,7 @@ Partial Friend Class FRMEdicion
             LBLValorDesplazamientoPaletaTrampa.Text = ""
         End If
 
-        If TipoTrampa <> AlgoritmoTrampaOrbital.NORMAL Then
+        If TipoTrampa <> AlgoritmoTrampaOrbital.NINGUNA Then
 
             ' The preview is refreshed only when no slider change is pending and
             ' ActualizarVistaPreviaTrampa returns True.

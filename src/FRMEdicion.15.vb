@@ -9,7 +9,7 @@ Partial Friend Class FRMEdicion
         If Not TraspasandoEstado AndAlso CHKVerTrampaActual.Checked = True Then CHKVerTrampaActual.CheckState = CheckState.Indeterminate
 
         Dim Nombre As String = DameNombreTrampaConfigurada()
-        If Nombre <> TipoTrampaNombre(AlgoritmoTrampaOrbital.PUNTO) Then
+        If Nombre <> TipoTrampaNombre(AlgoritmoTrampaOrbital.NINGUNA) Then
             ' The slider holds millionths: a value of 1500000 gives a radius of 1.5.
             RadioTrampa = HSBTamañoTrampa.Value / 1000000
             ' The last radius is kept per trap family, and changing the slider overwrites only the
@@ -129,7 +129,7 @@ Partial Friend Class FRMEdicion
         If Not TraspasandoEstado AndAlso CHKVerTrampaActual.Checked = True Then CHKVerTrampaActual.CheckState = CheckState.Indeterminate
 
         Dim Nombre As String = DameNombreTrampaConfigurada()
-        If Nombre <> TipoTrampaNombre(AlgoritmoTrampaOrbital.PUNTO) Then
+        If Nombre <> TipoTrampaNombre(AlgoritmoTrampaOrbital.NINGUNA) Then
             auxOpacidadTrampaOrbital = HSBOpacidadTrampa.Value
             ' Alpha 0-255 shown as a percentage: 128 gives about 50.2 %.
             LBLValorOpacidadTrampa.Text = FormateaNumero(HSBOpacidadTrampa.Value * 100 / 255, 2, True) & " %"
@@ -152,7 +152,7 @@ Partial Friend Class FRMEdicion
         If Not TraspasandoEstado AndAlso CHKVerTrampaActual.Checked = True Then CHKVerTrampaActual.CheckState = CheckState.Indeterminate
 
         Dim Nombre As String = DameNombreTrampaConfigurada()
-        If Nombre <> TipoTrampaNombre(AlgoritmoTrampaOrbital.PUNTO) Then
+        If Nombre <> TipoTrampaNombre(AlgoritmoTrampaOrbital.NINGUNA) Then
             ' The slider counts hundredths of a degree, stored with the opposite sign: a value of
             ' 4500 is labelled "+45 º" and stored as -45.
             auxRotacionTrampaOrbital = -HSBRotacionTrampa.Value / 100
@@ -186,9 +186,9 @@ Partial Friend Class FRMEdicion
     Private Sub HSBDivisorTrampa_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HSBDivisorTrampa.ValueChanged
         If Not TraspasandoEstado AndAlso CHKVerTrampaActual.Checked = True Then CHKVerTrampaActual.CheckState = CheckState.Indeterminate
 
-        ' Point and pattern traps take no angular divisor, and a value of -1 selects none. In
+        ' No trap and pattern traps take no angular divisor, and a value of -1 selects none. In
         ' those cases the reference angle is 0 and the slider is labelled radial.
-        If DameNombreTrampaConfigurada() <> TipoTrampaNombre(AlgoritmoTrampaOrbital.PUNTO) AndAlso DameNombreTrampaConfigurada() <> TipoTrampaNombre(AlgoritmoTrampaOrbital.PATRON) AndAlso HSBDivisorTrampa.Value > -1 Then
+        If DameNombreTrampaConfigurada() <> TipoTrampaNombre(AlgoritmoTrampaOrbital.NINGUNA) AndAlso DameNombreTrampaConfigurada() <> TipoTrampaNombre(AlgoritmoTrampaOrbital.PATRON) AndAlso HSBDivisorTrampa.Value > -1 Then
             auxAnguloReferenciaTrampaOrbital = Divisores360(HSBDivisorTrampa.Value)
             ' Bold marks divisors that split the circle into an even number of parts: 45 gives 8
             ' (bold), 120 gives 3 (regular).
@@ -219,7 +219,7 @@ Partial Friend Class FRMEdicion
             ' Only a fully opaque colour is shown on the panel; any other falls back to the
             ' control colour.
             PColorExterior.BackColor = If(CDColorExterior.Color.A = 255, CDColorExterior.Color, SystemColors.Control)
-            If DameNombreTrampaConfigurada() <> TipoTrampaNombre(AlgoritmoTrampaOrbital.PUNTO) Then
+            If DameNombreTrampaConfigurada() <> TipoTrampaNombre(AlgoritmoTrampaOrbital.NINGUNA) Then
                 If ActualizarVistaPreviaTrampa() Then
                     TemporizadorTrampa.Stop()
                     TemporizadorTrampa.Start()
@@ -271,7 +271,7 @@ Partial Friend Class FRMEdicion
 
         ' The history image is reused only when the last calculation finished without
         ' interruption; otherwise the fractal is drawn again.
-        If MainFormInstance.FRMActivo.Interrupcion = TipoInterrupcion.NINGUNA Then
+        If MainFormInstance.FRMActivo.Interrupcion = 0 Then
             ' Stores the rotated parameters as the last applied ones, so the turn is not seen as a
             ' pending change.
             MainFormInstance.FRMActivo.UltimosParametrosAplicadosJSON = FRMExportarParametros.DameParametrosJSON(TipoParametros.CONFIGURADOS, MainFormInstance.FRMActivo, False, "", "", "")
@@ -320,7 +320,7 @@ Partial Friend Class FRMEdicion
         ' No turn or a full turn leaves the image unchanged, so this branch deliberately does
         ' nothing.
         If DesplazamientoRotacion = 0 OrElse Math.Abs(DesplazamientoRotacion) = 360 Then
-        ElseIf FRMActivo.Interrupcion = TipoInterrupcion.NINGUNA AndAlso (Math.Abs(CInt(DesplazamientoRotacion)) = 180 Or (FRMActivo.MBLienzo.Width = FRMActivo.MBLienzo.Height AndAlso Math.Abs(CInt(DesplazamientoRotacion)) Mod 90 = 0)) Then
+        ElseIf FRMActivo.Interrupcion = 0 AndAlso (Math.Abs(CInt(DesplazamientoRotacion)) = 180 Or (FRMActivo.MBLienzo.Width = FRMActivo.MBLienzo.Height AndAlso Math.Abs(CInt(DesplazamientoRotacion)) Mod 90 = 0)) Then
             RotarSinCalcular(DesplazamientoRotacion, MainFormInstance.FRMActivo)
         Else
             ' Rotates about the centre of the current bounds, first taken through the applied

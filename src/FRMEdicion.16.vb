@@ -189,7 +189,7 @@ Partial Friend Class FRMEdicion
 			PColorExterior.Enabled = False
 		End If
 		' The preview is only redrawn when a trap is configured. With the NULL trap it is cleared.
-		If DameNombreTrampaConfigurada() <> Diccionarios.TipoTrampaNombre(Enumeraciones.AlgoritmoTrampaOrbital.NULL) Then
+		If DameNombreTrampaConfigurada() <> Diccionarios.TipoTrampaNombre(Enumeraciones.AlgoritmoTrampaOrbital.NINGUNA) Then
 			If Reseteando = False AndAlso ActualizarVistaPreviaTrampa() Then
 				'Se relanza el temporizador que pinta las trampas en el selector para evitar la
 				'saturación del equipo.
@@ -375,7 +375,7 @@ Partial Friend Class FRMEdicion
 	Private Sub TemporizadorTrampa_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TemporizadorTrampa.Tick
 		TTAlpha.Hide(HSBOpacidadTrampa)
 		TTAlpha.RemoveAll()
-		If DameNombreTrampaConfigurada() <> Diccionarios.TipoTrampaNombre(Enumeraciones.AlgoritmoTrampaOrbital.NULL) Then
+		If DameNombreTrampaConfigurada() <> Diccionarios.TipoTrampaNombre(Enumeraciones.AlgoritmoTrampaOrbital.NINGUNA) Then
 			DibujaTrampaOrbital()
 		Else
 			PBVistaPreviaTrampa.Image = Nothing
@@ -488,7 +488,7 @@ Partial Friend Class FRMEdicion
 	Friend Function DameNombreTrampaConfigurada() As String
 		If RBSimple.Checked Then
 			' The simple mode with no selection counts as the NULL trap.
-			If LBTrampas.SelectedIndex = -1 Then Return Diccionarios.TipoTrampaNombre(Enumeraciones.AlgoritmoTrampaOrbital.NULL) Else Return LBTrampas.SelectedItem.ToString
+			If LBTrampas.SelectedIndex = -1 Then Return Diccionarios.TipoTrampaNombre(Enumeraciones.AlgoritmoTrampaOrbital.NINGUNA) Else Return LBTrampas.SelectedItem.ToString
 		ElseIf RBSuperFormula.Checked Then
 			Return Diccionarios.TipoTrampaNombre(Enumeraciones.AlgoritmoTrampaOrbital.SUPERFORMULA)
 		ElseIf RBPatron.Checked Then

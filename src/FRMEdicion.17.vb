@@ -430,13 +430,13 @@ Partial Class FRMEdicion
             'Genera una trampa temporal cuyo único objetivo es el de calcular la distancia de cada píxel
             Dim TrampaTemp As New Trampa(DistanciaForma, 255, New Complex(DistanciaCentroX, -DistanciaCentroY), DistanciaInicial,
             Color.FromArgb(0, 255, 255, 255), Recursos.GetString("General_STRPorDefecto", CIGuardar), PaletaColoracion,
-            ModoColoracionTrampa.Ninguno, DistanciaRotacion, DistanciaFormula, 0)
+            ModoColoracionTrampa.PALETACOMPLETA, DistanciaRotacion, DistanciaFormula, 0)
 
             'Actulaiza los parámetros del algoritmo temporal para poder calcular la trampa
             Dim ParamTemp As New ParametrosAlgoritmo(Nothing) With {.PaletaPrincipal = New PaletaColor.Paleta("tmp", {Color.Transparent}, 0, Nothing, -1),
                                                                     .ColorUltimaIteracion = Color.Transparent,
                                                                     .Iteraciones = 1,
-                                                                    .FormaColoracionDistancia = New TrampaOrbital({TrampaTemp}, TipoTrampa.Distancia),
+                                                                    .FormaColoracionDistancia = New TrampaOrbital({TrampaTemp}, TipoTrampa.SIMPLE),
                                                                     .auxUsarFormaDistancia = True}
 
             'Genera el algoritmo temporal
@@ -521,7 +521,7 @@ Partial Class FRMEdicion
             'Actualiza los controles de la sección 'Desplazamiento' en función de la coloración elegida        
             Select Case DameColoracionConfigurada()
 
-                Case Coloracion.Distancia, Coloracion.Mixto
+                Case AlgoritmoColoracion.DISTANCIA_FORMA, AlgoritmoColoracion.DISTANCIA_FORMULA
 
                     ' Y is shown negated, with the same sign the trap centre was built with.
                     LBLValorDesplazamientoColoracion.Text = "x:" & FormateaNumero(DistanciaCentroX, 6, False) & ", y:" & FormateaNumero(-DistanciaCentroY, 6, False)
@@ -556,13 +556,13 @@ Partial Class FRMEdicion
             'Genera una trampa temporal cuyo único objetivo es el de calcular la distancia de cada píxel
             Dim TrampaTemp As New Trampa(DistanciaForma, 255, New Complex(DistanciaCentroX, -DistanciaCentroY), DistanciaInicial,
             Color.FromArgb(0, 255, 255, 255), Recursos.GetString("General_STRPorDefecto", CIGuardar), PaletaColoracion,
-            ModoColoracionTrampa.Ninguno, DistanciaRotacion, DistanciaFormula, 0)
+            ModoColoracionTrampa.PALETACOMPLETA, DistanciaRotacion, DistanciaFormula, 0)
 
             'Actulaiza los parámetros del algoritmo temporal para poder calcular la trampa
             Dim ParamTemp As New ParametrosAlgoritmo(Nothing) With {.PaletaPrincipal = New PaletaColor.Paleta("tmp", {Color.Transparent}, 0, Nothing, -1),
                                                                     .ColorUltimaIteracion = Color.Transparent,
                                                                     .Iteraciones = 1,
-                                                                    .FormaColoracionDistancia = New TrampaOrbital({TrampaTemp}, TipoTrampa.Distancia)}
+                                                                    .FormaColoracionDistancia = New TrampaOrbital({TrampaTemp}, TipoTrampa.SIMPLE)}
 
             'Genera el algoritmo temporal
             Dim AlgoritmoTemp = New AlgoritmoDibujo(ParamTemp)
@@ -654,7 +654,7 @@ Partial Class FRMEdicion
             'Actualiza los controles de la sección 'Desplazamiento' en función de la coloración elegida        
             Select Case DameColoracionConfigurada()
 
-                Case Coloracion.Distancia, Coloracion.Mixto
+                Case AlgoritmoColoracion.DISTANCIA_FORMA, AlgoritmoColoracion.DISTANCIA_FORMULA
 
                     LBLValorDesplazamientoColoracion.Text = "x:" & FormateaNumero(DistanciaCentroX, 6, False) & ", y:" & FormateaNumero(-DistanciaCentroY, 6, False)
 

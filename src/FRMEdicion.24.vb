@@ -174,7 +174,7 @@ Partial Friend Class FRMEdicion
             Dim HI As HistorialCambiosJSON = MainFormInstance.FRMActivo.DameHistorialActivo()
             ' The undo position is read before ActualizaHistorial runs, so the history entry is
             ' tied to the state that came before this change.
-            Dim PosicionOrigen As HistorialCambiosJSON.Objetos = HI.ObjetosHistorial.Item(HI.PosicionDeshacer)
+            Dim PosicionOrigen As HistorialCambiosJSON.Objetos = HI.ObjetosHistorial(HI.PosicionDeshacer)
 
             MainFormInstance.FRMActivo._Parametros.CorreccionGamma = ValorGamma
             ' The parameters are serialized after CorreccionGamma is set, so the JSON records the

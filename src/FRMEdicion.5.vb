@@ -522,12 +522,12 @@ Partial Friend Class FRMEdicion
 
                 PBVistaPreviaColoracion.Image = MBColoracion
 
-                Dim ColoracionActiva As Enumeraciones.ModoPaleta = DameColoracionConfigurada()
+                Dim ColoracionActiva As Enumeraciones.AlgoritmoColoracion = DameColoracionConfigurada()
 
-                ' The offset is shown only for the Ninguna and Lineales modes. Y is displayed
+                ' The offset is shown only for the two distance colourings. Y is displayed
                 ' negated, so a stored 0.25 shows as y:-0.25.
-                LBLValorDesplazamientoColoracion.Text = If(ColoracionActiva = Enumeraciones.ModoPaleta.Ninguna Or
-                                                              ColoracionActiva = Enumeraciones.ModoPaleta.Lineales,
+                LBLValorDesplazamientoColoracion.Text = If(ColoracionActiva = Enumeraciones.AlgoritmoColoracion.DISTANCIA_FORMA Or
+                                                              ColoracionActiva = Enumeraciones.AlgoritmoColoracion.DISTANCIA_FORMULA,
                                                            "x:" & FormateaNumero(DistanciaCentroX, 6, False) & ", y:" & FormateaNumero(-DistanciaCentroY, 6, False),
                                                            "...")
 

@@ -98,7 +98,7 @@ Partial Friend Class FRMEdicion
                     Else
                         ' Drawing the last iteration over the trap is never offered for VENTANA
                         ' traps.
-                        CHKDibujarUltimaIteracionSobreTrampa.Enabled = MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa <> Enumeraciones.TipoTrampa.VENTANA AndAlso Not LienzoProcesandose
+                        CHKDibujarUltimaIteracionSobreTrampa.Enabled = MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa <> Enumeraciones.TipoTrampa.SIN_TRAMPA AndAlso Not LienzoProcesandose
                         LBLDibujarUltimaIteracionSobreTrampa.Enabled = CHKDibujarUltimaIteracionSobreTrampa.Enabled
                         LBLColorearUltimaIteracion.Text = Recursos.GetString("FRMEdicion_ColorearIteracion", CIRecursos) & ":"
                     End If

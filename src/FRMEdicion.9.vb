@@ -190,7 +190,7 @@ Partial Friend Class FRMEdicion
     Private Sub PBVistaPreviaTrampa_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles PBVistaPreviaTrampa.MouseDown
         If e.Button <> MouseButtons.Left Then Exit Sub
         If IsNothing(MBTrampa) Then Exit Sub
-        If DameNombreTrampaConfigurada() = TipoTrampaNombre(AlgoritmoTrampaOrbital.NONE) Then Exit Sub
+        If DameNombreTrampaConfigurada() = TipoTrampaNombre(AlgoritmoTrampaOrbital.NINGUNA) Then Exit Sub
 
 
         ' A press inside the interior, or an internal call, starts a selection. Both corners begin

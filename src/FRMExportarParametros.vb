@@ -1,5 +1,6 @@
 Imports System.ComponentModel
 Imports System.IO
+Imports FFExplorer.Serializador
 
 ''' <summary>
 ''' Dialog that exports the active canvas's parameters, either as encoded text for the clipboard or
@@ -42,7 +43,7 @@ Friend Class FRMExportarParametros
             ' trap, a trap palette. ExportarParametros never looks up names containing "*" on
             ' disk, so they add nothing to a complete export. All three terms are evaluated
             ' because Or does not short-circuit, so Trampas must hold at least one entry.
-            RBCompleto.Text = Recursos.GetString("FRMExportarParametros_RBCompleto", CIRecursos) & If(InStr(MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, "*") = 0 Or (MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo = AlgoritmoTrampaOrbital.PATRON AndAlso InStr(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Patron, "*") = 0) Or (MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo <> AlgoritmoTrampaOrbital.PATRON AndAlso CInt(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo) <> CInt(AlgoritmoTrampaOrbital.DESACTIVADA) AndAlso TrampasClasicas = False), " " & Recursos.GetString("FRMExportarParametros_Recomendado", CIRecursos), "")
+            RBCompleto.Text = Recursos.GetString("FRMExportarParametros_RBCompleto", CIRecursos) & If(InStr(MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, "*") = 0 Or (MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo = AlgoritmoTrampaOrbital.PATRON AndAlso InStr(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Patron, "*") = 0) Or (MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo <> AlgoritmoTrampaOrbital.PATRON AndAlso CInt(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo) <> CInt(AlgoritmoTrampaOrbital.NINGUNA) AndAlso TrampasClasicas = False), " " & Recursos.GetString("FRMExportarParametros_Recomendado", CIRecursos), "")
             GBExportar.Enabled = True
         Else
             PBVistaPrevia.Image = Nothing
@@ -249,8 +250,8 @@ Friend Class FRMExportarParametros
             End If
 
             Dim DistinctPositionArray As Integer() = {}
-            ' Trap files are collected only when the trap mode is not DESACTIVADA.
-            If Lienzo._Parametros.TrampaOrbital.TipoDeTrampa <> ModoAplicacionTrampas.DESACTIVADA Then
+            ' Trap files are collected only when the trap mode is not SIN_TRAMPA.
+            If Lienzo._Parametros.TrampaOrbital.TipoDeTrampa <> TipoTrampa.SIN_TRAMPA Then
                 For Each DatosTrampa In Lienzo._Parametros.TrampaOrbital.Trampas
                     If DatosTrampa.Tipo <> AlgoritmoTrampaOrbital.PATRON Then
                         Dim PaletaVolatilTrampa As Boolean = EsPaletaVolatil(DatosTrampa.Paleta.Nombre)
@@ -325,7 +326,7 @@ Friend Class FRMExportarParametros
 
             ' The escape radius formula file is included only when it is the active coloring
             ' algorithm.
-            If Lienzo._Parametros.Coloracion = AlgoritmoColoracion.RADIO_ESCAPE AndAlso Lienzo._Parametros.RadioEscapeFormula.Contains("*") = False Then
+            If Lienzo._Parametros.Coloracion = AlgoritmoColoracion.TIEMPOESCAPE AndAlso Lienzo._Parametros.RadioEscapeFormula.Contains("*") = False Then
                 Dim DirectorioSuperFormula As New FileInfo(CarpetaSuperFormulasFF & "\" & Lienzo._Parametros.RadioEscapeFormula & ".F2S")
                 If Array.IndexOf(ColeccionArchivos, DirectorioSuperFormula.FullName) = -1 Then
                     If DirectorioSuperFormula.Exists = True Then

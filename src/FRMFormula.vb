@@ -1791,7 +1791,7 @@ End Class"
                 Case Enumeraciones.TipoCondicion.TOLERANCIA
                     LVCondiciones.Items(Indice).SubItems.Add("|" & Condicion.Variable & "| <= " & Comun.Recursos.GetString("General_Texto_Tolerancia", Comun.CIRecursos))
                 Case Else
-                    LVCondiciones.Items(Indice).SubItems.Add(Nothing)
+                    LVCondiciones.Items(Indice).SubItems.Add("")
             End Select
 
         Next

@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Drawing.Drawing2D
 Imports System.Numerics
+Imports FFExplorer.Serializador
 
 Partial Friend Class FRMFractalesLineales
 

@@ -131,7 +131,7 @@ Class FRMLaberintos
         If indiceActual < miLaberinto.CaminoRecorrido.Count - 1 Then
             ' Clonamos la imagen original del laberinto
             Dim imagenSalida As Bitmap = New Bitmap(imagenOriginal)
-            Using graphics = Graphics.FromImage(imagenSalida)
+            Using graphics As Graphics = Graphics.FromImage(imagenSalida)
                 graphics.SmoothingMode = SmoothingMode.AntiAlias
                 ' Usamos Using para asegurarnos de liberar el lápiz automáticamente
                 Using pen As Pen = New Pen(Color.Red, 2)
@@ -216,7 +216,7 @@ Class FRMLaberintos
         If Not IsNothing(miLaberinto.CaminoRecorrido) AndAlso miLaberinto.CaminoRecorrido.Count <> 0 Then
             ' Clonamos la imagen original del laberinto
             Dim imagenSalida As Bitmap = New Bitmap(imagenOriginal)
-            Using graphics = Graphics.FromImage(imagenSalida)
+            Using graphics As Graphics = Graphics.FromImage(imagenSalida)
                 ' Usamos Using para asegurarnos de liberar el lápiz automáticamente
                 Using pen As Pen = New Pen(Color.Red, 2)
                     graphics.SmoothingMode = SmoothingMode.AntiAlias
@@ -347,7 +347,7 @@ Class FRMLaberintos
             Dim imagenSalida As Bitmap = New Bitmap(imagenOriginal)
             ' Every tick starts from the plain maze, so only the current cell is marked, with no
             ' trail left behind.
-            Using graphics = Graphics.FromImage(imagenSalida)
+            Using graphics As Graphics = Graphics.FromImage(imagenSalida)
                 ' Usamos Using para asegurarnos de liberar el pincel automáticamente
                 Using brush As SolidBrush = New SolidBrush(Color.Red)
                     ' Obtener las coordenadas reales del centro de la celda actual

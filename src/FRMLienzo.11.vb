@@ -139,13 +139,13 @@ Partial Friend Class FRMLienzo
                             Dim TempStr As Integer = _Parametros.Iteraciones
                             _Parametros.Iteraciones = If(_Parametros.Iteraciones > 256, 256, _Parametros.Iteraciones)
 
-                            If _Parametros.Coloracion = Enumeraciones.ModoColoracion.ESCALA_DE_GRISES Then
+                            If _Parametros.Coloracion = Enumeraciones.AlgoritmoColoracion.TIEMPOESCAPE Then
                                 If _Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.POR_DEFECTO OrElse _Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.POR_DEFECTO_SOBRE_TRAMPA Then
                                     ' The interior colour is pinned to the palette entry that the
                                     ' uncapped count selects. For example, 1000 iterations with a
                                     ' 256-entry palette use entry 232. A palette of length zero
                                     ' makes Mod throw.
-                                    _Parametros.ColorUltimaIteracion = _Parametros.PaletaPrincipal.Colores.Item(TempStr Mod _Parametros.PaletaPrincipal.Longitud)
+                                    _Parametros.ColorUltimaIteracion = _Parametros.PaletaPrincipal.Colores(TempStr Mod _Parametros.PaletaPrincipal.Longitud)
                                     _Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.PERSONALIZADA
                                 End If
                             End If

@@ -31,8 +31,8 @@ Partial Friend Class FRMLienzo
          End If
 
 
-         ' The status is reported only in interactive mode.
-         If Me.Modo = Enumeraciones.ModoLienzo.Interactivo Then
+         ' The status is reported only in NORMAL mode.
+         If Me.Modo = Enumeraciones.ModoLienzo.NORMAL Then
             ComunicaEstado(True)
          End If
 

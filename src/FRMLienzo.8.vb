@@ -1,5 +1,6 @@
 Imports System.ComponentModel
 Imports System.Math
+Imports FFExplorer.Serializador
 
 Partial Friend Class FRMLienzo
     Inherits Form
@@ -501,9 +502,9 @@ Partial Friend Class FRMLienzo
         If IsNothing(MBLienzo) Then Exit Sub
         If MBLienzo.Width = 0 OrElse MBLienzo.Height = 0 Then Exit Sub
 
-        ' While a colouring is loading, an image that is already complete is only shown and
+        ' While a task runs, an image that is already complete is only shown and
         ' recorded, with no recalculation.
-        If (Tarea = Enumeraciones.TipoTarea.CARGANDO_COLOREADO) Then
+        If (Tarea = Enumeraciones.TipoTarea.INCREMENTO) Then
 
             If (Not EsAlgoritmoNubeAleatoria(_Parametros.Algoritmo) AndAlso Interrupcion = MBLienzo.Width) OrElse _
                (EsAlgoritmoNubeAleatoria(_Parametros.Algoritmo) AndAlso _Parametros.Iteraciones > 0 AndAlso Interrupcion = _Parametros.Iteraciones) Then

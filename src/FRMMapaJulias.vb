@@ -198,7 +198,7 @@ Friend Class FRMMapaJulias
     Friend Sub ConfiguraFormulario(ByVal Modo As ModoConfiguracionFormularios)
         'Estas variables se utilizan para almacenar los datos que necesito renderizar
         Select Case Modo
-            Case ModoConfiguracionFormularios.DISPONIBLE_LIENZO 'Parámetros
+            Case ModoConfiguracionFormularios.ACTUALIZADO 'Parámetros
                 If MainFormInstance.FRMLienzoDisponible(MainFormInstance.FRMActivo) Then
                     ' Parameters are taken from the active canvas only while no render is running,
                     ' so a running map keeps its own settings.

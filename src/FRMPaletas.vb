@@ -1545,7 +1545,7 @@ Partial Friend Class FRMPaletas
                         End If
                         PonerBackColorChk(CHKVerPaletaActualPrincipal)
 
-                        If Comun.MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa <> Enumeraciones.TipoTrampasColor.NINGUNA Then
+                        If Comun.MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa <> Enumeraciones.TipoTrampa.SIN_TRAMPA Then
                             'Hay trampas activadas.
                             For I As Integer = 0 To Comun.MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas.Length - 1
                                 ' Only non-PATRON traps count. They can be tried, and those with

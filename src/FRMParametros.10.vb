@@ -21,8 +21,8 @@ Partial Friend Class FRMParametros
                     TXTParametroLostFocus(sender, Componentes, Parametro)
                     ' The field's value is stored first so the redraw uses it. The redraw is
                     ' skipped while LimiteZoom is True. The first argument is True only for
-                    ' CENTRO, X_INICIAL and J_JUFUN.
-                    If LimiteZoom = False Then MainFormInstance.FRMActivo.DibujaFractal((Parametro = Enumeraciones.Parametros.CENTRO) OrElse (Parametro = Enumeraciones.Parametros.X_INICIAL) OrElse (Parametro = Enumeraciones.Parametros.J_JUFUN), True, True, Continuar)
+                    ' CENTRO, Z_INICIAL and J_JUFUN.
+                    If LimiteZoom = False Then MainFormInstance.FRMActivo.DibujaFractal((Parametro = Enumeraciones.Parametros.CENTRO) OrElse (Parametro = Enumeraciones.Parametros.Z_INICIAL) OrElse (Parametro = Enumeraciones.Parametros.J_JUFUN), True, True, Continuar)
                     ' If the stored text is wider than the box, the caret goes back to the start
                     ' so the leading digits are visible.
                     Dim Ancho As Size = TextRenderer.MeasureText(TXTParametro.Text, TXTParametro.Font)

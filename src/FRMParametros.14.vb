@@ -211,7 +211,7 @@ Partial Class FRMParametros
                                 ' This caches the square of the radius, so a radius of 2 gives 4.
                                 ' Any other place that sets RadioEscape must refresh this value as
                                 ' well.
-                                Comun.MainFormInstance.FRMActivo._Parametros.auxRadioEscape2 = Pow(Comun.MainFormInstance.FRMActivo._Parametros.RadioEscape, 2)
+                                Comun.MainFormInstance.FRMActivo._Parametros.auxRadioEscape2 = Math.Pow(Comun.MainFormInstance.FRMActivo._Parametros.RadioEscape, 2)
 
                                 ' This runs only after both the radius and its square have been
                                 ' stored.

@@ -9,7 +9,7 @@ Partial Friend Class FRMParametros
     ''' for, it is applied to the active fractal window. Tolerance passes through the same clamp, so
     ''' it can never be stored as negative or above Integer.MaxValue.
     ''' </summary>
-    Private Sub TXTParametroEnteroLostFocus(sender As Object, Componentes As Enumeraciones.ComponentesParametro, Parametro As Enumeraciones.Parametros)
+    Private Sub TXTParametroEnteroLostFocus(sender As Object, Componente As Enumeraciones.ComponentesParametro, Parametro As Enumeraciones.Parametros)
         If Not IsNothing(sender) Then
             If sender.GetType().Name = GetType(TextBox).Name Then
                 Dim CajaTexto As TextBox = sender
@@ -32,7 +32,7 @@ Partial Friend Class FRMParametros
                     CajaTexto.Text = "0"
                 End If
                 'y finalmente selecion y ejecuciones finales
-                Select Case Componentes
+                Select Case Componente
                     Case Enumeraciones.ComponentesParametro.R_COMPLEJO
                         Select Case Parametro
                             Case Enumeraciones.Parametros.ITERACIONES

@@ -2,6 +2,7 @@ Imports System.Drawing.Drawing2D
 Imports System.Resources
 Imports FFExplorer.Comun
 Imports FFExplorer.Enumeraciones
+Imports FFExplorer.Serializador
 
 Partial Friend Class FRMParametros
     Inherits Form
@@ -11,10 +12,10 @@ Partial Friend Class FRMParametros
     ''' and restarts the timer, so only the last edit within the interval is applied when the timer
     ''' ticks.
     ''' </summary>
-    Private Sub AuxTXTParametroLostFocus(sender As Object, Componentes As ComponentesParametro, Parametro As Parametros)
+    Private Sub AuxTXTParametroLostFocus(sender As Object, Componente As ComponentesParametro, Parametro As Parametros)
 
         auxSender = sender
-        auxComponentes = Componentes
+        auxComponentes = Componente
         auxParametro = Parametro
         TemporizadorParametrosPendientes.Stop()
         TemporizadorParametrosPendientes.Start()

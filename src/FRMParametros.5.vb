@@ -455,7 +455,7 @@ Partial Friend Class FRMParametros
                 ' The two independent flags give four values. CHKInvertirBuddhabrot chooses the
                 ' inverted set, and CHKHomogeneo chooses the homogeneous form within it.
                 If CHKInvertirBuddhabrot.Checked Then
-                    Return If(CHKHomogeneo.Checked, Enumeraciones.AlgoritmoFractal.BUDDHABROT_HOMOGENEO_INVERTIDO, Enumeraciones.AlgoritmoFractal.BUDDHABROT_INVERTIDO)
+                    Return If(CHKHomogeneo.Checked, Enumeraciones.AlgoritmoFractal.ANTIBUDDHABROT_HOMOGENEO, Enumeraciones.AlgoritmoFractal.ANTIBUDDHABROT)
                 Else
                     Return If(CHKHomogeneo.Checked, Enumeraciones.AlgoritmoFractal.BUDDHABROT_HOMOGENEO, Enumeraciones.AlgoritmoFractal.BUDDHABROT)
                 End If
@@ -571,11 +571,11 @@ Partial Friend Class FRMParametros
                     Case "Original"
                         ' The X-ray flag only selects the X-ray form of the chosen method. Each of
                         ' the three methods therefore has two possible values.
-                        Return If(CHKXRayMandelbox2D.Checked, Enumeraciones.AlgoritmoFractal.MANDELBOX2D_ORIGINAL_XRAY, Enumeraciones.AlgoritmoFractal.MANDELBOX2D_ORIGINAL)
+                        Return If(CHKXRayMandelbox2D.Checked, Enumeraciones.AlgoritmoFractal.MANDELBOX2DORIGINALXRAY, Enumeraciones.AlgoritmoFractal.MANDELBOX2DORIGINAL)
                     Case Recursos.GetString("FRMParametros_MutacionR", CIRecursos)
-                        Return If(CHKXRayMandelbox2D.Checked, Enumeraciones.AlgoritmoFractal.MANDELBOX2D_MUTACION_R_XRAY, Enumeraciones.AlgoritmoFractal.MANDELBOX2D_MUTACION_R)
+                        Return If(CHKXRayMandelbox2D.Checked, Enumeraciones.AlgoritmoFractal.MANDELBOX2DROUNDEDXRAY, Enumeraciones.AlgoritmoFractal.MANDELBOX2DROUNDED)
                     Case Recursos.GetString("FRMParametros_MutacionS", CIRecursos)
-                        Return If(CHKXRayMandelbox2D.Checked, Enumeraciones.AlgoritmoFractal.MANDELBOX2D_MUTACION_S_XRAY, Enumeraciones.AlgoritmoFractal.MANDELBOX2D_MUTACION_S)
+                        Return If(CHKXRayMandelbox2D.Checked, Enumeraciones.AlgoritmoFractal.MANDELBOX2DSQUAREDXRAY, Enumeraciones.AlgoritmoFractal.MANDELBOX2DSQUARED)
                 End Select
 
             Case TPFormula.Name

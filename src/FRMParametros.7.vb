@@ -960,12 +960,12 @@ Partial Friend Class FRMParametros
 
                             Dim EsFormulaTitilante As Boolean = False
                             Dim EsFormulaConvertible As Boolean = False
-                            ' An ESCAPE condition enables the escape radius field and a TOLERANCIA
+                            ' A RADIO condition enables the escape radius field and a TOLERANCIA
                             ' condition enables the tolerance field. The loop stops once both
                             ' kinds have been seen. A formula with no conditions leaves both
                             ' fields disabled and empty.
                             For Each Condicion In MainFormInstance.FRMActivo._Parametros.Formula.Condiciones
-                                If Condicion.Tipo = Enumeraciones.TipoCondicion.ESCAPE Then
+                                If Condicion.Tipo = Enumeraciones.TipoCondicion.RADIO Then
                                     EsFormulaTitilante = True
                                 ElseIf Condicion.Tipo = Enumeraciones.TipoCondicion.TOLERANCIA Then
                                     EsFormulaConvertible = True
@@ -1010,12 +1010,12 @@ Partial Friend Class FRMParametros
                                     ' Both this text and the variable letter are upper-cased, so
                                     ' the match ignores case.
                                     Dim PrecalculoFiltrado = MainFormInstance.FRMActivo._Parametros.Formula.OperacionesPrev.ToUpper
-                                    ' If no variable has Uso ENTRADAETAPA, IdVariableZ stays
+                                    ' If no variable has Uso ITERACION, IdVariableZ stays
                                     ' Nothing and the searched prefix is just "=". Only an
                                     ' operation that itself starts with "=" would then match.
                                     Dim IdVariableZ As String = Nothing
                                     For Each Variable In MainFormInstance.FRMActivo._Parametros.Formula.Variables
-                                        If Variable.Uso = Enumeraciones.TipoVariable.ENTRADAETAPA Then
+                                        If Variable.Uso = Enumeraciones.UsoVariable.ITERACION Then
                                             IdVariableZ = Variable.Letra.ToUpper
                                             Exit For
                                         End If

@@ -36,8 +36,8 @@ Friend Class FRMPitagoras
         CatetoA = Sqrt(Hipotenusa * M)
         CatetoB = Sqrt(Hipotenusa * N)
         Altura = CatetoA * CatetoB / Hipotenusa
-        AnguloOpuestoA = Asin(CatetoA / Hipotenusa)
-        AnguloOpuestoB = Asin(CatetoB / Hipotenusa)
+        AnguloOpuestoA = Math.Asin(CatetoA / Hipotenusa)
+        AnguloOpuestoB = Math.Asin(CatetoB / Hipotenusa)
         ' At size 0, 4 / Hipotenusa would be infinite.
         If Hipotenusa > 0 Then
             ' The trunk can hold 4 / Hipotenusa squares before reaching YMax. The tick draws
@@ -61,7 +61,7 @@ Friend Class FRMPitagoras
 
         ' Must choose the same array as TemporizadorPitagoras_Tick, which indexes it with
         ' SelectedIndex.
-        If DLGAcercaDe.EstadoFirma = EstadosFirma.NoFirmado Then
+        If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
             For Each Res As Drawing.Size In FRMTamaño.Resoluciones150
                 LBTamaños.Items.Add(Res.Width.ToString & " x " & Res.Height.ToString)
             Next
@@ -74,7 +74,7 @@ Friend Class FRMPitagoras
         'Y si es posible elegimos la que habíamos seleccionado
         If TAMSeleccionado = -1 Then
             'Si es la primera vez la inicializamos con 2x2
-            LBTamaños.SelectedIndex = LBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = EstadosFirma.NoFirmado, 4, 2) - 1
+            LBTamaños.SelectedIndex = LBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO, 4, 2) - 1
         Else
             'Si partimos de una anterior nos aseguramos que el índice exista
             LBTamaños.SelectedIndex = Min(TAMSeleccionado, LBTamaños.Items.Count - 1)
@@ -153,7 +153,7 @@ Friend Class FRMPitagoras
     Private Sub TemporizadorPitagoras_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TemporizadorPitagoras.Tick
         'Reservamos memoria para la imagen y obtenemos el graphics asociado.
         Dim ControlActivo As Control = ActiveControl
-        If DLGAcercaDe.EstadoFirma = EstadosFirma.NoFirmado Then
+        If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
             ' SelectedIndex indexes this array directly, so the list must be filled from the same
             ' array (same EstadoFirma branch) and hold a selection.
             MBPitagoras = New Bitmap(FRMTamaño.Resoluciones150(LBTamaños.SelectedIndex).Width, FRMTamaño.Resoluciones150(LBTamaños.SelectedIndex).Height)

@@ -116,17 +116,17 @@ Friend Class FRMRegistrarParametros
         ' FRMArchivo performs the registration and leaves its outcome in
         ' ResultadoBusquedaRegistrar.
         FRMArchivo.BTNRegistrarParametros_Click(sender, e)
-        ' NADA means nothing conflicting was found, so the fields are cleared and the dialog
+        ' -1 means nothing conflicting was found, so the fields are cleared and the dialog
         ' closes.
-        If FRMArchivo.ResultadoBusquedaRegistrar = Enumeraciones.ResultadoBusquedaRegistrar.NADA Then
+        If FRMArchivo.ResultadoBusquedaRegistrar = -1 Then
             TXTNombreParametros.Clear()
             TXTComentarioParametros.Clear()
 
             Close()
         Else
-            ' The result is reset to NADA so the next attempt starts clean. The name is then
+            ' The result is reset to -1 so the next attempt starts clean. The name is then
             ' selected so it can be corrected.
-            FRMArchivo.ResultadoBusquedaRegistrar = Enumeraciones.ResultadoBusquedaRegistrar.NADA
+            FRMArchivo.ResultadoBusquedaRegistrar = -1
             TXTNombreParametros.Focus()
             TXTNombreParametros.SelectAll()
         End If

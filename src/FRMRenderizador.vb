@@ -1245,7 +1245,7 @@ L01:
                     Dim Hilo As Integer = I
                     ReDim Preserve Acciones(Acciones.Length)
                     Acciones(Acciones.Length - 1) = Sub()
-                                                        SFI.CalculaIFS(Hilo, Comun.NumeroHilos, 0, Deteniendo, , Histograma, MaxHitsHilos)
+                                                        SFI.CalculaIFS(Hilo, Comun.NumeroHilos, 0, Deteniendo, 0, Histograma, MaxHitsHilos)
                                                     End Sub
                 Next
                 Try

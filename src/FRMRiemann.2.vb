@@ -8,7 +8,7 @@ Partial Friend Class FRMRiemann
     Friend Sub CargaTamaños()
         Dim SelectedIndex As Integer = CBTamaños.SelectedIndex
         CBTamaños.Items.Clear()
-        If DLGAcercaDe.EstadoFirma = Enumeraciones.EF.NO_FIRMADO Then
+        If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
             For Each ITresada As Size In FRMTamaño.Resoluciones100
                 CBTamaños.Items.Add(ITresada.Width.ToString & " x " & ITresada.Height.ToString)
             Next
@@ -21,7 +21,7 @@ Partial Friend Class FRMRiemann
             ' Default is a quarter of the list when unsigned, half when signed. / gives a Double,
             ' and the Integer conversion rounds half to even, so 10 unsigned items give 10 / 4 - 1
             ' = 1.5, which becomes 2.
-            CBTamaños.SelectedIndex = ((CBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = Enumeraciones.EF.NO_FIRMADO, 4, 2)) - 1)
+            CBTamaños.SelectedIndex = ((CBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO, 4, 2)) - 1)
         Else
             ' The previous choice is kept but clamped, since the new list can be shorter.
             CBTamaños.SelectedIndex = Math.Min(SelectedIndex, CBTamaños.Items.Count - 1)
@@ -63,7 +63,7 @@ Partial Friend Class FRMRiemann
 
     Friend Sub ConfiguraFormulario(ByVal Modo As Enumeraciones.ModoConfiguracionFormularios)
         Select Case Modo
-            Case Enumeraciones.ModoConfiguracionFormularios.DESHABILITADO, Enumeraciones.ModoConfiguracionFormularios.CARGA_DE_FRACTAL, Enumeraciones.ModoConfiguracionFormularios.CONFIG_GENERAR
+            Case Enumeraciones.ModoConfiguracionFormularios.DESHABILITADO, Enumeraciones.ModoConfiguracionFormularios.CALCULANDO, Enumeraciones.ModoConfiguracionFormularios.PROCESANDO
                 ' While images or a sequence are being generated, the button shows the stop text
                 ' and the form is left as it is.
                 If (BTNIniciarGeneracionDeImagenes.Text = Recursos.GetString("General_Detener", CIRecursos) Or
@@ -103,7 +103,7 @@ Partial Friend Class FRMRiemann
                     BTNDescartar.Enabled = False
                 End If
                 PFondoGeneral.Cursor = Cursors.Default
-            Case Enumeraciones.ModoConfiguracionFormularios.CAMBIO_DE_FRACTAL
+            Case Enumeraciones.ModoConfiguracionFormularios.ACTUALIZADO
                 If MainFormInstance.FRMLienzoDisponible(MainFormInstance.FRMActivo) Then
                     If BTNIniciarGeneracionDeImagenes.Text = Recursos.GetString("General_Iniciar", CIRecursos) And
                        BTNIniciarGeneracionDeSecuencia.Text = Recursos.GetString("General_Iniciar", CIRecursos) Then

@@ -352,7 +352,7 @@ MostrarDialogoGuardar:
         End If
         ' Both branches end here. With no usable canvas, or while the active form is still
         ' computing, the form is disabled and the update check is skipped.
-        If Not MainFormInstance.FRMLienzoDisponible(MainFormInstance.FRMActivo) OrElse MainFormInstance.FRMActivo.CalculandoFractal() Then
+        If Not MainFormInstance.FRMLienzoDisponible(MainFormInstance.FRMActivo) OrElse MainFormInstance.FRMActivo.CalculandoFractal Then
             ConfiguraFormulario(ModoConfiguracionFormularios.DESHABILITADO)
             Exit Sub
         End If

@@ -184,7 +184,7 @@ Partial Friend Class FRMRiemann
                         ' lambda sees the value the loop reached at the end.
                         Dim Hilo As Integer = i
                         ReDim Preserve AccionesHilo(AccionesHilo.Length)
-                        AccionesHilo(AccionesHilo.Length - 1) = Sub() Call New CalculosRiemann(ParamsHilo, FastImageOrigen, Hilo, _Parametros).Ejecuta()
+                        AccionesHilo(AccionesHilo.Length - 1) = Sub() Call New CalculosRiemann(Me, ParamsHilo, FastImageOrigen, Hilo, _Parametros).Ejecuta()
                     Next
 
                     Try

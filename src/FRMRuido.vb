@@ -177,7 +177,7 @@ Friend Class FRMRuido
             Dim index As Integer = LBTamaños.SelectedIndex
             LBTamaños.Items.Clear()
             Dim Tamaños() As Size = {}
-            If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.NINGUNO Then
+            If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
                 Tamaños = FRMTamaño.DameResoluciones(CBRelacionesDeAspecto.SelectedItem.ToString)
             Else
                 Tamaños = FRMTamaño.DameResolucionesSoportadas(CBRelacionesDeAspecto.SelectedItem.ToString)
@@ -188,7 +188,7 @@ Friend Class FRMRuido
             ' With no earlier selection, picks the item one before a quarter of the list (or one
             ' before half, depending on EstadoFirma). Example: 12 items gives 12/4 - 1 = 2.
             ' Otherwise the previous index is kept, clamped to the new list.
-            If index = -1 Then LBTamaños.SelectedIndex = (LBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.NINGUNO, 4, 2)) - 1 Else LBTamaños.SelectedIndex = Math.Min(index, LBTamaños.Items.Count - 1)
+            If index = -1 Then LBTamaños.SelectedIndex = (LBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO, 4, 2)) - 1 Else LBTamaños.SelectedIndex = Math.Min(index, LBTamaños.Items.Count - 1)
             PBVistaPreviaRuido.Image = DameVistaPreviaRuido()
         End If
     End Sub
@@ -252,7 +252,7 @@ Friend Class FRMRuido
                 BTNIniciar.Text = Recursos.GetString("General_Detener", CIRecursos)
                 Deteniendo = False
                 ConfiguraControles()
-                If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.NINGUNO Then
+                If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
                     Select Case CBRelacionesDeAspecto.SelectedIndex
                         Case 0
                             ' Index 0 uses the screen size. The other cases index tables that must
@@ -721,7 +721,7 @@ Friend Class FRMRuido
             Dim Resoluciones() As Size = {}
             ' Makes sure SelectedItem is set before the resolution lookup.
             If CBRelacionesDeAspecto.SelectedIndex = -1 Then CBRelacionesDeAspecto.SelectedIndex = 0
-            If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.NINGUNO Then
+            If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
                 Resolucion = FRMTamaño.DameResoluciones(CBRelacionesDeAspecto.SelectedItem.ToString)(LBTamaños.SelectedIndex)
             Else
                 Resolucion = FRMTamaño.DameResolucionesSoportadas(CBRelacionesDeAspecto.SelectedItem.ToString)(LBTamaños.SelectedIndex)

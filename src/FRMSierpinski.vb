@@ -45,7 +45,7 @@ Friend Class FRMSierpinski
         ' new list is shorter.
         Dim OldSelected As Integer = CBTamaños.SelectedIndex
         CBTamaños.Items.Clear()
-        If DLGAcercaDe.EstadoFirma = EstadoLicencia.LicenciaTrial Then
+        If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
             For Each Tamaño As Size In FRMTamaño.Resoluciones100
                 CBTamaños.Items.Add(Tamaño.Width.ToString & " x " & Tamaño.Height.ToString)
             Next
@@ -58,7 +58,7 @@ Friend Class FRMSierpinski
             ' "/" is floating division, and the result is rounded to Integer (ties to even) on
             ' assignment. Ten items give index 10/2 − 1 = 4, and twelve trial items give 12/4 − 1
             ' = 2. An empty list gives −1, meaning no selection.
-            CBTamaños.SelectedIndex = CBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = EstadoLicencia.LicenciaTrial, 4, 2) - 1
+            CBTamaños.SelectedIndex = CBTamaños.Items.Count / If(DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO, 4, 2) - 1
         Else
             CBTamaños.SelectedIndex = Math.Min(OldSelected, CBTamaños.Items.Count - 1)
         End If
@@ -155,7 +155,7 @@ Friend Class FRMSierpinski
     Private Sub TemporizadorSierpinski_Tick(sender As Object, e As EventArgs) Handles TemporizadorSierpinski.Tick
         ' Focus goes back to this control once drawing and the preview refresh are done.
         Dim SelectedControl As Control = Me.ActiveControl
-        If DLGAcercaDe.EstadoFirma = EstadoLicencia.LicenciaTrial Then
+        If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
             MBSierpinski = New Bitmap(FRMTamaño.Resoluciones100(CBTamaños.SelectedIndex).Width, FRMTamaño.Resoluciones100(CBTamaños.SelectedIndex).Height)
         Else
             MBSierpinski = New Bitmap(FRMTamaño.ResolucionesSoportadas100(CBTamaños.SelectedIndex).Width, FRMTamaño.ResolucionesSoportadas100(CBTamaños.SelectedIndex).Height)

@@ -198,7 +198,7 @@ Calcula:
             .PaletaPrincipal = New PaletaColor.Paleta("tmp", {Color.Transparent}, 0, Nothing, -1),
             .ColorUltimaIteracion = Color.Transparent,
             .Iteraciones = 1,
-            .TrampaOrbital = New TrampaOrbital({TrampaSF}, Enumeraciones.TipoTrampa.SUPERFORMULA)
+            .TrampaOrbital = New TrampaOrbital({TrampaSF}, Enumeraciones.TipoTrampa.SIMPLE)
             }
 
             If TrampaSF.ModoColoracion = Enumeraciones.ModoColoracionTrampa.SEPARARCOLORES Then

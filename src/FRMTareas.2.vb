@@ -284,7 +284,7 @@ Partial Friend Class FRMTareas
                         End If
 
                         ' Habilita o deshabilita la trampa orbital
-                        Activar = (MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo <> Enumeraciones.TipoTrampa.SINTRAMPA) AndAlso Not (Consultas.EsAlgoritmoEspecial(FRMActivoAlgoritmo)) AndAlso Not (Consultas.EsFamiliaMandelbox2D(FRMActivoAlgoritmo))
+                        Activar = (MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo <> Enumeraciones.AlgoritmoTrampaOrbital.NINGUNA) AndAlso Not (Consultas.EsAlgoritmoEspecial(FRMActivoAlgoritmo)) AndAlso Not (Consultas.EsFamiliaMandelbox2D(FRMActivoAlgoritmo))
                         PIntTrampa.Enabled = Activar
                         RBTrampa.Enabled = Activar
                         PTrampa.Enabled = Activar

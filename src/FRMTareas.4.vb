@@ -47,8 +47,8 @@ Partial Friend Class FRMTareas
     Private Function DameMBPatronDeTrampa() As System.Drawing.Bitmap
         ' Only the first trap's pattern is used. The default marker is read with CIGuardar, the
         ' culture used for the stored value, not the display culture.
-        If MainFormInstance.FRMLienzoTarea._Parametros.TrampaOrbital.Trampas.Item(0).Patron <> Recursos.GetString("General_STRPorDefecto", CIGuardar) Then
-            Dim _PatronDeTrampa As String = MainFormInstance.FRMLienzoTarea._Parametros.TrampaOrbital.Trampas.Item(0).Patron
+        If MainFormInstance.FRMLienzoTarea._Parametros.TrampaOrbital.Trampas(0).Patron <> Recursos.GetString("General_STRPorDefecto", CIGuardar) Then
+            Dim _PatronDeTrampa As String = MainFormInstance.FRMLienzoTarea._Parametros.TrampaOrbital.Trampas(0).Patron
             If New IO.FileInfo(Rutas.CarpetaPatronesFF & "\" & _PatronDeTrampa).Exists Then
                 ' The returned bitmap keeps the file open until it is disposed.
                 Return New System.Drawing.Bitmap(Rutas.CarpetaPatronesFF & "\" & _PatronDeTrampa)

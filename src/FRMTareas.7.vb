@@ -395,7 +395,7 @@ Friend Class HistorialCambiosJSON
     Friend Sub ActualizarDatosPosicionActual(ParametrosJSON As String)
         Historial(PosicionDeshacer) = ParametrosJSON
     End Sub
-    Friend Sub AñadirRegistro(Parametros As ParametrosPortables, Objetos As Objetos)
+    Friend Sub AñadirRegistro(Parametros As ParametrosPortables, Optional Objetos As Objetos = Nothing)
 
         ' The clone has Informacion cleared so that field never makes two otherwise equal
         ' parameter sets look different.

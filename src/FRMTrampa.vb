@@ -651,7 +651,7 @@ Friend Class FRMTrampa
                 'Obtenemos una referencia
                 Trampa = Trampas(CadenaDato)
 
-                If Trampa.Tipo <> Enumeraciones.AlgoritmoTrampaOrbital.SIN_TRAMPA Then
+                If Trampa.Tipo <> Enumeraciones.AlgoritmoTrampaOrbital.NINGUNA Then
 
                     'Accedemos a la imagen de la trampa
                     Dim MBTrampa As Bitmap = Nothing
@@ -1189,7 +1189,7 @@ Friend Class FRMTrampa
                         AndAlso Not MainFormInstance.FRMActivo.CalculandoFractal AndAlso Not MainFormInstance.FRMLienzoProcesandose _
                         AndAlso Not EsAlgoritmoEspecial(MainFormInstance.FRMActivo._Parametros.Algoritmo)) _
                     And Not EsFamiliaMandelbox2D(MainFormInstance.FRMActivo._Parametros.Algoritmo) _
-                    AndAlso (LVTrampaMultiple.Items.Count <> 0 OrElse MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo <> Enumeraciones.AlgoritmoTrampaOrbital.SIN_TRAMPA)
+                    AndAlso (LVTrampaMultiple.Items.Count <> 0 OrElse MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo <> Enumeraciones.AlgoritmoTrampaOrbital.NINGUNA)
                 Icon = If(BTNAplicar.Enabled, My.Resources.CuadradoSi, My.Resources.CuadradoNo)
             End If
             'Actualización control FIN

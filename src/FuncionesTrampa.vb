@@ -70,7 +70,7 @@ Friend Module FuncionesTrampa
         ' Clamping y to plus or minus half a side gives the nearest point of that segment. The
         ' length takes the sign of x minus the apothem: negative inside, positive outside. At x =
         ' apothem the folded point lies on the side, so the length is already 0.
-        Return (CurrentVector.Magnitude * Sign(Punto.Real - Tamaño_Interno_de_Lado))
+        Return (CurrentVector.Magnitude * Math.Sign(Punto.Real - Tamaño_Interno_de_Lado))
 
     End Function
 

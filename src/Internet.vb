@@ -12,7 +12,7 @@ Friend Module Internet
     ''' </summary>
     Private Const HashVersion As String = "y6gpDVyLmp6O1QpKm7i0dcyw5Ag="
 
-    Friend ReadOnly URLBase As New Uri("https://www.explorador.example")
+    Friend ReadOnly URLBase As New Uri(My.Settings.URLBase)
     Private ReadOnly DirectorioWebEFF As String = "FFE/"
 
 #Region "Documentos"

@@ -218,7 +218,7 @@ Friend Class Laberinto
             For x As Integer = 0 To _Celdas.GetLength(0) - 1
                 For y As Integer = 0 To _Celdas.GetLength(1) - 1
                     ' Obtener valores posibles para el vecino en esta dirección
-                    For Each dir In direcciones
+                    For Each dir As Direccion In direcciones
                         Dim vx As Integer = x + dir.dx
                         Dim vy As Integer = y + dir.dy
                         If vx >= 0 AndAlso vy >= 0 AndAlso vx < _Celdas.GetLength(0) AndAlso vy < _Celdas.GetLength(1) Then
@@ -306,7 +306,7 @@ Friend Class Laberinto
             direcciones = direcciones.OrderBy(Function(d) Rnd()).ToList()
 
             ' 3. A partir de cada dirección...
-            For Each dir In direcciones
+            For Each dir As Direccion In direcciones
                 ' Direction order was shuffled above, which is what makes each maze different.
                 Dim siguienteX As Integer = x + dir.dx
                 Dim siguienteY As Integer = y + dir.dy

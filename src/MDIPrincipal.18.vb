@@ -464,7 +464,7 @@ Partial Friend Class MDIPrincipal
 
                         ' A canvas with a pending task or a running calculation is left open and
                         ' only flagged, so closing never cuts off work in progress.
-                        If FRM.Tarea <> FRMLienzo.EnumTareas.SinTarea OrElse FRM.CalculandoFractal Then
+                        If FRM.Tarea <> Enumeraciones.TipoTarea.NINGUNA OrElse FRM.CalculandoFractal Then
                             'Si está inacabado, no cerramos.
                             Incompletos = True
                         Else

@@ -40,7 +40,7 @@ Partial Friend Class MDIPrincipal
                 ' it. Keeping only the last three characters means a fourth digit pushes out the
                 ' first, so "1234" becomes "234".
                 If .Text.Length > 3 Then
-                    .Text = Right(.Text, 3)
+                    .Text = Strings.Right(.Text, 3)
                 End If
                 ' An empty box fails IsNumeric, so the current rule stays in force until a digit
                 ' is typed.
@@ -66,13 +66,13 @@ Partial Friend Class MDIPrincipal
 
         ' This must be read before CambiaModo, because the mode is always REGLA afterwards. True
         ' means rule mode was already active. In that case the grid starts from Aleatorio; coming
-        ' from another mode, it keeps its cells with Conservar.
+        ' from another mode, it keeps its cells with ACTUAL.
         Dim ModoJuegoAnterior As Boolean = FRMAutomataCelular.Modo = ModoAutomata.REGLA
 
         FRMAutomataCelular.CambiaModo(ModoAutomata.REGLA,
                                       If(ModoJuegoAnterior,
                                          InicializacionAutomataCelular.Aleatorio,
-                                         InicializacionAutomataCelular.Conservar))
+                                         InicializacionAutomataCelular.ACTUAL))
 
         ' Only when rule mode was already active, a right-button press at (0,0) with zero clicks
         ' is passed to the grid handler, with Nothing as the sender.

@@ -504,8 +504,8 @@ Partial Class MDIPrincipal
             SubmenuColoracionAnguloDeEscape.DropDown.Items.Add(New ToolStripMenuItem(textV, Nothing, manejadormenangulo, TextoDivisor))
             SubmenuColoracionAnguloDeEscape.DropDown.Items(divisor.ToString).ToolTipText = If(esregular, "Regular", "Irregular")
             SubmenuColoracionAnguloDeEscape.DropDown.Items(divisor.ToString).Image = If(esregular, My.Resources.Regular, My.Resources.Irregular)
-            AddHandler SubmenuColoracionAnguloDeEscape.DropDown.Items(TextoDivisor).MouseHover, AddressOf ManejadorEventoToolStripMenuItem_Hover
-            AddHandler SubmenuColoracionAnguloDeEscape.DropDown.Items(TextoDivisor).MouseLeave, AddressOf ManejadorEventoToolStripMenuItem_Leave
+            AddHandler SubmenuColoracionAnguloDeEscape.DropDown.Items(TextoDivisor).MouseHover, ManejadorEventoToolStripMenuItem_Hover
+            AddHandler SubmenuColoracionAnguloDeEscape.DropDown.Items(TextoDivisor).MouseLeave, ManejadorEventoToolStripMenuItem_Leave
         Next
 
     End Sub

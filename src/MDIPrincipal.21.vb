@@ -191,14 +191,14 @@ Partial Friend Class MDIPrincipal
                         End If
                         ' Palettes are only imported when BajaArchivo returns True. The downloaded
                         ' file is deleted either way.
-                        If BajaArchivo(New Uri(URLDescarga & PaqueteDePaletas), Carpeta.FullName & "\" & PaqueteDePaletas) Then
+                        If BajaArchivo(New Uri(URLBase, My.Resources.URLDescarga & My.Resources.PaqueteDePaletas), Carpeta.FullName & "\" & My.Resources.PaqueteDePaletas) Then
                             ' The message is kept in a field rather than a local so that other
                             ' code can reach and close it while the import runs.
                             MensajeImportacionArchivosJ = New DLGMensajes(Enumeraciones.TipoDialogo.ACTIVIDAD, Recursos.GetString("General_MensajeJ", CIRecursos), My.Resources.FFExplorer.ToBitmap(), "", 0, False)
-                            FRMArchivo.ImportarPaletas({Carpeta.FullName & "\" & PaqueteDePaletas}, Nothing)
+                            FRMArchivo.ImportarPaletas({Carpeta.FullName & "\" & My.Resources.PaqueteDePaletas}, Nothing)
                             MensajeImportacionArchivosJ.Close()
                         End If
-                        File.Delete(Carpeta.FullName & "\" & PaqueteDePaletas)
+                        File.Delete(Carpeta.FullName & "\" & My.Resources.PaqueteDePaletas)
                     Catch When Err.Number <> 0
                         MsgBox(Recursos.GetString("MDIPrincipal_Mensaje09", CIRecursos) & If(Err.Number = 5, ControlChars.NewLine & Recursos.GetString("General_MensajeÑ", CIRecursos), ""), MsgBoxStyle.Exclamation, Recursos.GetString("General_Atencion", CIRecursos))
                     End Try
@@ -278,7 +278,7 @@ Partial Friend Class MDIPrincipal
             ElseIf Not FRMActivo.CalculandoFractal AndAlso FRMActivo.Visible AndAlso MouseButtons <> MouseButtons.None Then
                 FRMActivo.ActualizaTituloDescriptivo()
                 FRMActivo.PBLienzo.Image = FRMActivo.MBLienzo
-            ElseIf FRMActivo.Visible AndAlso FRMActivo.CalculandoFractal AndAlso FRMActivo.Equals(ActiveMdiChild) AndAlso (FRMActivo.Tarea = Enumeraciones.Tareas.NINGUNA OrElse (FRMActivo.Tarea <> Enumeraciones.Tareas.NINGUNA AndAlso FRMTareas.Deteniendo)) Then
+            ElseIf FRMActivo.Visible AndAlso FRMActivo.CalculandoFractal AndAlso FRMActivo.Equals(ActiveMdiChild) AndAlso (FRMActivo.Tarea = Enumeraciones.TipoTarea.NINGUNA OrElse (FRMActivo.Tarea <> Enumeraciones.TipoTarea.NINGUNA AndAlso FRMTareas.Deteniendo)) Then
                 SubmenuPausarCalculo_Click(sender, e)
             ElseIf MenuDiseñadorLineales.Visible AndAlso FRMFractalesLineales.Visible AndAlso FRMFractalesLineales.Calculando Then
                 SubmenuLinealesInterrumpirCalculo_Click(Nothing, Nothing)
@@ -293,9 +293,9 @@ Partial Friend Class MDIPrincipal
 
         ' F5 recalculates and F6 resumes only on the idle, visible, active canvas with no task. F6
         ' also needs a recorded interruption.
-        If e.KeyCode = Keys.F5 AndAlso Not FRMActivo.CalculandoFractal AndAlso FRMActivo.Equals(ActiveMdiChild) AndAlso FRMActivo.Visible AndAlso FRMActivo.Tarea = Enumeraciones.Tareas.NINGUNA Then
+        If e.KeyCode = Keys.F5 AndAlso Not FRMActivo.CalculandoFractal AndAlso FRMActivo.Equals(ActiveMdiChild) AndAlso FRMActivo.Visible AndAlso FRMActivo.Tarea = Enumeraciones.TipoTarea.NINGUNA Then
             SubmenuRecalcular_Click(sender, e)
-        ElseIf e.KeyCode = Keys.F6 AndAlso Not FRMActivo.CalculandoFractal And FRMActivo.Interrupcion <> Enumeraciones.Interrupciones.NINGUNA AndAlso FRMActivo.Equals(ActiveMdiChild) AndAlso FRMActivo.Visible AndAlso FRMActivo.Tarea = Enumeraciones.Tareas.NINGUNA Then
+        ElseIf e.KeyCode = Keys.F6 AndAlso Not FRMActivo.CalculandoFractal And FRMActivo.Interrupcion <> 0 AndAlso FRMActivo.Equals(ActiveMdiChild) AndAlso FRMActivo.Visible AndAlso FRMActivo.Tarea = Enumeraciones.TipoTarea.NINGUNA Then
             SubmenuContinuarCalculo_Click(sender, e)
         ElseIf e.KeyCode = Keys.R AndAlso e.Shift AndAlso FRMActivo.Visible AndAlso Not FRMActivo.CalculandoFractal AndAlso FRMActivo.Equals(ActiveMdiChild) Then
             SubmenuRotar000Grados_Click(sender, e)

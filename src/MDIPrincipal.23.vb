@@ -588,7 +588,7 @@ Partial Friend Class MDIPrincipal
     ''' whose centres are visible, selects the edge item, and sends an arrow key to step past it.
     ''' SendKeys targets the active window.
     ''' </summary>
-    Private Sub DropDown_MouseWheel(e As MouseEventArgs, Menu As ToolStripMenuItem, SubMenus() As ToolStripMenuItem)
+    Private Sub DropDown_MouseWheel(e As MouseEventArgs, Menu As ToolStripMenuItem, ParamArray SubMenus() As ToolStripMenuItem)
 
         Dim SubMenu As ToolStripDropDown = SubMenus(SubMenus.Length - 1).DropDown
         Dim SubMenuX As Integer = Menu.Bounds.Left

@@ -217,7 +217,7 @@ Partial Friend Class MDIPrincipal
 		' Each entry shows its window's icon when checked and a greyscale placeholder otherwise.
 		' The grey image is rebuilt every time the menu opens.
 		If Not Me.SubmenuVerEditorPaletasPersonalizadas.Checked Then
-			Me.SubmenuVerEditorPaletasPersonalizadas.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerEditorPaletasPersonalizadas.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerEditorPaletasPersonalizadas.Image = FRMPaletas.Icon.ToBitmap
 		End If
@@ -230,152 +230,152 @@ Partial Friend Class MDIPrincipal
 		End If
 
 		If Not Me.SubmenuVerDiseñadorDiagramas.Checked Then
-			Me.SubmenuVerDiseñadorDiagramas.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorDiagramas.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorDiagramas.Image = FRMDiagrama.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorEsferasRiemann.Checked Then
-			Me.SubmenuVerDiseñadorEsferasRiemann.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorEsferasRiemann.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorEsferasRiemann.Image = FRMRiemann.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorCaleidoscopios.Checked Then
-			Me.SubmenuVerDiseñadorCaleidoscopios.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorCaleidoscopios.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorCaleidoscopios.Image = FRMCaleidoscopio.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorAgregados.Checked Then
-			Me.SubmenuVerDiseñadorAgregados.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorAgregados.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorAgregados.Image = FRMAgregado.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorMapasJulia.Checked Then
-			Me.SubmenuVerDiseñadorMapasJulia.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorMapasJulia.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorMapasJulia.Image = FRMMapaJulias.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorRuido.Checked Then
-			Me.SubmenuVerDiseñadorRuido.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorRuido.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorRuido.Image = FRMRuido.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerEditorTrampaMultiple.Checked Then
-			Me.SubmenuVerEditorTrampaMultiple.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerEditorTrampaMultiple.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerEditorTrampaMultiple.Image = FRMTrampa.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerEditorSuperFormula.Checked Then
-			Me.SubmenuVerEditorSuperFormula.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerEditorSuperFormula.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerEditorSuperFormula.Image = FRMSuperFormula.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerEditorFormula.Checked Then
-			Me.SubmenuVerEditorFormula.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerEditorFormula.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerEditorFormula.Image = FRMFormula.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorFractalesLineales.Checked Then
-			Me.SubmenuVerDiseñadorFractalesLineales.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorFractalesLineales.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorFractalesLineales.Image = FRMFractalesLineales.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorDLD.Checked Then
-			Me.SubmenuVerDiseñadorDLD.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorDLD.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorDLD.Image = FRMDescriptorLagrangiano.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorAutomatasCelulares.Checked Then
-			Me.SubmenuVerDiseñadorAutomatasCelulares.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorAutomatasCelulares.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorAutomatasCelulares.Image = FRMAutomataCelular.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorLaberintos.Checked Then
-			Me.SubmenuVerDiseñadorLaberintos.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorLaberintos.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorLaberintos.Image = FRMLaberintos.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorRedesBoids.Checked Then
-			Me.SubmenuVerDiseñadorRedesBoids.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorRedesBoids.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorRedesBoids.Image = FRMBoids.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorSierpinski.Checked Then
-			Me.SubmenuVerDiseñadorSierpinski.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorSierpinski.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorSierpinski.Image = FRMSierpinski.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorPitagoras.Checked Then
-			Me.SubmenuVerDiseñadorPitagoras.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorPitagoras.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorPitagoras.Image = FRMPitagoras.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerDiseñadorCopos.Checked Then
-			Me.SubmenuVerDiseñadorCopos.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
+			Me.SubmenuVerDiseñadorCopos.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap)
 		Else
 			Me.SubmenuVerDiseñadorCopos.Image = FRMCopos.Icon.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerArchivo.Checked Then
-			Me.SubmenuVerArchivo.Image = Imagenes.DameImagenEscalaGrises(My.Resources.Formularios.ToBitmap)
+			Me.SubmenuVerArchivo.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.Formularios.ToBitmap)
 		Else
 			Me.SubmenuVerArchivo.Image = My.Resources.Formularios.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerEdicion.Checked Then
-			Me.SubmenuVerEdicion.Image = Imagenes.DameImagenEscalaGrises(My.Resources.Formularios.ToBitmap)
+			Me.SubmenuVerEdicion.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.Formularios.ToBitmap)
 		Else
 			Me.SubmenuVerEdicion.Image = My.Resources.Formularios.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerOpciones.Checked Then
-			Me.SubmenuVerOpciones.Image = Imagenes.DameImagenEscalaGrises(My.Resources.Formularios.ToBitmap)
+			Me.SubmenuVerOpciones.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.Formularios.ToBitmap)
 		Else
 			Me.SubmenuVerOpciones.Image = My.Resources.Formularios.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerAntiAlias.Checked Then
-			Me.SubmenuVerAntiAlias.Image = Imagenes.DameImagenEscalaGrises(My.Resources.Formularios.ToBitmap)
+			Me.SubmenuVerAntiAlias.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.Formularios.ToBitmap)
 		Else
 			Me.SubmenuVerAntiAlias.Image = My.Resources.Formularios.ToBitmap
 		End If
 
 
 		If Not Me.SubmenuVerParametros.Checked Then
-			Me.SubmenuVerParametros.Image = Imagenes.DameImagenEscalaGrises(My.Resources.Herramientas.ToBitmap)
+			Me.SubmenuVerParametros.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.Herramientas.ToBitmap)
 		Else
 			Me.SubmenuVerParametros.Image = My.Resources.Herramientas.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerInformacion.Checked Then
-			Me.SubmenuVerInformacion.Image = Imagenes.DameImagenEscalaGrises(My.Resources.Herramientas.ToBitmap)
+			Me.SubmenuVerInformacion.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.Herramientas.ToBitmap)
 		Else
 			Me.SubmenuVerInformacion.Image = My.Resources.Herramientas.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerTareas.Checked Then
-			Me.SubmenuVerTareas.Image = Imagenes.DameImagenEscalaGrises(My.Resources.Herramientas.ToBitmap)
+			Me.SubmenuVerTareas.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.Herramientas.ToBitmap)
 		Else
 			Me.SubmenuVerTareas.Image = My.Resources.Herramientas.ToBitmap
 		End If
 
 		If Not Me.SubmenuVerTamaño.Checked Then
-			Me.SubmenuVerTamaño.Image = Imagenes.DameImagenEscalaGrises(My.Resources.Herramientas.ToBitmap)
+			Me.SubmenuVerTamaño.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.Herramientas.ToBitmap)
 		Else
 			Me.SubmenuVerTamaño.Image = My.Resources.Herramientas.ToBitmap
 		End If
@@ -385,17 +385,17 @@ Partial Friend Class MDIPrincipal
 		If Me.SubmenuVerVisorJulias.Checked AndAlso FRMLienzoDisponible(Me.FRMLienzoVisorJulias) Then
 			Me.SubmenuVerVisorJulias.Image = Me.FRMLienzoVisorJulias.Icon.ToBitmap
 		Else
-			Me.SubmenuVerVisorJulias.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CirculoSi.ToBitmap)
+			Me.SubmenuVerVisorJulias.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CirculoSi.ToBitmap)
 		End If
 
 		If Me.SubmenuVerVisorJuliter.Checked AndAlso FRMLienzoDisponible(Me.FRMLienzoVisorJuliter) Then
 			Me.SubmenuVerVisorJuliter.Image = Me.FRMLienzoVisorJuliter.Icon.ToBitmap
 		Else
-			Me.SubmenuVerVisorJuliter.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CirculoSi.ToBitmap)
+			Me.SubmenuVerVisorJuliter.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CirculoSi.ToBitmap)
 		End If
 
 		If Not Me.SubmenuVerVisorFormulas.Checked Then
-			Me.SubmenuVerVisorFormulas.Image = Imagenes.DameImagenEscalaGrises(My.Resources.CirculoSi.ToBitmap)
+			Me.SubmenuVerVisorFormulas.Image = Global.FFExplorer.Imagenes.DameImagenEscalaGrises(My.Resources.CirculoSi.ToBitmap)
 		Else
 			Me.SubmenuVerVisorFormulas.Image = DLGVisorFormulas.Icon.ToBitmap
 		End If
@@ -404,7 +404,7 @@ Partial Friend Class MDIPrincipal
 	Private Sub MenuFiltroAntialias_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuFiltroAntialias.DropDownOpening
 		' Or does not short-circuit, so Tarea and CalculandoFractal are read even when the canvas
 		' is hidden. The whole drop-down is disabled rather than each entry.
-		If Not FRMActivo.Visible Or (FRMActivo.Tarea <> Enumeraciones.Tareas.LIBRE) Or FRMActivo.CalculandoFractal Then
+		If Not FRMActivo.Visible Or (FRMActivo.Tarea <> Enumeraciones.TipoTarea.NINGUNA) Or FRMActivo.CalculandoFractal Then
 			Me.MenuFiltroAntialias.DropDown.Enabled = False
 		Else
 			Dim AT As Enumeraciones.AlgoritmoFractal

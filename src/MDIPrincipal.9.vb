@@ -5,7 +5,7 @@ Partial Friend Class MDIPrincipal
         ' Not binds tighter than And, and And tighter than Or. This reads as "not visible, or (a
         ' task is running and it is not stopping)". While a task is stopping, the calculation
         ' items are evaluated normally. All operands are evaluated, with no short-circuit.
-        If Not FRMActivo.Visible Or FRMActivo.Tarea <> EstadoTareas.NINGUNA And Not FRMTareas.Deteniendo Then
+        If Not FRMActivo.Visible Or FRMActivo.Tarea <> Enumeraciones.TipoTarea.NINGUNA And Not FRMTareas.Deteniendo Then
             SubmenuContinuarCalculo.Enabled = False
             SubmenuPausarCalculo.Enabled = False
             SubmenuRecalcular.Enabled = False
@@ -13,7 +13,7 @@ Partial Friend Class MDIPrincipal
             If Not FRMActivo.CalculandoFractal Then
                 ' Continue is offered only when the last calculation left an interruption
                 ' recorded.
-                SubmenuContinuarCalculo.Enabled = FRMActivo.Interrupcion <> TipoInterrupcion.NINGUNA
+                SubmenuContinuarCalculo.Enabled = FRMActivo.Interrupcion <> 0
                 SubmenuPausarCalculo.Enabled = False
                 SubmenuRecalcular.Enabled = True
             Else
@@ -73,7 +73,7 @@ Partial Friend Class MDIPrincipal
             SubmenuColorearUltimaIteracion.Text = Recursos.GetString("MDIPrincipal_ColorearEspecial", CIRecursos) & "..."
         End If
         ' Any running task or calculation disables every editing item, including their dropdowns.
-        If Not FRMActivo.Visible Or FRMActivo.Tarea <> EstadoTareas.NINGUNA Or FRMActivo.CalculandoFractal Then
+        If Not FRMActivo.Visible Or FRMActivo.Tarea <> Enumeraciones.TipoTarea.NINGUNA Or FRMActivo.CalculandoFractal Then
             'Control de trabajo no disponible
             SubmenuDeshacer.Enabled = False
             SubmenuRehacer.Enabled = False
@@ -94,9 +94,9 @@ Partial Friend Class MDIPrincipal
             SubmenuColorearUltimaIteracion.DropDown.Enabled = False
             SubmenuAplicarColoracionJuliter.Enabled = False
         Else
-            If Not FRMActivo.CalculandoFractal AndAlso FRMActivo.Tarea = EstadoTareas.NINGUNA Then
+            If Not FRMActivo.CalculandoFractal AndAlso FRMActivo.Tarea = Enumeraciones.TipoTarea.NINGUNA Then
                 'Control de trabajo disponible
-                If FRMActivo.Estado = EstadoFormulario.LISTO OrElse FRMActivo.Estado = EstadoFormulario.NINGUNO Then
+                If FRMActivo.Estado = EstadoFormulario.LISTO OrElse FRMActivo.Estado = EstadoFormulario.INICIANDO Then
                     Dim UltimoCambio As HistorialCambiosJSON = FRMActivo.DameHistorialActivo
                     If Not IsNothing(UltimoCambio) Then
                         ' Inicio and Final mark the ends of the history, so undo stops at the
@@ -118,10 +118,10 @@ Partial Friend Class MDIPrincipal
                     ' Or rather than AndAlso, so Lyapunov components keep lighting even though
                     ' they count as special.
                     SubmenuIluminarColoracion.Enabled = Not EsAlgoritmoEspecial(algoritmo) Or EsComponenteLyapunov(algoritmo)
-                    SubmenuIluminarColoracion.Checked = Not FRMActivo._Parametros.ModoIluminacion = ModoIluminacion.SIN_ILUMINAR
+                    SubmenuIluminarColoracion.Checked = Not FRMActivo._Parametros.ModoIluminacion = TipoIluminacionBase.SIN_LUZ
                     SubmenuRotar.Enabled = EsAlgoritmoConRotacion(algoritmo)
                     SubmenuColorearUltimaIteracion.Enabled = FRMActivo.Visible
-                    SubmenuDibujarUltimaIteracionSobreTrampa.Enabled = FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa <> TipoDeTrampa.SIN_DEFINIR AndAlso FRMActivo.Visible
+                    SubmenuDibujarUltimaIteracionSobreTrampa.Enabled = FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa <> TipoTrampa.SIN_TRAMPA AndAlso FRMActivo.Visible
                     ' Each dropdown is kept in step with its parent item's Enabled state.
                     SubmenuAplicarPaleta.DropDown.Enabled = SubmenuAplicarPaleta.Enabled
                     SubmenuAplicarTrampaOrbital.DropDown.Enabled = SubmenuAplicarTrampaOrbital.Enabled
@@ -181,7 +181,7 @@ Partial Friend Class MDIPrincipal
     End Sub
 
     Private Sub MenuOpciones_DropDownOpening(sender As Object, e As EventArgs) Handles MenuOpciones.DropDownOpening
-        If FRMActivo.Tarea <> EstadoTareas.NINGUNA OrElse FRMActivo.CalculandoFractal Then
+        If FRMActivo.Tarea <> Enumeraciones.TipoTarea.NINGUNA OrElse FRMActivo.CalculandoFractal Then
             SubmenuActivarFiltroAntiAlias.Enabled = False
             SubmenuActivarFiltroAntiAlias.DropDown.Enabled = False
         Else

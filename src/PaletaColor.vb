@@ -792,7 +792,7 @@ Module PaletaColor
         ''' </summary>
         Friend Property Posicion As Integer
 
-        Friend Sub New(Nombre As String, Colores As Color(), Desplazamiento As Integer, Matriz As ColorBlend, Posicion As Integer)
+        Friend Sub New(Nombre As String, Colores As Color(), Optional Desplazamiento As Integer = 0, Optional Matriz As ColorBlend = Nothing, Optional Posicion As Integer = 0)
             Me.Nombre = Nombre
             ' The array is stored as given, not copied. Because Paleta is a structure, copies of
             ' it share this same colour array.
@@ -871,6 +871,12 @@ Module PaletaColor
                 If Posicion >= Me.Longitud Then Posicion -= Me.Longitud
             End If
             Return Me.Colores(Posicion)
+        End Function
+        ''' <summary>
+        ''' Color de la paleta para una distancia entre 0 y DistanciaMaxima (coloración por distancia).
+        ''' </summary>
+        Friend Function DameColorDistancia(Distancia As Double, DistanciaMaxima As Double) As Color
+            Return DameColorSuave(Clamp(Distancia, 0, DistanciaMaxima), DistanciaMaxima)
         End Function
         ''' <summary>
         ''' Función para adquirir el color para una paleta en base a un valor de color consecutivo (suavizado). Funciona sólo en formato COLOR_SUAVE.

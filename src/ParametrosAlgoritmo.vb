@@ -82,7 +82,7 @@ Friend Class ParametrosAlgoritmo : Implements IDisposable
     ''' <summary>
     ''' Pintura que actúa como trampa orbital. Se puede cargar una figura que actúa como trampa dónde los puntos interseccionen
     ''' </summary>
-    Friend TrampaOrbital As New TrampaOrbital(New Trampa() {New Trampa(AlgoritmoTrampaOrbital.NINGUNA, Ciclos:=204, Centro:=New Numerics.Complex(0, 0), DistanciaInicial:=0, Color:=Color.FromArgb(0, 255, 255, 255), NombreFicheroImagen:=Recursos.GetString("General_STRPorDefecto", CIGuardar), PaletaIncrustada:=New Paleta(Recursos.GetString("General_STRPorDefecto", CIGuardar), Nothing, 0, Nothing, 0), ModoColoracion:=ModoColoracionTrampa.NING, Rotacion:=0, Formula:=Recursos.GetString("General_STRPorDefecto", CIGuardar), Transformacion:=0)}, TipoDeTrampa:=TipoTrampa.TRAMPA_ORBITAL)
+    Friend TrampaOrbital As New TrampaOrbital(New Trampa() {New Trampa(AlgoritmoTrampaOrbital.NINGUNA, Opacidad:=204, Desplazamiento:=New Numerics.Complex(0, 0), Radio:=0, ColorExterior:=Color.FromArgb(0, 255, 255, 255), NombrePatron:=Recursos.GetString("General_STRPorDefecto", CIGuardar), Paleta:=New Paleta(Recursos.GetString("General_STRPorDefecto", CIGuardar), Nothing, 0, Nothing, 0), ModoColoracion:=ModoColoracionTrampa.PALETACOMPLETA, Rotacion:=0, NombreFormula:=Recursos.GetString("General_STRPorDefecto", CIGuardar), AnguloReferencia:=0)}, TipoDeTrampa:=TipoTrampa.SIN_TRAMPA)
     ''' <summary>
     ''' Tipo de coloración cuando llega hasta la última iteración
     ''' </summary>
@@ -218,11 +218,11 @@ Friend Class ParametrosAlgoritmo : Implements IDisposable
     ''' <summary>
     ''' Trampa orbital que se aplica a la distancia para colorear
     ''' </summary>
-    Friend FormaColoracionDistancia As New TrampaOrbital(New Trampa() {New Trampa(AlgoritmoTrampaOrbital.NINGUNA, Ciclos:=204, Centro:=New Numerics.Complex(0, 0), DistanciaInicial:=0, Color:=Color.FromArgb(0, 255, 255, 255), NombreFicheroImagen:=Recursos.GetString("General_STRPorDefecto", CIGuardar), PaletaIncrustada:=New Paleta(Recursos.GetString("General_STRPorDefecto", CIGuardar), Nothing, 0, Nothing, 0), ModoColoracion:=ModoColoracionTrampa.NING, Rotacion:=0, Formula:=Recursos.GetString("General_STRPorDefecto", CIGuardar), Transformacion:=0)}, TipoDeTrampa:=TipoTrampa.TRAMPA_ORBITAL)
+    Friend FormaColoracionDistancia As New TrampaOrbital(New Trampa() {New Trampa(AlgoritmoTrampaOrbital.NINGUNA, Opacidad:=204, Desplazamiento:=New Numerics.Complex(0, 0), Radio:=0, ColorExterior:=Color.FromArgb(0, 255, 255, 255), NombrePatron:=Recursos.GetString("General_STRPorDefecto", CIGuardar), Paleta:=New Paleta(Recursos.GetString("General_STRPorDefecto", CIGuardar), Nothing, 0, Nothing, 0), ModoColoracion:=ModoColoracionTrampa.PALETACOMPLETA, Rotacion:=0, NombreFormula:=Recursos.GetString("General_STRPorDefecto", CIGuardar), AnguloReferencia:=0)}, TipoDeTrampa:=TipoTrampa.SIMPLE)
     ''' <summary>
     ''' Forma que se va a dar a la trampa que hace de radio de escape
     ''' </summary>
-    Friend FormaRadioEscape As New TrampaOrbital(New Trampa() {New Trampa(AlgoritmoTrampaOrbital.NINGUNA, Ciclos:=204, Centro:=New Numerics.Complex(0, 0), DistanciaInicial:=0, Color:=Color.FromArgb(0, 255, 255, 255), NombreFicheroImagen:=Recursos.GetString("General_STRPorDefecto", CIGuardar), PaletaIncrustada:=New Paleta(Recursos.GetString("General_STRPorDefecto", CIGuardar), Nothing, 0, Nothing, 0), ModoColoracion:=ModoColoracionTrampa.NING, Rotacion:=0, Formula:=Recursos.GetString("General_STRPorDefecto", CIGuardar), Transformacion:=0)}, TipoDeTrampa:=TipoTrampa.TRAMPA_ORBITAL)
+    Friend FormaRadioEscape As New TrampaOrbital(New Trampa() {New Trampa(AlgoritmoTrampaOrbital.NINGUNA, Opacidad:=204, Desplazamiento:=New Numerics.Complex(0, 0), Radio:=0, ColorExterior:=Color.FromArgb(0, 255, 255, 255), NombrePatron:=Recursos.GetString("General_STRPorDefecto", CIGuardar), Paleta:=New Paleta(Recursos.GetString("General_STRPorDefecto", CIGuardar), Nothing, 0, Nothing, 0), ModoColoracion:=ModoColoracionTrampa.PALETACOMPLETA, Rotacion:=0, NombreFormula:=Recursos.GetString("General_STRPorDefecto", CIGuardar), AnguloReferencia:=0)}, TipoDeTrampa:=TipoTrampa.SIMPLE)
     ''' <summary>
     ''' Transformaciones del sistema de funciones iteradas
     ''' </summary>
@@ -354,9 +354,9 @@ Friend Class ParametrosAlgoritmo : Implements IDisposable
         If PaletaNueva.Longitud = 0 Then
             PaletaNueva = DamePaleta(Recursos.GetString("General_STRPorDefecto", CIGuardar), Algoritmo, False, -1, Nothing)
         End If
-        FormaColoracionDistancia = New TrampaOrbital(New Trampa() {New Trampa(DistanciaForma, 255, DistanciaCentro, DistanciaInicial, Color.FromArgb(0, 255, 255, 255), Recursos.GetString("General_STRPorDefecto", CIGuardar), PaletaNueva, ModoColoracionTrampa.NING, DistanciaRotacion, DistanciaFormula, 0)}, TipoTrampa.FORMA)
+        FormaColoracionDistancia = New TrampaOrbital(New Trampa() {New Trampa(DistanciaForma, 255, DistanciaCentro, DistanciaInicial, Color.FromArgb(0, 255, 255, 255), Recursos.GetString("General_STRPorDefecto", CIGuardar), PaletaNueva, ModoColoracionTrampa.PALETACOMPLETA, DistanciaRotacion, DistanciaFormula, 0)}, TipoTrampa.SIMPLE)
         ' The trap is built in every case, but the flag is True only for DISTANCIA_FORMA or
-        ' DISTANCIA_FORMULA with a shape other than NINGUNA. With Coloracion NORMAL it ends False.
+        ' DISTANCIA_FORMULA with a shape other than NINGUNA. With Coloracion TIEMPOESCAPE it ends False.
         auxUsarFormaDistancia = (Coloracion = AlgoritmoColoracion.DISTANCIA_FORMA OrElse Coloracion = AlgoritmoColoracion.DISTANCIA_FORMULA) AndAlso DistanciaForma <> AlgoritmoTrampaOrbital.NINGUNA
 
     End Sub
@@ -373,12 +373,12 @@ Friend Class ParametrosAlgoritmo : Implements IDisposable
         If PaletaNueva.Longitud = 0 Then
             PaletaNueva = DamePaleta(Recursos.GetString("General_STRPorDefecto", CIGuardar), Algoritmo, False, -1, Nothing)
         End If
-        ' DistanciaInicial takes RadioEscape, so with the defaults the shape spans a radius of 2.
-        FormaRadioEscape = New TrampaOrbital(New Trampa() {New Trampa(RadioEscapeForma, Ciclos:=0, Centro:=Numerics.Complex.Zero, DistanciaInicial:=RadioEscape, Color:=Color.FromArgb(0, 255, 255, 255), NombreFicheroImagen:=Recursos.GetString("General_STRPorDefecto", CIGuardar), PaletaIncrustada:=PaletaNueva, ModoColoracion:=ModoColoracionTrampa.NING, Rotacion:=RadioEscapeRotacion, Formula:=RadioEscapeFormula, Transformacion:=0)}, TipoDeTrampa:=TipoTrampa.FORMA)
+        ' Radio takes RadioEscape, so with the defaults the shape spans a radius of 2.
+        FormaRadioEscape = New TrampaOrbital(New Trampa() {New Trampa(RadioEscapeForma, Opacidad:=0, Desplazamiento:=Numerics.Complex.Zero, Radio:=RadioEscape, ColorExterior:=Color.FromArgb(0, 255, 255, 255), NombrePatron:=Recursos.GetString("General_STRPorDefecto", CIGuardar), Paleta:=PaletaNueva, ModoColoracion:=ModoColoracionTrampa.PALETACOMPLETA, Rotacion:=RadioEscapeRotacion, NombreFormula:=RadioEscapeFormula, AnguloReferencia:=0)}, TipoDeTrampa:=TipoTrampa.SIMPLE)
         ' The first = assigns and the rest is one Boolean expression, since = binds tighter than
-        ' AndAlso. The result is True only when Coloracion and ModoColoracion are both NORMAL and
+        ' AndAlso. The result is True only when Coloracion is TIEMPOESCAPE, ModoColoracion is NORMAL and
         ' RadioEscapeForma is not NINGUNA.
-        auxUsarFormaEscape = Coloracion = AlgoritmoColoracion.NORMAL AndAlso RadioEscapeForma <> AlgoritmoTrampaOrbital.NINGUNA AndAlso ModoColoracion = ModoColoracionBase.NORMAL
+        auxUsarFormaEscape = Coloracion = AlgoritmoColoracion.TIEMPOESCAPE AndAlso RadioEscapeForma <> AlgoritmoTrampaOrbital.NINGUNA AndAlso ModoColoracion = ModoColoracionBase.NORMAL
 
     End Sub
 
@@ -410,7 +410,7 @@ Friend Class ParametrosAlgoritmo : Implements IDisposable
                     ' This loop has no Exit For, so when several variables share the same use the
                     ' last one wins.
                     Select Case FV.Uso
-                        Case UsoVariable.PARAMETRO_INICIAL
+                        Case UsoVariable.ITERACION
                             NombreVariableI = FV.Letra
                         Case UsoVariable.PIXEL
                             NombreVariableP = FV.Letra

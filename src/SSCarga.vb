@@ -63,7 +63,7 @@ Friend NotInheritable Class SSCarga
     Private Sub PValidacion_MouseClick(sender As Object, e As MouseEventArgs) Handles PValidacion.MouseClick
         ' Any other signature state shows nothing on click.
         Select Case Validado
-            Case Enumeraciones.EstadoFirma.Desconocido
+            Case Enumeraciones.EstadoFirma.INDETERMINADO
                 MsgBox(Comun.MainFormInstance.Firma(2) & ControlChars.NewLine & "" & ControlChars.NewLine & Comun.MainFormInstance.Firma(3), MsgBoxStyle.Exclamation, Comun.Recursos.GetString("General_Atencion", CIRecursos))
             Case Enumeraciones.EstadoFirma.PENDIENTEDEVALIDAR
                 MsgBox(Comun.Recursos.GetString("FRMArchivo_Mensaje04", CIRecursos) & ControlChars.NewLine & Comun.Recursos.GetString("General_MensajeÑ", CIRecursos), MsgBoxStyle.Exclamation, Comun.Recursos.GetString("General_Atencion", CIRecursos))

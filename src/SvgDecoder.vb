@@ -2,8 +2,8 @@ Imports System.Drawing.Imaging
 Imports System.Runtime.InteropServices
 
 ''' <summary>
-''' Wrappers over libsvg. Each pixel buffer it returns belongs to the native library and must be
-''' handed back through FreeRasterizedBuffer.
+''' Wrappers over libsvg. Its private native DLL is absent, so they call the managed stand-in
+''' LibSvg (stubs/Svg). Each pixel buffer it returns must go back through FreeRasterizedBuffer.
 ''' </summary>
 Friend Module SvgDecoder
 
@@ -14,7 +14,6 @@ Friend Module SvgDecoder
     ''' <param name="width">Ancho deseado (en píxeles) de la salida.</param>
     ''' <param name="height">Alto deseado (en píxeles) de la salida.</param>
     ''' <returns>Puntero al buffer de 4 bytes por píxel, que se libera con FreeRasterizedBuffer.</returns>
-    <DllImport("libsvg.dll", EntryPoint:="RasterizeSVG", CharSet:=CharSet.Ansi, CallingConvention:=CallingConvention.StdCall)>
     Public Function RasterizeSVG(
         filename As String,
         width As Integer,
@@ -22,20 +21,21 @@ Friend Module SvgDecoder
         ByRef outWidth As Integer,
          ByRef outHeight As Integer
     ) As IntPtr
+        Return LibSvg.RasterizeSVG(filename, width, height, outWidth, outHeight)
     End Function
 
-    <DllImport("libsvg.dll", EntryPoint:="RasterizeSVG_AutoHeight", CharSet:=CharSet.Ansi, CallingConvention:=CallingConvention.StdCall)>
     Public Function RasterizeSVG_AutoHeight(
         svgPath As String,
         targetWidth As Integer,
         ByRef outWidth As Integer,
         ByRef outHeight As Integer
     ) As IntPtr
+        Return LibSvg.RasterizeSVG_AutoHeight(svgPath, targetWidth, outWidth, outHeight)
     End Function
 
 
-    <DllImport("libsvg.dll", EntryPoint:="FreeRasterizedBuffer", CallingConvention:=CallingConvention.StdCall)>
     Public Sub FreeRasterizedBuffer(buffer As IntPtr)
+        LibSvg.FreeRasterizedBuffer(buffer)
     End Sub
 
     ''' <summary>

@@ -177,6 +177,16 @@ Friend Class Trampa
     End Function
 
     ''' <summary>
+    ''' Distancia máxima en la coloración por distancia: la última posición de su paleta, la que
+    ''' toma un punto fuera de la forma.
+    ''' </summary>
+    Friend ReadOnly Property Distancia As Double
+        Get
+            Return Paleta.Longitud - 1
+        End Get
+    End Property
+
+    ''' <summary>
     ''' The clone goes through the constructor, so its rules run again. PATRON fetches the image and
     ''' resets the palette, and SUPERFORMULA rebuilds FormulaSF from Formula instead of copying it.
     ''' </summary>

@@ -497,6 +497,10 @@ Friend Class TrampaOrbital
 
 #Region "Método para clonar las trampas que contiene"
 
+    Friend Function DameTrampaAsignada(Indice As Integer) As Trampa
+        Return Trampas(Indice)
+    End Function
+
     Friend Function ClonaTrampas() As Trampa()
 
         Dim ArrTrampas As Trampa()

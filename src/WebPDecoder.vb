@@ -8,7 +8,7 @@ Friend Module WebPDecoder
     <DllImport("libwebp.dll", EntryPoint:="WebPGetInfo", CallingConvention:=CallingConvention.Cdecl)>
     Private Function WebPGetInfo(
          data As IntPtr,
-         data_size As UInteger,
+         data_size As UIntPtr,
          ByRef width As Integer,
          ByRef height As Integer) As Integer
     End Function
@@ -16,16 +16,16 @@ Friend Module WebPDecoder
     <DllImport("libwebp.dll", EntryPoint:="WebPDecodeBGRAInto", CallingConvention:=CallingConvention.Cdecl)>
     Private Function WebPDecodeBGRAInto(
          data As IntPtr,
-         data_size As UInteger,
+         data_size As UIntPtr,
          output_buffer As IntPtr,
-         output_buffer_size As Integer,
+         output_buffer_size As UIntPtr,
          output_stride As Integer) As IntPtr
     End Function
 
     Public Function DecodeWebPToBitmap(filePath As String) As Bitmap
         ' Leer los bytes del archivo
         Dim rawData As Byte() = System.IO.File.ReadAllBytes(filePath)
-        Dim rawDataLength As UInteger = CUInt(rawData.Length)
+        Dim rawDataLength As New UIntPtr(CUInt(rawData.Length))
 
         ' Fijar el array en memoria (pinning)
         Dim pinnedHandle As GCHandle = GCHandle.Alloc(rawData, GCHandleType.Pinned)
@@ -52,7 +52,7 @@ Friend Module WebPDecoder
         Dim outputPtr As IntPtr = outputPinnedHandle.AddrOfPinnedObject()
 
         ' Llamar a la función de decodificación
-        Dim decoded As IntPtr = WebPDecodeBGRAInto(dataPtr, rawDataLength, outputPtr, bufferSize, stride)
+        Dim decoded As IntPtr = WebPDecodeBGRAInto(dataPtr, rawDataLength, outputPtr, New UIntPtr(CUInt(bufferSize)), stride)
         ' The input is no longer needed once decoding returns, so it is released before the result
         ' is checked.
         pinnedHandle.Free()

@@ -4,6 +4,7 @@ Imports System.Numerics
 Imports System.Runtime.InteropServices
 Imports System.Text
 Imports FFExplorer.Enumeraciones
+Imports FFExplorer.Serializador
 Partial Friend Class FRMArchivo
     Inherits Form
 #Region "Métodos"
@@ -46,10 +47,10 @@ Partial Friend Class FRMArchivo
             ' because both loops read its members.
             FRM._Parametros.Formula = DameFormulaPorNombre(NombreFormula)
 
-            ' Only the first variable marked Z sets ZInicial and later ones are ignored. With
+            ' Only the first variable marked ITERACION sets ZInicial and later ones are ignored. With
             ' none, ZInicial keeps its previous value.
             For Each Variable As FormulaVariable In FRM._Parametros.Formula.Variables
-                If Variable.Uso = VariableUsos.Z Then
+                If Variable.Uso = UsoVariable.ITERACION Then
                     FRM._Parametros.ZInicial = Variable.Valor
                     Exit For
                 End If

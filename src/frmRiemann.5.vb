@@ -117,7 +117,7 @@ Partial Friend Class FRMRiemann
         TamanoImagenFinal = 0
         ' Both tables are indexed by CBTamaños.SelectedIndex, so the selection must be valid in
         ' whichever table the signature state picks; -1 throws.
-        If DLGAcercaDe.EstadoFirma = AcercaDe.EstadosFirma.Ninguno Then
+        If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
             TamanoImagenFinal = FRMTamaño.Resoluciones100(CBTamaños.SelectedIndex).Width
         Else
             TamanoImagenFinal = FRMTamaño.ResolucionesSoportadas100(CBTamaños.SelectedIndex).Width

@@ -1,0 +1,87 @@
+Imports System.Drawing.Imaging
+Imports Xunit
+Imports FFExplorer
+
+Public Class ImagenesTests
+
+    Private Shared Function Lleno(Ancho As Integer, Alto As Integer, C As Color) As Bitmap
+        Dim Imagen As New Bitmap(Ancho, Alto, PixelFormat.Format32bppArgb)
+        Using G As Graphics = Graphics.FromImage(Imagen)
+            G.Clear(C)
+        End Using
+        Return Imagen
+    End Function
+
+    <Fact>
+    Public Sub FastImageDevuelveEnToBitmapLosPixelesEscritos()
+        Using FI As FastImage = FastImage.Create(Lleno(3, 2, Color.Blue))
+            FI.SetPixel(2, 1, Color.FromArgb(128, 10, 20, 30))
+            Dim Imagen As Bitmap = FI.ToBitmap
+            Assert.Equal(Color.FromArgb(128, 10, 20, 30).ToArgb, Imagen.GetPixel(2, 1).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, Imagen.GetPixel(0, 0).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RotaImagenGiraEnSentidoHorarioAlrededorDelCentroOElPuntoDado()
+        Dim Imagen As Bitmap = Lleno(4, 4, Color.Blue)
+        Imagen.SetPixel(0, 0, Color.Red)
+        Assert.Equal(Color.Red.ToArgb, Imagenes.RotaImagen(Imagen, 90).GetPixel(3, 0).ToArgb)
+        Assert.Equal(Color.Red.ToArgb, Imagenes.RotaImagen(Imagen, 180).GetPixel(3, 3).ToArgb)
+        Dim Girada As Bitmap = Imagenes.RotaImagen(Imagen, 180, New Point(1, 1))
+        Assert.Equal(Color.Red.ToArgb, Girada.GetPixel(1, 1).ToArgb)
+        Assert.Equal(0, Girada.GetPixel(3, 3).A)
+    End Sub
+
+    <Fact>
+    Public Sub AjustarGammaAclaraYPintaDeFondoLasColumnasSinCalcular()
+        Dim Imagen As Bitmap = Lleno(4, 2, Color.FromArgb(64, 64, 64))
+        Assert.Equal(128, Imagenes.AjustarGamma(Imagen, 2.0F).GetPixel(0, 0).R)
+        Dim Reanudada As Bitmap = Imagenes.AjustarGamma(Imagen, 1, 2, Color.White, PixelFormat.Format24bppRgb)
+        Assert.Equal(PixelFormat.Format24bppRgb, Reanudada.PixelFormat)
+        Assert.Equal(Color.FromArgb(64, 64, 64).ToArgb, Reanudada.GetPixel(1, 1).ToArgb)
+        Assert.Equal(Color.White.ToArgb, Reanudada.GetPixel(2, 0).ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub RecortaBordesImagenQuitaSoloLoTransparente()
+        Dim Imagen As Bitmap = Lleno(5, 5, Color.Transparent)
+        Imagen.SetPixel(1, 2, Color.Red)
+        Imagen.SetPixel(3, 1, Color.Green)
+        Dim Recortada As Bitmap = Imagenes.RecortaBordesImagen(Imagen)
+        Assert.Equal(New Size(3, 2), Recortada.Size)
+        Assert.Equal(Color.Red.ToArgb, Recortada.GetPixel(0, 1).ToArgb)
+        Assert.Same(Recortada, Imagenes.RecortaBordesImagen(Recortada))
+    End Sub
+
+    <Fact>
+    Public Sub DameImagenEscalaGrisesUsaLaLuminanciaYConservaElAlfa()
+        Dim Imagen As New Bitmap(1, 1, PixelFormat.Format32bppArgb)
+        Imagen.SetPixel(0, 0, Color.FromArgb(128, 200, 100, 50))
+        Dim Gris As Color = Imagenes.DameImagenEscalaGrises(Imagen).GetPixel(0, 0)
+        Assert.Equal(Color.FromArgb(128, 124, 124, 124).ToArgb, Gris.ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub MiniaturaB64VuelveConElTamañoPedido()
+        Dim Miniatura As Bitmap = Imagenes.DameImagenB64(Imagenes.DameB64Imagen(Lleno(60, 40, Color.Red), True, Enumeraciones.TamañosDeMiniatura.x24))
+        Assert.Equal(New Size(24, 24), Miniatura.Size)
+        Assert.Equal(Color.Red.ToArgb, Miniatura.GetPixel(12, 12).ToArgb)
+        Assert.Null(Imagenes.DameImagenB64(""))
+    End Sub
+
+    <Fact>
+    Public Sub PNGGuardadoConParametrosLosDevuelveAlDesesteganografiar()
+        Dim Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "FFE-ImagenesTests.png")
+        Dim Original As Bitmap = Lleno(40, 40, Color.Green)
+        FRMArchivo.GuardaImagenEnArchivo(Original, Ruta, "LineaDeParametros")
+        Assert.Equal(Color.Green.ToArgb, Original.GetPixel(0, 0).ToArgb)
+        Using Leida As New Bitmap(Ruta)
+            Dim Carga As String = Criptografia.Desesteganografiar(Leida)
+            Dim Texto As String = Criptografia.Cifrado(False, Criptografia.CambiaTerminacionB64(Carga, False))
+            Assert.Equal("LineaDeParametros", Split(Texto, vbTab)(1))
+        End Using
+        IO.File.Delete(Ruta)
+    End Sub
+
+End Class
