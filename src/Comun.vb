@@ -47,7 +47,7 @@ Friend Module Comun
     ''' <summary>True mientras se lee un archivo de parámetros; el cierre de la ventana principal lo espera.</summary>
     Friend ArchivoAbierto As Boolean
     Friend MostradoAvisoNuevaVersion As Boolean
-    ''' <summary>Listas de FRMEdicion que se despliegan al pasar el ratón.</summary>
+    ''' <summary>Si es True, las listas de FRMEdicion se despliegan al pasar el ratón; nada lo activa.</summary>
     Friend ExpandirListados As Boolean
 
     ''' <summary>Marca de los parámetros con paleta del editor en los menús y listas.</summary>
@@ -426,29 +426,87 @@ Friend Module Comun
 #Region "Algoritmos"
 
     ''' <summary>
-    ''' Plano de referencia de cada algoritmo: el encuadre de "encajar en ventana", la base del zoom y,
-    ''' para las constantes aleatorias, su rango.
+    ''' Plano de referencia de cada algoritmo (el de su parámetro JSON_ por defecto): el encuadre de
+    ''' "encajar en ventana", la base del zoom y, para las constantes aleatorias, su rango.
     ''' </summary>
     Friend Sub InicializaCoordenadasEncaje(Algoritmo As AlgoritmoFractal, ByRef XMin As Double, ByRef XMax As Double, ByRef YMin As Double, ByRef YMax As Double)
         Dim Plano As Double()
         Select Case Algoritmo
-            Case AlgoritmoFractal.MANDELBROT, AlgoritmoFractal.BUDDHABROT, AlgoritmoFractal.ANTIBUDDHABROT,
-                 AlgoritmoFractal.BUDDHABROT_HOMOGENEO, AlgoritmoFractal.ANTIBUDDHABROT_HOMOGENEO
-                Plano = {-2, 1, -1, 1}
-            Case AlgoritmoFractal.BURNINGSHIPM : Plano = {-2.5, 1.5, -2, 1}
-            Case AlgoritmoFractal.LAMBDAM : Plano = {-2, 4, -2, 2}
-            Case AlgoritmoFractal.MAGNET1M, AlgoritmoFractal.MAGNET2M : Plano = {-2, 4, -3, 3}
-            ' Eje X: parámetro; eje Y: valores de la órbita (logística en [0, 1])
+            Case AlgoritmoFractal.JULIAI, AlgoritmoFractal.FATOUI, AlgoritmoFractal.PHOENIXMI, AlgoritmoFractal.PHOENIXJI,
+                 AlgoritmoFractal.BURNINGSHIPJI, AlgoritmoFractal.NOVAMNI, AlgoritmoFractal.NOVAMHI, AlgoritmoFractal.NOVAMHOI,
+                 AlgoritmoFractal.NOVAMSCI, AlgoritmoFractal.NOVAMWI, AlgoritmoFractal.NOVAMCI, AlgoritmoFractal.COLLATZI, AlgoritmoFractal.SPIDERJI,
+                 AlgoritmoFractal.MANOWARJI, AlgoritmoFractal.LAMBDAJI, AlgoritmoFractal.FORMULAJI, AlgoritmoFractal.MANDELBROTM,
+                 AlgoritmoFractal.JULIAM, AlgoritmoFractal.FATOUM, AlgoritmoFractal.PHOENIXMM, AlgoritmoFractal.PHOENIXJM,
+                 AlgoritmoFractal.BURNINGSHIPMM, AlgoritmoFractal.BURNINGSHIPJM, AlgoritmoFractal.NEWTONM, AlgoritmoFractal.HALLEYM,
+                 AlgoritmoFractal.SECANTEM, AlgoritmoFractal.HOUSEHOLDERM, AlgoritmoFractal.SCHRODERM, AlgoritmoFractal.STEFFENSENM,
+                 AlgoritmoFractal.LAGUERREM, AlgoritmoFractal.WHITTAKERM, AlgoritmoFractal.CHEBYSHEVM, AlgoritmoFractal.NOVAMNM,
+                 AlgoritmoFractal.NOVAJNM, AlgoritmoFractal.NOVAMHM, AlgoritmoFractal.NOVAJHM, AlgoritmoFractal.NOVAMHOM, AlgoritmoFractal.NOVAJHOM,
+                 AlgoritmoFractal.NOVAMSCM, AlgoritmoFractal.NOVAJSCM, AlgoritmoFractal.NOVAMWM, AlgoritmoFractal.NOVAJWM, AlgoritmoFractal.NOVAMCM,
+                 AlgoritmoFractal.NOVAJCM, AlgoritmoFractal.COLLATZM, AlgoritmoFractal.MAGNET1MM, AlgoritmoFractal.MAGNET1JM,
+                 AlgoritmoFractal.MAGNET2MM, AlgoritmoFractal.MAGNET2JM, AlgoritmoFractal.SPIDERMM, AlgoritmoFractal.SPIDERJM,
+                 AlgoritmoFractal.MANOWARMM, AlgoritmoFractal.MANOWARJM, AlgoritmoFractal.LAMBDAMM, AlgoritmoFractal.LAMBDAJM,
+                 AlgoritmoFractal.MULLERM, AlgoritmoFractal.PARHALLEYM, AlgoritmoFractal.FORMULAMM, AlgoritmoFractal.FORMULAJM
+                Plano = {-3, 3, -3, 3}
+            Case AlgoritmoFractal.MANDELBROT, AlgoritmoFractal.BUDDHABROT, AlgoritmoFractal.ANTIBUDDHABROT, AlgoritmoFractal.SPIDERM,
+                 AlgoritmoFractal.MANOWARM, AlgoritmoFractal.FORMULAM, AlgoritmoFractal.BUDDHABROT_HOMOGENEO,
+                 AlgoritmoFractal.ANTIBUDDHABROT_HOMOGENEO
+                Plano = {-2.5, 1.5, -2, 2}
+            Case AlgoritmoFractal.MANDELBOX2DROUNDED, AlgoritmoFractal.MANDELBOX2DSQUARED, AlgoritmoFractal.MANDELBOX2DROUNDEDXRAY,
+                 AlgoritmoFractal.MANDELBOX2DSQUAREDXRAY, AlgoritmoFractal.MANDELBOX2DORIGINAL, AlgoritmoFractal.MANDELBOX2DORIGINALXRAY
+                Plano = {-6.5, 6.5, -6.5, 6.5}
+            Case AlgoritmoFractal.BURNINGSHIPMI, AlgoritmoFractal.MAGNET1MI, AlgoritmoFractal.MAGNET1JI, AlgoritmoFractal.MAGNET2MI,
+                 AlgoritmoFractal.MAGNET2JI
+                Plano = {-4, 4, -4, 4}
+            Case AlgoritmoFractal.MAGNET1M, AlgoritmoFractal.MAGNET1J, AlgoritmoFractal.MAGNET2M, AlgoritmoFractal.MAGNET2J, AlgoritmoFractal.LAMBDAM
+                Plano = {-2.5, 4.5, -3.5, 3.5}
+            Case AlgoritmoFractal.MANDELBROTI, AlgoritmoFractal.SPIDERMI, AlgoritmoFractal.MANOWARMI, AlgoritmoFractal.FORMULAMI
+                Plano = {-2, 5, -3.5, 3.5}
+            Case AlgoritmoFractal.BURNINGSHIPM, AlgoritmoFractal.LAMBDAMI, AlgoritmoFractal.LORENZ_ATTRACTOR, AlgoritmoFractal.SIMONE_ATTRACTOR
+                Plano = {-2.5, 2.5, -2.5, 2.5}
+            Case AlgoritmoFractal.IFS_SIERPINSKI_CARPET, AlgoritmoFractal.IFS_SPACE_FILLING_CURVE
+                Plano = {-0.05, 1.051, -0.05, 1.051}
+            Case AlgoritmoFractal.FATOU : Plano = {-5, 5, -5, 5}
+            Case AlgoritmoFractal.PHOENIXJ : Plano = {-1.8, 1.8, -1.8, 1.8}
+            Case AlgoritmoFractal.COLLATZ : Plano = {-5, 5, -3, 3}
             Case AlgoritmoFractal.BIFMANDELBROT : Plano = {-2, 0.25, -2, 2}
-            Case AlgoritmoFractal.BIFLOGISTICA : Plano = {2.5, 4, 0, 1}
-            ' Lyapunov: los dos ejes son los parámetros que alterna la secuencia
+            Case AlgoritmoFractal.BIFLOGISTICA : Plano = {2.4, 4, 0, 1}
             Case AlgoritmoFractal.BIFLYAPUNOVL : Plano = {2, 4, 2, 4}
             Case AlgoritmoFractal.BIFLYAPUNOVM : Plano = {-2, 0.25, -2, 0.25}
-            Case AlgoritmoFractal.MANDELBOX2DROUNDED To AlgoritmoFractal.MANDELBOX2DORIGINALXRAY : Plano = {-6, 6, -6, 6}
-            Case AlgoritmoFractal.IFS_BARNSLEY_FERN : Plano = {-3, 3, 0, 10}
-            Case AlgoritmoFractal.IFS_BARNSLEY_DRAGON To AlgoritmoFractal.IFS_TWIG, AlgoritmoFractal.IFS_TREE_04 To AlgoritmoFractal.IFS_DURER_PENTAGONS,
-                 AlgoritmoFractal.IFS_LEVY_CURVE_TREE
-                Plano = {-0.5, 1.5, -0.5, 1.5}
+            Case AlgoritmoFractal.IFS_BARNSLEY_FERN : Plano = {-5.221, 5.696, -0.422, 10.495}
+            Case AlgoritmoFractal.IFS_BARNSLEY_DRAGON : Plano = {-6.81, 6.727, -1.824, 11.713}
+            Case AlgoritmoFractal.IFS_HEIGHWAY_DRAGON : Plano = {-0.408, 1.242, -0.658, 0.992}
+            Case AlgoritmoFractal.IFS_GOLDEN_DRAGON : Plano = {-0.317, 1.16, -0.552, 0.925}
+            Case AlgoritmoFractal.IFS_LEVY_CURVE : Plano = {-0.601, 1.6, -0.726, 1.475}
+            Case AlgoritmoFractal.IFS_KOCH_CURVE : Plano = {-0.05, 1.051, -0.406, 0.695}
+            Case AlgoritmoFractal.IFS_KIESSWETTER_CURVE : Plano = {-0.596, 1.596, -1.097, 1.095}
+            Case AlgoritmoFractal.IFS_CANTOR_SET : Plano = {-0.051, 1.05, -0.05, 1.051}
+            Case AlgoritmoFractal.IFS_CRABS_PROCESSION : Plano = {-0.161, 1.161, -0.06, 1.262}
+            Case AlgoritmoFractal.IFS_SIERPINSKI_TRIANGLE : Plano = {-0.05, 1.05, -0.117, 0.983}
+            Case AlgoritmoFractal.IFS_VEGETAL_TAPESTRY : Plano = {-0.966, 2.048, -1.007, 2.007}
+            Case AlgoritmoFractal.IFS_PENTADENDRITE : Plano = {-0.053, 1.05, -0.243, 0.86}
+            Case AlgoritmoFractal.IFS_TREE_01 : Plano = {-0.263, 0.263, -0.031, 0.495}
+            Case AlgoritmoFractal.IFS_TREE_02 : Plano = {-1.106, 1.128, -0.11, 2.124}
+            Case AlgoritmoFractal.IFS_TREE_03 : Plano = {0.016, 1.006, -0.036, 0.954}
+            Case AlgoritmoFractal.IFS_MAPLE_LEAF : Plano = {-3.764, 3.645, -3.707, 3.702}
+            Case AlgoritmoFractal.IFS_LEAF : Plano = {-3.262, 3.261, -0.434, 6.089}
+            Case AlgoritmoFractal.IFS_TWIG : Plano = {-0.037, 0.913, 0.023, 0.973}
+            Case AlgoritmoFractal.LAMBDAJ : Plano = {-1, 2, -1.5, 1.5}
+            Case AlgoritmoFractal.IFS_TREE_04 : Plano = {-0.526, 0.526, -0.087, 0.965}
+            Case AlgoritmoFractal.IFS_SIERPINSKI_ITERATIONS : Plano = {-0.051, 1.05, -0.051, 1.05}
+            Case AlgoritmoFractal.IFS_SIERPINSKI_PENTAGON : Plano = {-1.046, 1.046, -0.951, 1.141}
+            Case AlgoritmoFractal.IFS_KOCH_SNOWFLAKE : Plano = {-1.099, 1.098, -1.1, 1.097}
+            Case AlgoritmoFractal.IFS_KOCH_ANTI_SNOWFLAKE : Plano = {-1.1, 1.099, -1.099, 1.1}
+            Case AlgoritmoFractal.IFS_LEVY_DIAMONDS : Plano = {-1.773, 1.799, -1.779, 1.793}
+            Case AlgoritmoFractal.IFS_Z2_GOLDEN_DRAGON : Plano = {-1.829, 1.834, -1.835, 1.828}
+            Case AlgoritmoFractal.IFS_Z2_HEIGHWAY_DRAGON : Plano = {-2.519, 2.496, -2.523, 2.492}
+            Case AlgoritmoFractal.IFS_TWIN_DRAGON : Plano = {-0.417, 1.417, -0.917, 0.917}
+            Case AlgoritmoFractal.IFS_SYMMETRIC_BINARY_TREE : Plano = {-0.678, 0.678, -0.096, 1.26}
+            Case AlgoritmoFractal.IFS_TERDRAGON : Plano = {-0.119, 1.119, -0.619, 0.619}
+            Case AlgoritmoFractal.IFS_MC_WORTER_PENTIGREE : Plano = {-1.073, 1.071, -1.075, 1.069}
+            Case AlgoritmoFractal.IFS_FUDGEFLAKE : Plano = {-1.345, 1.128, -1.174, 1.299}
+            Case AlgoritmoFractal.IFS_FLOW_SNAKE : Plano = {-1.127, 1.126, -1.126, 1.127}
+            Case AlgoritmoFractal.IFS_DURER_PENTAGONS : Plano = {-1.044, 1.046, -0.951, 1.139}
+            Case AlgoritmoFractal.IFS_LEVY_CURVE_TREE : Plano = {-0.601, 1.599, -1.094, 1.106}
             Case Else : Plano = {-2, 2, -2, 2}
         End Select
         XMin = Plano(0) : XMax = Plano(1) : YMin = Plano(2) : YMax = Plano(3)

@@ -1459,7 +1459,7 @@ End Class"
                         End Select
 
                         ' Recogemos la variable que indica el valor actual de la iteración
-                        If Variable.Uso = Enumeraciones.UsoVariable.PIXEL Then
+                        If Variable.Uso = Enumeraciones.UsoVariable.ITERACION Then
                             VarPrev = Variable.Letra
                         End If
                     Next

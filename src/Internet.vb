@@ -12,7 +12,11 @@ Friend Module Internet
     ''' </summary>
     Private Const HashVersion As String = "y6gpDVyLmp6O1QpKm7i0dcyw5Ag="
 
-    Friend ReadOnly URLBase As New Uri(My.Settings.URLBase)
+    Friend ReadOnly Property URLBase As Uri
+        Get
+            Return New Uri(My.Settings.URLBase)
+        End Get
+    End Property
     Private ReadOnly DirectorioWebEFF As String = "FFE/"
 
 #Region "Documentos"

@@ -278,7 +278,7 @@ Partial Friend Class MDIPrincipal
         End If
     End Sub
 
-    Friend Sub SubmenuVerDiseñadorFractalesLineales_Click(sender As Object, e As EventArgs)
+    Friend Sub SubmenuVerDiseñadorFractalesLineales_Click(sender As Object, e As EventArgs) Handles SubmenuVerDiseñadorFractalesLineales.Click
         ' A Nothing sender skips the splash-screen test, so code can open this designer while the
         ' splash screen is still showing. A real menu click cannot.
         If Not SplashScreenInstance.Visible OrElse IsNothing(sender) Then

@@ -33,7 +33,7 @@ Module Program
         ' the folder text, even inside a longer path.
         Dim valorPath As String = Environment.GetEnvironmentVariable("PATH")
         If Not valorPath.Contains(dllDir) Then
-            Environment.SetEnvironmentVariable("PATH", dllDir & ";" & valorPath)
+            Environment.SetEnvironmentVariable("PATH", dllDir & Path.PathSeparator & valorPath)
         End If
 
         '' dynamically load assemblies
