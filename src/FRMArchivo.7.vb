@@ -100,8 +100,9 @@ Partial Friend Class FRMArchivo
 
         ' Se comprueba si existe el archivo
         If Not fiReciclaje.Exists Then
-            ' A missing file is created empty and closed at once so the handle is released. The
+            ' A missing file (and its folder) is created empty and closed at once so the handle is released. The
             ' list is still built from whatever Historial holds.
+            fiReciclaje.Directory.Create()
             fiReciclaje.Create().Close()
         Else
 
@@ -238,8 +239,9 @@ Partial Friend Class FRMArchivo
 
         ' Si no existe lo crea
         If Not fiParametros.Exists Then
-            ' A new empty file leaves RegistroParametros empty, so the menus and list stay
+            ' A new empty file (in a new folder if needed) leaves RegistroParametros empty, so the menus and list stay
             ' cleared.
+            fiParametros.Directory.Create()
             fiParametros.Create().Close()
         Else
 

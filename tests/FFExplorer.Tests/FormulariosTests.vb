@@ -1,0 +1,109 @@
+Imports Xunit
+
+Public Class FormulariosTests
+
+    ' Lo que el arranque deja hecho antes de crear las ventanas de herramientas: la ventana
+    ' principal existe y los nombres de las trampas ya están en el diccionario.
+    Private Shared Sub PreparaArranque()
+        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
+        If Diccionarios.TipoTrampaNombre.Count = 0 Then Diccionarios.InicializaDiccionariosTrampa()
+    End Sub
+
+    ' Entradas de algoritmo del menú, recorridas como FRMArchivo.ObtenerAlgoritmosMenu.
+    Private Shared Function EntradasDeAlgoritmo(Menu As ToolStripMenuItem) As List(Of ToolStripMenuItem)
+        Dim Entradas As New List(Of ToolStripMenuItem)
+        For Each Item In Menu.DropDownItems.OfType(Of ToolStripMenuItem)()
+            If Item.HasDropDownItems Then
+                Entradas.AddRange(EntradasDeAlgoritmo(Item))
+            ElseIf Not String.IsNullOrEmpty(CStr(Item.Tag)) Then
+                Entradas.Add(Item)
+            End If
+        Next
+        Return Entradas
+    End Function
+
+    <Fact>
+    Public Sub FormulariosDelArranqueSeCreanYSeMuestran()
+        PreparaArranque()
+        Using Splash As New SSCarga()
+            Splash.Show()
+            Application.DoEvents()
+            ' Load deja este indicador en False si falla antes de ajustarse a la imagen de fondo.
+            Assert.True(Global.FFExplorer.My.SplashScreenProperties.SplashLoadFinished)
+            Assert.Equal(Splash.BackgroundImage.Size, Splash.ClientSize)
+        End Using
+        Using Lienzo As New FRMLienzo()
+            Assert.NotNull(Lienzo.Icon)
+        End Using
+        For Each Tipo In {GetType(FRMArchivo), GetType(FRMParametros), GetType(FRMEdicion), GetType(DLGConfiguracion),
+                          GetType(DLGSelector), GetType(FRMFormula), GetType(DLGAcercaDe), GetType(FRMPaletas), GetType(FRMTrampa),
+                          GetType(FRMAgregado), GetType(FRMRuido), GetType(FRMDiagrama), GetType(FRMRiemann), GetType(FRMMapaJulias),
+                          GetType(FRMCaleidoscopio), GetType(FRMExportarParametros), GetType(FRMImportarParametros),
+                          GetType(FRMTamaño), GetType(FRMTareas), GetType(FRMInformacion), GetType(FRMOpciones)}
+            Using Ventana = CType(Activator.CreateInstance(Tipo), Form)
+                If Not Tipo.Name.StartsWith("DLG") Then Ventana.MdiParent = Comun.MainFormInstance
+                Ventana.Show()
+                Application.DoEvents()
+                ' Mono cierra la ventana cuando su Load lanza una excepción.
+                Assert.False(Ventana.IsDisposed, Tipo.Name)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CadaEntradaDelMenuNuevoDaSuClaveDeCarga()
+        PreparaArranque()
+        If Diccionarios.AlgoritmoCargaNombre.Count = 0 Then Diccionarios.InicializaDiccionariosCarga()
+        ' Los textos del menú son claves de un StringDictionary: repetidos, este paso lanza.
+        If Diccionarios.NombreAlgoritmoFormulaJSON.Count = 0 Then Diccionarios.InicializaDiccionarioNombreAlgoritmoFormulaJSON()
+        Dim Lineal As String = Comun.Recursos.GetString("General_Lineal", Comun.CIRecursos).ToLower
+        Dim Puntos As String = Comun.Recursos.GetString("General_Puntos", Comun.CIRecursos).ToLower
+        Dim Entradas = EntradasDeAlgoritmo(Comun.MainFormInstance.SubmenuNuevoTipo)
+        Assert.NotEmpty(Entradas)
+        For Each Entrada In Entradas
+            Dim Clave As String = Diccionarios.DameClaveAlgoritmoCargaNombre(Entrada.Text)
+            Dim Tipo As String = Split(CStr(Entrada.Tag), " = ")(0).ToLower
+            If Tipo = "ninguno" Then
+                ' Los patrones lineales se reconocen por estas palabras (FRMArchivo.10.vb:484, .22.vb:100).
+                Assert.StartsWith("~lineal", Clave)
+                Assert.StartsWith(Lineal, Entrada.Text.ToLower)
+                Assert.Equal(Clave.StartsWith("~linealaleatorio"), Entrada.Text.ToLower.Contains(Puntos))
+            Else
+                Assert.True(Clave = "~" & Tipo OrElse Clave = "~" & Tipo & "_a", Entrada.Name & " -> " & Clave)
+            End If
+            ' Las variantes aleatorias se distinguen por su texto (FRMArchivo.19.vb:399).
+            Assert.Equal(Clave.EndsWith("_a") OrElse Clave.StartsWith("~linealaleatorio"), Entrada.Text.Contains("random"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LasListasTienenLosValoresQueElCodigoInterpreta()
+        PreparaArranque()
+        Using Tamaño As New FRMTamaño(), Agregado As New FRMAgregado(), Configuracion As New DLGConfiguracion()
+            For Each Relacion In Agregado.CBRelacionesDeAspecto.Items
+                Assert.NotNull(Tamaño.DameResoluciones(Relacion.ToString))
+            Next
+            ' DLGConfiguracion guarda la opción como /SPnn con Format(CInt(elemento), "00").
+            For i = 0 To Configuracion.CBNumeroSubprocesos.Items.Count - 1
+                Assert.Equal(i + 1, CInt(Configuracion.CBNumeroSubprocesos.Items(i)))
+            Next
+            Assert.Equal(Comun.Recursos.GetString("General_Iniciar", Comun.CIRecursos), Agregado.BTNIniciar.Text)
+        End Using
+        Using Edicion As New FRMEdicion()
+            For Each Lista As IList In New IList() {Edicion.LBTrampas.Items, Edicion.LBFormas.Items, Edicion.CBFormasEscape.Items}
+                Dim Tipos = Lista.Cast(Of Object).Select(Function(Nombre) Diccionarios.DameClaveTipoTrampaNombre(Nombre.ToString)).ToList
+                Assert.Equal(Lista.Count, Tipos.Distinct.Count)
+            Next
+        End Using
+        Using Parametros As New FRMParametros()
+            Dim Claves = Comun.Recursos.GetResourceSet(Globalization.CultureInfo.InvariantCulture, True, True).Cast(Of DictionaryEntry).Select(Function(t) CStr(t.Key))
+            For Each Clave In Claves.Where(Function(c) c.StartsWith("FRMParametros_IFS_"))
+                Assert.Contains(Of String)(Comun.Recursos.GetString(Clave, Comun.CIRecursos), Parametros.CBSistemaFunciones.Items.Cast(Of String))
+            Next
+            Assert.Contains(Of String)(Comun.Recursos.GetString("FRMParametros_Secante", Comun.CIRecursos), Parametros.LBIRF.Items.Cast(Of String))
+            Assert.Contains(Of String)(Comun.Recursos.GetString("FRMParametros_Logistica", Comun.CIRecursos), Parametros.LBBifurcacion.Items.Cast(Of String))
+            Assert.Contains(Of String)(Comun.Recursos.GetString("FRMParametros_MutacionS", Comun.CIRecursos), Parametros.CBMetodoMB2D.Items.Cast(Of String))
+        End Using
+    End Sub
+
+End Class

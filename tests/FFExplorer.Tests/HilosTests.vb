@@ -1,0 +1,114 @@
+Imports System.ComponentModel
+Imports System.Numerics
+Imports System.Reflection
+Imports Xunit
+Imports FFExplorer
+Imports FFExplorer.Enumeraciones
+
+Public Class HilosTests
+
+    ' Lienzo de Ancho x Alto sobre el cuadrado [-2, 2] x [-2, 2], con dos hilos.
+    Private Shared Function NuevoLienzo(Algoritmo As AlgoritmoFractal, Ancho As Integer, Alto As Integer) As FRMLienzo
+        Comun.NumeroHilos = 2
+        Comun.DLLBytes = New Byte() {}
+        Dim L As New FRMLienzo
+        With L._Parametros
+            .Algoritmo = Algoritmo
+            .FXmin = -2 : .FXmax = 2 : .FYmin = -2 : .FYmax = 2
+        End With
+        L.AreasVacias = {New Rectangle(0, 0, Ancho, Alto)}
+        Return L
+    End Function
+
+    ' Calcula la imagen por el mismo camino que el BackgroundWorker del lienzo.
+    Private Shared Function Calcula(L As FRMLienzo, Imagen As Bitmap) As Bitmap
+        Dim e As New DoWorkEventArgs(Imagen)
+        GetType(FRMLienzo).GetMethod("BGW_DoWork", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(L, New Object() {New BackgroundWorker, e})
+        Return DirectCast(e.Result, Bitmap)
+    End Function
+
+    Private Shared Function Negro(C As Color) As Boolean
+        Return (C.ToArgb And &HFFFFFF) = 0
+    End Function
+
+    <Fact>
+    Public Sub BuddhabrotSigueLasOrbitasQueEscapanYAntibuddhabrotLasQueNo()
+        ' 20 píxeles, uno cada 0,2, con la fila 0 de la imagen en y = 2: (19, 0) es la esquina
+        ' (1,9; 1,9), que escapa y a la que no llega ninguna órbita acotada, y (9, 9) es
+        ' (-0,1; 0,1), del cardioide. El rojo itera hasta Tolerancia.
+        Using L = NuevoLienzo(AlgoritmoFractal.BUDDHABROT_HOMOGENEO, 20, 20)
+            L._Parametros.Tolerancia = 25
+            Dim Imagen = Calcula(L, New Bitmap(20, 20))
+            Assert.NotEqual(0, CInt(Imagen.GetPixel(19, 0).R))
+            Assert.Equal(0, L.Interrupcion)
+        End Using
+        Using L = NuevoLienzo(AlgoritmoFractal.ANTIBUDDHABROT_HOMOGENEO, 20, 20)
+            L._Parametros.Tolerancia = 25
+            Dim Imagen = Calcula(L, New Bitmap(20, 20))
+            Assert.True(Negro(Imagen.GetPixel(19, 0)))
+            Assert.NotEqual(0, CInt(Imagen.GetPixel(9, 9).R))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AtractorDeSimoneQuedaDentroDelCuadradoUnidad()
+        ' sin y cos no salen de [-1, 1]: columnas y filas 10 a 29 de 40.
+        Using L = NuevoLienzo(AlgoritmoFractal.SIMONE_ATTRACTOR, 40, 40)
+            L._Parametros.ConstanteC = New Complex(0.5, -0.3)
+            L._Parametros.Iteraciones = 200
+            Dim Imagen = Calcula(L, New Bitmap(40, 40))
+            Dim Pintados As Integer = 0
+            For x = 0 To 39
+                For y = 0 To 39
+                    If Not Negro(Imagen.GetPixel(x, y)) Then
+                        Pintados += 1
+                        Assert.InRange(x, 10, 29)
+                        Assert.InRange(y, 10, 29)
+                    End If
+                Next
+            Next
+            Assert.True(Pintados > 0)
+            Assert.Equal(200, L.Capturas)
+            Assert.Equal(0, L.Interrupcion)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HelechoDeBarnsleyTieneTalloYNoLlegaALaEsquina()
+        Using L = NuevoLienzo(AlgoritmoFractal.IFS_BARNSLEY_FERN, 30, 50)
+            With L._Parametros
+                .FXmin = -3 : .FXmax = 3 : .FYmin = 0 : .FYmax = 10
+                .Iteraciones = 100000
+                .ColorUltimaIteracion = Color.White
+                .Transformaciones = {New SistemaFuncionesIteradas.Transformacion(0, 0, 0, 0.16, 0, 0, 1),
+                                     New SistemaFuncionesIteradas.Transformacion(0.85, 0.04, -0.04, 0.85, 0, 1.6, 85),
+                                     New SistemaFuncionesIteradas.Transformacion(0.2, -0.26, 0.23, 0.22, 0, 1.6, 7),
+                                     New SistemaFuncionesIteradas.Transformacion(-0.15, 0.28, 0.26, 0.24, 0, 0.44, 7)}
+            End With
+            Dim Imagen = Calcula(L, New Bitmap(30, 50))
+            ' Un píxel cada 0,2 con la fila 0 en y = 10: (15, 45) es el tallo en (0, 1) y (1, 1)
+            ' la esquina (-2,8; 9,8).
+            Assert.False(Negro(Imagen.GetPixel(15, 45)))
+            Assert.True(Negro(Imagen.GetPixel(1, 1)))
+            Assert.Equal(0, L.Interrupcion)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DiagramaLogisticoConvergeAlPuntoFijo()
+        ' C de 2,5 a 4 en 31 columnas (la 6 es C = 2,8) y x de 1 a 0 en 21 filas. Para C = 2,8 la
+        ' órbita tiende a x = 1 - 1/C = 0,643 (fila 7) y no vuelve a x = 0,175 (fila 16).
+        Using L = NuevoLienzo(AlgoritmoFractal.BIFLOGISTICA, 31, 21)
+            With L._Parametros
+                .FXmin = 2.5 : .FXmax = 4 : .FYmin = 0 : .FYmax = 1
+                .Iteraciones = 1000
+            End With
+            Dim Imagen = Calcula(L, New Bitmap(31, 21))
+            Assert.False(Negro(Imagen.GetPixel(6, 7)))
+            Assert.True(Negro(Imagen.GetPixel(6, 16)))
+            Assert.Equal(0, L.Interrupcion)
+            Assert.Empty(L.InterrupcionSub)
+        End Using
+    End Sub
+
+End Class
