@@ -84,7 +84,7 @@ Partial Friend Class FRMArchivo
 
         ' For example, ...\Flor.jpg becomes <temp>\FLOR.png. A trimmed JPG therefore lands in the
         ' library as FLOR.PNG, not FLOR.JPG.
-        Patron = $"{CarpetaTemporalPatrones.FullName}\{UCase(IO.Path.GetFileName(Patron))}"
+        Patron = IO.Path.Combine(CarpetaTemporalPatrones.FullName, UCase(IO.Path.GetFileName(Patron)))
         Patron = $"{Strings.Left(Patron, InStrRev(Patron, ".") - 1)}.png"
         ImgPatron.Save(Patron, System.Drawing.Imaging.ImageFormat.Png)
        End If
@@ -92,7 +92,7 @@ Partial Friend Class FRMArchivo
      End Using
     End If
 
-    Dim NuevoArchivoPatron As String = UCase(Mid(Patron, InStrRev(Patron, "\") + 1))
+    Dim NuevoArchivoPatron As String = UCase(IO.Path.GetFileName(Patron))
 
     ' .JPEG is normalised to .JPG, so A.JPEG and A.JPG map to the same library file.
     If NuevoArchivoPatron.EndsWith(".JPEG") Then
