@@ -1,10 +1,12 @@
 #!/bin/bash
 # Builds the program and its tests, runs them under Mono and Xvfb, and prints "N passed, N failed".
+# LANG is a locale that the C library has (C.UTF-8): under one it lacks, GTK's text code that Mono's
+# drawing uses can crash the test host.
 set -o pipefail; cd "$(dirname "$0")"; log=$(mktemp)
-export PATH="$PWD/stubs/bin:$PATH" MONO_IOMAP=all LANG=en_US.UTF-8 XDG_DATA_HOME=$(mktemp -d)
+export PATH="$PWD/stubs/bin:$PATH" MONO_IOMAP=all LANG=C.UTF-8 XDG_DATA_HOME=$(mktemp -d)
 xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/FFExplorer.Tests/FFExplorer.Tests.vbproj 2>&1 | tee "$log"; rc=$?
 sum=$(grep -E '^(Passed|Failed)!' "$log" | tail -1)
-if [ -n "$sum" ]; then
+if [ -n "$sum" ] && ! grep -q "Test Run Aborted" "$log"; then
   p=$(sed -E 's/.*Passed: *([0-9]+).*/\1/' <<<"$sum"); f=$(sed -E 's/.*Failed: *([0-9]+).*/\1/' <<<"$sum")
   echo "$p passed, $f failed"
 else echo "0 passed, 1 failed"; [ $rc -eq 0 ] && rc=1; fi

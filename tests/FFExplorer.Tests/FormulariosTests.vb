@@ -63,6 +63,8 @@ Public Class FormulariosTests
         For Each Entrada In Entradas
             Dim Clave As String = Diccionarios.DameClaveAlgoritmoCargaNombre(Entrada.Text)
             Dim Tipo As String = Split(CStr(Entrada.Tag), " = ")(0).ToLower
+            ' Las fórmulas compiladas entran en el menú con su propia clave.
+            If Clave.StartsWith("~formula") Then Continue For
             If Tipo = "ninguno" Then
                 ' Los patrones lineales se reconocen por estas palabras (FRMArchivo.10.vb:484, .22.vb:100).
                 Assert.StartsWith("~lineal", Clave)
