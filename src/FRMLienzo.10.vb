@@ -252,26 +252,7 @@ Partial Friend Class FRMLienzo
                 ' e.g. 799 on an 800-pixel canvas. The first sorted entry short of that becomes
                 ' the resume point, and 0 means all three components finished.
                 If HT Then
-                    ' Seteamos de nuevo
-                    Interrupcion = 0
-
-                    InterrupcionSub = CType(ProgresoSubprocesosComponentes.Clone, Integer())
-                    Array.Sort(ProgresoSubprocesosComponentes)
-                    If ProgresoSubprocesosComponentes(0) > 0 Then
-                        ' Buscamos el punto de interrupción
-                        For i = 0 To ProgresoSubprocesosComponentes.Length - 1
-                            If ProgresoSubprocesosComponentes(i) <> (CM.Width - 1) Then
-                                Interrupcion = ProgresoSubprocesosComponentes(i)
-                                Exit For
-                            End If
-                        Next
-                    Else
-                        Interrupcion = -1
-                    End If
-                    InterrumpirCalculo = False
-                    If Interrupcion = 0 Then
-                        ReDim InterrupcionSub(-1)
-                    End If
+                    FijaInterrupcionComponentes(CM.Width)
 
                 Else
                     ' Capturas keeps the position reached. Interrupcion keeps it only when the run

@@ -8,6 +8,35 @@ Partial Friend Class FRMLienzo
     ' Los componentes de color suman su avance a InterrupcionNube desde hilos distintos.
     Private ReadOnly CerrojoNube As New Object
 
+    ''' <summary>
+    ''' Punto de reanudación de un cálculo por componentes de color: cada componente ha terminado
+    ''' en la columna Ancho - 1; la primera (ordenadas) que no llegó es el punto de reanudación, 0
+    ''' si todas terminaron y -1 si ninguna avanzó. InterrupcionSub guarda el avance en el orden
+    ''' de los componentes.
+    ''' </summary>
+    Private Sub FijaInterrupcionComponentes(ByVal Ancho As Integer)
+        ' Seteamos de nuevo
+        Interrupcion = 0
+
+        InterrupcionSub = CType(ProgresoSubprocesosComponentes.Clone, Integer())
+        Array.Sort(ProgresoSubprocesosComponentes)
+        If ProgresoSubprocesosComponentes(0) > 0 Then
+            ' Buscamos el punto de interrupción
+            For i = 0 To ProgresoSubprocesosComponentes.Length - 1
+                If ProgresoSubprocesosComponentes(i) <> (Ancho - 1) Then
+                    Interrupcion = ProgresoSubprocesosComponentes(i)
+                    Exit For
+                End If
+            Next
+        Else
+            Interrupcion = -1
+        End If
+        InterrumpirCalculo = False
+        If Interrupcion = 0 Then
+            ReDim InterrupcionSub(-1)
+        End If
+    End Sub
+
     Private Sub SumaProgresoNube(ByVal Valor As Double)
         SyncLock CerrojoNube
             InterrupcionNube += Valor
@@ -268,25 +297,8 @@ Partial Friend Class FRMLienzo
                     Err.Clear()
                 End Try
 
-                ' Same resume bookkeeping as the homogeneous Buddhabrot: a component has finished
-                ' at column Width - 1.
-                Interrupcion = 0
-                InterrupcionSub = CType(ProgresoSubprocesosComponentes.Clone, Integer())
-                Array.Sort(ProgresoSubprocesosComponentes)
-                If ProgresoSubprocesosComponentes(0) > 0 Then
-                    For i = 0 To ProgresoSubprocesosComponentes.Length - 1
-                        If ProgresoSubprocesosComponentes(i) <> (w - 1) Then
-                            Interrupcion = ProgresoSubprocesosComponentes(i)
-                            Exit For
-                        End If
-                    Next
-                Else
-                    Interrupcion = -1
-                End If
-                InterrumpirCalculo = False
-                If Interrupcion = 0 Then
-                    ReDim InterrupcionSub(-1)
-                End If
+                ' Same resume bookkeeping as the homogeneous Buddhabrot.
+                FijaInterrupcionComponentes(w)
 
                 ' Row 0 of the matrices is FYmax, the top of the image.
                 For x = 0 To w - 1
