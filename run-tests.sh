@@ -1,9 +1,8 @@
 #!/bin/bash
 # Builds the program and its tests, runs them under Mono and Xvfb, and prints "N passed, N failed".
-# LANG is a locale that the C library has (C.UTF-8): under one it lacks, GTK's text code that Mono's
-# drawing uses can crash the test host.
+# LANG is a locale that the C library has (C.UTF-8); MONO_GC_DEBUG as in the README's start command.
 set -o pipefail; cd "$(dirname "$0")"; log=$(mktemp)
-export PATH="$PWD/stubs/bin:$PATH" MONO_IOMAP=all LANG=C.UTF-8 XDG_DATA_HOME=$(mktemp -d)
+export PATH="$PWD/stubs/bin:$PATH" MONO_IOMAP=all LANG=C.UTF-8 MONO_GC_DEBUG=disable-minor XDG_DATA_HOME=$(mktemp -d)
 xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/FFExplorer.Tests/FFExplorer.Tests.vbproj 2>&1 | tee "$log"; rc=$?
 sum=$(grep -E '^(Passed|Failed)!' "$log" | tail -1)
 if [ -n "$sum" ] && ! grep -q "Test Run Aborted" "$log"; then

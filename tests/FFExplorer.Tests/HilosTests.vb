@@ -31,6 +31,57 @@ Public Class HilosTests
         Return (C.ToArgb And &HFFFFFF) = 0
     End Function
 
+    ' Lienzo de Mandelbrot de 21 x 21 con el preset que carga la entrada del menú Nuevo: un
+    ' píxel cada 0,2, con (10, 10) en el origen. La ventana principal es nueva, con su lienzo activo.
+    Private Shared Function NuevoMandelbrot() As FRMLienzo
+        Comun.MainFormInstance = New MDIPrincipal()
+        Dim L = NuevoLienzo(AlgoritmoFractal.MANDELBROT, 21, 21)
+        Using Archivo As New FRMArchivo
+            Archivo.AplicarAlgoritmo(L, Comun.MainFormInstance.SubmenuNuevoMandelbrot.Text)
+        End Using
+        With L._Parametros
+            .FXmin = -2 : .FXmax = 2 : .FYmin = -2 : .FYmax = 2
+        End With
+        Return L
+    End Function
+
+    <Fact>
+    Public Sub MandelbrotPintaElInteriorYElExterior()
+        Using L = NuevoMandelbrot()
+            Dim Imagen = Calcula(L, New Bitmap(21, 21))
+            ' (9, 10) es (-0,2; 0), dentro del conjunto; (18, 3) es (1,6; 1,4), que escapa.
+            Dim Interior As Integer = Color.FromArgb(255, New AlgoritmoDibujo(L._Parametros).MANDELBROT(New Complex(-0.2, 0), 0, 0)).ToArgb
+            Assert.Equal(Interior, Imagen.GetPixel(9, 10).ToArgb)
+            Assert.NotEqual(Interior, Imagen.GetPixel(18, 3).ToArgb)
+            Assert.Equal(0, L.Interrupcion)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MandelbrotInterrumpidoSigueDondeSeParo()
+        Using L = NuevoMandelbrot()
+            ' Una pasada anterior dejó los hilos en las columnas 10 y 11; esta se interrumpe tras
+            ' una columna por hilo.
+            Dim Imagen As New Bitmap(21, 21)
+            Using G = Graphics.FromImage(Imagen)
+                G.Clear(Color.Magenta)
+            End Using
+            L.InterrupcionSub = {10, 11}
+            L.InterrumpirCalculo = True
+            Imagen = Calcula(L, Imagen)
+            Assert.Equal(10, L.Interrupcion)
+            Assert.Equal({10, 11}, L.InterrupcionSub)
+            Assert.NotEqual(Color.Magenta.ToArgb, Imagen.GetPixel(11, 10).ToArgb)
+            Assert.Equal(Color.Magenta.ToArgb, Imagen.GetPixel(12, 10).ToArgb)
+            ' La reanudación termina las columnas que faltaban y no toca las anteriores.
+            Imagen = Calcula(L, Imagen)
+            Assert.Equal(0, L.Interrupcion)
+            Assert.Empty(L.InterrupcionSub)
+            Assert.NotEqual(Color.Magenta.ToArgb, Imagen.GetPixel(20, 10).ToArgb)
+            Assert.Equal(Color.Magenta.ToArgb, Imagen.GetPixel(9, 10).ToArgb)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BuddhabrotSigueLasOrbitasQueEscapanYAntibuddhabrotLasQueNo()
         ' 20 píxeles, uno cada 0,2, con la fila 0 de la imagen en y = 2: (19, 0) es la esquina
