@@ -162,4 +162,42 @@ Public Class HilosTests
         End Using
     End Sub
 
+    ' Esfera de 41 x 41 (disco de radio 20 centrado en (20, 20)) con el preset de Mandelbrot del
+    ' menú Nuevo, el lienzo desplazado para centrarlo en (-0,75; 0,1) sin cambiar su anchura de 4.
+    ' El radio de la esfera es esa anchura entre la del plano inicial, 1. En la cara inferior el
+    ' centro del disco es el punto (0, 0, -1), que se proyecta en el centro del plano con
+    ' opacidad de sombra 0, así que lleva el color del preset sin mezclar.
+    <Fact>
+    Public Sub EsferaInferiorLlevaElCentroDelPlanoAlCentroDelDisco()
+        Comun.MainFormInstance = New MDIPrincipal()
+        Comun.DLLBytes = New Byte() {}
+        Comun.NumeroHilos = 2
+        Dim L = Comun.MainFormInstance.FRMActivo
+        Using Archivo As New FRMArchivo
+            Archivo.AplicarAlgoritmo(L, Comun.MainFormInstance.SubmenuNuevoMandelbrot.Text)
+        End Using
+        With L._Parametros
+            .FXmin -= 0.25 : .FXmax -= 0.25 : .FYmin += 0.1 : .FYmax += 0.1
+        End With
+        Dim Centro As Integer = Color.FromArgb(255, New AlgoritmoDibujo(L._Parametros).MANDELBROT(New Complex(-0.75, 0.1), 0, 0)).ToArgb
+        ' Se prueban las dos rutas: columnas en secuencia y filas en paralelo.
+        For Each Paralelo In {False, True}
+            Comun.MainFormInstance.SubmenuActivarCalculoParaleloPorDefecto.Checked = Paralelo
+            Using R As New FRMRiemann
+                ' Lo que hacen ConfiguraFormulario (parámetros del lienzo activo) y el
+                ' temporizador (cara inferior) antes de lanzar el BackgroundWorker.
+                GetType(FRMRiemann).GetField("_Parametros", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(R, New ParametrosAlgoritmo(L))
+                GetType(FRMRiemann).GetField("Tipo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(R, TipoEsfera.VISTAPREVIAINFERIOR)
+                GetType(FRMRiemann).GetField("PosicionEsfera", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(R, New _3D.Rotacion3D(180, 0, 0, Eje.X))
+                GetType(FRMRiemann).GetMethod("BGW_DoWork", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(R, New Object() {New BackgroundWorker, New DoWorkEventArgs(New Bitmap(41, 41))})
+                Dim Imagen = DirectCast(GetType(FRMRiemann).GetField("MBEsfera", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(R), Bitmap)
+                Assert.Equal(Centro, Imagen.GetPixel(20, 20).ToArgb)
+                ' (20, 2) está dentro del disco y se pinta opaco; la esquina queda fuera y, sin
+                ' fondo marcado, transparente.
+                Assert.Equal(255, CInt(Imagen.GetPixel(20, 2).A))
+                Assert.Equal(0, CInt(Imagen.GetPixel(0, 0).A))
+            End Using
+        Next
+    End Sub
+
 End Class
