@@ -7,6 +7,8 @@ Imports FFExplorer.Enumeraciones
 
 Public Class HilosTests
 
+    Private Const Privado As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
     ' Lienzo de Ancho x Alto sobre el cuadrado [-2, 2] x [-2, 2], con dos hilos.
     Private Shared Function NuevoLienzo(Algoritmo As AlgoritmoFractal, Ancho As Integer, Alto As Integer) As FRMLienzo
         Comun.NumeroHilos = 2
@@ -23,7 +25,7 @@ Public Class HilosTests
     ' Calcula la imagen por el mismo camino que el BackgroundWorker del lienzo.
     Private Shared Function Calcula(L As FRMLienzo, Imagen As Bitmap) As Bitmap
         Dim e As New DoWorkEventArgs(Imagen)
-        GetType(FRMLienzo).GetMethod("BGW_DoWork", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(L, New Object() {New BackgroundWorker, e})
+        GetType(FRMLienzo).GetMethod("BGW_DoWork", Privado).Invoke(L, New Object() {New BackgroundWorker, e})
         Return DirectCast(e.Result, Bitmap)
     End Function
 
@@ -31,14 +33,24 @@ Public Class HilosTests
         Return (C.ToArgb And &HFFFFFF) = 0
     End Function
 
-    ' Lienzo de Mandelbrot de 21 x 21 con el preset que carga la entrada del menú Nuevo: un
-    ' píxel cada 0,2, con (10, 10) en el origen. La ventana principal es nueva, con su lienzo activo.
-    Private Shared Function NuevoMandelbrot() As FRMLienzo
-        Comun.MainFormInstance = New MDIPrincipal()
-        Dim L = NuevoLienzo(AlgoritmoFractal.MANDELBROT, 21, 21)
+    ' Carga en el lienzo el preset que carga la entrada Mandelbrot del menú Nuevo.
+    Private Shared Sub AplicaPresetMandelbrot(L As FRMLienzo)
         Using Archivo As New FRMArchivo
             Archivo.AplicarAlgoritmo(L, Comun.MainFormInstance.SubmenuNuevoMandelbrot.Text)
         End Using
+    End Sub
+
+    ' Color opaco que el algoritmo de Mandelbrot de estos parámetros da al punto.
+    Friend Shared Function ColorMandelbrot(Parametros As ParametrosAlgoritmo, Punto As Complex) As Integer
+        Return Color.FromArgb(255, New AlgoritmoDibujo(Parametros).MANDELBROT(Punto, 0, 0)).ToArgb
+    End Function
+
+    ' Lienzo de Mandelbrot de 21 x 21 con el preset del menú Nuevo: un píxel cada 0,2, con
+    ' (10, 10) en el origen. La ventana principal es nueva, con su lienzo activo.
+    Private Shared Function NuevoMandelbrot() As FRMLienzo
+        Comun.MainFormInstance = New MDIPrincipal()
+        Dim L = NuevoLienzo(AlgoritmoFractal.MANDELBROT, 21, 21)
+        AplicaPresetMandelbrot(L)
         With L._Parametros
             .FXmin = -2 : .FXmax = 2 : .FYmin = -2 : .FYmax = 2
         End With
@@ -50,7 +62,7 @@ Public Class HilosTests
         Using L = NuevoMandelbrot()
             Dim Imagen = Calcula(L, New Bitmap(21, 21))
             ' (9, 10) es (-0,2; 0), dentro del conjunto; (18, 3) es (1,6; 1,4), que escapa.
-            Dim Interior As Integer = Color.FromArgb(255, New AlgoritmoDibujo(L._Parametros).MANDELBROT(New Complex(-0.2, 0), 0, 0)).ToArgb
+            Dim Interior As Integer = ColorMandelbrot(L._Parametros, New Complex(-0.2, 0))
             Assert.Equal(Interior, Imagen.GetPixel(9, 10).ToArgb)
             Assert.NotEqual(Interior, Imagen.GetPixel(18, 3).ToArgb)
             Assert.Equal(0, L.Interrupcion)
@@ -173,24 +185,22 @@ Public Class HilosTests
         Comun.DLLBytes = New Byte() {}
         Comun.NumeroHilos = 2
         Dim L = Comun.MainFormInstance.FRMActivo
-        Using Archivo As New FRMArchivo
-            Archivo.AplicarAlgoritmo(L, Comun.MainFormInstance.SubmenuNuevoMandelbrot.Text)
-        End Using
+        AplicaPresetMandelbrot(L)
         With L._Parametros
             .FXmin -= 0.25 : .FXmax -= 0.25 : .FYmin += 0.1 : .FYmax += 0.1
         End With
-        Dim Centro As Integer = Color.FromArgb(255, New AlgoritmoDibujo(L._Parametros).MANDELBROT(New Complex(-0.75, 0.1), 0, 0)).ToArgb
+        Dim Centro As Integer = ColorMandelbrot(L._Parametros, New Complex(-0.75, 0.1))
         ' Se prueban las dos rutas: columnas en secuencia y filas en paralelo.
         For Each Paralelo In {False, True}
             Comun.MainFormInstance.SubmenuActivarCalculoParaleloPorDefecto.Checked = Paralelo
             Using R As New FRMRiemann
                 ' Lo que hacen ConfiguraFormulario (parámetros del lienzo activo) y el
                 ' temporizador (cara inferior) antes de lanzar el BackgroundWorker.
-                GetType(FRMRiemann).GetField("_Parametros", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(R, New ParametrosAlgoritmo(L))
-                GetType(FRMRiemann).GetField("Tipo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(R, TipoEsfera.VISTAPREVIAINFERIOR)
-                GetType(FRMRiemann).GetField("PosicionEsfera", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(R, New _3D.Rotacion3D(180, 0, 0, Eje.X))
-                GetType(FRMRiemann).GetMethod("BGW_DoWork", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(R, New Object() {New BackgroundWorker, New DoWorkEventArgs(New Bitmap(41, 41))})
-                Dim Imagen = DirectCast(GetType(FRMRiemann).GetField("MBEsfera", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(R), Bitmap)
+                GetType(FRMRiemann).GetField("_Parametros", Privado).SetValue(R, New ParametrosAlgoritmo(L))
+                GetType(FRMRiemann).GetField("Tipo", Privado).SetValue(R, TipoEsfera.VISTAPREVIAINFERIOR)
+                GetType(FRMRiemann).GetField("PosicionEsfera", Privado).SetValue(R, New _3D.Rotacion3D(180, 0, 0, Eje.X))
+                GetType(FRMRiemann).GetMethod("BGW_DoWork", Privado).Invoke(R, New Object() {New BackgroundWorker, New DoWorkEventArgs(New Bitmap(41, 41))})
+                Dim Imagen = DirectCast(GetType(FRMRiemann).GetField("MBEsfera", Privado).GetValue(R), Bitmap)
                 Assert.Equal(Centro, Imagen.GetPixel(20, 20).ToArgb)
                 ' (20, 2) está dentro del disco y se pinta opaco; la esquina queda fuera y, sin
                 ' fondo marcado, transparente.

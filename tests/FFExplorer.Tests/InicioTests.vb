@@ -57,7 +57,7 @@ Public Class InicioTests
                                                    CInt((.FYmax - Punto.Imaginary) / (.FYmax - .FYmin) * (Imagen.Height - 1)))
                         End With
                     End Function
-        Dim Interior As Integer = Color.FromArgb(255, New AlgoritmoDibujo(Lienzo._Parametros).MANDELBROT(New Complex(-0.2, 0), 0, 0)).ToArgb
+        Dim Interior As Integer = HilosTests.ColorMandelbrot(Lienzo._Parametros, New Complex(-0.2, 0))
         Assert.Equal(Interior, Pixel(New Complex(-0.2, 0)).ToArgb)
         Assert.NotEqual(Interior, Pixel(New Complex(1.5, 1.5)).ToArgb)
     End Sub
