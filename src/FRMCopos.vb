@@ -56,8 +56,8 @@ Public Class FRMCopos
         PColorInterior.BackColor = ColorInterior
         CHKColorExterior.Checked = True
 
-        ' The editor bitmap takes the PictureBox size. The flake bitmap is 4W by 2H, e.g. 100x120
-        ' gives 400x240.
+        ' The editor bitmap takes the PictureBox size. The flake bitmap is 4W by 2H, e.g. 100x200
+        ' gives 400x400.
         MBPatron = New Bitmap(PBVistaPreviaPatron.Width, PBVistaPreviaPatron.Height)
         GRPatron = Graphics.FromImage(MBPatron)
         GRPatron.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
