@@ -19,4 +19,22 @@ Public Class RecursosFormulariosTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LosPatronesIntegradosDeLaTrampaTienenPixelesOpacos()
+        ' La trampa de patrón toma la imagen por su nombre (GestorImagenes.DameMB): * RINGS, y * FFE
+        ' para cualquier nombre con "*", que es también la semilla integrada de los agregados.
+        Dim Gestor As New GestorImagenes()
+        For Each Nombre In {Comun.Recursos.GetString("General_Anillos", Comun.CIGuardar), Comun.Recursos.GetString("General_FFE", Comun.CIGuardar)}
+            Dim Imagen As FastImage = Gestor.ObtenerImagen(Nombre)
+            Dim Opacos As Integer = 0
+            For x = 0 To Imagen.Width - 1
+                For y = 0 To Imagen.Height - 1
+                    If Imagen.GetPixel(x, y).A = 255 Then Opacos += 1
+                Next
+            Next
+            Assert.True(Opacos > 0, Nombre)
+            Gestor.DejarDeUsarImagen(Nombre)
+        Next
+    End Sub
+
 End Class
