@@ -20,6 +20,17 @@ Public Class RecursosFormulariosTests
     End Sub
 
     <Fact>
+    Public Sub LaVentanaDeTareasTomaElAnchoDisenado()
+        ' CHKDecimal_CheckedChanged fija MinimumSize = MaximumSize con el ancho que tiene la ventana
+        ' al marcarse CHKDecimal dentro de InitializeComponent, antes de $this.ClientSize.
+        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
+        Using Tareas As New FRMTareas()
+            Assert.True(Tareas.ClientSize.Width >= 1176, Tareas.ClientSize.ToString)
+            Assert.True(Tareas.BTNIniciar.Right <= Tareas.ClientSize.Width)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LosPatronesIntegradosDeLaTrampaTienenPixelesOpacos()
         ' La trampa de patrón toma la imagen por su nombre (GestorImagenes.DameMB): * RINGS, y * FFE
         ' para cualquier nombre con "*", que es también la semilla integrada de los agregados.
