@@ -684,7 +684,7 @@ Friend Class FRMAgregado
                 If Not IsNothing(RutaImagen) AndAlso IO.File.Exists(RutaImagen) Then
 
                     'Genera el MBSemilla a partir de la ruta del archivo de imagen
-                    Using MapaDeBits As New Bitmap(RutaImagen)
+                    Using MapaDeBits As New Bitmap(IO.Path.GetFullPath(RutaImagen))
                         ' The clone survives when Using disposes the bitmap read from the file.
                         MBSemilla = CType(MapaDeBits.Clone(), Bitmap)
                     End Using
@@ -753,7 +753,7 @@ Friend Class FRMAgregado
                         MBSemilla = CType(lBitmap.Clone(), Bitmap)
                     End Using
                 Else
-                    Using lBitmap As New Bitmap(RutaImagen)
+                    Using lBitmap As New Bitmap(IO.Path.GetFullPath(RutaImagen))
                         MBSemilla = CType(lBitmap.Clone(), Bitmap)
                     End Using
                 End If

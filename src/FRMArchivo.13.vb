@@ -229,9 +229,9 @@ Partial Friend Class FRMArchivo
                 If Extension = ".F2C" Or Extension = ".F2CC" Then
                     ' Target names are uppercased. .TXT and .MAP files become .F2C, so "fire.map"
                     ' is stored as "FIRE.F2C".
-                    ArchivoActual = New FileInfo(CarpetaPaletasFF + "\" + UCase(Mid(SingleFile, InStrRev(SingleFile, "\") + 1)))
+                    ArchivoActual = New FileInfo(CarpetaPaletasFF + "\" + UCase(Path.GetFileName(SingleFile)))
                 ElseIf Extension = ".TXT" OrElse Extension = ".MAP" Then
-                    ArchivoActual = New FileInfo(CarpetaPaletasFF + "\" + Replace(UCase(Mid(SingleFile, InStrRev(SingleFile, "\") + 1)), Extension, ".F2C"))
+                    ArchivoActual = New FileInfo(CarpetaPaletasFF + "\" + Replace(UCase(Path.GetFileName(SingleFile)), Extension, ".F2C"))
                 End If
             Else
                 ' Paleta no válida, continuamos con la siguiente

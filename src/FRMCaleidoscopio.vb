@@ -174,7 +174,7 @@ TAMAÑO:
                             MBImagenOriginal = bmp.Clone
                         End Using
                     Else
-                        Using bmp As New Bitmap(ConfiguracionActual)
+                        Using bmp As New Bitmap(IO.Path.GetFullPath(ConfiguracionActual))
                             MBImagenOriginal = bmp.Clone
                         End Using
                     End If
@@ -280,7 +280,7 @@ TAMAÑO:
                 ' Calling the handler directly works even though the button is disabled.
                 If Not IsNothing(RutaImagen) Then
                     If IO.File.Exists(RutaImagen) Then
-                        Using bmp As New Bitmap(RutaImagen)
+                        Using bmp As New Bitmap(IO.Path.GetFullPath(RutaImagen))
                             MBImagenOriginal = bmp.Clone
                         End Using
                         GBPatron.Enabled = True
