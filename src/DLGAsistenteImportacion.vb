@@ -95,7 +95,7 @@ Friend Class DLGAsistenteImportacion
                         TodasLasSubcarpetasDeUsuario = {}
                         TodasLasSubcarpetasDeAplicacion = {}
                         LVDatosAplicacion.Items.Clear()
-                        TXTRuta.Text = Ejecutable.DirectoryName & "\"
+                        TXTRuta.Text = Ejecutable.DirectoryName & Path.DirectorySeparatorChar
                         TXTRuta.SelectionStart = TXTRuta.Text.Length
                         ' And binds tighter than Or, so the test is major > 1 or (major = 1 and
                         ' minor > 6). This means 1.7 and 2.0 pass and 1.6 does not.
@@ -800,7 +800,7 @@ Invalido:       If LVDatosAplicacion.Visible Then
                         ' Shows the destination with the parent of RutaAplicacion cut to "...".
                         ' With RutaAplicacion "C:\Apps\FFE", "C:\Apps\FFE\FF\Palettes\a.F2C" is
                         ' shown as "...\FFE\FF\Palettes\a.F2C".
-                        Dim RedF_Mostr As String = Replace(RutaArchivoDestino, Strings.Left(RutaAplicacion, InStrRev(RutaAplicacion, "\") - 1), "...")
+                        Dim RedF_Mostr As String = Replace(RutaArchivoDestino, Strings.Left(RutaAplicacion, InStrRev(RutaAplicacion, Path.DirectorySeparatorChar) - 1), "...")
                         ' DialogResult is read right after construction. Yes copies this file and
                         ' Retry copies all files of this type. No or Cancel skips this file and
                         ' Ignore skips all of this type. Abort stops the whole import and jumps to
