@@ -327,10 +327,10 @@ Partial Friend Class FRMArchivo
             ' Any handler that runs here sees the menus and lists only partly filled.
             Application.DoEvents()
 
-            ' Takes the file name, upper-cases it and removes ".F2C", so
-            ' "C:\Paletas\Fuego.f2c" becomes "FUEGO". This upper-cased name is the key of every
-            ' menu item, list entry and image added for the file.
-            Dim NombreArchivo As String = Replace(UCase(Path.GetFileName(Archivo)), ".F2C", Nothing)
+            ' Takes the file name without ".F2C", so "C:\Paletas\Fuego.F2C" becomes "Fuego": in the
+            ' file's own case, so that the name finds the file again. It is the key of every menu
+            ' item, list entry and image added for the file.
+            Dim NombreArchivo As String = Path.GetFileNameWithoutExtension(Archivo)
             ' A file that yields Nothing or no colours is skipped below. It still counts in
             ' NumeroArchivos, so the splash percentage then stays under 100.
             Dim Paleta As Color() = DameColoresDeArchivo_F2C_F2CC(Archivo)
@@ -463,11 +463,11 @@ Partial Friend Class FRMArchivo
 
             Application.DoEvents()
 
-            ' """" is a single double-quote character, so "C:\Paletas\mia.f2cc" becomes MIA with a
+            ' """" is a single double-quote character, so "C:\Paletas\Mia.F2CC" becomes Mia with a
             ' leading quote. Windows file names cannot contain a double quote, so no external name
             ' built above can equal a custom one. The prefix is part of the key in every menu,
             ' list and image list filled below.
-            Dim NombreArchivo As String = """" & Replace(UCase(Path.GetFileName(Archivo)), ".F2CC", Nothing)
+            Dim NombreArchivo As String = """" & Path.GetFileNameWithoutExtension(Archivo)
 
             Dim Paleta As Color() = DameColoresDeArchivo_F2C_F2CC(Archivo)
 
