@@ -164,7 +164,8 @@ Friend NotInheritable Class DLGConfiguracion
     End Sub
     ''' <summary>
     ''' This writes the file at once. Including does not check for an existing copy, so calling it
-    ''' twice stores the parameter twice. Removing deletes every case-sensitive occurrence.
+    ''' twice stores the parameter twice. Removing deletes every case-sensitive occurrence of the
+    ''' whole option, so removing "/R" leaves "/RA133" alone.
     ''' </summary>
     Friend Sub RegistrarParametro(Incluir As Boolean, Parametro As String)
         Dim Incluyendo As Boolean = True
@@ -174,7 +175,7 @@ Friend NotInheritable Class DLGConfiguracion
                 Case Incluyendo
                     MainFormInstance.ComandoInicio = Parametro & MainFormInstance.ComandoInicio
                 Case Retirando
-                    MainFormInstance.ComandoInicio = Replace(MainFormInstance.ComandoInicio, Parametro, "")
+                    MainFormInstance.ComandoInicio = System.Text.RegularExpressions.Regex.Replace(MainFormInstance.ComandoInicio, System.Text.RegularExpressions.Regex.Escape(Parametro) & "(?=[/# ]|$)", "")
             End Select
             Using GuardarME As New IO.StreamWriter(ArchivoConfiguracionInicialFF)
                 GuardarME.WriteLine(MainFormInstance.ComandoInicio)

@@ -71,7 +71,7 @@ Friend Class DLGRenombrarParametros
     End Sub
 
     Private Sub TXTNombreParametros_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TXTNombreParametros.KeyPress
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ChrW(13) And BTNRenombrar.Enabled = True Then
             BTNRenombrar_Click(sender, e)
         End If
 

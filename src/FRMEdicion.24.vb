@@ -183,8 +183,9 @@ Partial Friend Class FRMEdicion
             MainFormInstance.FRMActivo.ActualizaHistorial(False, PosicionOrigen)
 
             ' Gamma is applied to a clone of MBCalculo, so the unadjusted bitmap stays the source.
-            ' Repeated changes do not compound.
-            MainFormInstance.FRMActivo.MBLienzo = AjustarGamma(MainFormInstance.FRMActivo.MBCalculo.Clone, ValorGamma, MainFormInstance.FRMActivo.Interrupcion, Nothing, PixelFormat.Format24bppRgb)
+            ' Repeated changes do not compound. The result keeps AjustarGamma's 32-bit ARGB: Mono's
+            ' picture box does not show a 24-bit bitmap.
+            MainFormInstance.FRMActivo.MBLienzo = AjustarGamma(MainFormInstance.FRMActivo.MBCalculo.Clone, ValorGamma, MainFormInstance.FRMActivo.Interrupcion)
 
             ' The Graphics object is recreated because MBLienzo now points to a new bitmap.
             MainFormInstance.FRMActivo.GRMBLienzo = Graphics.FromImage(MainFormInstance.FRMActivo.MBLienzo)

@@ -138,6 +138,7 @@ Partial Friend Class MDIPrincipal
         ' The group is updated with False only after ItemMarcado has been captured. Moving this
         ' call above the capture would make the registered value depend on the group's update.
         ActualizaItemDeRelacionAspectoPorDefecto(False)
+        SubmenuAjustarRAProporcionesDePantallaPorDefecto.Checked = ItemMarcado
 
         MSPrincipal.Focus()
 
@@ -159,6 +160,7 @@ Partial Friend Class MDIPrincipal
         ' As in the other aspect ratio items, the state is captured before the group update so the
         ' update cannot alter it.
         ActualizaItemDeRelacionAspectoPorDefecto(False)
+        SubmenuAjustarRACuadradoPorDefecto.Checked = ItemMarcado
 
         MSPrincipal.Focus()
 
@@ -176,6 +178,7 @@ Partial Friend Class MDIPrincipal
         ' Autochequeado
         Dim ItemMarcado As Boolean = Not SubmenuAjustarRATelevisionPorDefecto.Checked
         ActualizaItemDeRelacionAspectoPorDefecto(False)
+        SubmenuAjustarRATelevisionPorDefecto.Checked = ItemMarcado
 
         MSPrincipal.Focus()
 
@@ -193,6 +196,7 @@ Partial Friend Class MDIPrincipal
         ' Autochequeado
         Dim ItemMarcado As Boolean = Not SubmenuAjustarRAFotografiaPorDefecto.Checked
         ActualizaItemDeRelacionAspectoPorDefecto(False)
+        SubmenuAjustarRAFotografiaPorDefecto.Checked = ItemMarcado
 
         MSPrincipal.Focus()
 
@@ -210,6 +214,7 @@ Partial Friend Class MDIPrincipal
         ' Autochequeado
         Dim ItemMarcado As Boolean = Not SubmenuAjustarRAOrdenadorPorDefecto.Checked
         ActualizaItemDeRelacionAspectoPorDefecto(False)
+        SubmenuAjustarRAOrdenadorPorDefecto.Checked = ItemMarcado
 
         MSPrincipal.Focus()
 
@@ -227,6 +232,7 @@ Partial Friend Class MDIPrincipal
         ' Autochequeado
         Dim ItemMarcado As Boolean = Not SubmenuAjustarRAPanoramicoPorDefecto.Checked
         ActualizaItemDeRelacionAspectoPorDefecto(False)
+        SubmenuAjustarRAPanoramicoPorDefecto.Checked = ItemMarcado
 
         MSPrincipal.Focus()
 
@@ -244,6 +250,7 @@ Partial Friend Class MDIPrincipal
         ' Autochequeado
         Dim ItemMarcado As Boolean = Not SubmenuAjustarRACinePorDefecto.Checked
         ActualizaItemDeRelacionAspectoPorDefecto(False)
+        SubmenuAjustarRACinePorDefecto.Checked = ItemMarcado
 
         MSPrincipal.Focus()
 

@@ -9,9 +9,10 @@ Partial Friend Class MDIPrincipal
 #Region "Comprobaciones y Ajustes"
 
     Friend Function BuscarParametroInicio(Parametro As String) As Boolean
-        ' Only the character after the parameter is checked: it must be followed by "/" or a
-        ' space, or end the command line. ComandoInicio must be set before this is called.
-        Return ComandoInicio.Contains(Parametro & "/") OrElse ComandoInicio.Contains(Parametro & " ") OrElse ComandoInicio.EndsWith(Parametro)
+        ' Only the character after the parameter is checked: it must be followed by "/", the
+        ' "#" of a language tag or a space, or end the command line. ComandoInicio must be set
+        ' before this is called.
+        Return ComandoInicio.Contains(Parametro & "/") OrElse ComandoInicio.Contains(Parametro & "#") OrElse ComandoInicio.Contains(Parametro & " ") OrElse ComandoInicio.EndsWith(Parametro)
     End Function
 
     ''' <summary>
