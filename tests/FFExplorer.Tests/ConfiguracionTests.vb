@@ -1,0 +1,92 @@
+Imports System.Globalization
+Imports System.Reflection
+Imports Xunit
+Imports FFExplorer
+
+Public Class ConfiguracionTests
+
+    ' Ventana principal nueva, sin cargar, con la línea de inicio dada.
+    Private Shared Sub NuevaVentanaPrincipal(Linea As String)
+        Comun.CIRecursos = New CultureInfo("en")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Rutas.ArchivoConfiguracionInicialFF))
+        Comun.MainFormInstance = New MDIPrincipal With {.ComandoInicio = Linea}
+    End Sub
+
+    ' Línea que escribe el botón Guardar de los ajustes de inicio.
+    Private Shared Function GuardaAjustes(Optional Idioma As Integer = 0, Optional Hilos As Integer = -1) As String
+        Try
+            Using Ajustes As New DLGConfiguracion
+                Ajustes.Show()
+                Ajustes.CBIdioma.SelectedIndex = Idioma
+                If Hilos >= 0 Then Ajustes.CBNumeroSubprocesos.SelectedIndex = Hilos
+                Ajustes.BTNGuardar.PerformClick()
+            End Using
+            Return IO.File.ReadAllText(Rutas.ArchivoConfiguracionInicialFF).Trim
+        Finally
+            IO.File.Delete(Rutas.ArchivoConfiguracionInicialFF)
+        End Try
+    End Function
+
+    ' Español y un hilo: la línea guardada lleva "#ES" pegado a "/SP01", y el arranque siguiente
+    ' tiene que seguir encontrando "/SP01".
+    <Fact>
+    Public Sub ElIdiomaNoOcultaElNumeroDeHilos()
+        NuevaVentanaPrincipal("")
+        Dim Linea As String = GuardaAjustes(1, 0)
+        Assert.Contains("/SP01#ES", Linea)
+        NuevaVentanaPrincipal(Linea)
+        Assert.True(Comun.MainFormInstance.BuscarParametroInicio("/SP01"))
+    End Sub
+
+    ' Quitar el refresco por defecto quita "/R" y deja "/RA133" y la clave del primer lienzo.
+    <Fact>
+    Public Sub QuitarElRefrescoDejaLaRelacionDeAspecto()
+        NuevaVentanaPrincipal("/RA133/R/N ~julia")
+        Comun.MainFormInstance.SubmenuActivarRefrescoDeImagenPorDefecto.Checked = True
+        Try
+            Comun.MainFormInstance.SubmenuActivarRefrescoDeImagenPorDefecto.PerformClick()
+        Finally
+            IO.File.Delete(Rutas.ArchivoConfiguracionInicialFF)
+        End Try
+        Assert.Equal("/RA133/N ~julia", Comun.MainFormInstance.ComandoInicio)
+    End Sub
+
+    ' La relación de aspecto 4:3 por defecto queda marcada y el Guardar de los ajustes de inicio,
+    ' que rehace la línea a partir de las marcas, la conserva.
+    <Fact>
+    Public Sub LaRelacionDeAspectoElegidaQuedaMarcadaYSeGuarda()
+        NuevaVentanaPrincipal("")
+        Try
+            Comun.MainFormInstance.SubmenuAjustarRATelevisionPorDefecto.PerformClick()
+        Finally
+            IO.File.Delete(Rutas.ArchivoConfiguracionInicialFF)
+        End Try
+        Assert.True(Comun.MainFormInstance.SubmenuAjustarRATelevisionPorDefecto.Checked)
+        Assert.Contains("/RA133", GuardaAjustes())
+    End Sub
+
+    ' Intro con el nombre vacío no renombra: el diálogo sigue abierto y se cancela.
+    <Fact>
+    Public Sub IntroConElNombreVacioNoRenombra()
+        NuevaVentanaPrincipal("")
+        Dim Punto As New ParametrosPortables()
+        Punto.Informacion.NombreParametros = "PUNTO" : Punto.Informacion.MiniaturaFractalB64 = Nothing
+        Comun.MainFormInstance.RegistroParametros = {Punto}
+        Dim Temporizador As New Timer With {.Interval = 100}
+        AddHandler Temporizador.Tick,
+            Sub()
+                Dim Dialogo = Application.OpenForms.OfType(Of DLGRenombrarParametros).FirstOrDefault
+                If Dialogo Is Nothing OrElse Not Dialogo.Visible Then Return
+                Temporizador.Stop()
+                Dialogo.TXTNombreParametros.Clear()
+                GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Dialogo.TXTNombreParametros, {New KeyPressEventArgs(ChrW(13))})
+                If Dialogo.Visible Then Dialogo.BTNCancelar.PerformClick()
+            End Sub
+        Temporizador.Start()
+        Using Dialogo As New DLGRenombrarParametros("PUNTO")
+            Assert.Equal(DialogResult.Cancel, Dialogo.DialogResult)
+        End Using
+        Temporizador.Dispose()
+    End Sub
+
+End Class
