@@ -89,4 +89,35 @@ Public Class ConfiguracionTests
         Temporizador.Dispose()
     End Sub
 
+    ' El gamma se aplica en el lienzo que se ve: lo que muestra la pantalla en (2, 2), un punto
+    ' que escapa, es el píxel de la imagen corregida (en Mono no se ve un mapa de bits de 24 bits).
+    <Fact>
+    Public Sub ElGammaCambiadoSeVeEnElLienzo()
+        NuevaVentanaPrincipal("")
+        Comun.NumeroHilos = 2 : Comun.DLLBytes = New Byte() {}
+        If Diccionarios.TipoTrampaNombre.Count = 0 Then Diccionarios.InicializaDiccionariosTrampa()
+        If Diccionarios.TipoAlgoritmoNombre.Count = 0 Then Diccionarios.InicializaDiccionarioTipoAlgoritmoNombre()
+        Using L As New FRMLienzo With {.Ancho = 40, .Alto = 40}
+            Using Archivo As New FRMArchivo
+                Archivo.AplicarAlgoritmo(L, Comun.MainFormInstance.SubmenuNuevoMandelbrot.Text)
+            End Using
+            Comun.MainFormInstance.FRMActivo = L
+            L.Show()
+            Dim Imagen As Bitmap = L.MBLienzo
+            Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
+            Edicion.HSBGamma.Value = If(Edicion.HSBGamma.Value = 150, 160, 150)
+            Dim Limite As Date = Now.AddSeconds(5)
+            Do Until L.MBLienzo IsNot Imagen OrElse Now > Limite
+                Application.DoEvents()
+            Loop
+            Assert.NotSame(Imagen, L.MBLienzo)
+            L.PBLienzo.Refresh()
+            Dim Pantalla As New Bitmap(1, 1)
+            Using G = Graphics.FromImage(Pantalla)
+                G.CopyFromScreen(L.PBLienzo.PointToScreen(New Point(2, 2)), Point.Empty, New Size(1, 1))
+            End Using
+            Assert.Equal(L.MBLienzo.GetPixel(2, 2).ToArgb, Pantalla.GetPixel(0, 0).ToArgb)
+        End Using
+    End Sub
+
 End Class
