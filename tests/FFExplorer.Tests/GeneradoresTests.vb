@@ -20,4 +20,41 @@ Public Class GeneradoresTests
         End Using
     End Sub
 
+    ' Lienzo de 41 x 41 con el preset de la entrada del menú Nuevo, calculado por el mismo camino
+    ' que el BackgroundWorker del lienzo.
+    Private Shared Function CalculaPreset(Entrada As ToolStripMenuItem) As Bitmap
+        Comun.NumeroHilos = 2
+        Comun.DLLBytes = New Byte() {}
+        Dim L As New FRMLienzo
+        L.AreasVacias = {New Rectangle(0, 0, 41, 41)}
+        Using Archivo As New FRMArchivo
+            Archivo.AplicarAlgoritmo(L, Entrada.Text)
+        End Using
+        Dim e As New DoWorkEventArgs(New Bitmap(41, 41))
+        GetType(FRMLienzo).GetMethod("BGW_DoWork", Privado).Invoke(L, New Object() {New BackgroundWorker, e})
+        Return DirectCast(e.Result, Bitmap)
+    End Function
+
+    ' Los presets de Nova Schröder Julia (plano, inverso y mirror), con la constante al azar que
+    ' les da el menú Nuevo (dos veces cada uno, con una serie de Rnd fija), convergen a distinto
+    ' ritmo en distintos puntos: el lienzo no es de un solo color.
+    <Fact>
+    Public Sub NovaSchroderJuliaDibujaUnaImagenConEstructura()
+        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
+        Rnd(-1) : Randomize(1)
+        With Comun.MainFormInstance
+            For Each Entrada In {.SubmenuNuevoNovaJSC, .SubmenuNuevoNovaJSCI, .SubmenuNuevoNovaJSCM, .SubmenuNuevoNovaJSC, .SubmenuNuevoNovaJSCI, .SubmenuNuevoNovaJSCM}
+                Dim Imagen = CalculaPreset(Entrada)
+                Dim Colores As New Dictionary(Of Integer, Integer)
+                For X = 0 To 40
+                    For Y = 0 To 40
+                        Dim C = Imagen.GetPixel(X, Y).ToArgb
+                        Colores(C) = If(Colores.ContainsKey(C), Colores(C), 0) + 1
+                    Next
+                Next
+                Assert.True(Colores.Values.Max < 41 * 41 * 0.9, Entrada.Name & ": " & Colores.Values.Max)
+            Next
+        End With
+    End Sub
+
 End Class
