@@ -57,4 +57,44 @@ Public Class GeneradoresTests
         End With
     End Sub
 
+    ' La secuencia de la esfera (25 fotogramas de 160 x 160, una vuelta en un segundo) deja sus
+    ' PNG dentro de la carpeta FFE-<id>-R que crea, no al lado con la ruta en el nombre. El aviso
+    ' final se cierra solo.
+    <Fact>
+    Public Sub SecuenciaDeRiemannGuardaLosFotogramasEnSuCarpeta()
+        Comun.MainFormInstance = New MDIPrincipal()
+        Comun.DLLBytes = New Byte() {}
+        Comun.NumeroHilos = Math.Min(Environment.ProcessorCount, 8)
+        Dim L = Comun.MainFormInstance.FRMActivo
+        Using Archivo As New FRMArchivo
+            Archivo.AplicarAlgoritmo(L, Comun.MainFormInstance.SubmenuNuevoMandelbrot.Text)
+        End Using
+        L._Parametros.Iteraciones = 8
+        Using R As New FRMRiemann, Reloj As New Timer With {.Interval = 100}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal).ToList()
+                                           F.Close()
+                                       Next
+                                   End Sub
+            GetType(FRMRiemann).GetMethod("FRMRiemann_Load", Privado).Invoke(R, New Object() {R, EventArgs.Empty})
+            GetType(FRMRiemann).GetField("_Parametros", Privado).SetValue(R, New ParametrosAlgoritmo(L))
+            R.CBTamaños.SelectedIndex = 0
+            R.HSBDuracion.Value = 1
+            R.HSBVueltasEsfera.Value = 1
+            Reloj.Start()
+            GetType(FRMRiemann).GetMethod("BTNIniciarGeneracionDeSecuencia_Click", Privado).Invoke(R, New Object() {R.BTNIniciarGeneracionDeSecuencia, EventArgs.Empty})
+            Dim Nombre = "FFE-" & CStr(GetType(FRMRiemann).GetField("NombrePropuestoSecuencia", Privado).GetValue(R))
+            Dim Carpeta As New IO.DirectoryInfo(Rutas.CarpetaImagenesUsuario & "\" & Nombre)
+            Try
+                Assert.Equal(25, Carpeta.GetFiles(Nombre & "-*.png").Length)
+                Assert.Empty(Carpeta.Parent.GetFiles(Nombre & "*"))
+            Finally
+                For Each Archivo In Carpeta.Parent.GetFiles(Nombre & "*")
+                    Archivo.Delete()
+                Next
+                Carpeta.Delete(True)
+            End Try
+        End Using
+    End Sub
+
 End Class
