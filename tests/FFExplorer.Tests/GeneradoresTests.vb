@@ -1,0 +1,100 @@
+Imports System.ComponentModel
+Imports System.Reflection
+Imports Xunit
+Imports FFExplorer
+Imports FFExplorer.Enumeraciones
+
+Public Class GeneradoresTests
+
+    Private Const Privado As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    ' Los dos botones de inicio de la esfera guardan el estado en su texto: con el de
+    ' General_Iniciar empiezan la generación; con cualquier otro preguntan si se detiene.
+    <Fact>
+    Public Sub EsferaDeRiemannEmpiezaConElTextoDeIniciar()
+        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
+        Dim Iniciar As String = UCase(Comun.Recursos.GetString("General_Iniciar", Comun.CIRecursos))
+        Using R As New FRMRiemann
+            Assert.Equal(Iniciar, UCase(R.BTNIniciarGeneracionDeImagenes.Text))
+            Assert.Equal(Iniciar, UCase(R.BTNIniciarGeneracionDeSecuencia.Text))
+        End Using
+    End Sub
+
+    ' Lienzo de 41 x 41 con el preset de la entrada del menú Nuevo, calculado por el mismo camino
+    ' que el BackgroundWorker del lienzo.
+    Private Shared Function CalculaPreset(Entrada As ToolStripMenuItem) As Bitmap
+        Comun.NumeroHilos = 2
+        Comun.DLLBytes = New Byte() {}
+        Dim L As New FRMLienzo
+        L.AreasVacias = {New Rectangle(0, 0, 41, 41)}
+        Using Archivo As New FRMArchivo
+            Archivo.AplicarAlgoritmo(L, Entrada.Text)
+        End Using
+        Dim e As New DoWorkEventArgs(New Bitmap(41, 41))
+        GetType(FRMLienzo).GetMethod("BGW_DoWork", Privado).Invoke(L, New Object() {New BackgroundWorker, e})
+        Return DirectCast(e.Result, Bitmap)
+    End Function
+
+    ' Los presets de Nova Schröder Julia (plano, inverso y mirror), con la constante al azar que
+    ' les da el menú Nuevo (dos veces cada uno, con una serie de Rnd fija), convergen a distinto
+    ' ritmo en distintos puntos: el lienzo no es de un solo color.
+    <Fact>
+    Public Sub NovaSchroderJuliaDibujaUnaImagenConEstructura()
+        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
+        Rnd(-1) : Randomize(1)
+        With Comun.MainFormInstance
+            For Each Entrada In {.SubmenuNuevoNovaJSC, .SubmenuNuevoNovaJSCI, .SubmenuNuevoNovaJSCM, .SubmenuNuevoNovaJSC, .SubmenuNuevoNovaJSCI, .SubmenuNuevoNovaJSCM}
+                Dim Imagen = CalculaPreset(Entrada)
+                Dim Colores As New Dictionary(Of Integer, Integer)
+                For X = 0 To 40
+                    For Y = 0 To 40
+                        Dim C = Imagen.GetPixel(X, Y).ToArgb
+                        Colores(C) = If(Colores.ContainsKey(C), Colores(C), 0) + 1
+                    Next
+                Next
+                Assert.True(Colores.Values.Max < 41 * 41 * 0.9, Entrada.Name & ": " & Colores.Values.Max)
+            Next
+        End With
+    End Sub
+
+    ' La secuencia de la esfera (25 fotogramas de 160 x 160, una vuelta en un segundo) deja sus
+    ' PNG dentro de la carpeta FFE-<id>-R que crea, no al lado con la ruta en el nombre. El aviso
+    ' final se cierra solo.
+    <Fact>
+    Public Sub SecuenciaDeRiemannGuardaLosFotogramasEnSuCarpeta()
+        Comun.MainFormInstance = New MDIPrincipal()
+        Comun.DLLBytes = New Byte() {}
+        Comun.NumeroHilos = Math.Min(Environment.ProcessorCount, 8)
+        Dim L = Comun.MainFormInstance.FRMActivo
+        Using Archivo As New FRMArchivo
+            Archivo.AplicarAlgoritmo(L, Comun.MainFormInstance.SubmenuNuevoMandelbrot.Text)
+        End Using
+        L._Parametros.Iteraciones = 8
+        Using R As New FRMRiemann, Reloj As New Timer With {.Interval = 100}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal).ToList()
+                                           F.Close()
+                                       Next
+                                   End Sub
+            GetType(FRMRiemann).GetMethod("FRMRiemann_Load", Privado).Invoke(R, New Object() {R, EventArgs.Empty})
+            GetType(FRMRiemann).GetField("_Parametros", Privado).SetValue(R, New ParametrosAlgoritmo(L))
+            R.CBTamaños.SelectedIndex = 0
+            R.HSBDuracion.Value = 1
+            R.HSBVueltasEsfera.Value = 1
+            Reloj.Start()
+            GetType(FRMRiemann).GetMethod("BTNIniciarGeneracionDeSecuencia_Click", Privado).Invoke(R, New Object() {R.BTNIniciarGeneracionDeSecuencia, EventArgs.Empty})
+            Dim Nombre = "FFE-" & CStr(GetType(FRMRiemann).GetField("NombrePropuestoSecuencia", Privado).GetValue(R))
+            Dim Carpeta As New IO.DirectoryInfo(Rutas.CarpetaImagenesUsuario & "\" & Nombre)
+            Try
+                Assert.Equal(25, Carpeta.GetFiles(Nombre & "-*.png").Length)
+                Assert.Empty(Carpeta.Parent.GetFiles(Nombre & "*"))
+            Finally
+                For Each Archivo In Carpeta.Parent.GetFiles(Nombre & "*")
+                    Archivo.Delete()
+                Next
+                Carpeta.Delete(True)
+            End Try
+        End Using
+    End Sub
+
+End Class
