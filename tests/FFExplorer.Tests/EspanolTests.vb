@@ -1,0 +1,60 @@
+Imports System.Globalization
+Imports System.Resources
+Imports Xunit
+Imports FFExplorer
+
+Public Class EspanolTests
+
+    ' Un arranque con #ES (Program.Main pone CIRecursos en "es") abre su primer lienzo con los
+    ' diccionarios en español, y el menú, los formularios y los mensajes salen en español. Cada
+    ' clave de Textos.resx tiene su texto en Textos.es.resx.
+    <Fact>
+    Public Sub ElArranqueEnEspañolMuestraMenusFormulariosYMensajesEnEspañol()
+        Dim Neutro As ResourceSet = Textos.ResourceManager.GetResourceSet(CultureInfo.InvariantCulture, True, False)
+        Dim Espanol As ResourceSet = Textos.ResourceManager.GetResourceSet(New CultureInfo("es"), True, False)
+        Dim SinTraducir = (From E As DictionaryEntry In Neutro.Cast(Of DictionaryEntry)
+                           Where String.IsNullOrEmpty(Espanol.GetString(CStr(E.Key))) Select CStr(E.Key)).ToList
+        Assert.Empty(SinTraducir)
+
+        Dim Cultura As CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
+        Comun.CIRecursos = New CultureInfo("es")
+        Diccionarios.ElementosIntegrados.Clear() : Diccionarios.CodigoAlgoritmoTipo.Clear() : Diccionarios.TipoAlgoritmoNombre.Clear()
+        Diccionarios.TipoTrampaNombre.Clear() : Diccionarios.AlgoritmoCargaNombre.Clear() : Diccionarios.NombreAlgoritmoFormulaJSON.Clear()
+        Global.FFExplorer.My.SplashScreenProperties.SplashClosing = False
+        Try
+            Comun.SplashScreenInstance = New SSCarga
+            Comun.SplashScreenInstance.Show()
+            Do Until Global.FFExplorer.My.SplashScreenProperties.SplashShown
+                Application.DoEvents()
+            Loop
+            Comun.MainFormInstance = New MDIPrincipal With {.ComandoInicio = "#ES"}
+            Comun.MainFormInstance.Show()
+            Dim Lienzo As FRMLienzo
+            Dim Limite As Date = Now.AddSeconds(90)
+            Do
+                Threading.Thread.Sleep(100)
+                Application.DoEvents()
+                Lienzo = Comun.MainFormInstance.MdiChildren.OfType(Of FRMLienzo).FirstOrDefault
+            Loop Until Lienzo IsNot Nothing OrElse Now > Limite
+            Assert.NotNull(Lienzo)
+
+            Comun.MainFormInstance.MenuArchivo.ShowDropDown() ' Al abrirse, el menú Archivo rotula su primera entrada.
+            Comun.MainFormInstance.MenuArchivo.HideDropDown()
+            Assert.Equal("Nuevo lienzo (Mandelbrot)", Comun.MainFormInstance.SubmenuNuevo.Text)
+            Assert.Equal(Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO03, Diccionarios.DameClaveTipoTrampaNombre("TRIÁNGULO"))
+            Using Ajustes As New DLGConfiguracion
+                Assert.Equal("Configuración de inicio", Ajustes.Text)
+                Assert.Equal("Guardar", Ajustes.BTNGuardar.Text)
+            End Using
+            Assert.Equal("¿Desea cerrar este lienzo?", Comun.Recursos.GetString("FRMLienzo_Mensaje04", Comun.CIRecursos))
+        Finally
+            Comun.MainFormInstance.Dispose()
+            Comun.MainFormInstance = Nothing
+            Comun.CIRecursos = New CultureInfo("en")
+            Threading.Thread.CurrentThread.CurrentUICulture = Cultura
+            Diccionarios.ElementosIntegrados.Clear() : Diccionarios.CodigoAlgoritmoTipo.Clear() : Diccionarios.TipoAlgoritmoNombre.Clear()
+            Diccionarios.TipoTrampaNombre.Clear() : Diccionarios.AlgoritmoCargaNombre.Clear() : Diccionarios.NombreAlgoritmoFormulaJSON.Clear()
+        End Try
+    End Sub
+
+End Class
