@@ -18,25 +18,11 @@ Public Class EspanolTests
 
         Dim Cultura As CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
         Comun.CIRecursos = New CultureInfo("es")
-        Diccionarios.ElementosIntegrados.Clear() : Diccionarios.CodigoAlgoritmoTipo.Clear() : Diccionarios.TipoAlgoritmoNombre.Clear()
-        Diccionarios.TipoTrampaNombre.Clear() : Diccionarios.AlgoritmoCargaNombre.Clear() : Diccionarios.NombreAlgoritmoFormulaJSON.Clear()
-        Global.FFExplorer.My.SplashScreenProperties.SplashClosing = False
+        Threading.Thread.CurrentThread.CurrentUICulture = Comun.CIRecursos ' Como Program.Main, antes de la ventana principal.
         Try
-            Comun.SplashScreenInstance = New SSCarga
-            Comun.SplashScreenInstance.Show()
-            Do Until Global.FFExplorer.My.SplashScreenProperties.SplashShown
-                Application.DoEvents()
-            Loop
-            Comun.MainFormInstance = New MDIPrincipal With {.ComandoInicio = "#ES"}
-            Comun.MainFormInstance.Show()
-            Dim Lienzo As FRMLienzo
-            Dim Limite As Date = Now.AddSeconds(90)
-            Do
-                Threading.Thread.Sleep(100)
-                Application.DoEvents()
-                Lienzo = Comun.MainFormInstance.MdiChildren.OfType(Of FRMLienzo).FirstOrDefault
-            Loop Until Lienzo IsNot Nothing OrElse Now > Limite
+            Dim Lienzo As FRMLienzo = InicioTests.Arranca("#ES")
             Assert.NotNull(Lienzo)
+            Assert.Equal("&Archivo", Comun.MainFormInstance.MenuArchivo.Text)
 
             Comun.MainFormInstance.MenuArchivo.ShowDropDown() ' Al abrirse, el menú Archivo rotula su primera entrada.
             Comun.MainFormInstance.MenuArchivo.HideDropDown()

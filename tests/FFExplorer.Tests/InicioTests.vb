@@ -5,6 +5,30 @@ Imports FFExplorer
 
 Public Class InicioTests
 
+    ' Arranca como Program.Main: un proceso nuevo empieza con los diccionarios vacíos, muestra la
+    ' pantalla de carga y después la ventana principal con la línea de inicio Comando, y espera a
+    ' que su primer lienzo termine de dibujarse.
+    Friend Shared Function Arranca(Comando As String) As FRMLienzo
+        Diccionarios.ElementosIntegrados.Clear() : Diccionarios.CodigoAlgoritmoTipo.Clear() : Diccionarios.TipoAlgoritmoNombre.Clear()
+        Diccionarios.TipoTrampaNombre.Clear() : Diccionarios.AlgoritmoCargaNombre.Clear() : Diccionarios.NombreAlgoritmoFormulaJSON.Clear()
+        Global.FFExplorer.My.SplashScreenProperties.SplashClosing = False
+        Comun.SplashScreenInstance = New SSCarga
+        Comun.SplashScreenInstance.Show()
+        Do Until Global.FFExplorer.My.SplashScreenProperties.SplashShown
+            Application.DoEvents()
+        Loop
+        Comun.MainFormInstance = New MDIPrincipal With {.ComandoInicio = Comando}
+        Comun.MainFormInstance.Show()
+        Dim Lienzo As FRMLienzo
+        Dim Limite As Date = Now.AddSeconds(90)
+        Do
+            Threading.Thread.Sleep(100)
+            Application.DoEvents()
+            Lienzo = Comun.MainFormInstance.MdiChildren.OfType(Of FRMLienzo).FirstOrDefault
+        Loop Until (Lienzo IsNot Nothing AndAlso Not Lienzo.CalculandoFractal AndAlso Lienzo.PBLienzo.Image IsNot Nothing) OrElse Now > Limite
+        Return Lienzo
+    End Function
+
     ' Los ajustes de inicio guardan su línea en FF\FFE.F2I; el arranque siguiente (como Program.Main,
     ' sin línea de comandos: splash y ventana principal) la lee, y la ventana principal abre su
     ' primer lienzo y lo dibuja.
@@ -20,26 +44,10 @@ Public Class InicioTests
         End Using
         Assert.Contains("/SP01", IO.File.ReadAllText(Rutas.ArchivoConfiguracionInicialFF))
 
-        ' Un proceso nuevo empieza con los diccionarios vacíos.
-        Diccionarios.ElementosIntegrados.Clear() : Diccionarios.CodigoAlgoritmoTipo.Clear() : Diccionarios.TipoAlgoritmoNombre.Clear()
-        Diccionarios.TipoTrampaNombre.Clear() : Diccionarios.AlgoritmoCargaNombre.Clear() : Diccionarios.NombreAlgoritmoFormulaJSON.Clear()
-        Global.FFExplorer.My.SplashScreenProperties.SplashClosing = False
         Dim Lienzo As FRMLienzo
         Dim Imagen As Bitmap
         Try
-            Comun.SplashScreenInstance = New SSCarga
-            Comun.SplashScreenInstance.Show()
-            Do Until Global.FFExplorer.My.SplashScreenProperties.SplashShown
-                Application.DoEvents()
-            Loop
-            Comun.MainFormInstance = New MDIPrincipal With {.ComandoInicio = ""} ' Command() es la línea del proceso de pruebas.
-            Comun.MainFormInstance.Show()
-            Dim Limite As Date = Now.AddSeconds(90)
-            Do
-                Threading.Thread.Sleep(100)
-                Application.DoEvents()
-                Lienzo = Comun.MainFormInstance.MdiChildren.OfType(Of FRMLienzo).FirstOrDefault
-            Loop Until (Lienzo IsNot Nothing AndAlso Not Lienzo.CalculandoFractal AndAlso Lienzo.PBLienzo.Image IsNot Nothing) OrElse Now > Limite
+            Lienzo = Arranca("") ' Command() es la línea del proceso de pruebas.
             Assert.NotNull(Lienzo)
             Imagen = New Bitmap(Lienzo.PBLienzo.Image)
         Finally
