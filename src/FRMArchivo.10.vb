@@ -221,7 +221,7 @@ Partial Friend Class FRMArchivo
         Dim ArchivosCache(-1) As FileInfo
 
         For Each Extension As String In Extensiones
-            Archivos = Directory.GetFiles(Rutas.CarpetaPatronesFF, "*." & Extension)
+            Archivos = Directory.GetFiles(DirectorioPatrones.FullName, "*." & Extension)
             ' Entries are grouped by extension in the order GIF, PNG, JPG, BMP, and sorted by path
             ' within each group.
             Array.Sort(Archivos)
@@ -291,8 +291,8 @@ Partial Friend Class FRMArchivo
                                 ' Cache name layout is NAME_EXT_WIDTH_HEIGHT_HASH.F2B, for example
                                 ' ROSA_PNG_300_200_<hex>.F2B. It stores the original size so later
                                 ' runs can show the tooltip without opening the source image.
-                                ArchivoDestino = Rutas.CarpetaMiniaturasPatronesFF & "\" & NombreUnataponido & "_" & Extension _
-                                   & "_" & Patron.Width & "_" & Patron.Height & "_" & Md5Cache & ".F2B"
+                                ArchivoDestino = Path.Combine(DirectorioCache.FullName, NombreUnataponido & "_" & Extension _
+                                   & "_" & Patron.Width & "_" & Patron.Height & "_" & Md5Cache & ".F2B")
                                 ResultadoGrande.Save(ArchivoDestino, Imaging.ImageFormat.Png)
 
                             End Using

@@ -403,7 +403,7 @@ Partial Friend Class FRMArchivo
                     Dim SingleImage As String = Nothing
                     bmpx.SelectActiveFrame(objDimension, c)
                     Using SingleBMP As New Bitmap(bmpx)
-                        SingleImage = iCarpetaTemporal.FullName + "\" + UCase(Mid(Archivo, InStrRev(Archivo, "\") + 1))
+                        SingleImage = Path.Combine(iCarpetaTemporal.FullName, UCase(Path.GetFileName(Archivo)))
                         ' Frame numbers are zero-padded to the digit count of the frame count so
                         ' names sort in frame order. With 12 frames, frame 7 becomes
                         ' "ANIM-gif07.TMP".

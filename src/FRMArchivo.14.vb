@@ -35,7 +35,7 @@ Partial Friend Class FRMArchivo
 
   Dim FotogramasPatron As String() = {}
 
-  For Each Patron As String In Patrones
+  For Each Patron As String In Patrones.Select(AddressOf Path.GetFullPath)
    If Patron.ToUpper.EndsWith(".GIF") Then
     ExtraeFotogramasGif(Patron, FotogramasPatron, PatronesError)
    ElseIf Patron.ToUpper.EndsWith(".F2BZ") Then
@@ -194,8 +194,8 @@ Partial Friend Class FRMArchivo
    End If
 
    Try
-    ' Overwrites the destination, whose path is uppercased.
-    File.Copy(Patron, UCase(ArchivoExistente.FullName), True)
+    ' Overwrites the destination, whose name is uppercased.
+    File.Copy(Patron, ArchivoExistente.FullName, True)
     MainFormInstance.Imagenes.ActualizarImagen(ArchivoExistente.Name)
     PatronesCopiados = PatronesCopiados + 1
    Catch When Err.Number <> 0
@@ -408,7 +408,7 @@ Partial Friend Class FRMArchivo
    End If
 
    Try
-    System.IO.File.Copy(File, UCase(ArchivoExistente.FullName), True)
+    System.IO.File.Copy(File, ArchivoExistente.FullName, True)
     SuperFormulasCopiadas = SuperFormulasCopiadas + 1
    Catch When Err.Number <> 0
     If (Err.Number = 57) Then

@@ -237,7 +237,7 @@ Partial Friend Class FRMArchivo
                                                         ' GDI+ keeps a file open while a Bitmap loaded from
                                                         ' it is alive. The folder could not be deleted at
                                                         ' the end otherwise.
-                                                        Using bmp0 = New Bitmap(destination.FullName & "\" & dataPack.Identificador & ".F2B")
+                                                        Using bmp0 = New Bitmap(Path.Combine(destination.FullName, dataPack.Identificador & ".F2B"))
                                                             thumb = AjustarTamaño(AjustarGamma(bmp0, UnaFormula.Coloracion.CorreccionGamma, dataPack.DatosParametros.Interrupcion, Nothing, Imaging.PixelFormat.Format24bppRgb), 24, 24)
                                                         End Using
                                                         ' The upper-cased archive name is the key for the

@@ -21,7 +21,7 @@ Partial Friend Class FRMArchivo
             ' Si el cifrado falla, la imagen se guarda sin parámetros.
             If Carga <> "error" Then Imagen = Criptografia.Esteganografiar(New Bitmap(Imagen), Criptografia.CambiaTerminacionB64(Carga, True))
         End If
-        Imagen.Save(Ruta, Formato)
+        Imagen.Save(Path.GetFullPath(Ruta), Formato)
     End Sub
 
 End Class

@@ -413,7 +413,7 @@ Friend Class FRMExportarParametros
                     ReDim Preserve ColeccionArchivos(ColeccionArchivos.Length)
                     ColeccionArchivos(ColeccionArchivos.Length - 1) = DirectorioWork.FullName & "\" & Lienzo.IdentificadorFRM & ".F2B"
                     ' Saved in PNG format despite the .F2B extension.
-                    Lienzo.MBCalculo.Save(ColeccionArchivos(ColeccionArchivos.Length - 1), Imaging.ImageFormat.Png)
+                    Lienzo.MBCalculo.Save(Path.GetFullPath(ColeccionArchivos(ColeccionArchivos.Length - 1)), Imaging.ImageFormat.Png)
 
                     ' Hibernation stores Interrupcion minus one; BACKUP_RENDER stores it
                     ' unchanged. For example, 5 is stored as 4 for hibernation. Tiempo adds the
@@ -568,7 +568,7 @@ Friend Class FRMExportarParametros
                     Dim JGPEG_Codec As System.Drawing.Imaging.ImageCodecInfo = FRMArchivo.DameCodec(Imaging.ImageFormat.Jpeg)
                     Dim Parametros As New System.Drawing.Imaging.EncoderParameters(1)
                     Parametros.Param(0) = New System.Drawing.Imaging.EncoderParameter(System.Drawing.Imaging.Encoder.Quality, 100L)
-                    ImagenMiniatura.Save(DirectorioWork.FullName & "\" & Identificador & ".JPG", JGPEG_Codec, Parametros)
+                    ImagenMiniatura.Save(Path.Combine(DirectorioWork.FullName, Identificador & ".JPG"), JGPEG_Codec, Parametros)
                     ReDim Preserve ColeccionFinal(ColeccionFinal.Length)
                     ColeccionFinal(ColeccionFinal.Length - 1) = DirectorioWork.FullName & "\" & Identificador & ".JPG"
 

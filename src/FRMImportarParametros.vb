@@ -371,7 +371,7 @@ Friend Class FRMImportarParametros
                 ElseIf UCase(IO.Path.GetExtension(RutaArchivo)) = ".PNG" Or UCase(IO.Path.GetExtension(RutaArchivo)) = ".BMP" Then
 
                     'Procesa los archivos PNG desde el disco duro
-                    Using Modelo As New Bitmap(RutaArchivo)
+                    Using Modelo As New Bitmap(IO.Path.GetFullPath(RutaArchivo))
 
                         'Extracción de Datos F2P del modelo
                         Dim DatosF2P As String = Desesteganografiar(Modelo)

@@ -96,7 +96,7 @@ Friend Class GestorImagenes
             If Not Nombre.Contains("*") Then
                 Dim Patron As New IO.FileInfo(CarpetaPatronesFF & "\" & Nombre)
                 If Patron.Exists Then
-                    MB = New Bitmap(CarpetaPatronesFF & "\" & Nombre)
+                    MB = New Bitmap(Patron.FullName)
                 Else
                     Nombre = Recursos.GetString("General_STRPorDefecto", CIGuardar)
                 End If
