@@ -1,0 +1,115 @@
+Imports System.Drawing.Imaging
+Imports Xunit
+Imports FFExplorer
+
+Public Class RutasTests
+
+    ' La ventana principal, como la deja el arranque, sin la pantalla de carga.
+    Private Shared Sub PreparaArranque()
+        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
+        If Diccionarios.TipoTrampaNombre.Count = 0 Then Diccionarios.InicializaDiccionariosTrampa()
+        Global.FFExplorer.My.SplashScreenProperties.SplashClosing = True
+    End Sub
+
+    ' Hace la acción cerrando los mensajes que muestre: un error de copia acaba en un MsgBox, que
+    ' sin nadie que lo cierre dejaría la prueba esperando.
+    Private Shared Sub CerrandoMensajes(Accion As Action)
+        Using Reloj As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Mensaje In Application.OpenForms.Cast(Of Form).Where(Function(F) F.GetType.Name = "MessageBoxForm").ToList
+                                           Mensaje.Close()
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Accion()
+        End Using
+    End Sub
+
+    ' Las imágenes de una tarea se guardan en User\Images\FFE-<id>, con la ruta que une FRMLienzo.8.
+    <Fact>
+    Public Sub LaImagenDeUnaTareaSeGuardaEnSuCarpeta()
+        Dim Carpeta As New IO.DirectoryInfo(Rutas.CarpetaImagenesUsuario & "\FFE-RutasTests")
+        Carpeta.Create()
+        Try
+            FRMArchivo.GuardaImagenEnArchivo(New Bitmap(8, 8), Carpeta.FullName & "\FFE-RutasTests-0000000.png", Nothing)
+            Assert.True(IO.File.Exists(IO.Path.Combine(Carpeta.FullName, "FFE-RutasTests-0000000.png")))
+        Finally
+            Carpeta.Delete(True)
+        End Try
+    End Sub
+
+    ' Un lienzo cerrado a medio calcular se hiberna en FF\Hibernations, y la lista de hibernaciones
+    ' del arranque siguiente lo ofrece con la miniatura de su imagen.
+    <Fact>
+    Public Sub ElLienzoHibernadoSeOfreceConSuImagen()
+        PreparaArranque()
+        Dim Archivo As New IO.FileInfo(Rutas.CarpetaHibernacionesFF & "\RutasTests.F2ZH")
+        Try
+            Using Lienzo As New FRMLienzo With {.IdentificadorFRM = "RutasTests", .MBCalculo = New Bitmap(21, 21), .Interrupcion = 5},
+                  Exportar As New FRMExportarParametros
+                Using Ventana As New FRMArchivo
+                    Ventana.AplicarAlgoritmo(Lienzo, Comun.MainFormInstance.SubmenuNuevoMandelbrot.Text)
+                End Using
+                Exportar.ExportarParametros(Lienzo, Enumeraciones.TipoExportacion.HIBERNAR_CIERRE_LIENZO, "", "")
+            End Using
+            Using Ventana As New FRMArchivo
+                Ventana.BuscarArchivosHibernacion()
+                Assert.True(Ventana.LVHibernaciones.Items.ContainsKey("RUTASTESTS.F2ZH"))
+                Assert.True(Ventana.ILMiniaturasHibernaciones.Images.ContainsKey("RUTASTESTS.F2ZH"))
+            End Using
+        Finally
+            Archivo.Refresh()
+            If Archivo.Exists Then Archivo.Delete()
+        End Try
+    End Sub
+
+    ' Un PNG importado como patrón queda en FF\Patterns, se lista con su miniatura guardada y la
+    ' trampa lo carga por su nombre.
+    <Fact>
+    Public Sub ElPatronImportadoSeListaYSeDibujaComoTrampa()
+        PreparaArranque()
+        Dim Origen As String = IO.Path.Combine(IO.Path.GetTempPath(), "RutasTests.png")
+        Using Imagen As New Bitmap(30, 20)
+            Using G As Graphics = Graphics.FromImage(Imagen)
+                G.Clear(Color.Red)
+            End Using
+            Imagen.Save(Origen, ImageFormat.Png)
+        End Using
+        Dim Miniaturas As New IO.DirectoryInfo(Rutas.CarpetaMiniaturasPatronesFF)
+        Try
+            Using Ventana As New FRMArchivo
+                CerrandoMensajes(Sub() Ventana.ImportarPatrones({Origen}, "RutasTests"))
+                Assert.True(Ventana.LVPatrones.Items.ContainsKey("RUTASTESTS.PNG"))
+            End Using
+            Assert.Single(Miniaturas.GetFiles("RUTASTESTS_PNG_*.F2B"))
+            Dim Gestor As New GestorImagenes
+            Assert.Equal(30, Gestor.ObtenerImagen("RUTASTESTS.PNG").Width)
+            Gestor.DejarDeUsarImagen("RUTASTESTS.PNG")
+        Finally
+            IO.File.Delete(Origen)
+            IO.File.Delete(Rutas.CarpetaPatronesFF & "\RUTASTESTS.PNG")
+            For Each Miniatura In Miniaturas.GetFiles("RUTASTESTS_PNG_*.F2B")
+                Miniatura.Delete()
+            Next
+        End Try
+    End Sub
+
+    ' El editor guarda la superfórmula en FF\Superformulas y la añade a la lista.
+    <Fact>
+    Public Sub LaSuperformulaGuardadaSeLista()
+        PreparaArranque()
+        Try
+            Using Editor As New FRMSuperFormula
+                Editor.Show()
+                Editor.TXTNombre.Text = "RutasTests"
+                Dim Guardar = GetType(FRMSuperFormula).GetMethod("BTNGuardar_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                CerrandoMensajes(Sub() Guardar.Invoke(Editor, {Nothing, EventArgs.Empty}))
+            End Using
+            Assert.True(New IO.FileInfo(Rutas.CarpetaSuperFormulasFF & "\RUTASTESTS.F2S").Exists)
+            Assert.True(Global.FFExplorer.My.MyProject.Forms.FRMArchivo.LVSuperFormulas.Items.ContainsKey("RUTASTESTS"))
+        Finally
+            IO.File.Delete(Rutas.CarpetaSuperFormulasFF & "\RUTASTESTS.F2S")
+        End Try
+    End Sub
+
+End Class
