@@ -274,8 +274,8 @@ Partial Friend Class FRMLienzo
     Private Sub PBLienzo_MouseDown(sender As Object, e As MouseEventArgs) Handles PBLienzo.MouseDown
 
         ' Focusing the form first and then the picture box leaves keyboard focus on the canvas
-        ' during the drag.
-        Me.Focus() : InterrumpirSelector = False : PBLienzo.Focus()
+        ' during the drag. The held key is kept: under Mono this raises the form's LostFocus.
+        Dim Tecla As Keys = TeclaPulsada : Me.Focus() : InterrumpirSelector = False : PBLienzo.Focus() : TeclaPulsada = Tecla
         CreandoSeleccion = True
         CoordenadasCentralesSeleccion = ComplexPlugin.Rotar(_Parametros.FXmin + (_Parametros.FXmax - _Parametros.FXmin) / MBLienzo.Width * e.X,
                                         _Parametros.FYmax - (_Parametros.FYmax - _Parametros.FYmin) / MBLienzo.Height * e.Y, _Parametros.Rotacion)

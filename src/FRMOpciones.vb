@@ -238,7 +238,7 @@ Friend Class FRMOpciones
                         End If
                         ' Refresh and parallel calculation exclude each other. Clearing this box
                         ' runs its handler, which sets the window's Paralelo to False.
-                        Me.CHKParalelo.Checked = False
+                        Me.CHKParalelo.CheckState = CheckState.Unchecked
                     Case MsgBoxResult.No, MsgBoxResult.Cancel
                         ' Reverting the box runs this handler again through the Else branch, which
                         ' stores Refresco = False.
@@ -258,7 +258,7 @@ Friend Class FRMOpciones
                         Case MsgBoxResult.Yes
                             ' Clearing refresh here runs that box's unchecked branch, which only
                             ' clears the flag and asks nothing.
-                            Me.CHKRefresco.Checked = False
+                            Me.CHKRefresco.CheckState = CheckState.Unchecked
                             Comun.MainFormInstance.FRMActivo.Paralelo = True
                         Case MsgBoxResult.No, MsgBoxResult.Cancel
                             Me.CHKParalelo.Checked = False

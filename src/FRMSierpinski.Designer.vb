@@ -151,7 +151,6 @@ Partial Class FRMSierpinski
         'CHKColorExterior
         '
         resources.ApplyResources(Me.CHKColorExterior, "CHKColorExterior")
-        Me.CHKColorExterior.Checked = True
         Me.CHKColorExterior.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CHKColorExterior.Name = "CHKColorExterior"
         Me.CHKColorExterior.UseVisualStyleBackColor = True

@@ -134,7 +134,7 @@ Friend Class FRMSierpinski
             UltimoColorExteriorSeleccionado = ColorExterior
             ColorExterior = Color.Transparent
         End If
-        ' The designer sets Checked, so this handler already runs inside InitializeComponent. No
+        ' The designer sets CheckState, so this handler already runs inside InitializeComponent. No
         ' timer is started before the handle exists.
         If Me.IsHandleCreated Then
             TemporizadorSierpinski.Stop()

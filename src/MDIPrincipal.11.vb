@@ -78,7 +78,7 @@ Partial Class MDIPrincipal
         For Each nombreAlgoritmo As String In seleccion
             ' Each canvas is an MDI child of this window and is shown as soon as it is loaded.
             Dim FRMFractal2 As New FRMLienzo With {
-                .MdiParent = Me
+                .MdiParent = Me, .Ancho = DameTamañoPorDefecto().Width, .Alto = DameTamañoPorDefecto().Height
             }
             FRMArchivo.CargaInicial(FRMFractal2, nombreAlgoritmo)
             FRMFractal2.Show()

@@ -118,7 +118,7 @@ Partial Friend Class MDIPrincipal
         ' The refresh option is copied only for algorithms that support refresh; otherwise the
         ' options checkbox keeps its state while the menu item changes.
         If Consultas.EsAlgoritmoConRefresco(FRMActivo._Parametros.Algoritmo) Then
-            FRMOpciones.CHKRefresco.Checked = SubmenuActivarRefrescoDeImagen.Checked
+            FRMOpciones.CHKRefresco.CheckState = SubmenuActivarRefrescoDeImagen.CheckState
         End If
     End Sub
 
@@ -126,52 +126,52 @@ Partial Friend Class MDIPrincipal
     Handles SubmenuActivarCalculoParalelo.CheckStateChanged
         ' These handlers copy the menu state one way into the options form; nothing here copies it
         ' back.
-        FRMOpciones.CHKParalelo.Checked = SubmenuActivarCalculoParalelo.Checked
+        FRMOpciones.CHKParalelo.CheckState = SubmenuActivarCalculoParalelo.CheckState
     End Sub
 
     Private Sub SubmenuActivarDesplazamientoSinBarreras_CheckStateChanged(sender As Object, e As EventArgs) _
     Handles SubmenuActivarDesplazamientoSinBarreras.CheckStateChanged
-        FRMOpciones.CHKSinBarreras.Checked = SubmenuActivarDesplazamientoSinBarreras.Checked
+        FRMOpciones.CHKSinBarreras.CheckState = SubmenuActivarDesplazamientoSinBarreras.CheckState
     End Sub
 
     Private Sub SubmenuMostrarGuiasMedios_CheckStateChanged(sender As Object, e As EventArgs) _
     Handles SubmenuMostrarGuiasMedios.CheckStateChanged
-        FRMOpciones.CHKMostrarGuiasMedios.Checked = SubmenuMostrarGuiasMedios.Checked
+        FRMOpciones.CHKMostrarGuiasMedios.CheckState = SubmenuMostrarGuiasMedios.CheckState
     End Sub
 
     Private Sub SubmenuMostrarGuiasTercios_CheckStateChanged(sender As Object, e As EventArgs) _
     Handles SubmenuMostrarGuiasTercios.CheckStateChanged
-        FRMOpciones.CHKMostrarGuiasTercios.Checked = SubmenuMostrarGuiasTercios.Checked
+        FRMOpciones.CHKMostrarGuiasTercios.CheckState = SubmenuMostrarGuiasTercios.CheckState
     End Sub
 
     Private Sub SubmenuMostrarGuiasAureasR_CheckStateChanged(sender As Object, e As EventArgs) _
     Handles SubmenuMostrarGuiasAureasR.CheckStateChanged
-        FRMOpciones.CHKMostrarGuiasAureasR.Checked = SubmenuMostrarGuiasAureasR.Checked
+        FRMOpciones.CHKMostrarGuiasAureasR.CheckState = SubmenuMostrarGuiasAureasR.CheckState
     End Sub
 
     Private Sub SubmenuMostrarGuiasAureasL_CheckStateChanged(sender As Object, e As EventArgs) _
     Handles SubmenuMostrarGuiasAureasL.CheckStateChanged
-        FRMOpciones.CHKMostrarGuiasAureasL.Checked = SubmenuMostrarGuiasAureasL.Checked
+        FRMOpciones.CHKMostrarGuiasAureasL.CheckState = SubmenuMostrarGuiasAureasL.CheckState
     End Sub
 
     Private Sub SubmenuMostrarGuiasCirculoMaximo_CheckStateChanged(sender As Object, e As EventArgs) _
     Handles SubmenuMostrarGuiasCirculoMaximo.CheckStateChanged
-        FRMOpciones.CHKMostrarGuiasCirculoMaximo.Checked = SubmenuMostrarGuiasCirculoMaximo.Checked
+        FRMOpciones.CHKMostrarGuiasCirculoMaximo.CheckState = SubmenuMostrarGuiasCirculoMaximo.CheckState
     End Sub
 
     Private Sub SubmenuMostrarGuiasCirculoTercio_CheckStateChanged(sender As Object, e As EventArgs) _
     Handles SubmenuMostrarGuiasCirculoTercio.CheckStateChanged
-        FRMOpciones.CHKMostrarGuiasCirculoTercio.Checked = SubmenuMostrarGuiasCirculoTercio.Checked
+        FRMOpciones.CHKMostrarGuiasCirculoTercio.CheckState = SubmenuMostrarGuiasCirculoTercio.CheckState
     End Sub
 
     Private Sub SubmenuActivarDesplazamientoRapido_CheckStateChanged(sender As Object, e As EventArgs) _
     Handles SubmenuActivarDesplazamientoRapido.CheckStateChanged
-        FRMOpciones.CHKDesplazamiento.Checked = SubmenuActivarDesplazamientoRapido.Checked
+        FRMOpciones.CHKDesplazamiento.CheckState = SubmenuActivarDesplazamientoRapido.CheckState
     End Sub
 
     Private Sub SubmenuGuardarCambiosDeImagen_CheckStateChanged(sender As Object, e As EventArgs) _
     Handles SubmenuGuardarCambiosDeImagen.CheckStateChanged
-        FRMOpciones.CHKGuardar.Checked = SubmenuGuardarCambiosDeImagen.Checked
+        FRMOpciones.CHKGuardar.CheckState = SubmenuGuardarCambiosDeImagen.CheckState
     End Sub
 
     Private Sub SubmenuGuardarCambiosDeImagenAutomatas_CheckStateChanged(sender As Object, e As EventArgs) _

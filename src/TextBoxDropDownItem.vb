@@ -62,8 +62,15 @@ Friend Class UserControlTextBoxDropDownItem
     Friend Sub EjecutaEventoFocus(ByVal Sender As Object,
                                   ByVal e As EventArgs)
         ' The help text appears on every focus gain, beside the box, for 4000 ms.
-        Me.TTAyuda.Show(Me.TextoAyuda, Me.TXTControl, New Drawing.Point(Me.TXTControl.Width + 16, Me.TXTControl.Top), 4000)
+        ' Shown on the main window at the same screen point: Mono's ToolTip.Show needs a Form as the top-level control.
+        Me.TTAyuda.Show(Me.TextoAyuda, Comun.MainFormInstance, Comun.MainFormInstance.PointToClient(Me.TXTControl.PointToScreen(New Drawing.Point(Me.TXTControl.Width + 16, Me.TXTControl.Top))), 4000)
     End Sub
+
+    ' Keys typed in the box are not offered to the menus as shortcuts: Mono's ToolStripMenuItem.ProcessCmdKey
+    ' casts the box's top-level control (the drop-down) to a Form and throws.
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+        Return False
+    End Function
 #End Region
 
 #Region "Inicializar Componentes"
