@@ -1,0 +1,126 @@
+Imports System.Reflection
+Imports Xunit
+Imports FFExplorer
+
+Public Class OpcionesTests
+
+    Private Const Privado As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    <Fact>
+    Public Sub LasOpcionesDelMenuCambianElLienzoActivo()
+        Comun.MainFormInstance = New MDIPrincipal()
+        Global.FFExplorer.My.MyProject.Forms.FRMOpciones = Nothing ' Casillas sin marcar.
+        With Comun.MainFormInstance
+            ' Como un clic: CheckOnClick marca el elemento y su CheckStateChanged pasa el estado a
+            ' la casilla de View > Options, cuyo CheckStateChanged cambia el lienzo.
+            .SubmenuMostrarGuiasMedios.PerformClick()
+            .SubmenuActivarCalculoParalelo.PerformClick()
+            .SubmenuGuardarCambiosDeImagen.PerformClick()
+            Assert.True(.FRMActivo.MostrarGuiasMedios)
+            Assert.True(.FRMActivo.Paralelo)
+            Assert.True(.FRMActivo.GuardarImagenes)
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub ElCalculoParaleloDelMenuApagaElRefresco()
+        Comun.MainFormInstance = New MDIPrincipal()
+        Global.FFExplorer.My.MyProject.Forms.FRMOpciones = Nothing
+        Comun.MainFormInstance.FRMActivo.Refresco = True
+        Comun.TraspasandoEstado = True : Global.FFExplorer.My.MyProject.Forms.FRMOpciones.CHKRefresco.Checked = True : Comun.TraspasandoEstado = False
+        ' Responde Sí a la pregunta de apagar el refresco.
+        Dim Respuesta As New Timer With {.Interval = 100}
+        AddHandler Respuesta.Tick, Sub()
+                                       For Each Mensaje In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
+                                           Respuesta.Stop() : Mensaje.DialogResult = DialogResult.Yes
+                                       Next
+                                   End Sub
+        Respuesta.Start()
+        Comun.MainFormInstance.SubmenuActivarCalculoParalelo.PerformClick()
+        Respuesta.Dispose()
+        Assert.True(Comun.MainFormInstance.FRMActivo.Paralelo)
+        Assert.False(Comun.MainFormInstance.FRMActivo.Refresco)
+    End Sub
+
+    <Fact>
+    Public Sub LaAlfombraConColorExteriorLoPintaAlAbrir()
+        Comun.MainFormInstance = New MDIPrincipal()
+        Using Sierpinski As New FRMSierpinski()
+            Sierpinski.Show()
+            Sierpinski.RBAlfombra.Checked = True
+            GetType(FRMSierpinski).GetMethod("TemporizadorSierpinski_Tick", Privado).Invoke(Sierpinski, {Nothing, EventArgs.Empty})
+            Dim Imagen = DirectCast(GetType(FRMSierpinski).GetField("MBSierpinski", Privado).GetValue(Sierpinski), Bitmap)
+            ' El cuadrado central de la alfombra es un hueco del color exterior.
+            Assert.True(Sierpinski.CHKColorExterior.Checked)
+            Assert.Equal(Comun.ColorAzulClaro.ToArgb, Imagen.GetPixel(Imagen.Width \ 2, Imagen.Height \ 2).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LaRafagaAbreLienzosDelTamañoPorDefecto()
+        Comun.MainFormInstance = New MDIPrincipal()
+        If Diccionarios.AlgoritmoCargaNombre.Count = 0 Then Diccionarios.InicializaDiccionariosCarga()
+        Try
+            Dim Tamaño As Size = Comun.MainFormInstance.DameTamañoPorDefecto()
+            Comun.MainFormInstance.SubmenuNuevaRafaga.PerformClick()
+            Dim Lienzos = Comun.MainFormInstance.MdiChildren.OfType(Of FRMLienzo).ToList
+            Assert.Equal(4, Lienzos.Count)
+            For Each Lienzo In Lienzos
+                ' Sin medida, el lienzo la calcula con la resolución de un Bitmap nuevo, 0 en Mono.
+                Assert.Equal(Tamaño, New Size(Lienzo.Ancho, Lienzo.Alto))
+            Next
+        Finally
+            Comun.MainFormInstance.Dispose()
+            Comun.MainFormInstance = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LaCasillaDeLaReglaTomaElFocoYLasTeclas()
+        Comun.MainFormInstance = New MDIPrincipal()
+        With Comun.MainFormInstance
+            ' La casilla del menú de autómatas, como la crea MDIPrincipal_Load.
+            Dim Casilla As New UserControlTextBoxDropDownItem("Regla", "90", "Ayuda",
+                AddressOf .EjecutaEventoKeyDown_AC, AddressOf .EjecutaEventoTextChanged_AC, AddressOf .EjecutaEventoKeyPress_AC, AddressOf .EjecutaEventoClick_AC)
+            Using Menu As New ToolStripDropDown()
+                Menu.Items.Add(New TextBoxDropDownItem(Casilla))
+                Menu.Show(New Point(10, 10))
+                Application.DoEvents()
+                Dim Caja = DirectCast(GetType(UserControlTextBoxDropDownItem).GetField("TXTControl", Privado).GetValue(Casilla), TextBox)
+                Casilla.EjecutaEventoFocus(Caja, EventArgs.Empty) ' El GotFocus del clic en la casilla: muestra la ayuda.
+                Caja.Clear()
+                For Each Tecla In {Keys.D3, Keys.D0}
+                    ' Cada pulsación pasa primero por el preproceso de teclas del formulario.
+                    Dim Pulsacion = Message.Create(Caja.Handle, &H100, New IntPtr(Tecla), IntPtr.Zero)
+                    Assert.False(Caja.PreProcessMessage(Pulsacion))
+                    Caja.AppendText(ChrW(Tecla))
+                Next
+                Assert.Equal(30, Global.FFExplorer.My.MyProject.Forms.FRMAutomataCelular.NumeroRegla)
+            End Using
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub LaTeclaPulsadaSigueTrasElClicEnElLienzo()
+        Comun.MainFormInstance = New MDIPrincipal()
+        Using Lienzo As New FRMLienzo()
+            Lienzo.Show()
+            Application.DoEvents()
+            Lienzo.TeclaPulsada = Keys.J
+            ' El clic enfoca el formulario y luego el lienzo antes de leer la tecla.
+            GetType(FRMLienzo).GetMethod("PBLienzo_MouseDown", Privado).Invoke(Lienzo, {Lienzo.PBLienzo, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Assert.Equal(Keys.J, Lienzo.TeclaPulsada)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LosMenusPrincipalesNoTomanLasTeclasDelLienzo()
+        Comun.MainFormInstance = New MDIPrincipal()
+        For Each Menu As ToolStripItem In Comun.MainFormInstance.MSPrincipal.Items
+            For Each Tecla In "JULOF"
+                Assert.False(Control.IsMnemonic(Tecla, Menu.Text), Menu.Text)
+            Next
+        Next
+    End Sub
+
+End Class
