@@ -140,6 +140,8 @@ Public Class TextosTests
             Next
         Finally
             FFExplorer.Comun.CIRecursos = Anterior
+            FFExplorer.Diccionarios.TipoTrampaNombre.Clear() ' Las pruebas siguientes los rehacen en su idioma.
+            FFExplorer.Diccionarios.ElementosIntegrados.Clear()
         End Try
     End Sub
 
