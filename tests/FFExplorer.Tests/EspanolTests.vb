@@ -43,4 +43,22 @@ Public Class EspanolTests
         End Try
     End Sub
 
+    ' En español, la casilla "Guardar" y el botón "Grabar imagen" del renderizador caben enteros:
+    ' su .es.resx da a la casilla un ancho mayor que el neutro y al botón un texto que cabe.
+    <Fact>
+    Public Sub LosTextosEnEspañolDelRenderizadorNoSeCortan()
+        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
+        Dim Cultura As CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
+        Threading.Thread.CurrentThread.CurrentUICulture = New CultureInfo("es")
+        Try
+            Using Renderizador As New FRMRenderizador
+                Assert.Equal("Guardar", Renderizador.CHKGuardar.Text)
+                Assert.True(TextRenderer.MeasureText(Renderizador.CHKGuardar.Text, Renderizador.CHKGuardar.Font).Width + 12 <= Renderizador.CHKGuardar.Width)
+                Assert.True(TextRenderer.MeasureText(Renderizador.BTNGuardarImagen.Text, Renderizador.BTNGuardarImagen.Font).Width <= Renderizador.BTNGuardarImagen.Width)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentUICulture = Cultura
+        End Try
+    End Sub
+
 End Class
