@@ -32,7 +32,7 @@ Public Class EspanolTests
                 Assert.Equal("Configuración de inicio", Ajustes.Text)
                 Assert.Equal("Guardar", Ajustes.BTNGuardar.Text)
             End Using
-            Assert.Equal("¿Desea cerrar este lienzo?", Comun.Recursos.GetString("FRMLienzo_Mensaje04", Comun.CIRecursos))
+            Assert.Equal("El cálculo de este lienzo no ha terminado. ¿Desea hibernarlo para reanudarlo más tarde?", Comun.Recursos.GetString("FRMLienzo_Mensaje04", Comun.CIRecursos))
         Finally
             Comun.MainFormInstance.Dispose()
             Comun.MainFormInstance = Nothing
