@@ -215,13 +215,13 @@ Partial Friend Class FRMArchivo
                                         ' kept at gamma 1.0 and the initial image is a copy of it.
                                         ' Otherwise the raw image is kept for calculation and only
                                         ' the initial image gets the parameter gamma.
-                                        RestauraLienzo.MBCalculo = Imagenes.AjustarGamma(New Bitmap(Bitmap.FromStream(FStream)), 1.0F, Hibernado.DatosParametros.Interrupcion, Nothing, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+                                        RestauraLienzo.MBCalculo = Imagenes.AjustarGamma(New Bitmap(Bitmap.FromStream(FStream)), 1.0F, Hibernado.DatosParametros.Interrupcion)
                                         RestauraLienzo.MBInicial = RestauraLienzo.MBCalculo.Clone
                                     Else
                                         ' Wrapping FromStream in New Bitmap copies the pixels, so
                                         ' the image stays valid after the stream is closed.
                                         RestauraLienzo.MBCalculo = New Bitmap(Bitmap.FromStream(FStream))
-                                        RestauraLienzo.MBInicial = Imagenes.AjustarGamma(RestauraLienzo.MBCalculo.Clone, Parametros.Coloracion.CorreccionGamma, Hibernado.DatosParametros.Interrupcion, Nothing, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+                                        RestauraLienzo.MBInicial = Imagenes.AjustarGamma(RestauraLienzo.MBCalculo.Clone, Parametros.Coloracion.CorreccionGamma, Hibernado.DatosParametros.Interrupcion)
                                     End If
                                     FStream.Close()
                                 End Using

@@ -432,7 +432,9 @@ Partial Friend Class FRMLienzo
         InicializaBGW()
 
         'Se dibuja el fractal una vez se ha inciado el formulario
-        If Modo = Enumeraciones.ModoLienzo.NORMAL Then DibujaFractal(False, True, True, True)
+        ' A resumed image (Interrupcion > 0) goes on once Load has returned: Mono shows the window only
+        ' after Load, and the rest of the calculation would run with the canvas hidden.
+        If Modo = Enumeraciones.ModoLienzo.NORMAL Then If Interrupcion > 0 Then BeginInvoke(Sub() DibujaFractal(False, True, True, True)) Else DibujaFractal(False, True, True, True)
 
         'Se dibujan las guías de dirección en el lienzo si es necesario
         DibujaVisoresExploracion()

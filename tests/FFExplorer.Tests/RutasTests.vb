@@ -112,4 +112,39 @@ Public Class RutasTests
         End Try
     End Sub
 
+    ' Una hibernación reanudada desde el menú se ve con su imagen mientras acaba el cálculo: el
+    ' lienzo se muestra antes de seguir calculando, y su imagen es de 32 bits, que el PictureBox de
+    ' Mono dibuja (una de 24 bits queda en negro).
+    <Fact>
+    Public Sub LaHibernacionReanudadaSeMuestraConSuImagen()
+        Dim Archivo As New IO.FileInfo(Rutas.CarpetaHibernacionesFF & "\RutasReanudar.F2ZH")
+        Try
+            Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
+            Dim Identificador As String = Lienzo.IdentificadorFRM
+            Lienzo.IdentificadorFRM = "RutasReanudar" : Lienzo.Interrupcion = Lienzo.MBCalculo.Width \ 2
+            Using Exportar As New FRMExportarParametros
+                Exportar.ExportarParametros(Lienzo, Enumeraciones.TipoExportacion.HIBERNAR_CIERRE_LIENZO, "", "")
+            End Using
+            Lienzo.IdentificadorFRM = Identificador
+            Global.FFExplorer.My.MyProject.Forms.FRMArchivo.BuscarArchivosHibernacion()
+            Dim Entrada As ToolStripItem = Comun.MainFormInstance.SubmenuReanudarHibernacion.DropDown.Items.Cast(Of ToolStripItem).First(Function(I) I.Name.ToUpper = "RUTASREANUDAR.F2ZH")
+            CerrandoMensajes(Sub() Comun.MainFormInstance.EjecutaEventoReanudarHibernacion(Entrada, Nothing))
+            Dim Reanudado As FRMLienzo = Comun.MainFormInstance.FRMActivo
+            Assert.Equal("RutasReanudar", Reanudado.IdentificadorFRM)
+            Assert.True(Reanudado.Visible AndAlso Reanudado.Interrupcion > 0)
+            Assert.Equal(PixelFormat.Format32bppArgb, Reanudado.PBLienzo.Image.PixelFormat)
+            Dim Limite As Date = Now.AddSeconds(30)
+            CerrandoMensajes(Sub()
+                                 Do
+                                     Application.DoEvents()
+                                 Loop Until (Reanudado.Interrupcion = 0 AndAlso Not Reanudado.CalculandoFractal) OrElse Now > Limite
+                             End Sub)
+        Finally
+            Comun.MainFormInstance.Dispose()
+            Comun.MainFormInstance = Nothing
+            Archivo.Refresh()
+            If Archivo.Exists Then Archivo.Delete()
+        End Try
+    End Sub
+
 End Class
