@@ -38,7 +38,7 @@ Public Class BibliotecasTests
 
     ' Llama a Accion mientras un reloj responde Sí a los diálogos modales que abra y cierra sus
     ' mensajes; al primer diálogo de archivo le escribe Ruta y lo acepta, como el usuario.
-    Private Shared Sub ConDialogos(Accion As Action, Optional Ruta As String = Nothing)
+    Friend Shared Sub ConDialogos(Accion As Action, Optional Ruta As String = Nothing)
         Using Reloj As New Timer With {.Interval = 100}
             AddHandler Reloj.Tick, Sub()
                                        For Each F As Form In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal OrElse TypeOf X Is DLGMensajes).ToList()

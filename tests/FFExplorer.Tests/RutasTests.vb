@@ -11,20 +11,6 @@ Public Class RutasTests
         Global.FFExplorer.My.SplashScreenProperties.SplashClosing = True
     End Sub
 
-    ' Hace la acción cerrando los mensajes que muestre: un error de copia acaba en un MsgBox, que
-    ' sin nadie que lo cierre dejaría la prueba esperando.
-    Private Shared Sub CerrandoMensajes(Accion As Action)
-        Using Reloj As New Windows.Forms.Timer With {.Interval = 200}
-            AddHandler Reloj.Tick, Sub()
-                                       For Each Mensaje In Application.OpenForms.Cast(Of Form).Where(Function(F) F.GetType.Name = "MessageBoxForm").ToList
-                                           Mensaje.Close()
-                                       Next
-                                   End Sub
-            Reloj.Start()
-            Accion()
-        End Using
-    End Sub
-
     ' Las imágenes de una tarea se guardan en User\Images\FFE-<id>, con la ruta que une FRMLienzo.8.
     <Fact>
     Public Sub LaImagenDeUnaTareaSeGuardaEnSuCarpeta()
@@ -78,7 +64,7 @@ Public Class RutasTests
         Dim Miniaturas As New IO.DirectoryInfo(Rutas.CarpetaMiniaturasPatronesFF)
         Try
             Using Ventana As New FRMArchivo
-                CerrandoMensajes(Sub() Ventana.ImportarPatrones({Origen}, "RutasTests"))
+                BibliotecasTests.ConDialogos(Sub() Ventana.ImportarPatrones({Origen}, "RutasTests"))
                 Assert.True(Ventana.LVPatrones.Items.ContainsKey("RUTASTESTS.PNG"))
             End Using
             Assert.Single(Miniaturas.GetFiles("RUTASTESTS_PNG_*.F2B"))
@@ -103,7 +89,7 @@ Public Class RutasTests
                 Editor.Show()
                 Editor.TXTNombre.Text = "RutasTests"
                 Dim Guardar = GetType(FRMSuperFormula).GetMethod("BTNGuardar_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                CerrandoMensajes(Sub() Guardar.Invoke(Editor, {Nothing, EventArgs.Empty}))
+                BibliotecasTests.ConDialogos(Sub() Guardar.Invoke(Editor, {Nothing, EventArgs.Empty}))
             End Using
             Assert.True(New IO.FileInfo(Rutas.CarpetaSuperFormulasFF & "\RUTASTESTS.F2S").Exists)
             Assert.True(Global.FFExplorer.My.MyProject.Forms.FRMArchivo.LVSuperFormulas.Items.ContainsKey("RUTASTESTS"))
@@ -128,13 +114,13 @@ Public Class RutasTests
             Lienzo.IdentificadorFRM = Identificador
             Global.FFExplorer.My.MyProject.Forms.FRMArchivo.BuscarArchivosHibernacion()
             Dim Entrada As ToolStripItem = Comun.MainFormInstance.SubmenuReanudarHibernacion.DropDown.Items.Cast(Of ToolStripItem).First(Function(I) I.Name.ToUpper = "RUTASREANUDAR.F2ZH")
-            CerrandoMensajes(Sub() Comun.MainFormInstance.EjecutaEventoReanudarHibernacion(Entrada, Nothing))
+            BibliotecasTests.ConDialogos(Sub() Comun.MainFormInstance.EjecutaEventoReanudarHibernacion(Entrada, Nothing))
             Dim Reanudado As FRMLienzo = Comun.MainFormInstance.FRMActivo
             Assert.Equal("RutasReanudar", Reanudado.IdentificadorFRM)
             Assert.True(Reanudado.Visible AndAlso Reanudado.Interrupcion > 0)
             Assert.Equal(PixelFormat.Format32bppArgb, Reanudado.PBLienzo.Image.PixelFormat)
             Dim Limite As Date = Now.AddSeconds(30)
-            CerrandoMensajes(Sub()
+            BibliotecasTests.ConDialogos(Sub()
                                  Do
                                      Application.DoEvents()
                                  Loop Until (Reanudado.Interrupcion = 0 AndAlso Not Reanudado.CalculandoFractal) OrElse Now > Limite
