@@ -149,6 +149,7 @@ Public Class BibliotecasTests
 
         Using Asistente As New DLGAsistenteImportacion
             Asistente.Show()
+            Asistente.OFDVersion.InitialDirectory = Vieja ' Mono abriría la última carpeta de su diálogo, que puede no existir ya.
             ConDialogos(Sub() GetType(DLGAsistenteImportacion).GetMethod("BTNExaminar_Click", Privado).Invoke(Asistente, {Nothing, EventArgs.Empty}),
                         Path.Combine(Vieja, "FFExplorer.exe"))
             Asistente.RBTodo.Checked = True
