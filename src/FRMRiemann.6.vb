@@ -144,11 +144,11 @@ Partial Friend Class FRMRiemann
                         ' A seven-digit zero-padded counter keeps the files in name order, for
                         ' example FFE-<ticks>-R-0000007_H.png. Hologram frames carry the "_H"
                         ' suffix.
-                        FRMArchivo.GuardaImagenEnArchivo(auxMBHolograma, CarpetaSecuencia.FullName & IO.Path.DirectorySeparatorChar & "FFE-" & NombrePropuestoSecuencia & "-" & Format(ContadorFotogramas, "0000000") & "_H.png", Parametros)
+                        FRMArchivo.GuardaImagenEnArchivo(auxMBHolograma, CarpetaSecuencia.FullName & "\FFE-" & NombrePropuestoSecuencia & "-" & Format(ContadorFotogramas, "0000000") & "_H.png", Parametros)
                         'Para la previsualización, clonado directamente en el espacio de trabajo:
                         auxMBVistaPrevia = auxMBHolograma.Clone
                     Else
-                        FRMArchivo.GuardaImagenEnArchivo(MBEsfera, CarpetaSecuencia.FullName & IO.Path.DirectorySeparatorChar & "FFE-" & NombrePropuestoSecuencia & "-" & Format(ContadorFotogramas, "0000000") & ".png", Parametros)
+                        FRMArchivo.GuardaImagenEnArchivo(MBEsfera, CarpetaSecuencia.FullName & "\FFE-" & NombrePropuestoSecuencia & "-" & Format(ContadorFotogramas, "0000000") & ".png", Parametros)
                         'Para la previsualización, clonado directamente en el espacio de trabajo:
                         auxMBVistaPrevia = MBEsfera.Clone
                     End If

@@ -75,10 +75,11 @@ Partial Class MDIPrincipal
             Application.DoEvents()
         End While
 
+        Dim TamañoLienzo As Size = DameTamañoPorDefecto()
         For Each nombreAlgoritmo As String In seleccion
             ' Each canvas is an MDI child of this window and is shown as soon as it is loaded.
             Dim FRMFractal2 As New FRMLienzo With {
-                .MdiParent = Me, .Ancho = DameTamañoPorDefecto().Width, .Alto = DameTamañoPorDefecto().Height
+                .MdiParent = Me, .Ancho = TamañoLienzo.Width, .Alto = TamañoLienzo.Height
             }
             FRMArchivo.CargaInicial(FRMFractal2, nombreAlgoritmo)
             FRMFractal2.Show()
