@@ -18,8 +18,6 @@ Public Class BibliotecasTests
     Public Sub New()
         Comun.CIRecursos = If(Comun.CIRecursos, New Globalization.CultureInfo("en"))
         If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
-        If Diccionarios.TipoTrampaNombre.Count = 0 Then Diccionarios.InicializaDiccionariosTrampa()
-        If Diccionarios.TipoAlgoritmoNombre.Count = 0 Then Diccionarios.InicializaDiccionarioTipoAlgoritmoNombre()
         ' Tras el arranque, sin pantalla de carga
         Global.FFExplorer.My.SplashScreenProperties.SplashClosing = True
         Directory.CreateDirectory(Carpeta)

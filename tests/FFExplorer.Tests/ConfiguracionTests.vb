@@ -93,16 +93,8 @@ Public Class ConfiguracionTests
     ' que escapa, es el píxel de la imagen corregida (en Mono no se ve un mapa de bits de 24 bits).
     <Fact>
     Public Sub ElGammaCambiadoSeVeEnElLienzo()
-        NuevaVentanaPrincipal("")
-        Comun.NumeroHilos = 2 : Comun.DLLBytes = New Byte() {}
-        If Diccionarios.TipoTrampaNombre.Count = 0 Then Diccionarios.InicializaDiccionariosTrampa()
-        If Diccionarios.TipoAlgoritmoNombre.Count = 0 Then Diccionarios.InicializaDiccionarioTipoAlgoritmoNombre()
-        Using L As New FRMLienzo With {.Ancho = 40, .Alto = 40}
-            Using Archivo As New FRMArchivo
-                Archivo.AplicarAlgoritmo(L, Comun.MainFormInstance.SubmenuNuevoMandelbrot.Text)
-            End Using
-            Comun.MainFormInstance.FRMActivo = L
-            L.Show()
+        Try
+            Dim L As FRMLienzo = InicioTests.Arranca("")
             Dim Imagen As Bitmap = L.MBLienzo
             Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
             Edicion.HSBGamma.Value = If(Edicion.HSBGamma.Value = 150, 160, 150)
@@ -117,7 +109,10 @@ Public Class ConfiguracionTests
                 G.CopyFromScreen(L.PBLienzo.PointToScreen(New Point(2, 2)), Point.Empty, New Size(1, 1))
             End Using
             Assert.Equal(L.MBLienzo.GetPixel(2, 2).ToArgb, Pantalla.GetPixel(0, 0).ToArgb)
-        End Using
+        Finally
+            Comun.MainFormInstance.Dispose()
+            Comun.MainFormInstance = Nothing
+        End Try
     End Sub
 
 End Class

@@ -38,8 +38,6 @@ Public Class EspanolTests
             Comun.MainFormInstance = Nothing
             Comun.CIRecursos = New CultureInfo("en")
             Threading.Thread.CurrentThread.CurrentUICulture = Cultura
-            Diccionarios.ElementosIntegrados.Clear() : Diccionarios.CodigoAlgoritmoTipo.Clear() : Diccionarios.TipoAlgoritmoNombre.Clear()
-            Diccionarios.TipoTrampaNombre.Clear() : Diccionarios.AlgoritmoCargaNombre.Clear() : Diccionarios.NombreAlgoritmoFormulaJSON.Clear()
         End Try
     End Sub
 

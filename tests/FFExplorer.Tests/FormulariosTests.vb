@@ -6,7 +6,6 @@ Public Class FormulariosTests
     ' principal existe y los nombres de las trampas ya están en el diccionario.
     Private Shared Sub PreparaArranque()
         If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
-        If Diccionarios.TipoTrampaNombre.Count = 0 Then Diccionarios.InicializaDiccionariosTrampa()
     End Sub
 
     ' Entradas de algoritmo del menú, recorridas como FRMArchivo.ObtenerAlgoritmosMenu.
@@ -53,9 +52,7 @@ Public Class FormulariosTests
     <Fact>
     Public Sub CadaEntradaDelMenuNuevoDaSuClaveDeCarga()
         PreparaArranque()
-        If Diccionarios.AlgoritmoCargaNombre.Count = 0 Then Diccionarios.InicializaDiccionariosCarga()
         ' Los textos del menú son claves de un StringDictionary: repetidos, este paso lanza.
-        If Diccionarios.NombreAlgoritmoFormulaJSON.Count = 0 Then Diccionarios.InicializaDiccionarioNombreAlgoritmoFormulaJSON()
         Dim Lineal As String = Comun.Recursos.GetString("General_Lineal", Comun.CIRecursos).ToLower
         Dim Puntos As String = Comun.Recursos.GetString("General_Puntos", Comun.CIRecursos).ToLower
         Dim Entradas = EntradasDeAlgoritmo(Comun.MainFormInstance.SubmenuNuevoTipo)

@@ -9,8 +9,7 @@ Public Class InicioTests
     ' pantalla de carga y después la ventana principal con la línea de inicio Comando, y espera a
     ' que su primer lienzo termine de dibujarse.
     Friend Shared Function Arranca(Comando As String) As FRMLienzo
-        Diccionarios.ElementosIntegrados.Clear() : Diccionarios.CodigoAlgoritmoTipo.Clear() : Diccionarios.TipoAlgoritmoNombre.Clear()
-        Diccionarios.TipoTrampaNombre.Clear() : Diccionarios.AlgoritmoCargaNombre.Clear() : Diccionarios.NombreAlgoritmoFormulaJSON.Clear()
+        VaciaDiccionarios()
         Global.FFExplorer.My.SplashScreenProperties.SplashClosing = False
         Comun.SplashScreenInstance = New SSCarga
         Comun.SplashScreenInstance.Show()
@@ -28,6 +27,11 @@ Public Class InicioTests
         Loop Until (Lienzo IsNot Nothing AndAlso Not Lienzo.CalculandoFractal AndAlso Lienzo.PBLienzo.Image IsNot Nothing) OrElse Now > Limite
         Return Lienzo
     End Function
+
+    Friend Shared Sub VaciaDiccionarios()
+        Diccionarios.ElementosIntegrados.Clear() : Diccionarios.CodigoAlgoritmoTipo.Clear() : Diccionarios.TipoAlgoritmoNombre.Clear()
+        Diccionarios.TipoTrampaNombre.Clear() : Diccionarios.AlgoritmoCargaNombre.Clear() : Diccionarios.NombreAlgoritmoFormulaJSON.Clear()
+    End Sub
 
     ' Los ajustes de inicio guardan su línea en FF\FFE.F2I; el arranque siguiente (como Program.Main,
     ' sin línea de comandos: splash y ventana principal) la lee, y la ventana principal abre su

@@ -59,7 +59,6 @@ Public Class OpcionesTests
     <Fact>
     Public Sub LaRafagaAbreLienzosDelTamañoPorDefecto()
         Comun.MainFormInstance = New MDIPrincipal()
-        If Diccionarios.AlgoritmoCargaNombre.Count = 0 Then Diccionarios.InicializaDiccionariosCarga()
         Try
             Dim Tamaño As Size = Comun.MainFormInstance.DameTamañoPorDefecto()
             Comun.MainFormInstance.SubmenuNuevaRafaga.PerformClick()
@@ -102,15 +101,16 @@ Public Class OpcionesTests
 
     <Fact>
     Public Sub LaTeclaPulsadaSigueTrasElClicEnElLienzo()
-        Comun.MainFormInstance = New MDIPrincipal()
-        Using Lienzo As New FRMLienzo()
-            Lienzo.Show()
-            Application.DoEvents()
+        Try
+            Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
             Lienzo.TeclaPulsada = Keys.J
             ' El clic enfoca el formulario y luego el lienzo antes de leer la tecla.
             GetType(FRMLienzo).GetMethod("PBLienzo_MouseDown", Privado).Invoke(Lienzo, {Lienzo.PBLienzo, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
             Assert.Equal(Keys.J, Lienzo.TeclaPulsada)
-        End Using
+        Finally
+            Comun.MainFormInstance.Dispose()
+            Comun.MainFormInstance = Nothing
+        End Try
     End Sub
 
     <Fact>

@@ -7,7 +7,6 @@ Public Class RutasTests
     ' La ventana principal, como la deja el arranque, sin la pantalla de carga.
     Private Shared Sub PreparaArranque()
         If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
-        If Diccionarios.TipoTrampaNombre.Count = 0 Then Diccionarios.InicializaDiccionariosTrampa()
         Global.FFExplorer.My.SplashScreenProperties.SplashClosing = True
     End Sub
 
