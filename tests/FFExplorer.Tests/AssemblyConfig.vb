@@ -18,6 +18,8 @@ Public Class EstadoDelPrograma
         Errores.Clear()
         FFExplorer.Comun.CIRecursos = New Globalization.CultureInfo("en")
         Threading.Thread.CurrentThread.CurrentUICulture = FFExplorer.Comun.CIRecursos
+        ' La ventana principal que una prueba anterior abrió (un arranque) se descarta.
+        If FFExplorer.Comun.MainFormInstance?.Visible Then FFExplorer.Comun.MainFormInstance.Dispose() : FFExplorer.Comun.MainFormInstance = Nothing
         If FFExplorer.Comun.MainFormInstance Is Nothing Then FFExplorer.Comun.MainFormInstance = New FFExplorer.MDIPrincipal()
         InicioTests.VaciaDiccionarios()
         FFExplorer.Diccionarios.InicializaDiccionariosTrampa() : FFExplorer.Diccionarios.InicializaDiccionarioElementosIntegrados()

@@ -7,7 +7,6 @@ Public Class ConfiguracionTests
 
     ' Ventana principal nueva, sin cargar, con la línea de inicio dada.
     Private Shared Sub NuevaVentanaPrincipal(Linea As String)
-        Comun.CIRecursos = New CultureInfo("en")
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Rutas.ArchivoConfiguracionInicialFF))
         Comun.MainFormInstance = New MDIPrincipal With {.ComandoInicio = Linea}
     End Sub
@@ -93,26 +92,21 @@ Public Class ConfiguracionTests
     ' que escapa, es el píxel de la imagen corregida (en Mono no se ve un mapa de bits de 24 bits).
     <Fact>
     Public Sub ElGammaCambiadoSeVeEnElLienzo()
-        Try
-            Dim L As FRMLienzo = InicioTests.Arranca("")
-            Dim Imagen As Bitmap = L.MBLienzo
-            Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
-            Edicion.HSBGamma.Value = If(Edicion.HSBGamma.Value = 150, 160, 150)
-            Dim Limite As Date = Now.AddSeconds(5)
-            Do Until L.MBLienzo IsNot Imagen OrElse Now > Limite
-                Application.DoEvents()
-            Loop
-            Assert.NotSame(Imagen, L.MBLienzo)
-            L.PBLienzo.Refresh()
-            Dim Pantalla As New Bitmap(1, 1)
-            Using G = Graphics.FromImage(Pantalla)
-                G.CopyFromScreen(L.PBLienzo.PointToScreen(New Point(2, 2)), Point.Empty, New Size(1, 1))
-            End Using
-            Assert.Equal(L.MBLienzo.GetPixel(2, 2).ToArgb, Pantalla.GetPixel(0, 0).ToArgb)
-        Finally
-            Comun.MainFormInstance.Dispose()
-            Comun.MainFormInstance = Nothing
-        End Try
+        Dim L As FRMLienzo = InicioTests.Arranca("")
+        Dim Imagen As Bitmap = L.MBLienzo
+        Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
+        Edicion.HSBGamma.Value = If(Edicion.HSBGamma.Value = 150, 160, 150)
+        Dim Limite As Date = Now.AddSeconds(5)
+        Do Until L.MBLienzo IsNot Imagen OrElse Now > Limite
+            Application.DoEvents()
+        Loop
+        Assert.NotSame(Imagen, L.MBLienzo)
+        L.PBLienzo.Refresh()
+        Dim Pantalla As New Bitmap(1, 1)
+        Using G = Graphics.FromImage(Pantalla)
+            G.CopyFromScreen(L.PBLienzo.PointToScreen(New Point(2, 2)), Point.Empty, New Size(1, 1))
+        End Using
+        Assert.Equal(L.MBLienzo.GetPixel(2, 2).ToArgb, Pantalla.GetPixel(0, 0).ToArgb)
     End Sub
 
 End Class

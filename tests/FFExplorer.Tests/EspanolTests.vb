@@ -16,47 +16,33 @@ Public Class EspanolTests
                            Where String.IsNullOrEmpty(Espanol.GetString(CStr(E.Key))) Select CStr(E.Key)).ToList
         Assert.Empty(SinTraducir)
 
-        Dim Cultura As CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
         Comun.CIRecursos = New CultureInfo("es")
         Threading.Thread.CurrentThread.CurrentUICulture = Comun.CIRecursos ' Como Program.Main, antes de la ventana principal.
-        Try
-            Dim Lienzo As FRMLienzo = InicioTests.Arranca("#ES")
-            Assert.NotNull(Lienzo)
-            Assert.Equal("&Archivo", Comun.MainFormInstance.MenuArchivo.Text)
+        Dim Lienzo As FRMLienzo = InicioTests.Arranca("#ES")
+        Assert.NotNull(Lienzo)
+        Assert.Equal("&Archivo", Comun.MainFormInstance.MenuArchivo.Text)
 
-            Comun.MainFormInstance.MenuArchivo.ShowDropDown() ' Al abrirse, el menú Archivo rotula su primera entrada.
-            Comun.MainFormInstance.MenuArchivo.HideDropDown()
-            Assert.Equal("Nuevo lienzo (Mandelbrot)", Comun.MainFormInstance.SubmenuNuevo.Text)
-            Assert.Equal(Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO03, Diccionarios.DameClaveTipoTrampaNombre("TRIÁNGULO"))
-            Using Ajustes As New DLGConfiguracion
-                Assert.Equal("Configuración de inicio", Ajustes.Text)
-                Assert.Equal("Guardar", Ajustes.BTNGuardar.Text)
-            End Using
-            Assert.Equal("El cálculo de este lienzo no ha terminado. ¿Desea hibernarlo para reanudarlo más tarde?", Comun.Recursos.GetString("FRMLienzo_Mensaje04", Comun.CIRecursos))
-        Finally
-            Comun.MainFormInstance.Dispose()
-            Comun.MainFormInstance = Nothing
-            Comun.CIRecursos = New CultureInfo("en")
-            Threading.Thread.CurrentThread.CurrentUICulture = Cultura
-        End Try
+        Comun.MainFormInstance.MenuArchivo.ShowDropDown() ' Al abrirse, el menú Archivo rotula su primera entrada.
+        Comun.MainFormInstance.MenuArchivo.HideDropDown()
+        Assert.Equal("Nuevo lienzo (Mandelbrot)", Comun.MainFormInstance.SubmenuNuevo.Text)
+        Assert.Equal(Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO03, Diccionarios.DameClaveTipoTrampaNombre("TRIÁNGULO"))
+        Using Ajustes As New DLGConfiguracion
+            Assert.Equal("Configuración de inicio", Ajustes.Text)
+            Assert.Equal("Guardar", Ajustes.BTNGuardar.Text)
+        End Using
+        Assert.Equal("El cálculo de este lienzo no ha terminado. ¿Desea hibernarlo para reanudarlo más tarde?", Comun.Recursos.GetString("FRMLienzo_Mensaje04", Comun.CIRecursos))
     End Sub
 
     ' En español, la casilla "Guardar" y el botón "Grabar imagen" del renderizador caben enteros:
     ' su .es.resx da a la casilla un ancho mayor que el neutro y al botón un texto que cabe.
     <Fact>
     Public Sub LosTextosEnEspañolDelRenderizadorNoSeCortan()
-        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
-        Dim Cultura As CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
         Threading.Thread.CurrentThread.CurrentUICulture = New CultureInfo("es")
-        Try
-            Using Renderizador As New FRMRenderizador
-                Assert.Equal("Guardar", Renderizador.CHKGuardar.Text)
-                Assert.True(TextRenderer.MeasureText(Renderizador.CHKGuardar.Text, Renderizador.CHKGuardar.Font).Width + 12 <= Renderizador.CHKGuardar.Width)
-                Assert.True(TextRenderer.MeasureText(Renderizador.BTNGuardarImagen.Text, Renderizador.BTNGuardarImagen.Font).Width <= Renderizador.BTNGuardarImagen.Width)
-            End Using
-        Finally
-            Threading.Thread.CurrentThread.CurrentUICulture = Cultura
-        End Try
+        Using Renderizador As New FRMRenderizador
+            Assert.Equal("Guardar", Renderizador.CHKGuardar.Text)
+            Assert.True(TextRenderer.MeasureText(Renderizador.CHKGuardar.Text, Renderizador.CHKGuardar.Font).Width + 12 <= Renderizador.CHKGuardar.Width)
+            Assert.True(TextRenderer.MeasureText(Renderizador.BTNGuardarImagen.Text, Renderizador.BTNGuardarImagen.Font).Width <= Renderizador.BTNGuardarImagen.Width)
+        End Using
     End Sub
 
 End Class

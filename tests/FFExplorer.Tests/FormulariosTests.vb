@@ -2,12 +2,6 @@ Imports Xunit
 
 Public Class FormulariosTests
 
-    ' Lo que el arranque deja hecho antes de crear las ventanas de herramientas: la ventana
-    ' principal existe y los nombres de las trampas ya están en el diccionario.
-    Private Shared Sub PreparaArranque()
-        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
-    End Sub
-
     ' Entradas de algoritmo del menú, recorridas como FRMArchivo.ObtenerAlgoritmosMenu.
     Private Shared Function EntradasDeAlgoritmo(Menu As ToolStripMenuItem) As List(Of ToolStripMenuItem)
         Dim Entradas As New List(Of ToolStripMenuItem)
@@ -23,7 +17,6 @@ Public Class FormulariosTests
 
     <Fact>
     Public Sub FormulariosDelArranqueSeCreanYSeMuestran()
-        PreparaArranque()
         Using Splash As New SSCarga()
             Splash.Show()
             Application.DoEvents()
@@ -51,7 +44,6 @@ Public Class FormulariosTests
 
     <Fact>
     Public Sub CadaEntradaDelMenuNuevoDaSuClaveDeCarga()
-        PreparaArranque()
         ' Los textos del menú son claves de un StringDictionary: repetidos, este paso lanza.
         Dim Lineal As String = Comun.Recursos.GetString("General_Lineal", Comun.CIRecursos).ToLower
         Dim Puntos As String = Comun.Recursos.GetString("General_Puntos", Comun.CIRecursos).ToLower
@@ -77,7 +69,6 @@ Public Class FormulariosTests
 
     <Fact>
     Public Sub LasListasTienenLosValoresQueElCodigoInterpreta()
-        PreparaArranque()
         Using Tamaño As New FRMTamaño(), Agregado As New FRMAgregado(), Configuracion As New DLGConfiguracion()
             For Each Relacion In Agregado.CBRelacionesDeAspecto.Items
                 Assert.NotNull(Tamaño.DameResoluciones(Relacion.ToString))

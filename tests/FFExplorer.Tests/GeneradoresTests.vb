@@ -12,7 +12,6 @@ Public Class GeneradoresTests
     ' General_Iniciar empiezan la generación; con cualquier otro preguntan si se detiene.
     <Fact>
     Public Sub EsferaDeRiemannEmpiezaConElTextoDeIniciar()
-        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
         Dim Iniciar As String = UCase(Comun.Recursos.GetString("General_Iniciar", Comun.CIRecursos))
         Using R As New FRMRiemann
             Assert.Equal(Iniciar, UCase(R.BTNIniciarGeneracionDeImagenes.Text))
@@ -40,7 +39,6 @@ Public Class GeneradoresTests
     ' ritmo en distintos puntos: el lienzo no es de un solo color.
     <Fact>
     Public Sub NovaSchroderJuliaDibujaUnaImagenConEstructura()
-        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
         Rnd(-1) : Randomize(1)
         With Comun.MainFormInstance
             For Each Entrada In {.SubmenuNuevoNovaJSC, .SubmenuNuevoNovaJSCI, .SubmenuNuevoNovaJSCM, .SubmenuNuevoNovaJSC, .SubmenuNuevoNovaJSCI, .SubmenuNuevoNovaJSCM}

@@ -38,7 +38,6 @@ Public Class InicioTests
     ' primer lienzo y lo dibuja.
     <Fact>
     Public Sub ElArranqueLeeLosAjustesGuardadosYDibujaElPrimerMandelbrot()
-        Comun.CIRecursos = New CultureInfo("en")
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Rutas.ArchivoConfiguracionInicialFF))
         Comun.MainFormInstance = New MDIPrincipal With {.ComandoInicio = ""}
         Using Ajustes As New DLGConfiguracion
@@ -56,8 +55,6 @@ Public Class InicioTests
             Imagen = New Bitmap(Lienzo.PBLienzo.Image)
         Finally
             IO.File.Delete(Rutas.ArchivoConfiguracionInicialFF)
-            Comun.MainFormInstance.Dispose()
-            Comun.MainFormInstance = Nothing
         End Try
         Assert.Equal(1, Comun.NumeroHilos)
         Assert.Equal(Enumeraciones.AlgoritmoFractal.MANDELBROT, Lienzo._Parametros.Algoritmo)

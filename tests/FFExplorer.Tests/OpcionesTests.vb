@@ -101,16 +101,11 @@ Public Class OpcionesTests
 
     <Fact>
     Public Sub LaTeclaPulsadaSigueTrasElClicEnElLienzo()
-        Try
-            Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
-            Lienzo.TeclaPulsada = Keys.J
-            ' El clic enfoca el formulario y luego el lienzo antes de leer la tecla.
-            GetType(FRMLienzo).GetMethod("PBLienzo_MouseDown", Privado).Invoke(Lienzo, {Lienzo.PBLienzo, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-            Assert.Equal(Keys.J, Lienzo.TeclaPulsada)
-        Finally
-            Comun.MainFormInstance.Dispose()
-            Comun.MainFormInstance = Nothing
-        End Try
+        Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
+        Lienzo.TeclaPulsada = Keys.J
+        ' El clic enfoca el formulario y luego el lienzo antes de leer la tecla.
+        GetType(FRMLienzo).GetMethod("PBLienzo_MouseDown", Privado).Invoke(Lienzo, {Lienzo.PBLienzo, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        Assert.Equal(Keys.J, Lienzo.TeclaPulsada)
     End Sub
 
     <Fact>

@@ -4,7 +4,6 @@ Public Class RecursosFormulariosTests
 
     <Fact>
     Public Sub ElCopoDelPatronPorDefectoEsCuadradoComoSuVistaPrevia()
-        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
         Using Copos As New FRMCopos()
             Copos.Show()
             Application.DoEvents()
@@ -23,7 +22,6 @@ Public Class RecursosFormulariosTests
     Public Sub LaVentanaDeTareasTomaElAnchoDisenado()
         ' CHKDecimal_CheckedChanged fija MinimumSize = MaximumSize con el ancho que tiene la ventana
         ' al marcarse CHKDecimal dentro de InitializeComponent, antes de $this.ClientSize.
-        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
         Using Tareas As New FRMTareas()
             Assert.True(Tareas.ClientSize.Width >= 1176, Tareas.ClientSize.ToString)
             Assert.True(Tareas.BTNIniciar.Right <= Tareas.ClientSize.Width)

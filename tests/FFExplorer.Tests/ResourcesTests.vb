@@ -44,7 +44,6 @@ Public Class ResourcesTests
     <Fact>
     Public Sub FormulasPredefinidasCompilanEnLaPlantilla()
         ' Mismo camino que el editor al probar una fórmula: archivos F2F en la carpeta temporal y CompilarFormulas
-        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
         Dim Carpeta As New DirectoryInfo(Rutas.CarpetaTemporalFormulasFF)
         Carpeta.Create()
         Dim Archivos As New List(Of FileInfo)

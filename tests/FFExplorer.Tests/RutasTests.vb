@@ -4,9 +4,8 @@ Imports FFExplorer
 
 Public Class RutasTests
 
-    ' La ventana principal, como la deja el arranque, sin la pantalla de carga.
+    ' Tras el arranque, sin la pantalla de carga.
     Private Shared Sub PreparaArranque()
-        If Comun.MainFormInstance Is Nothing Then Comun.MainFormInstance = New MDIPrincipal()
         Global.FFExplorer.My.SplashScreenProperties.SplashClosing = True
     End Sub
 
@@ -125,8 +124,6 @@ Public Class RutasTests
                                  Loop Until (Reanudado.Interrupcion = 0 AndAlso Not Reanudado.CalculandoFractal) OrElse Now > Limite
                              End Sub)
         Finally
-            Comun.MainFormInstance.Dispose()
-            Comun.MainFormInstance = Nothing
             Archivo.Refresh()
             If Archivo.Exists Then Archivo.Delete()
         End Try

@@ -119,30 +119,22 @@ Public Class TextosTests
             .ShortcutKeys = CType(Valor("MDIPrincipal_ShortcutKeys_GeneradorDeAltaResolucion", "en"), Keys)}
         Assert.NotEqual(Keys.None, Menu.ShortcutKeys And Keys.Modifiers)
         ' La página inicial es la del propio sitio del programa.
-        FFExplorer.Comun.CIRecursos = If(FFExplorer.Comun.CIRecursos, New CultureInfo("en"))
         Assert.Equal(FFExplorer.Internet.URLBase.Host, New Uri("https://" & Valor("General_URL", "en")).Host)
     End Sub
 
     <Fact>
     Public Sub LosDiccionariosDeInicioSeConstruyenSinClavesRepetidas()
-        Dim Anterior As CultureInfo = FFExplorer.Comun.CIRecursos
-        Try
-            For Each Idioma In {"en", "es"}
-                FFExplorer.Comun.CIRecursos = New CultureInfo(Idioma)
-                FFExplorer.Diccionarios.TipoTrampaNombre.Clear()
-                FFExplorer.Diccionarios.ElementosIntegrados.Clear()
-                FFExplorer.Diccionarios.InicializaDiccionariosTrampa()
-                FFExplorer.Diccionarios.InicializaDiccionarioElementosIntegrados()
-                ' Cada nombre de trampa lleva de vuelta a su propia trampa.
-                For Each Par In FFExplorer.Diccionarios.TipoTrampaNombre
-                    Assert.Equal(Par.Key, FFExplorer.Diccionarios.DameClaveTipoTrampaNombre(Par.Value))
-                Next
-            Next
-        Finally
-            FFExplorer.Comun.CIRecursos = Anterior
-            FFExplorer.Diccionarios.TipoTrampaNombre.Clear() ' Las pruebas siguientes los rehacen en su idioma.
+        For Each Idioma In {"en", "es"}
+            FFExplorer.Comun.CIRecursos = New CultureInfo(Idioma)
+            FFExplorer.Diccionarios.TipoTrampaNombre.Clear()
             FFExplorer.Diccionarios.ElementosIntegrados.Clear()
-        End Try
+            FFExplorer.Diccionarios.InicializaDiccionariosTrampa()
+            FFExplorer.Diccionarios.InicializaDiccionarioElementosIntegrados()
+            ' Cada nombre de trampa lleva de vuelta a su propia trampa.
+            For Each Par In FFExplorer.Diccionarios.TipoTrampaNombre
+                Assert.Equal(Par.Key, FFExplorer.Diccionarios.DameClaveTipoTrampaNombre(Par.Value))
+            Next
+        Next
     End Sub
 
 End Class
