@@ -55,6 +55,20 @@ Public Class GeneradoresTests
         End With
     End Sub
 
+    ' Los presets de Nova Schröder Mandelbrot (plano, inverso y mirror), con R = 0,3, convergen a
+    ' distinto ritmo en distintos puntos: ningún color cubre la mitad del lienzo (con R = 1, el
+    ' inverso la pasa y los otros dos son casi de un solo color).
+    <Fact>
+    Public Sub NovaSchroderMandelbrotDibujaUnaImagenConEstructura()
+        With Comun.MainFormInstance
+            For Each Entrada In {.SubmenuNuevoNovaMSC, .SubmenuNuevoNovaMSCI, .SubmenuNuevoNovaMSCM}
+                Dim Imagen = CalculaPreset(Entrada)
+                Dim Mayoria = Enumerable.Range(0, 41 * 41).GroupBy(Function(I) Imagen.GetPixel(I Mod 41, I \ 41).ToArgb).Max(Function(G) G.Count)
+                Assert.True(Mayoria < 41 * 41 / 2, Entrada.Name & ": " & Mayoria)
+            Next
+        End With
+    End Sub
+
     ' La secuencia de la esfera (25 fotogramas de 160 x 160, una vuelta en un segundo) deja sus
     ' PNG dentro de la carpeta FFE-<id>-R que crea, no al lado con la ruta en el nombre. El aviso
     ' final se cierra solo.
