@@ -787,7 +787,7 @@ Friend Class FRMAgregado
 
 
     'Busca el borde existente entre un punto contenido en el agregado con respecto a otro perteneciente a la semilla
-    Private Function BuscaBorde(ByVal PuntoContacto As PointF, ByVal Centro As Point, ByVal MapaDeBits As Bitmap, ByVal TipoColoracion As Enumeraciones.TiposColoracionAgregado) As Point
+    Private Function BuscaBorde(ByVal PuntoContacto As PointF, ByVal Centro As Point, ByVal MapaDeBits As Bitmap, ByVal TipoColoracion As Enumeraciones.TiposColoracionAgregado, ByVal PuntoOrigen As PointF) As Point
 
         'Calcula el vector de incremento
         Dim mXTotal As Double = Centro.X - PuntoContacto.X
@@ -795,8 +795,11 @@ Friend Class FRMAgregado
         ' moves the point outward, away from the centre.
         Dim mYTotal As Double = Centro.Y - PuntoContacto.Y
         Dim mLongitudTotal As Double = Math.Sqrt(mXTotal ^ 2 + mYTotal ^ 2)
-        Dim mDX As Double = mXTotal / mLongitudTotal
-        Dim mDY As Double = mYTotal / mLongitudTotal
+        ' A contact on the centre itself has no direction of its own, so the walk goes back along
+        ' the ray by which the particle at PuntoOrigen reached it.
+        If mLongitudTotal = 0 Then mXTotal = Centro.X - PuntoOrigen.X : mYTotal = Centro.Y - PuntoOrigen.Y
+        Dim mDX As Double = mXTotal / Math.Sqrt(mXTotal ^ 2 + mYTotal ^ 2)
+        Dim mDY As Double = mYTotal / Math.Sqrt(mXTotal ^ 2 + mYTotal ^ 2)
 
         'Busca el primer píxel vacío
         Dim mPunto As New PointF(PuntoContacto.X, PuntoContacto.Y)
@@ -1133,7 +1136,7 @@ Friend Class FRMAgregado
                                 Dim DLongitudAlPuntoDeContacto As Integer = Math.Sqrt((mPoint.X - DPuntoDeContacto.X) ^ 2 + (mPoint.Y - DPuntoDeContacto.Y) ^ 2)
 
                                 'Busca el punto final de la partícula
-                                Dim mPuntoFinal As Point = BuscaBorde(DPuntoDeContacto, New Point(DesplazamientoX, DesplazamientoY), MBLienzoSemilla, LBMetodosColoracion.SelectedIndex)
+                                Dim mPuntoFinal As Point = BuscaBorde(DPuntoDeContacto, New Point(DesplazamientoX, DesplazamientoY), MBLienzoSemilla, LBMetodosColoracion.SelectedIndex, mPoint)
                                 ' The total is the distance to the end point plus the distance to
                                 ' the contact point, so it is never below the contact distance.
                                 ' Worked example: 128 colours, contact 30 and total 90 give index
@@ -1185,7 +1188,7 @@ Friend Class FRMAgregado
                                 Dim DLongitudAlPuntoDeContacto As Integer = Math.Sqrt((mPoint.X - DPuntoDeContacto.X) ^ 2 + (mPoint.Y - DPuntoDeContacto.Y) ^ 2)
 
                                 'Busca el punto final de la partícula
-                                Dim mPuntoFinal As Point = BuscaBorde(DPuntoDeContacto, New Point(DesplazamientoX, DesplazamientoY), MBLienzoSemilla, LBMetodosColoracion.SelectedIndex)
+                                Dim mPuntoFinal As Point = BuscaBorde(DPuntoDeContacto, New Point(DesplazamientoX, DesplazamientoY), MBLienzoSemilla, LBMetodosColoracion.SelectedIndex, mPoint)
                                 Dim DLongitudTotal As Integer = Math.Sqrt((mPoint.X - mPuntoFinal.X) ^ 2 + (mPoint.Y - mPuntoFinal.Y) ^ 2) + DLongitudAlPuntoDeContacto
 
                                 'Colorea el píxel de contacto
@@ -1226,7 +1229,7 @@ Friend Class FRMAgregado
                                 Dim DLongitudAlPuntoDeContacto As Integer = Math.Sqrt((mPoint.X - DPuntoDeContacto.X) ^ 2 + (mPoint.Y - DPuntoDeContacto.Y) ^ 2)
 
                                 'Busca el punto final de la partícula
-                                Dim mPuntoFinal As Point = BuscaBorde(DPuntoDeContacto, New Point(DesplazamientoX, DesplazamientoY), MBLienzoSemilla, LBMetodosColoracion.SelectedIndex)
+                                Dim mPuntoFinal As Point = BuscaBorde(DPuntoDeContacto, New Point(DesplazamientoX, DesplazamientoY), MBLienzoSemilla, LBMetodosColoracion.SelectedIndex, mPoint)
                                 Dim DLongitudTotal As Integer = Math.Sqrt((mPoint.X - mPuntoFinal.X) ^ 2 + (mPoint.Y - mPuntoFinal.Y) ^ 2) + DLongitudAlPuntoDeContacto
 
                                 'Colorea el píxel de contacto
@@ -1267,7 +1270,7 @@ Friend Class FRMAgregado
                                 Dim DLongitudAlPuntoDeContacto As Integer = Math.Sqrt((mPoint.X - DPuntoDeContacto.X) ^ 2 + (mPoint.Y - DPuntoDeContacto.Y) ^ 2)
 
                                 'Busca el punto final de la partícula
-                                Dim mPuntoFinal As Point = BuscaBorde(DPuntoDeContacto, New Point(DesplazamientoX, DesplazamientoY), MBLienzoSemilla, LBMetodosColoracion.SelectedIndex)
+                                Dim mPuntoFinal As Point = BuscaBorde(DPuntoDeContacto, New Point(DesplazamientoX, DesplazamientoY), MBLienzoSemilla, LBMetodosColoracion.SelectedIndex, mPoint)
                                 Dim DLongitudTotal As Integer = Math.Sqrt((mPoint.X - mPuntoFinal.X) ^ 2 + (mPoint.Y - mPuntoFinal.Y) ^ 2) + DLongitudAlPuntoDeContacto
 
                                 'Colorea el píxel de contacto
@@ -1322,7 +1325,7 @@ Friend Class FRMAgregado
                                         Dim DLongitudAlPuntoDeContacto As Integer = Math.Sqrt((mPuntoX - DPuntoDeContacto.X) ^ 2 + (mPuntoY - DPuntoDeContacto.Y) ^ 2)
 
                                         'Busca el punto final de la partícula
-                                        Dim mPuntoFinal As Point = BuscaBorde(DPuntoDeContacto, New Point(DesplazamientoX, DesplazamientoY), MBLienzoSemilla, LBMetodosColoracion.SelectedIndex)
+                                        Dim mPuntoFinal As Point = BuscaBorde(DPuntoDeContacto, New Point(DesplazamientoX, DesplazamientoY), MBLienzoSemilla, LBMetodosColoracion.SelectedIndex, New PointF(mPuntoX, mPuntoY))
                                         Dim DLongitudTotal As Integer = Math.Sqrt((mPuntoX - mPuntoFinal.X) ^ 2 + (mPuntoY - mPuntoFinal.Y) ^ 2) + DLongitudAlPuntoDeContacto
 
                                         'Colorea el píxel de contacto

@@ -121,6 +121,19 @@ Public Class BibliotecasTests
     End Sub
 
     <Fact>
+    Public Sub AgregadoBuscaElBordeDesdeUnContactoEnElCentro()
+        ' Una partícula a la derecha del centro (10, 10) cuyo rayo toca la semilla justo en el centro:
+        ' el color Borde busca el borde del lienzo de 21 x 21 por ese rayo, hacia la derecha. Sin
+        ' dirección la búsqueda no acabaría; al cerrar el lienzo, el bucle sale con un error.
+        Using Agregado As New FRMAgregado, Lienzo As New Bitmap(21, 21)
+            Dim Busqueda = Task.Run(Function() GetType(FRMAgregado).GetMethod("BuscaBorde", Privado).Invoke(Agregado,
+                {New PointF(10, 10), New Point(10, 10), Lienzo, TiposColoracionAgregado.BORDE, New PointF(14, 10)}))
+            Assert.True(Busqueda.Wait(5000))
+            Assert.Equal(New Point(22, 10), Busqueda.Result)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AsistenteCopiaPatronesEImagenesDeUnaInstalacionAnterior()
         ' Instalación 8.2: ejecutable con los datos de versión que el asistente acepta, un patrón en
         ' FF\Patrones y una imagen en Usuario\Imagenes. Esta instalación ya tiene otra imagen con
