@@ -29,6 +29,22 @@ Public Class RecursosFormulariosTests
     End Sub
 
     <Fact>
+    Public Sub LaVentanaDeTrampaMultipleMuestraLaListaSusBotonesYAplicar()
+        ' Como en Tareas, MinimumSize = MaximumSize toma el ancho de InitializeComponent, y el Load
+        ' el alto hasta el fondo de CHKDecimal o de GBDecimal.
+        Using Trampa As New FRMTrampa With {.MdiParent = Comun.MainFormInstance}
+            Trampa.Show()
+            Application.DoEvents()
+            For Each Control As Control In {Trampa.LVTrampaMultiple, Trampa.BTNRotarMasDiez, Trampa.BTNRotarMenosDiez, Trampa.BTNRotarMenosUno,
+                                            Trampa.BTNRotarMasUno, Trampa.BTNEditar, Trampa.BTNAplicar, Trampa.BTNSubir, Trampa.BTNBajar, Trampa.BTNEliminar}
+                Dim Limites As Rectangle = Control.Bounds
+                Limites.Offset(Trampa.GBMulticapa.Location)
+                Assert.True(Trampa.ClientRectangle.Contains(Limites), Control.Name & " " & Limites.ToString & " " & Trampa.ClientSize.ToString)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LosPatronesIntegradosDeLaTrampaTienenPixelesOpacos()
         ' La trampa de patrón toma la imagen por su nombre (GestorImagenes.DameMB): * RINGS, y * FFE
         ' para cualquier nombre con "*", que es también la semilla integrada de los agregados.
