@@ -117,7 +117,7 @@ Partial Class MDIPrincipal
 
     Private Sub SubmenuActivarFiltroAntiAlias1x1_Click(sender As Object, e As EventArgs) Handles SubmenuActivarFiltroAntiAlias1x1.Click
         If FRMOpciones.CHKAntiAlias.Checked Then
-            FRMOpciones.CHKAntiAlias.Checked = False
+            FRMOpciones.CHKAntiAlias.CheckState = CheckState.Unchecked
         Else
             ' The 1x1 item turns the filter off by clearing CHKAntiAlias. If it is already off,
             ' the item only resumes a paused calculation. This relies on FRMActivo not being

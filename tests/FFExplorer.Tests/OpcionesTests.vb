@@ -43,6 +43,16 @@ Public Class OpcionesTests
     End Sub
 
     <Fact>
+    Public Sub ElFiltro1x1DelMenuApagaElAntiAlias()
+        Comun.MainFormInstance = New MDIPrincipal()
+        Global.FFExplorer.My.MyProject.Forms.FRMOpciones = Nothing
+        Comun.MainFormInstance.FRMActivo.UtilizarRejilla = Enumeraciones.TipoEjecucion.SIEMPRE
+        Comun.TraspasandoEstado = True : Global.FFExplorer.My.MyProject.Forms.FRMOpciones.CHKAntiAlias.Checked = True : Comun.TraspasandoEstado = False
+        Comun.MainFormInstance.SubmenuActivarFiltroAntiAlias1x1.PerformClick()
+        Assert.Equal(Enumeraciones.TipoEjecucion.OTRA_VEZ, Comun.MainFormInstance.FRMActivo.UtilizarRejilla)
+    End Sub
+
+    <Fact>
     Public Sub LaAlfombraConColorExteriorLoPintaAlAbrir()
         Comun.MainFormInstance = New MDIPrincipal()
         Using Sierpinski As New FRMSierpinski()
