@@ -5,6 +5,12 @@ Friend Class TextBoxDropDownItem
         MyBase.New(UserControl)
     End Sub
 
+    ' Enter goes on to the box's KeyDown: Mono's drop-down otherwise takes it as a click on this
+    ' selected item and closes.
+    Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+        Return False
+    End Function
+
     ''' <summary>
     ''' The constructor only accepts UserControlTextBoxDropDownItem, so this cast always holds.
     ''' </summary>

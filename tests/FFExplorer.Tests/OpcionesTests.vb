@@ -110,6 +110,30 @@ Public Class OpcionesTests
     End Sub
 
     <Fact>
+    Public Sub IntroEnLaCasillaDeLaReglaPasaAlModoRegla()
+        Comun.MainFormInstance = New MDIPrincipal()
+        With Comun.MainFormInstance
+            Dim Casilla As New UserControlTextBoxDropDownItem("Regla", "30", "Ayuda",
+                AddressOf .EjecutaEventoKeyDown_AC, AddressOf .EjecutaEventoTextChanged_AC, AddressOf .EjecutaEventoKeyPress_AC, AddressOf .EjecutaEventoClick_AC)
+            Using Automata = Global.FFExplorer.My.MyProject.Forms.FRMAutomataCelular, Menu As New ToolStripDropDown()
+                Automata.Show()
+                Menu.Items.Add(New TextBoxDropDownItem(Casilla))
+                Menu.Show(New Point(10, 10))
+                Menu.Items(0).Select()
+                Application.DoEvents()
+                Dim Caja = DirectCast(GetType(UserControlTextBoxDropDownItem).GetField("TXTControl", Privado).GetValue(Casilla), TextBox)
+                ' Como el bucle de mensajes de Mono: la tecla pasa antes por el menú abierto y, si
+                ' este no la toma, llega a la casilla.
+                Dim Intro = Message.Create(Caja.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+                Assert.False(Menu.PreProcessMessage(Intro))
+                Assert.False(Caja.PreProcessMessage(Intro))
+                GetType(Control).GetMethod("WndProc", Privado).Invoke(Caja, {Intro})
+                Assert.Equal(Enumeraciones.ModoAutomata.REGLA, Automata.Modo)
+            End Using
+        End With
+    End Sub
+
+    <Fact>
     Public Sub LaTeclaPulsadaSigueTrasElClicEnElLienzo()
         Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
         Lienzo.TeclaPulsada = Keys.J
