@@ -96,17 +96,17 @@ Partial Friend Class MDIPrincipal
         ' The button works as a one-shot action. Setting Checked back to False below re-enters
         ' this handler, which then does nothing.
         If BTNCerrarVistaPrevia.Checked Then
-            FRMCaleidoscopio.CHKPrevisualizarCaleidoscopio.Checked = False
-            FRMAgregado.CHKPrevisualizarAgregado.Checked = False
-            FRMMapaJulias.CHKPrevisualizarMapa.Checked = False
-            FRMRuido.CHKPrevisualizarRuido.Checked = False
-            FRMSierpinski.CHKPrevisualizarSierpinski.Checked = False
-            FRMPitagoras.CHKPrevisualizarPitagoras.Checked = False
-            FRMCopos.CHKPrevisualizarCopos.Checked = False
-            FRMDiagrama.CHKPrevisualizarDiagrama.Checked = False
-            FRMRenderizador.CHKPrevisualizarResolucion.Checked = False
-            FRMRiemann.CHKPrevisualizarEsfera.Checked = False
-            FRMDescriptorLagrangiano.CHKPrevisualizarDLD.Checked = False
+            FRMCaleidoscopio.CHKPrevisualizarCaleidoscopio.CheckState = CheckState.Unchecked
+            FRMAgregado.CHKPrevisualizarAgregado.CheckState = CheckState.Unchecked
+            FRMMapaJulias.CHKPrevisualizarMapa.CheckState = CheckState.Unchecked
+            FRMRuido.CHKPrevisualizarRuido.CheckState = CheckState.Unchecked
+            FRMSierpinski.CHKPrevisualizarSierpinski.CheckState = CheckState.Unchecked
+            FRMPitagoras.CHKPrevisualizarPitagoras.CheckState = CheckState.Unchecked
+            FRMCopos.CHKPrevisualizarCopos.CheckState = CheckState.Unchecked
+            FRMDiagrama.CHKPrevisualizarDiagrama.CheckState = CheckState.Unchecked
+            FRMRenderizador.CHKPrevisualizarResolucion.CheckState = CheckState.Unchecked
+            FRMRiemann.CHKPrevisualizarEsfera.CheckState = CheckState.Unchecked
+            FRMDescriptorLagrangiano.CHKPrevisualizarDLD.CheckState = CheckState.Unchecked
 
             BTNCerrarVistaPrevia.Visible = False
             BTNCerrarVistaPrevia.Checked = False

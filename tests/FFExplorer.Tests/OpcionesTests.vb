@@ -67,6 +67,20 @@ Public Class OpcionesTests
     End Sub
 
     <Fact>
+    Public Sub CerrarLaVistaPreviaDevuelveElFondo()
+        InicioTests.Arranca("")
+        Dim Fondo = Comun.MainFormInstance.Espacio.BackgroundImage
+        Using Sierpinski = Global.FFExplorer.My.MyProject.Forms.FRMSierpinski
+            Sierpinski.Show()
+            GetType(FRMSierpinski).GetMethod("TemporizadorSierpinski_Tick", Privado).Invoke(Sierpinski, {Nothing, EventArgs.Empty})
+            Sierpinski.CHKPrevisualizarSierpinski.CheckState = CheckState.Checked ' Como un clic.
+            Assert.NotSame(Fondo, Comun.MainFormInstance.Espacio.BackgroundImage)
+            Comun.MainFormInstance.BTNCerrarVistaPrevia.PerformClick()
+            Assert.Same(Fondo, Comun.MainFormInstance.Espacio.BackgroundImage)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LaRafagaAbreLienzosDelTamañoPorDefecto()
         Comun.MainFormInstance = New MDIPrincipal()
         Try
