@@ -515,23 +515,23 @@ FINALFINAL:
                                     ' matching case wins, and an unlisted family ticks nothing.
                                     Select Case True
                                         Case EsFamiliaMandelbrot(TMP_Z_Alg) AndAlso EsModoMandelbrot(TMP_Z_Alg) 'J
-                                            FRMParametros.CHKJuliaSet.Checked = True
+                                            FRMParametros.CHKJuliaSet.CheckState = CheckState.Checked
                                         Case EsFamiliaPhoenix(TMP_Z_Alg) AndAlso EsModoMandelbrot(TMP_Z_Alg) 'JP
-                                            FRMParametros.CHKJuliaPhoenix.Checked = True
+                                            FRMParametros.CHKJuliaPhoenix.CheckState = CheckState.Checked
                                         Case EsFamiliaNova(TMP_Z_Alg) AndAlso EsModoMandelbrot(TMP_Z_Alg) 'JN
-                                            FRMParametros.CHKJuliaNova.Checked = True
+                                            FRMParametros.CHKJuliaNova.CheckState = CheckState.Checked
                                         Case EsFamiliaBurningShip(TMP_Z_Alg) AndAlso EsModoMandelbrot(TMP_Z_Alg) 'JBS
-                                            FRMParametros.CHKJuliaBShip.Checked = True
+                                            FRMParametros.CHKJuliaBShip.CheckState = CheckState.Checked
                                         Case EsFamiliaSpider(TMP_Z_Alg) AndAlso EsModoMandelbrot(TMP_Z_Alg) 'JS
-                                            FRMParametros.CHKJuliaSpider.Checked = True
+                                            FRMParametros.CHKJuliaSpider.CheckState = CheckState.Checked
                                         Case EsFamiliaManowar(TMP_Z_Alg) AndAlso EsModoMandelbrot(TMP_Z_Alg) 'JM
-                                            FRMParametros.CHKJuliaManowar.Checked = True
+                                            FRMParametros.CHKJuliaManowar.CheckState = CheckState.Checked
                                         Case EsFamiliaLambda(TMP_Z_Alg) AndAlso EsModoMandelbrot(TMP_Z_Alg) 'JL
-                                            FRMParametros.CHKJuliaLambda.Checked = True
+                                            FRMParametros.CHKJuliaLambda.CheckState = CheckState.Checked
                                         Case EsFamiliaMagnet(TMP_Z_Alg) AndAlso EsModoMandelbrot(TMP_Z_Alg) 'JA
-                                            FRMParametros.CHKJuliaMagnet.Checked = True
+                                            FRMParametros.CHKJuliaMagnet.CheckState = CheckState.Checked
                                         Case EsFamiliaFormula(TMP_Z_Alg) AndAlso EsModoMandelbrot(TMP_Z_Alg) 'JF
-                                            FRMParametros.CHKJuliaFormula.Checked = True
+                                            FRMParametros.CHKJuliaFormula.CheckState = CheckState.Checked
                                     End Select
                                 End If
 
@@ -575,23 +575,23 @@ FINALFINAL:
                                             ' on FRMParametros is cleared; an unlisted family
                                             ' clears nothing.
                                             Case EsFamiliaMandelbrot(TMP_Z_Alg) AndAlso EsModoJulia(TMP_Z_Alg) 'J
-                                                FRMParametros.CHKJuliaSet.Checked = False
+                                                FRMParametros.CHKJuliaSet.CheckState = CheckState.Unchecked
                                             Case EsFamiliaPhoenix(TMP_Z_Alg) AndAlso EsModoJulia(TMP_Z_Alg) 'JP
-                                                FRMParametros.CHKJuliaPhoenix.Checked = False
+                                                FRMParametros.CHKJuliaPhoenix.CheckState = CheckState.Unchecked
                                             Case EsFamiliaNova(TMP_Z_Alg) AndAlso EsModoJulia(TMP_Z_Alg) 'JN
-                                                FRMParametros.CHKJuliaNova.Checked = False
+                                                FRMParametros.CHKJuliaNova.CheckState = CheckState.Unchecked
                                             Case EsFamiliaBurningShip(TMP_Z_Alg) AndAlso EsModoJulia(TMP_Z_Alg) 'JBS
-                                                FRMParametros.CHKJuliaBShip.Checked = False
+                                                FRMParametros.CHKJuliaBShip.CheckState = CheckState.Unchecked
                                             Case EsFamiliaSpider(TMP_Z_Alg) AndAlso EsModoJulia(TMP_Z_Alg) 'JS
-                                                FRMParametros.CHKJuliaSpider.Checked = False
+                                                FRMParametros.CHKJuliaSpider.CheckState = CheckState.Unchecked
                                             Case EsFamiliaManowar(TMP_Z_Alg) AndAlso EsModoJulia(TMP_Z_Alg) 'JM
-                                                FRMParametros.CHKJuliaManowar.Checked = False
+                                                FRMParametros.CHKJuliaManowar.CheckState = CheckState.Unchecked
                                             Case EsFamiliaLambda(TMP_Z_Alg) AndAlso EsModoJulia(TMP_Z_Alg) 'JL
-                                                FRMParametros.CHKJuliaLambda.Checked = False
+                                                FRMParametros.CHKJuliaLambda.CheckState = CheckState.Unchecked
                                             Case EsFamiliaMagnet(TMP_Z_Alg) AndAlso EsModoJulia(TMP_Z_Alg) 'JA
-                                                FRMParametros.CHKJuliaMagnet.Checked = False
+                                                FRMParametros.CHKJuliaMagnet.CheckState = CheckState.Unchecked
                                             Case EsFamiliaFormula(TMP_Z_Alg) AndAlso EsModoJulia(TMP_Z_Alg) 'JF
-                                                FRMParametros.CHKJuliaFormula.Checked = False
+                                                FRMParametros.CHKJuliaFormula.CheckState = CheckState.Unchecked
                                         End Select
                                     End If
 

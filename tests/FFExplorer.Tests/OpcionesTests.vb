@@ -81,6 +81,24 @@ Public Class OpcionesTests
     End Sub
 
     <Fact>
+    Public Sub LaTareaDeLaConstanteCPasaElMandelbrotAJulia()
+        Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerTareas.PerformClick()
+        Dim Tareas = Global.FFExplorer.My.MyProject.Forms.FRMTareas
+        Tareas.CHKIncrementoC.CheckState = CheckState.Checked
+        Tareas.HSBIncrementoRC.Value = 5
+        ' Un segundo clic en Iniciar, ya en marcha la tarea, la detiene.
+        Dim Parada As New Timer With {.Interval = 1000}
+        AddHandler Parada.Tick, Sub()
+                                    Parada.Stop() : Tareas.BTNIniciar.PerformClick()
+                                End Sub
+        Parada.Start()
+        Tareas.BTNIniciar.PerformClick()
+        Parada.Dispose()
+        Assert.Equal(Enumeraciones.AlgoritmoFractal.JULIA, Lienzo._Parametros.Algoritmo)
+    End Sub
+
+    <Fact>
     Public Sub LaRafagaAbreLienzosDelTamañoPorDefecto()
         Comun.MainFormInstance = New MDIPrincipal()
         Try
