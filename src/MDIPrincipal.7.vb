@@ -33,7 +33,7 @@ Partial Friend Class MDIPrincipal
             ' so the handler is called directly. The rename button handler then runs on the single
             ' name placed in ParametrosARenombrar.
             If FRMArchivo.CHKSeleccionarTodosLosParametrosRegistrados.Checked Then
-                FRMArchivo.CHKSeleccionarTodosLosParametrosRegistrados.Checked = False
+                FRMArchivo.CHKSeleccionarTodosLosParametrosRegistrados.CheckState = CheckState.Unchecked
             Else
                 FRMArchivo.CHKSeleccionarTodosLosParametrosRegistrados_CheckStateChanged(Nothing, Nothing)
             End If

@@ -99,6 +99,32 @@ Public Class OpcionesTests
     End Sub
 
     <Fact>
+    Public Sub RenombrarUnPuntoDelMenuPreguntaSoloPorEse()
+        Comun.MainFormInstance = New MDIPrincipal()
+        Dim Archivo = Global.FFExplorer.My.MyProject.Forms.FRMArchivo
+        Archivo.Show()
+        For Each Nombre In {"A", "B"}
+            Dim Punto As New ParametrosPortables()
+            Punto.Informacion.NombreParametros = Nombre : Punto.Informacion.MiniaturaFractalB64 = Nothing
+            Comun.MainFormInstance.RegistroParametros = Comun.MainFormInstance.RegistroParametros.Append(Punto).ToArray
+            Archivo.LVParametrosRegistrados.Items.Add(Nombre, Nombre, Nombre).SubItems.AddRange({"", ""})
+        Next
+        Archivo.CHKSeleccionarTodosLosParametrosRegistrados.CheckState = CheckState.Checked ' Como un clic: los selecciona.
+        Dim Preguntas As New List(Of Form)
+        Dim Respuesta As New Timer With {.Interval = 100}
+        AddHandler Respuesta.Tick, Sub()
+                                       For Each Dialogo In Application.OpenForms.OfType(Of DLGRenombrarParametros).Where(Function(d) d.Visible AndAlso Not Preguntas.Contains(d)).ToList
+                                           Preguntas.Add(Dialogo) : Dialogo.BTNCancelar.PerformClick()
+                                       Next
+                                   End Sub
+        Respuesta.Start()
+        Comun.MainFormInstance.EjecutaEventoRenombrarParametros(New ToolStripMenuItem("A"), EventArgs.Empty)
+        Respuesta.Dispose()
+        Archivo.Dispose()
+        Assert.Single(Preguntas)
+    End Sub
+
+    <Fact>
     Public Sub LaRafagaAbreLienzosDelTamañoPorDefecto()
         Comun.MainFormInstance = New MDIPrincipal()
         Try
