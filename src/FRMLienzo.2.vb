@@ -154,6 +154,9 @@ Partial Friend Class FRMLienzo
             MBLienzo.Dispose()
             MBLienzo = Nothing
         End If
+        ' The panels showing MBLienzo let it go in the main window's MdiChildActivate, which Windows
+        ' raises as this closed child is disposed and Mono never raises: here it runs on Disposed.
+        AddHandler Disposed, AddressOf MainFormInstance.MDIPrincipal_MdiChildActivate
         If Not IsNothing(MBOperaciones) Then
             MBOperaciones.Dispose()
             MBOperaciones = Nothing

@@ -96,4 +96,16 @@ Public Class FormulariosTests
         End Using
     End Sub
 
+    ' Mono no lanza MdiChildActivate al cerrarse una ventana hija: el lienzo cerrado la hace correr al
+    ' descartarse, y Exportar parámetros suelta su MBLienzo antes de volver a pintarse.
+    <Fact>
+    Public Sub CerrarElLienzoVaciaLaVistaPreviaDeExportarParametros()
+        Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuExportarParametros.PerformClick()
+        Dim Exportar As FRMExportarParametros = Global.FFExplorer.My.MyProject.Forms.FRMExportarParametros
+        Assert.Same(Lienzo.MBLienzo, Exportar.PBVistaPrevia.Image)
+        Lienzo.Close()
+        Assert.Null(Exportar.PBVistaPrevia.Image)
+    End Sub
+
 End Class
