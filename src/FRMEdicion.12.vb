@@ -386,7 +386,7 @@ Partial Class FRMEdicion
         Else
             If FRMTrampa.WindowState = FormWindowState.Minimized Then
                 FRMTrampa.WindowState = FormWindowState.Normal
-                FRMTrampa.Focus()
+                FRMTrampa.Activate()
             End If
             ' The KeyDown handlers check Enabled, so Enter cannot start a second apply while this
             ' one runs.
@@ -430,7 +430,7 @@ Partial Class FRMEdicion
                 FRMTrampa.LVTrampaMultiple.EnsureVisible(pvSeleccionada)
             End If
 
-            FRMTrampa.Focus()
+            FRMTrampa.Activate()
             Me.BTNAplicarTrampa.Enabled = True
 
         End If

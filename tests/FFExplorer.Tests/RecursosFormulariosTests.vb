@@ -45,6 +45,25 @@ Public Class RecursosFormulariosTests
     End Sub
 
     <Fact>
+    Public Sub LasTrampasAñadidasDesdeElEditorSePuedenAplicarDesdeLaVentanaMultiple()
+        ' Aplicar se habilita al activarse la ventana (MdiChildActivate); el editor la activa tras
+        ' añadir, pues Focus() solo activa una hija MDI en Windows.
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerEditorTrampaMultiple.PerformClick()
+        Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPersonalizado.PerformClick()
+        Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
+        Edicion.RBSimple.Checked = True
+        Edicion.CHKMultiple.Checked = True
+        For Each Indice In {3, 12}
+            Edicion.LBTrampas.SelectedIndex = Indice
+            Edicion.BTNAplicarTrampa.PerformClick()
+            Application.DoEvents()
+        Next
+        Assert.Equal(2, Global.FFExplorer.My.MyProject.Forms.FRMTrampa.LVTrampaMultiple.Items.Count)
+        Assert.True(Global.FFExplorer.My.MyProject.Forms.FRMTrampa.BTNAplicar.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub LosPatronesIntegradosDeLaTrampaTienenPixelesOpacos()
         ' La trampa de patrón toma la imagen por su nombre (GestorImagenes.DameMB): * RINGS, y * FFE
         ' para cualquier nombre con "*", que es también la semilla integrada de los agregados.
