@@ -18,7 +18,12 @@ Public Class EstadoDelPrograma
         Errores.Clear()
         FFExplorer.Comun.CIRecursos = New Globalization.CultureInfo("en")
         Threading.Thread.CurrentThread.CurrentUICulture = FFExplorer.Comun.CIRecursos
-        ' La ventana principal que una prueba anterior abrió (un arranque) se descarta.
+        ' Los formularios de My.Forms y la ventana principal que una prueba anterior abrió (un
+        ' arranque) se descartan: el siguiente uso crea uno nuevo.
+        Dim Formularios As Object = Global.FFExplorer.My.MyProject.Forms
+        For Each Campo In Formularios.GetType().GetFields()
+            TryCast(Campo.GetValue(Formularios), Form)?.Dispose()
+        Next
         If FFExplorer.Comun.MainFormInstance?.Visible Then FFExplorer.Comun.MainFormInstance.Dispose() : FFExplorer.Comun.MainFormInstance = Nothing
         If FFExplorer.Comun.MainFormInstance Is Nothing Then FFExplorer.Comun.MainFormInstance = New FFExplorer.MDIPrincipal()
         InicioTests.VaciaDiccionarios()
