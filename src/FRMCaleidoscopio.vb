@@ -472,7 +472,7 @@ TAMAÑO:
 
             .DrawImage(MBRecorte, New RectangleF(New PointF(0, 0), MBRecorte.Size))
 
-            Dim MBRecorteB As New Bitmap(MBRecorte)
+            Dim MBRecorteB As Bitmap = CType(MBRecorte.Clone, Bitmap)
             ' Rotate180FlipX is a vertical flip. The mirrored triangle (apex down) is placed
             ' directly below the original at y = MBRecorte.Height.
             MBRecorteB.RotateFlip(RotateFlipType.Rotate180FlipX)

@@ -470,7 +470,7 @@ Public Class FRMCopos
             GRCopo.DrawImage(MBPatron, New RectangleF(New PointF(CSng(BMCopo.Width / 4), 0), New SizeF(BMCopo.Width, BMCopo.Height)),
                  New RectangleF(New PointF(0, 0), New SizeF(BMCopo.Width, BMCopo.Height)), GraphicsUnit.Pixel)
 
-            Dim MBPatronInvertido As Bitmap = New Bitmap(MBPatron)
+            Dim MBPatronInvertido As Bitmap = CType(MBPatron.Clone, Bitmap)
             MBPatronInvertido.RotateFlip(RotateFlipType.RotateNoneFlipX)
             GRCopo.DrawImage(MBPatronInvertido, New RectangleF(New PointF(CSng(BMCopo.Width / 2), 0), New SizeF(BMCopo.Width, BMCopo.Height)),
                  New RectangleF(New PointF(0, 0), New SizeF(BMCopo.Width, BMCopo.Height)), GraphicsUnit.Pixel)

@@ -70,6 +70,51 @@ Public Class ImagenesTests
         Assert.Null(Imagenes.DameImagenB64(""))
     End Sub
 
+    ' Píxeles de la mitad izquierda cuyo color difiere del de su reflejo en la derecha.
+    Private Shared Function Asimetricos(Imagen As Bitmap) As Integer
+        For Y As Integer = 0 To Imagen.Height - 1
+            For X As Integer = 0 To Imagen.Width \ 2 - 1
+                Dim A As Color = Imagen.GetPixel(X, Y), B As Color = Imagen.GetPixel(Imagen.Width - 1 - X, Y)
+                If Math.Abs(CInt(A.R) - B.R) + Math.Abs(CInt(A.G) - B.G) + Math.Abs(CInt(A.B) - B.B) > 128 Then Asimetricos += 1
+            Next
+        Next
+    End Function
+
+    ' La rama del copo se refleja junto a sí misma: el copo es simétrico respecto a su eje vertical.
+    <Fact>
+    Public Sub ElCopoEsSimetricoRespectoASuEjeVertical()
+        Using Copos As New FRMCopos()
+            Copos.Show()
+            Dim Copo As Bitmap = CType(Copos.PBVistaPreviaCopo.Image, Bitmap)
+            Assert.InRange(Asimetricos(Copo), 0, Copo.Width * Copo.Height \ 1000)
+        End Using
+    End Sub
+
+    ' El triángulo del caleidoscopio se refleja bajo sí mismo: la textura, de una imagen roja
+    ' arriba y azul abajo, es simétrica respecto a su fila central.
+    <Fact>
+    Public Sub LaTexturaDelCaleidoscopioReflejaElTriangulo()
+        Dim Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "FFE-ImagenesTests-Caleidoscopio.png")
+        Using Imagen As New Bitmap(300, 300)
+            Using G As Graphics = Graphics.FromImage(Imagen)
+                G.Clear(Color.Blue)
+                G.FillRectangle(Brushes.Red, 0, 0, 300, 150)
+            End Using
+            Imagen.Save(Ruta, ImageFormat.Png)
+        End Using
+        Using Caleidoscopio As New FRMCaleidoscopio
+            Dim Privado As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(FRMCaleidoscopio).GetField("RutaImagen", Privado).SetValue(Caleidoscopio, Ruta)
+            Caleidoscopio.RBFractal.Checked = False
+            Caleidoscopio.RBImagen.Checked = True
+            Caleidoscopio.ConfiguraFormulario(Enumeraciones.ModoConfiguracionFormularios.ACTUALIZADO)
+            Dim Textura = CType(CType(GetType(FRMCaleidoscopio).GetField("MBTextura", Privado).GetValue(Caleidoscopio), Bitmap).Clone, Bitmap)
+            Textura.RotateFlip(RotateFlipType.Rotate90FlipNone)
+            Assert.InRange(Asimetricos(Textura), 0, Textura.Width * Textura.Height \ 1000)
+        End Using
+        IO.File.Delete(Ruta)
+    End Sub
+
     <Fact>
     Public Sub PNGGuardadoConParametrosLosDevuelveAlDesesteganografiar()
         Dim Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "FFE-ImagenesTests.png")
