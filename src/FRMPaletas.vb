@@ -748,7 +748,7 @@ Partial Friend Class FRMPaletas
             FRMArchivo.BuscarArchivosPaleta()
             ' Selecting the saved palette runs CBPaletas_SelectedIndexChanged, which reloads it
             ' from the file just written.
-            Me.CBPaletas.SelectedIndex = Me.CBPaletas.Items.IndexOf("""" & UCase(Me.TXTNombrePaleta.Text))
+            Me.CBPaletas.SelectedIndex = Me.CBPaletas.Items.IndexOf("""" & Me.TXTNombrePaleta.Text)
             Me.CBPaletas.Focus()
 
             'Comprobamos si las paletas editadas están en uso en alguno de los lienzos.
@@ -762,7 +762,7 @@ Partial Friend Class FRMPaletas
                     ' palette with the same length and the same blend, that is, the palette just
                     ' saved.
                     If FRM._Parametros.PaletaPrincipal.Nombre = Comun.Recursos.GetString("General_PaletaEditor", Comun.CIGuardar) AndAlso FRM._Parametros.PaletaPrincipal.Longitud = 2 ^ Me.HSBLongitud.Value AndAlso Colores.Equals(FRM._Parametros.PaletaPrincipal.MatrizEditor, Me.MezcladorColor) Then
-                        SustituirPaletaPrincipal(FRM, """" & UCase(Me.TXTNombrePaleta.Text))
+                        SustituirPaletaPrincipal(FRM, """" & Me.TXTNombrePaleta.Text)
                         'Registramos que la paleta principal se ha modificado
                         ReDim Preserve NumTrampa(NumTrampa.Length)
                         ' -1 marks the main palette, and trap numbers follow it in the list.
@@ -773,7 +773,7 @@ Partial Friend Class FRMPaletas
                     For I As Integer = 0 To FRM._Parametros.TrampaOrbital.Trampas.Length - 1
                         If FRM._Parametros.TrampaOrbital.Trampas(I).Paleta.Nombre = Comun.Recursos.GetString("General_PaletaEditor", Comun.CIGuardar) AndAlso FRM._Parametros.TrampaOrbital.Trampas(I).Paleta.Longitud = 2 ^ Me.HSBLongitud.Value Then
                             If Colores.Equals(FRM._Parametros.TrampaOrbital.Trampas(I).Paleta.MatrizEditor, Me.MezcladorColor) Then
-                                SustituirPaletaTrampa(FRM, """" & UCase(Me.TXTNombrePaleta.Text), I)
+                                SustituirPaletaTrampa(FRM, """" & Me.TXTNombrePaleta.Text, I)
                                 'Registramos que la trampa número [i] se ha modificado
                                 ReDim Preserve NumTrampa(NumTrampa.Length)
                                 NumTrampa(NumTrampa.Length - 1) = I

@@ -96,6 +96,28 @@ Public Class RutasTests
         End Try
     End Sub
 
+    ' El editor guarda la paleta "RutasDuna" en FF\Palettes con el nombre tal como se escribió, y
+    ' su lista Cargar la elige por ese nombre.
+    <Fact>
+    Public Sub LaPaletaGuardadaSeEligePorSuNombre()
+        PreparaArranque()
+        IO.Directory.CreateDirectory(Rutas.CarpetaPaletasFF)
+        Dim Editor As FRMPaletas = Global.FFExplorer.My.MyProject.Forms.FRMPaletas
+        Try
+            Editor.Show()
+            Editor.MezcladorColor = New Drawing2D.ColorBlend With {.Colors = {Color.Red, Color.Blue}, .Positions = {0, 1}}
+            Editor.HSBLongitud.Value = 4
+            Editor.TXTNombrePaleta.Text = "RutasDuna"
+            Dim Guardar = GetType(FRMPaletas).GetMethod("BTNGuardar_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            BibliotecasTests.ConDialogos(Sub() Guardar.Invoke(Editor, {Nothing, EventArgs.Empty}))
+            Assert.Equal("""RutasDuna", Editor.CBPaletas.SelectedItem)
+        Finally
+            Editor.Hide()
+            IO.File.Delete(Rutas.CarpetaPaletasFF & "\RutasDuna.F2CC")
+            Global.FFExplorer.My.MyProject.Forms.FRMArchivo.BuscarArchivosPaleta()
+        End Try
+    End Sub
+
     ' Una hibernación reanudada desde el menú se ve con su imagen mientras acaba el cálculo: el
     ' lienzo se muestra antes de seguir calculando, y su imagen es de 32 bits, que el PictureBox de
     ' Mono dibuja (una de 24 bits queda en negro).
