@@ -296,7 +296,7 @@ Partial Friend Class FRMArchivo
         Try
           Dim DirTemporal As New DirectoryInfo(Rutas.CarpetaTemporalFormulasFF)
           If Not DirTemporal.Exists Then DirTemporal.Create()
-          File.Copy(Formula, UCase(ArchivoOriginal.FullName), True)
+          File.Copy(Formula, ArchivoOriginal.FullName, True)
           ReDim Preserve TodosLosArchivosImportados(0 To TodosLosArchivosImportados.Length)
           TodosLosArchivosImportados(TodosLosArchivosImportados.Length - 1) = ArchivoOriginal
           NumFormulasImportadas += 1

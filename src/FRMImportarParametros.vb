@@ -284,7 +284,7 @@ Friend Class FRMImportarParametros
                 TXTDatos.Clear()
                 ' For PNG sources a failed line is dropped silently; other files get a message
                 ' naming the file.
-                If UCase(IO.Path.GetExtension(ArchivoOrigen)) <> ".PNG" Then MsgBox(Replace(Comun.Recursos.GetString("FRMImportarParametros_Mensaje02", Comun.CIRecursos), "###", UCase(Mid(ArchivoOrigen, InStrRev(ArchivoOrigen, "\") + 1))), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Comun.Recursos.GetString("General_Atencion", Comun.CIRecursos))
+                If UCase(IO.Path.GetExtension(ArchivoOrigen)) <> ".PNG" Then MsgBox(Replace(Comun.Recursos.GetString("FRMImportarParametros_Mensaje02", Comun.CIRecursos), "###", UCase(IO.Path.GetFileName(ArchivoOrigen))), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Comun.Recursos.GetString("General_Atencion", Comun.CIRecursos))
             End If
 
             MainFormInstance.LineaParametrosImportar = Nothing
@@ -360,7 +360,7 @@ Friend Class FRMImportarParametros
                     'Procesa los archivos F2Z desde el disco duro
                     TXTDatos.Text = ProcesarArchivoParametrosF2Zx(RutaArchivo)
                     If TXTDatos.Text = "" Then
-                        MsgBox(Replace(Comun.Recursos.GetString("FRMImportarParametros_Mensaje02", Comun.CIRecursos), "###", UCase(Mid(RutaArchivo, InStrRev(RutaArchivo, "\") + 1))), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Comun.Recursos.GetString("General_Atencion", Comun.CIRecursos))
+                        MsgBox(Replace(Comun.Recursos.GetString("FRMImportarParametros_Mensaje02", Comun.CIRecursos), "###", UCase(IO.Path.GetFileName(RutaArchivo))), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Comun.Recursos.GetString("General_Atencion", Comun.CIRecursos))
                     ElseIf ProcesaLineaDeParametrosImportacion(TXTDatos.Text, RutaArchivo) Then
                         TXTDatos.Clear()
                         TXTDatos.Focus()

@@ -118,6 +118,37 @@ Public Class RutasTests
         End Try
     End Sub
 
+    ' Un archivo de fórmula en otra carpeta, cifrado como lo guarda el editor: la fórmula de
+    ' Mandelbrot con el nombre "Rutas formula" y la clasificación "Mine".
+    Private Shared Function FormulaDeOtraCarpeta() As String
+        Dim Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "RutasFormula.F2F")
+        Dim JSON As String = Replace(Replace(Global.FFExplorer.My.Resources.Resources.JSON_FORMULA_001_MANDELBROT,
+                                             """_Nombre"":""MANDELBROT""", """_Nombre"":""Rutas formula"""), """Clasificacion"":""MANDELBROT""", """Clasificacion"":""Mine""")
+        Dim Linea As String = Criptografia.CambiaTerminacionB64(Criptografia.Cifrado(True, JSON, Nothing, Nothing, Criptografia.Codificacion.B64), True)
+        IO.File.WriteAllText(Ruta, Linea & Criptografia.ObtieneHashDeCadena(Linea, Criptografia.Codificacion.B64) & vbNewLine)
+        Return Ruta
+    End Function
+
+    ' Una fórmula que aún no está instalada se importa desde otra carpeta: pasa por FF\Temp,
+    ' compila, queda en FF\Formulas y se lista.
+    <Fact>
+    Public Sub LaFormulaDeOtraCarpetaSeImportaYSeLista()
+        PreparaArranque()
+        IO.Directory.CreateDirectory(Rutas.CarpetaLibrerias) ' La crea la compilación del programa.
+        Dim Origen As String = FormulaDeOtraCarpeta()
+        Dim Instalada As String = Rutas.CarpetaFormulasFF & "\MINE_RUTASFORMULA.F2F"
+        Dim Archivo As FRMArchivo = Global.FFExplorer.My.MyProject.Forms.FRMArchivo
+        Try
+            BibliotecasTests.ConDialogos(Sub() Archivo.ImportarFormulas({Origen}))
+            Assert.True(IO.File.Exists(Instalada))
+            Assert.True(Archivo.LVFormulas.Items.ContainsKey("Rutas formula"))
+        Finally
+            IO.File.Delete(Origen)
+            IO.File.Delete(Instalada)
+            BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
+        End Try
+    End Sub
+
     ' Una hibernación reanudada desde el menú se ve con su imagen mientras acaba el cálculo: el
     ' lienzo se muestra antes de seguir calculando, y su imagen es de 32 bits, que el PictureBox de
     ' Mono dibuja (una de 24 bits queda en negro).
