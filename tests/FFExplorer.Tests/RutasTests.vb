@@ -149,6 +149,30 @@ Public Class RutasTests
         End Try
     End Sub
 
+    ' La confirmación de la importación encabeza cada parte de la fórmula con el rótulo entero
+    ' del editor, sin sus dos puntos.
+    <Fact>
+    Public Sub LaConfirmacionDeLaImportacionMuestraLosRotulosEnteros()
+        PreparaArranque()
+        Dim Origen As String = FormulaDeOtraCarpeta()
+        Dim Confirmacion As String = Nothing
+        Using Reloj As New Timer With {.Interval = 100}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each Dialogo In Application.OpenForms.OfType(Of DLGMensajesFormula).ToList
+                                           Confirmacion = CStr(GetType(DLGMensajesFormula).GetField("Informacion", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dialogo))
+                                           Dialogo.DialogResult = DialogResult.No
+                                       Next
+                                   End Sub
+            Reloj.Start()
+            Global.FFExplorer.My.MyProject.Forms.FRMArchivo.ImportarFormulas({Origen})
+        End Using
+        IO.File.Delete(Origen)
+        Dim Editor As FRMFormula = Global.FFExplorer.My.MyProject.Forms.FRMFormula
+        For Each Rotulo In {Editor.LBLVariables, Editor.LBLOperacionesPrevias, Editor.LBLCondicionesEscape, Editor.LBLOperacionesBucle, Editor.LBLOperacionesPosteriores, Editor.LBLObservaciones}
+            Assert.Contains(vbNewLine & Rotulo.Text.TrimEnd(":"c) & vbNewLine, vbNewLine & Confirmacion)
+        Next
+    End Sub
+
     ' Una hibernación reanudada desde el menú se ve con su imagen mientras acaba el cálculo: el
     ' lienzo se muestra antes de seguir calculando, y su imagen es de 32 bits, que el PictureBox de
     ' Mono dibuja (una de 24 bits queda en negro).
