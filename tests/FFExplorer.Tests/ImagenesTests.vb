@@ -72,6 +72,7 @@ Public Class ImagenesTests
 
     ' Píxeles de la mitad izquierda cuyo color difiere del de su reflejo en la derecha.
     Private Shared Function Asimetricos(Imagen As Bitmap) As Integer
+        Asimetricos = 0
         For Y As Integer = 0 To Imagen.Height - 1
             For X As Integer = 0 To Imagen.Width \ 2 - 1
                 Dim A As Color = Imagen.GetPixel(X, Y), B As Color = Imagen.GetPixel(Imagen.Width - 1 - X, Y)
