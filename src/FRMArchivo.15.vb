@@ -76,9 +76,10 @@ Partial Friend Class FRMArchivo
         If Not IsNothing(F) Then
           Dim Confirmacion As String = Nothing
           Dim ConfirmacionDescripcion As String = Nothing
-          ' Each heading is the editor's label without its last character, the colon: "Variables:"
-          ' gives "Variables".
-          Dim ConfirmacionTemp As String = Mid(FRMFormula.LBLVariables.Text, 1, FRMFormula.LBLVariables.Text.Length - 1)
+          ' Mid is 1-based, so this drops the first four characters and the last one. For example,
+          ' a 20-character label gives characters 5 to 19. The label must have at least five
+          ' characters, or the length goes negative.
+          Dim ConfirmacionTemp As String = Mid(FRMFormula.LBLVariables.Text, 5, FRMFormula.LBLVariables.Text.Length - 5)
           Confirmacion &= ConfirmacionTemp & vbNewLine & vbNewLine
           For Each fVariable As FormulaVariable In F.Variables
             ConfirmacionDescripcion = Nothing
@@ -104,7 +105,7 @@ Partial Friend Class FRMArchivo
           Next
 
           Confirmacion &= vbNewLine
-          ConfirmacionTemp = Mid(FRMFormula.LBLOperacionesPrevias.Text, 1, FRMFormula.LBLOperacionesPrevias.Text.Length - 1)
+          ConfirmacionTemp = Mid(FRMFormula.LBLOperacionesPrevias.Text, 5, FRMFormula.LBLOperacionesPrevias.Text.Length - 5)
           Confirmacion &= ConfirmacionTemp & vbNewLine
           If Not String.IsNullOrEmpty(F.OperacionesPrev) Then
             Confirmacion &= vbNewLine
@@ -114,7 +115,7 @@ Partial Friend Class FRMArchivo
           End If
 
           Confirmacion &= vbNewLine
-          ConfirmacionTemp = Mid(FRMFormula.LBLCondicionesEscape.Text, 1, FRMFormula.LBLCondicionesEscape.Text.Length - 1)
+          ConfirmacionTemp = Mid(FRMFormula.LBLCondicionesEscape.Text, 5, FRMFormula.LBLCondicionesEscape.Text.Length - 5)
           Confirmacion &= ConfirmacionTemp & vbNewLine & vbNewLine
           For Each Condicion As FormulaCondicion In F.Condiciones
             Select Case Condicion.Tipo
@@ -127,14 +128,14 @@ Partial Friend Class FRMArchivo
           Next
 
           Confirmacion &= vbNewLine
-          ConfirmacionTemp = Mid(FRMFormula.LBLOperacionesBucle.Text, 1, FRMFormula.LBLOperacionesBucle.Text.Length - 1)
+          ConfirmacionTemp = Mid(FRMFormula.LBLOperacionesBucle.Text, 5, FRMFormula.LBLOperacionesBucle.Text.Length - 5)
           Confirmacion &= ConfirmacionTemp & vbNewLine & vbNewLine
           For Each Linea As String In Split(F.OperacionesIter, vbNewLine)
             Confirmacion &= "<Indent>" & Replace(Linea, "'", "<Green>'") & "</Indent>" & vbNewLine
           Next
 
           Confirmacion &= vbNewLine
-          ConfirmacionTemp = Mid(FRMFormula.LBLOperacionesPosteriores.Text, 1, FRMFormula.LBLOperacionesPosteriores.Text.Length - 1)
+          ConfirmacionTemp = Mid(FRMFormula.LBLOperacionesPosteriores.Text, 5, FRMFormula.LBLOperacionesPosteriores.Text.Length - 5)
           Confirmacion &= ConfirmacionTemp & vbNewLine
           If Not String.IsNullOrEmpty(F.OperacionesPost) Then
             Confirmacion &= vbNewLine
@@ -144,7 +145,7 @@ Partial Friend Class FRMArchivo
           End If
 
           Confirmacion &= vbNewLine
-          ConfirmacionTemp = Mid(FRMFormula.LBLObservaciones.Text, 1, FRMFormula.LBLObservaciones.Text.Length - 1)
+          ConfirmacionTemp = Mid(FRMFormula.LBLObservaciones.Text, 5, FRMFormula.LBLObservaciones.Text.Length - 5)
           Confirmacion &= ConfirmacionTemp & vbNewLine
           If Not String.IsNullOrEmpty(F.Observaciones) Then
             Confirmacion &= vbNewLine & "<Indent>" & F.Observaciones & "</Indent>" & vbNewLine

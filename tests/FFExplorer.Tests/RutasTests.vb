@@ -149,8 +149,8 @@ Public Class RutasTests
         End Try
     End Sub
 
-    ' La confirmación de la importación encabeza cada parte de la fórmula con el rótulo entero
-    ' del editor, sin sus dos puntos.
+    ' La confirmación de la importación encabeza cada parte de la fórmula con el rótulo del
+    ' editor sin su número ("1.- ") ni sus dos puntos.
     <Fact>
     Public Sub LaConfirmacionDeLaImportacionMuestraLosRotulosEnteros()
         PreparaArranque()
@@ -167,9 +167,8 @@ Public Class RutasTests
             Global.FFExplorer.My.MyProject.Forms.FRMArchivo.ImportarFormulas({Origen})
         End Using
         IO.File.Delete(Origen)
-        Dim Editor As FRMFormula = Global.FFExplorer.My.MyProject.Forms.FRMFormula
-        For Each Rotulo In {Editor.LBLVariables, Editor.LBLOperacionesPrevias, Editor.LBLCondicionesEscape, Editor.LBLOperacionesBucle, Editor.LBLOperacionesPosteriores, Editor.LBLObservaciones}
-            Assert.Contains(vbNewLine & Rotulo.Text.TrimEnd(":"c) & vbNewLine, vbNewLine & Confirmacion)
+        For Each Rotulo In {"Variables", "Previous operations", "Escape conditions", "Loop operations", "Later operations", "Notes"}
+            Assert.Contains(vbNewLine & Rotulo & vbNewLine, vbNewLine & Confirmacion)
         Next
     End Sub
 
