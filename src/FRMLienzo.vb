@@ -520,4 +520,12 @@ Partial Friend Class FRMLienzo
         End Select
     End Sub
 
+    Private Sub FRMLienzo_GotFocus(sender As Object, e As EventArgs) Handles MyBase.GotFocus
+        ' A click that brings the canvas forward gives it the focus but, under Mono, raises no
+        ' MdiChildActivate, which Windows does (nor always Activated, once a panel has taken the
+        ' main window's focus): after the activation, the main window adopts the canvas unless its
+        ' own MdiChildActivate already did.
+        BeginInvoke(Sub() If MainFormInstance.ActiveMdiChild Is Me AndAlso MainFormInstance.FRMActivo IsNot Me AndAlso MainFormInstance.FRMEsLienzo(Me) Then MainFormInstance.MDIPrincipal_MdiChildActivate(MainFormInstance, EventArgs.Empty))
+    End Sub
+
 End Class

@@ -108,4 +108,19 @@ Public Class FormulariosTests
         Assert.Null(Exportar.PBVistaPrevia.Image)
     End Sub
 
+    ' Mono no lanza MdiChildActivate cuando un clic trae al frente una ventana hija: el clic llega al
+    ' gestor interno de la ventana (MdiWindowManager.Activate), y el lienzo pulsado pasa a FRMActivo.
+    <Fact>
+    Public Sub ElLienzoTraidoAlFrenteConUnClicPasaASerElActivo()
+        Dim Primero As FRMLienzo = InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuNuevo.PerformClick()
+        Assert.NotSame(Primero, Comun.MainFormInstance.FRMActivo)
+        Dim Privado = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim Gestor = GetType(Form).GetProperty("WindowManager", Privado).GetValue(Primero)
+        Gestor.GetType().GetMethod("Activate", Privado).Invoke(Gestor, Nothing)
+        Application.DoEvents()
+        Assert.Same(Primero, Comun.MainFormInstance.ActiveMdiChild)
+        Assert.Same(Primero, Comun.MainFormInstance.FRMActivo)
+    End Sub
+
 End Class
