@@ -294,7 +294,7 @@ Partial Friend Class MDIPrincipal
             If Formulario.WindowState = FormWindowState.Minimized Then
                 Formulario.WindowState = FormWindowState.Normal
             End If
-            Formulario.Focus()
+            Formulario.Activate()
         Else 'Si no, lo mostramos con la ventana de estado en la que quedó antes de ocultarlo.
             Formulario.Show()
         End If
@@ -385,7 +385,7 @@ Partial Friend Class MDIPrincipal
                                     Formulario.Top = 0
                                 End If
                             End If
-                            Formulario.Focus()
+                            Formulario.Activate()
                         Else
                             ' A failure to show the form is swallowed and the item is still marked
                             ' as checked afterwards.

@@ -123,4 +123,14 @@ Public Class FormulariosTests
         Assert.Same(Primero, Comun.MainFormInstance.FRMActivo)
     End Sub
 
+    ' Ver > una ventana ya abierta la trae al frente: Focus() activa una hija MDI en Windows, no en Mono.
+    <Fact>
+    Public Sub VerUnaVentanaYaAbiertaLaTraeAlFrente()
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerParametros.PerformClick()
+        Comun.MainFormInstance.SubmenuVerEdicion.PerformClick()
+        Comun.MainFormInstance.SubmenuVerParametros.PerformClick()
+        Assert.Same(Global.FFExplorer.My.MyProject.Forms.FRMParametros, Comun.MainFormInstance.ActiveMdiChild)
+    End Sub
+
 End Class
