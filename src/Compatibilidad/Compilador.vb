@@ -28,6 +28,9 @@ Class Compilador
         ' System.Numerics is referenced so that compiled formulas can use Complex.
         parametros.ReferencedAssemblies.Add("System.Numerics.dll")
         parametros.ReferencedAssemblies.Add("mscorlib.dll")
+        ' The compiled Formulas.dll is loaded from its bytes: Mono's compiler otherwise loads it with
+        ' LoadFrom, which maps the file that the next compile rewrites, and the process crashes.
+        parametros.GenerateInMemory = True
         Return parametros
     End Function
 
