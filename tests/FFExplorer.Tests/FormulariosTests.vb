@@ -44,7 +44,9 @@ Public Class FormulariosTests
 
     <Fact>
     Public Sub CadaEntradaDelMenuNuevoDaSuClaveDeCarga()
-        ' Los textos del menú son claves de un StringDictionary: repetidos, este paso lanza.
+        ' Los textos del menú son claves de un StringDictionary: repetidos, este paso lanza. Una
+        ' ventana principal nueva: la de otra prueba puede tener en el menú fórmulas compiladas.
+        Comun.MainFormInstance = New MDIPrincipal()
         Dim Lineal As String = Comun.Recursos.GetString("General_Lineal", Comun.CIRecursos).ToLower
         Dim Puntos As String = Comun.Recursos.GetString("General_Puntos", Comun.CIRecursos).ToLower
         Dim Entradas = EntradasDeAlgoritmo(Comun.MainFormInstance.SubmenuNuevoTipo)
