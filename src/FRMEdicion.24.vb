@@ -284,7 +284,7 @@ Partial Friend Class FRMEdicion
 
     Private Sub LBSuperFormulas_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles LBSuperFormulas.MouseHover
         If ExpandirListados Then
-            If LBSuperFormulas.Items.Count * LBSuperFormulas.GetItemHeight(0) > LBSuperFormulas.ClientSize.Height Then
+            If LBSuperFormulas.Items.Count * LBSuperFormulas.ItemHeight > LBSuperFormulas.ClientSize.Height Then
                 LBSuperFormulas.Height = (BTNAplicarTrampa.Location.Y + BTNAplicarTrampa.Height) - LBSuperFormulas.Location.Y
             End If
         End If
@@ -292,7 +292,7 @@ Partial Friend Class FRMEdicion
 
     Private Sub LBPatrones_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles LBPatrones.MouseHover
         If ExpandirListados Then
-            If LBPatrones.Items.Count * LBPatrones.GetItemHeight(0) > LBPatrones.ClientSize.Height Then
+            If LBPatrones.Items.Count * LBPatrones.ItemHeight > LBPatrones.ClientSize.Height Then
                 LBPatrones.Height = (BTNAplicarTrampa.Location.Y + BTNAplicarTrampa.Height) - LBPatrones.Location.Y
             End If
         End If
@@ -328,7 +328,7 @@ Partial Friend Class FRMEdicion
 
         ' The rows that fit are rounded down: 100 px / 15 px gives 6. UltimoItem is the top index
         ' when scrolled to the end, for example 20 - 6 = 14.
-        Dim Indice As Integer = CInt(Int(LBSuperFormulas.ClientSize.Height / LBSuperFormulas.GetItemHeight(0)))
+        Dim Indice As Integer = CInt(Int(LBSuperFormulas.ClientSize.Height / LBSuperFormulas.ItemHeight))
         Dim UltimoItem As Integer = LBSuperFormulas.Items.Count - Indice
 
         ' After shrinking, the selection is scrolled to the top unless the list already sits at
@@ -342,7 +342,7 @@ Partial Friend Class FRMEdicion
         TTLBPatrones.Hide(LBPatrones)
         LBPatrones.Height = AlturaOriginalLBPatrones
 
-        Dim Indice As Integer = CInt(Int(LBPatrones.ClientSize.Height / LBPatrones.GetItemHeight(0)))
+        Dim Indice As Integer = CInt(Int(LBPatrones.ClientSize.Height / LBPatrones.ItemHeight))
         Dim UltimoItem As Integer = LBPatrones.Items.Count - Indice
 
         If LBPatrones.SelectedIndex > -1 AndAlso LBPatrones.Items.Count > Indice AndAlso LBPatrones.TopIndex <> UltimoItem AndAlso LBPatrones.TopIndex <> LBPatrones.SelectedIndex Then

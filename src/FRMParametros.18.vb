@@ -184,7 +184,7 @@ Partial Friend Class FRMParametros
     Private Sub LBFormulas_MouseHover(sender As Object, e As EventArgs) Handles LBFormulas.MouseHover
         ' Grows the list down to the bottom edge of CBPlanoFormula, but only when the items
         ' overflow the current client height.
-        If LBFormulas.Items.Count * LBFormulas.GetItemHeight(0) > LBFormulas.ClientSize.Height Then LBFormulas.Height = CBPlanoFormula.Location.Y + CBPlanoFormula.Height - LBFormulas.Location.Y
+        If LBFormulas.Items.Count * LBFormulas.ItemHeight > LBFormulas.ClientSize.Height Then LBFormulas.Height = CBPlanoFormula.Location.Y + CBPlanoFormula.Height - LBFormulas.Location.Y
     End Sub
     Private Sub LBFormulas_MouseLeave(sender As Object, e As EventArgs) Handles LBFormulas.MouseLeave
         Dim AreaLBFormulas As New Rectangle
@@ -215,8 +215,8 @@ Partial Friend Class FRMParametros
         TTLBFormulas.Hide(LBFormulas)
         LBFormulas.Height = AlturaOriginalLBFormulas
         ' For example, a client height of 100 with items 16 high gives Floor(6.25) = 6 visible
-        ' rows.
-        Dim Visibles As Integer = Math.Floor(LBFormulas.ClientSize.Height / LBFormulas.GetItemHeight(0))
+        ' rows. ItemHeight, as GetItemHeight(0) throws under Mono when the list is empty.
+        Dim Visibles As Integer = Math.Floor(LBFormulas.ClientSize.Height / LBFormulas.ItemHeight)
         ' This is the TopIndex when the list is scrolled to the end. For example, 20 items with 6
         ' visible gives 14.
         Dim UltimoIndice As Integer = LBFormulas.Items.Count - Visibles

@@ -135,4 +135,13 @@ Public Class FormulariosTests
         Assert.Same(Global.FFExplorer.My.MyProject.Forms.FRMParametros, Comun.MainFormInstance.ActiveMdiChild)
     End Sub
 
+    ' Sin fórmulas la lista de Parámetros está vacía: al salir el ratón de la ventana la lista
+    ' recupera su altura sin error (GetItemHeight(0) lanza en Mono con la lista vacía).
+    <Fact>
+    Public Sub LaListaDeFormulasVaciaRecuperaSuAlturaAlSalirElRaton()
+        Dim Parametros As FRMParametros = Global.FFExplorer.My.MyProject.Forms.FRMParametros
+        Parametros.LBFormulas.Items.Clear()
+        GetType(FRMParametros).GetMethod("FRMParametros_MouseLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Parametros, {Parametros, EventArgs.Empty})
+    End Sub
+
 End Class
