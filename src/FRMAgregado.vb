@@ -798,8 +798,9 @@ Friend Class FRMAgregado
         ' A contact on the centre itself has no direction of its own, so the walk goes back along
         ' the ray by which the particle at PuntoOrigen reached it.
         If mLongitudTotal = 0 Then mXTotal = Centro.X - PuntoOrigen.X : mYTotal = Centro.Y - PuntoOrigen.Y
-        Dim mDX As Double = mXTotal / Math.Sqrt(mXTotal ^ 2 + mYTotal ^ 2)
-        Dim mDY As Double = mYTotal / Math.Sqrt(mXTotal ^ 2 + mYTotal ^ 2)
+        Dim mLongitudPaso As Double = Math.Sqrt(mXTotal ^ 2 + mYTotal ^ 2)
+        Dim mDX As Double = mXTotal / mLongitudPaso
+        Dim mDY As Double = mYTotal / mLongitudPaso
 
         'Busca el primer píxel vacío
         Dim mPunto As New PointF(PuntoContacto.X, PuntoContacto.Y)
