@@ -9,7 +9,6 @@ Public Class OpcionesTests
     <Fact>
     Public Sub LasOpcionesDelMenuCambianElLienzoActivo()
         Comun.MainFormInstance = New MDIPrincipal()
-        Global.FFExplorer.My.MyProject.Forms.FRMOpciones = Nothing ' Casillas sin marcar.
         With Comun.MainFormInstance
             ' Como un clic: CheckOnClick marca el elemento y su CheckStateChanged pasa el estado a
             ' la casilla de View > Options, cuyo CheckStateChanged cambia el lienzo.
@@ -25,7 +24,6 @@ Public Class OpcionesTests
     <Fact>
     Public Sub ElCalculoParaleloDelMenuApagaElRefresco()
         Comun.MainFormInstance = New MDIPrincipal()
-        Global.FFExplorer.My.MyProject.Forms.FRMOpciones = Nothing
         Comun.MainFormInstance.FRMActivo.Refresco = True
         Comun.TraspasandoEstado = True : Global.FFExplorer.My.MyProject.Forms.FRMOpciones.CHKRefresco.Checked = True : Comun.TraspasandoEstado = False
         ' Responde Sí a la pregunta de apagar el refresco.
@@ -45,7 +43,6 @@ Public Class OpcionesTests
     <Fact>
     Public Sub ElFiltro1x1DelMenuApagaElAntiAlias()
         Comun.MainFormInstance = New MDIPrincipal()
-        Global.FFExplorer.My.MyProject.Forms.FRMOpciones = Nothing
         Comun.MainFormInstance.FRMActivo.UtilizarRejilla = Enumeraciones.TipoEjecucion.SIEMPRE
         Comun.TraspasandoEstado = True : Global.FFExplorer.My.MyProject.Forms.FRMOpciones.CHKAntiAlias.Checked = True : Comun.TraspasandoEstado = False
         Comun.MainFormInstance.SubmenuActivarFiltroAntiAlias1x1.PerformClick()
