@@ -266,22 +266,11 @@ Partial Class MDIPrincipal
             DITmp.Create()
         End If
 
-        'Clona el contextimenu de la barra de herramientas 
-        Dim ContexMenuVer As New ContextMenuStrip()
-
-        ' A ToolStripItem belongs to one strip only, so AddRange moves the items rather than
-        ' copying them. The array snapshot keeps the source collection from changing during the
-        ' move.
-        Dim busmenus(MenuVer.DropDown.Items.Count - 1) As ToolStripItem
-
-        MenuVer.DropDown.Items.CopyTo(busmenus, 0)
-        ContexMenuVer.Items.AddRange(busmenus)
-
-        ' The new ContextMenuStrip replaces the dropdown so that check marks and images can show
-        ' side by side.
-        MenuVer.DropDown = ContexMenuVer
-        CType(MenuVer.DropDown, ContextMenuStrip).ShowCheckMargin = True
-        CType(MenuVer.DropDown, ContextMenuStrip).ShowImageMargin = True
+        ' El desplegable propio del menú Ver muestra a la vez las marcas y las imágenes. Un
+        ' ContextMenuStrip nuevo con sus elementos no sirve en Mono: los elementos siguen siendo del
+        ' desplegable anterior y no se ven ni se pueden pulsar.
+        CType(MenuVer.DropDown, ToolStripDropDownMenu).ShowCheckMargin = True
+        CType(MenuVer.DropDown, ToolStripDropDownMenu).ShowImageMargin = True
 
         SubmenuVerDiseñadorEsferasRiemann.Image = DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap())
         SubmenuVerDiseñadorCaleidoscopios.Image = DameImagenEscalaGrises(My.Resources.CuadradoSi.ToBitmap())

@@ -135,6 +135,19 @@ Public Class FormulariosTests
         Assert.Same(Global.FFExplorer.My.MyProject.Forms.FRMParametros, Comun.MainFormInstance.ActiveMdiChild)
     End Sub
 
+    ' El menú Ver muestra sus elementos: en Mono, los que se pasaban a un ContextMenuStrip nuevo
+    ' seguían siendo del desplegable anterior, y el nuevo se abría en blanco.
+    <Fact>
+    Public Sub ElMenuVerMuestraSusElementos()
+        InicioTests.Arranca("")
+        Dim Principal As MDIPrincipal = Comun.MainFormInstance
+        Principal.MenuVer.ShowDropDown()
+        For Each Item In {Principal.SubmenuVerArchivo, Principal.SubmenuVerParametros, Principal.SubmenuVerDiseñadorSierpinski}
+            Assert.True(Item.Visible, Item.Name)
+        Next
+        Principal.MenuVer.HideDropDown()
+    End Sub
+
     ' Sin fórmulas la lista de Parámetros está vacía: al salir el ratón de la ventana la lista
     ' recupera su altura sin error (GetItemHeight(0) lanza en Mono con la lista vacía).
     <Fact>
