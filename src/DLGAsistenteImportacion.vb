@@ -967,6 +967,9 @@ Invalido:       If LVDatosAplicacion.Visible Then
                     If Not DirectorioDestino.Exists Then DirectorioDestino.Create()
                     File.Copy(RutaArchivoOrigen, RutaArchivoDestino, True)
                 End If
+                ' La línea de inicio en memoria sigue al archivo de inicio importado, con el /I de este
+                ' arranque: MDIPrincipal_Shown lo retira reescribiendo el archivo desde esa línea.
+                If UCase(RutaArchivoDestino) = UCase(ArchivoConfiguracionInicialFF) Then MainFormInstance.ComandoInicio = "/I" & Trim(File.ReadLines(ArchivoConfiguracionInicialFF).FirstOrDefault())
             Catch ex As Exception
                 Err.Clear()
                 Continue For

@@ -64,6 +64,31 @@ Public Class ConfiguracionTests
         Assert.Contains("/RA133", GuardaAjustes())
     End Sub
 
+    ' Un arranque con /I cuyo asistente importa el FF\EFF.F2I de una instalación anterior sobre
+    ' FF\FFE.F2I: al retirar luego el /I (como MDIPrincipal_Shown) queda la línea importada.
+    <Fact>
+    Public Sub RetirarElAsistenteConservaLosAjustesImportados()
+        Dim Vieja As String = IO.Path.Combine(IO.Path.GetTempPath(), "FFEVieja" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(Vieja, "FF"))
+        IO.File.WriteAllText(IO.Path.Combine(Vieja, "FF", "EFF.F2I"), "/SP04" & vbCrLf)
+        NuevaVentanaPrincipal("/I")
+        IO.File.WriteAllText(Rutas.ArchivoConfiguracionInicialFF, "/I")
+        Try
+            Using Asistente As New DLGAsistenteImportacion, Ajustes As New DLGConfiguracion
+                Asistente.Show()
+                Asistente.TXTRuta.Text = Vieja & IO.Path.DirectorySeparatorChar
+                Asistente.LVDatosAplicacion.Items.Add("FF\").SubItems.Add("EFF.F2I")
+                Asistente.LVDatosAplicacion.Items(0).Selected = True
+                BibliotecasTests.ConDialogos(Sub() GetType(DLGAsistenteImportacion).GetMethod("BTNImportar_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Asistente, {Nothing, EventArgs.Empty}))
+                Ajustes.RegistrarParametro(False, "/I")
+            End Using
+            Assert.Equal("/SP04", IO.File.ReadAllText(Rutas.ArchivoConfiguracionInicialFF).Trim)
+        Finally
+            IO.File.Delete(Rutas.ArchivoConfiguracionInicialFF)
+            IO.Directory.Delete(Vieja, True)
+        End Try
+    End Sub
+
     ' Intro con el nombre vacío no renombra: el diálogo sigue abierto y se cancela.
     <Fact>
     Public Sub IntroConElNombreVacioNoRenombra()
