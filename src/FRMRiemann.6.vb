@@ -282,12 +282,12 @@ Partial Friend Class FRMRiemann
         ' Runs in whichever call is returning. After a stop it is the outer call, once its loop
         ' has exited and the user has answered.
         If AbrirAlTerminar Then
+            AbrirAlTerminar = False
             Try
                 Dim CarpetaSecuencia As New System.IO.DirectoryInfo(Rutas.CarpetaImagenesUsuario & "\FFE-" & NombrePropuestoSecuencia)
                 If CarpetaSecuencia.Exists Then
                     Process.Start(New ProcessStartInfo() With {.FileName = CarpetaSecuencia.FullName, .UseShellExecute = True})
                 End If
-                AbrirAlTerminar = False
             Catch When Err.Number <> 0
                 MsgBox(Err.Description, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Recursos.GetString("General_Atencion", CIRecursos))
             End Try
