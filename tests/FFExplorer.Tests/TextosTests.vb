@@ -123,6 +123,22 @@ Public Class TextosTests
     End Sub
 
     <Fact>
+    Public Sub ElTituloDelAutomataMuestraLaGeneracionYCadaCuenta()
+        ' Cada modo rellena en el título la generación y sus cuentas: vida 5 marcas, piedra-papel-tijera 4 y con lagarto y Spock 6.
+        For Each Idioma In {"en", "es"}
+            FFExplorer.Comun.CIRecursos = New CultureInfo(Idioma)
+            For Each Caso In {(FFExplorer.Enumeraciones.ModoAutomata.VIDA, 5), (FFExplorer.Enumeraciones.ModoAutomata.MULTIESTADO_1, 4), (FFExplorer.Enumeraciones.ModoAutomata.MULTIESTADO_2, 6)}
+                Using Automata As New FFExplorer.FRMAutomataCelular With {.Modo = Caso.Item1}
+                    Automata.Show()
+                    Application.DoEvents()
+                    Assert.DoesNotContain("#", Automata.Text)
+                    Assert.Equal(Caso.Item2, Regex.Matches(Automata.Text, "\d+([.,]\d+)?").Count)
+                End Using
+            Next
+        Next
+    End Sub
+
+    <Fact>
     Public Sub LosDiccionariosDeInicioSeConstruyenSinClavesRepetidas()
         For Each Idioma In {"en", "es"}
             FFExplorer.Comun.CIRecursos = New CultureInfo(Idioma)
