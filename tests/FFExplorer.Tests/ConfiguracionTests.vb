@@ -78,6 +78,7 @@ Public Class ConfiguracionTests
                 Asistente.Show()
                 Asistente.TXTRuta.Text = Vieja & IO.Path.DirectorySeparatorChar
                 Asistente.LVDatosAplicacion.Items.Add("FF\").SubItems.Add("EFF.F2I")
+                Asistente.PDatos.Visible = True ' Como tras Examinar: Mono no da la selección de una lista oculta.
                 Asistente.LVDatosAplicacion.Items(0).Selected = True
                 BibliotecasTests.ConDialogos(Sub() GetType(DLGAsistenteImportacion).GetMethod("BTNImportar_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Asistente, {Nothing, EventArgs.Empty}))
                 Ajustes.RegistrarParametro(False, "/I")
@@ -85,6 +86,34 @@ Public Class ConfiguracionTests
             Assert.Equal("/SP04", IO.File.ReadAllText(Rutas.ArchivoConfiguracionInicialFF).Trim)
         Finally
             IO.File.Delete(Rutas.ArchivoConfiguracionInicialFF)
+            IO.Directory.Delete(Vieja, True)
+        End Try
+    End Sub
+
+    ' El asistente empieza recogido con Examinar a la vista; elegir el ejecutable de una instalación
+    ' anterior ("FFExplorer" de GarvoTix, con FF\EFF.F2I) lo despliega con la lista e Importar.
+    <Fact>
+    Public Sub ElAsistenteMuestraExaminarYDespuesLaLista()
+        Dim Vieja As String = IO.Path.Combine(IO.Path.GetTempPath(), "FFEVieja" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(Vieja, "FF"))
+        IO.File.WriteAllText(IO.Path.Combine(Vieja, "FF", "EFF.F2I"), "/SP04")
+        Dim Ejecutable = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("Vieja"), Emit.AssemblyBuilderAccess.Save, Vieja)
+        Ejecutable.SetCustomAttribute(New Emit.CustomAttributeBuilder(GetType(AssemblyTitleAttribute).GetConstructor({GetType(String)}), {"FFExplorer"}))
+        Ejecutable.SetCustomAttribute(New Emit.CustomAttributeBuilder(GetType(AssemblyCompanyAttribute).GetConstructor({GetType(String)}), {"GarvoTix"}))
+        Ejecutable.DefineVersionInfoResource()
+        Ejecutable.DefineDynamicModule("FFExplorer.exe", "FFExplorer.exe")
+        Ejecutable.Save("FFExplorer.exe")
+        Try
+            Using Asistente As New DLGAsistenteImportacion
+                Asistente.Show()
+                Assert.True(Asistente.ClientRectangle.Contains(Asistente.TLPBotones.Bounds))
+                Asistente.OFDVersion.InitialDirectory = Vieja
+                BibliotecasTests.ConDialogos(AddressOf Asistente.BTNExaminar.PerformClick, IO.Path.Combine(Vieja, "FFExplorer.exe"))
+                Assert.True(Asistente.PDatos.Visible AndAlso Asistente.BTNImportar.Visible)
+                Assert.True(Asistente.ClientRectangle.Contains(Asistente.BTNImportar.Bounds))
+                Assert.True(Asistente.ClientRectangle.Contains(Asistente.TLPBotones.Bounds))
+            End Using
+        Finally
             IO.Directory.Delete(Vieja, True)
         End Try
     End Sub
