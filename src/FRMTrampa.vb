@@ -636,8 +636,11 @@ Friend Class FRMTrampa
 
         If LVTrampaMultiple.IsHandleCreated Then
 
-            'Limpiamos
+            'Limpiamos. Windows lanza SelectedIndexChanged al vaciar una lista con una fila seleccionada
+            '  y Mono no: sin él, los botones seguirían habilitados sin selección
+            Dim HabiaSeleccion As Boolean = LVTrampaMultiple.SelectedIndices.Count > 0
             LVTrampaMultiple.Items.Clear()
+            If HabiaSeleccion Then LVTrampaMultiple_SelectedIndexChanged(LVTrampaMultiple, EventArgs.Empty)
             ILMiniaturasTrampas.Images.Clear()
             LVTrampaMultiple.BeginUpdate()
 

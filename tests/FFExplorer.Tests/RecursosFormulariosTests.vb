@@ -44,10 +44,8 @@ Public Class RecursosFormulariosTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub LasTrampasAñadidasDesdeElEditorSePuedenAplicarDesdeLaVentanaMultiple()
-        ' Aplicar se habilita al activarse la ventana (MdiChildActivate); el editor la activa tras
-        ' añadir, pues Focus() solo activa una hija MDI en Windows.
+    ' Tras un arranque, añade dos trampas simples desde el editor a la ventana de trampa múltiple.
+    Private Shared Function VentanaConDosTrampas() As FRMTrampa
         InicioTests.Arranca("")
         Comun.MainFormInstance.SubmenuVerEditorTrampaMultiple.PerformClick()
         Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPersonalizado.PerformClick()
@@ -59,8 +57,30 @@ Public Class RecursosFormulariosTests
             Edicion.BTNAplicarTrampa.PerformClick()
             Application.DoEvents()
         Next
-        Assert.Equal(2, Global.FFExplorer.My.MyProject.Forms.FRMTrampa.LVTrampaMultiple.Items.Count)
-        Assert.True(Global.FFExplorer.My.MyProject.Forms.FRMTrampa.BTNAplicar.Enabled)
+        Return Global.FFExplorer.My.MyProject.Forms.FRMTrampa
+    End Function
+
+    <Fact>
+    Public Sub LasTrampasAñadidasDesdeElEditorSePuedenAplicarDesdeLaVentanaMultiple()
+        ' Aplicar se habilita al activarse la ventana (MdiChildActivate); el editor la activa tras
+        ' añadir, pues Focus() solo activa una hija MDI en Windows.
+        Dim Trampa As FRMTrampa = VentanaConDosTrampas()
+        Assert.Equal(2, Trampa.LVTrampaMultiple.Items.Count)
+        Assert.True(Trampa.BTNAplicar.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub TrasRotarLasTrampasEditarYEliminarSiguenALaSeleccionVacia()
+        ' Rotar rehace la lista sin fila seleccionada; Windows lanza SelectedIndexChanged al vaciarla
+        ' y Mono no, y Editar o Eliminar daban ArgumentOutOfRangeException con SelectedIndices(0).
+        Dim Trampa As FRMTrampa = VentanaConDosTrampas()
+        Trampa.LVTrampaMultiple.Items(1).Selected = True
+        Assert.True(Trampa.BTNEditar.Enabled)
+        For Each Paso In {"BTNRotarMasDiez_MouseDown", "BTNRotarMasDiez_MouseUp"}
+            GetType(FRMTrampa).GetMethod(Paso, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Trampa, {Trampa.BTNRotarMasDiez, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        Next
+        Assert.Empty(Trampa.LVTrampaMultiple.SelectedIndices)
+        Assert.False(Trampa.BTNEditar.Enabled OrElse Trampa.BTNEliminar.Enabled OrElse Trampa.BTNSubir.Enabled)
     End Sub
 
     <Fact>
