@@ -146,9 +146,11 @@ Friend Class FRMAgregado
         ' A user can only move a scrollbar up to Maximum - LargeChange + 1. Setting 100 + 10 - 1 =
         ' 109 makes 100 the top, so the range is 10 to 100 percent.
         HSBTamaño.Maximum = 100 + HSBTamaño.LargeChange - 1
+        ' El valor se fija antes que el mínimo: Mono lanza ValueChanged cuando Minimum mueve el valor
+        ' (Windows no), y el manejador dejaría Porcentaje en 10.
+        HSBTamaño.Value = Porcentaje
         HSBTamaño.Minimum = 10
         HSBTamaño.SmallChange = 1
-        HSBTamaño.Value = Porcentaje
         PColorFondo.BackgroundImage = My.Resources.Transparencia
         PBVistaPreviaAgregado.BackgroundImage = My.Resources.Transparencia
 

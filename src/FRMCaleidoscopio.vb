@@ -762,9 +762,11 @@ TAMAÑO:
         ' A scrollbar's Value reaches at most Maximum - LargeChange + 1, so this makes 100
         ' reachable. Porcentaje stays between 10 and 100.
         HSBTamañoTriangulo.Maximum = 100 + HSBTamañoTriangulo.LargeChange - 1
+        ' El valor se fija antes que el mínimo: Mono lanza ValueChanged cuando Minimum mueve el valor
+        ' (Windows no), y el manejador dejaría Porcentaje en 10.
+        HSBTamañoTriangulo.Value = Porcentaje
         HSBTamañoTriangulo.Minimum = 10
         HSBTamañoTriangulo.SmallChange = 1
-        HSBTamañoTriangulo.Value = Porcentaje
         PColorDivisiones.BackgroundImage = My.Resources.Transparencia
         PColorTubo.BackgroundImage = My.Resources.Transparencia
     End Sub

@@ -116,6 +116,22 @@ Public Class ImagenesTests
         IO.File.Delete(Ruta)
     End Sub
 
+    ' Los diseñadores de caleidoscopios y de agregados abren con el tamaño al 50 %, con el que
+    ' recortan el triángulo y dibujan la semilla: Mono lanza ValueChanged cuando Minimum mueve el
+    ' valor de la barra, y el manejador dejaba el tamaño en el 10 %.
+    <Fact>
+    Public Sub LosDiseñadoresAbrenConElTamañoAlCincuentaPorCiento()
+        Dim Privado As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Using Caleidoscopio As New FRMCaleidoscopio, Agregado As New FRMAgregado
+            Caleidoscopio.Show()
+            Agregado.Show()
+            Assert.Equal(50, Caleidoscopio.HSBTamañoTriangulo.Value)
+            Assert.Equal(CByte(50), GetType(FRMCaleidoscopio).GetField("Porcentaje", Privado).GetValue(Caleidoscopio))
+            Assert.Equal(50, Agregado.HSBTamaño.Value)
+            Assert.Equal(CByte(50), GetType(FRMAgregado).GetField("Porcentaje", Privado).GetValue(Agregado))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PNGGuardadoConParametrosLosDevuelveAlDesesteganografiar()
         Dim Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "FFE-ImagenesTests.png")
