@@ -151,7 +151,8 @@ Partial Friend Class FRMArchivo
             Confirmacion &= vbNewLine & "<Indent>" & F.Observaciones & "</Indent>" & vbNewLine
           End If
 
-          ArchivoExistente = New FileInfo(Rutas.CarpetaFormulasFF & "\" & UCase(FRMFormula.DameNombreArchivoFormula(F, True) & ".F2F"))
+          ' En su propio caso, como lo guarda el editor y lo buscan Borrar fórmula y el editor al sustituirla.
+          ArchivoExistente = New FileInfo(Rutas.CarpetaFormulasFF & "\" & FRMFormula.DameNombreArchivoFormula(F, True) & ".F2F")
 
           ' An identical file is skipped with no dialog and no copy. Only differing content
           ' reaches the confirmation.
@@ -223,7 +224,7 @@ Partial Friend Class FRMArchivo
         ' may live in a file with a different name.
         Dim FormulaDuplicada As FormulaPortable = DameFormulaPorNombre(F.Nombre)
         If Not IsNothing(FormulaDuplicada) Then
-          Dim ArchivoFormulaDuplicada As New FileInfo(Rutas.CarpetaFormulasFF & "\" & UCase(FRMFormula.DameNombreArchivoFormula(FormulaDuplicada, True) & ".F2F"))
+          Dim ArchivoFormulaDuplicada As New FileInfo(Rutas.CarpetaFormulasFF & "\" & FRMFormula.DameNombreArchivoFormula(FormulaDuplicada, True) & ".F2F")
           If ObtieneHashDeArchivo(Formula, Codificacion.B64) = ObtieneHashDeArchivo(ArchivoFormulaDuplicada.FullName, Codificacion.B64) Then
             Continue For
           Else

@@ -1346,10 +1346,11 @@ End Class"
                     Dim NombreArchivo As String = DameNombreArchivoFormula(Ejemplo, True).ToUpper
 
                     ' Verificamos que el nombre del archivo esté alienado con el ID de la formula asociada en el encabezado
-                    ' y renombramos los que no superen la validacionn
+                    ' y renombramos los que no superen la validacionn, con el nombre en su propio caso, como lo
+                    ' guardan el editor y la importación y lo buscan al borrarla o sustituirla
                     If System.IO.Path.GetFileNameWithoutExtension(Archivo).ToUpper <> NombreArchivo Then
                         Dim ArchivoantiguoF2F As New IO.FileInfo(Archivo)
-                        Dim NombreNuevoF2F As New IO.FileInfo(ArchivoantiguoF2F.DirectoryName & "\" & NombreArchivo & ".F2F")
+                        Dim NombreNuevoF2F As New IO.FileInfo(ArchivoantiguoF2F.DirectoryName & "\" & DameNombreArchivoFormula(Ejemplo, True) & ".F2F")
                         If NombreNuevoF2F.Exists Then NombreNuevoF2F.Delete()
                         ArchivoantiguoF2F.MoveTo(NombreNuevoF2F.FullName)
                     End If

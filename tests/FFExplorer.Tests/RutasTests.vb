@@ -119,32 +119,61 @@ Public Class RutasTests
     End Sub
 
     ' Un archivo de fórmula en otra carpeta, cifrado como lo guarda el editor: la fórmula de
-    ' Mandelbrot con el nombre "Rutas formula" y la clasificación "Mine".
-    Private Shared Function FormulaDeOtraCarpeta() As String
+    ' Mandelbrot con el nombre "Rutas formula" y la clasificación Clase.
+    Private Shared Function FormulaDeOtraCarpeta(Optional Clase As String = "Mine") As String
         Dim Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "RutasFormula.F2F")
         Dim JSON As String = Replace(Replace(Global.FFExplorer.My.Resources.Resources.JSON_FORMULA_001_MANDELBROT,
-                                             """_Nombre"":""MANDELBROT""", """_Nombre"":""Rutas formula"""), """Clasificacion"":""MANDELBROT""", """Clasificacion"":""Mine""")
+                                             """_Nombre"":""MANDELBROT""", """_Nombre"":""Rutas formula"""), """Clasificacion"":""MANDELBROT""", """Clasificacion"":""" & Clase & """")
         Dim Linea As String = Criptografia.CambiaTerminacionB64(Criptografia.Cifrado(True, JSON, Nothing, Nothing, Criptografia.Codificacion.B64), True)
         IO.File.WriteAllText(Ruta, Linea & Criptografia.ObtieneHashDeCadena(Linea, Criptografia.Codificacion.B64) & vbNewLine)
         Return Ruta
     End Function
 
     ' Una fórmula que aún no está instalada se importa desde otra carpeta: pasa por FF\Temp,
-    ' compila, queda en FF\Formulas y se lista.
+    ' compila, queda en FF\Formulas con el nombre en su caso, como la guarda el editor, y se
+    ' lista; Borrar fórmula la encuentra y la quita del disco y de la lista.
     <Fact>
-    Public Sub LaFormulaDeOtraCarpetaSeImportaYSeLista()
+    Public Sub LaFormulaDeOtraCarpetaSeImportaSeListaYSeBorra()
         PreparaArranque()
         IO.Directory.CreateDirectory(Rutas.CarpetaLibrerias) ' La crea la compilación del programa.
         Dim Origen As String = FormulaDeOtraCarpeta()
-        Dim Instalada As String = Rutas.CarpetaFormulasFF & "\MINE_RUTASFORMULA.F2F"
+        Dim Instalada As String = Rutas.CarpetaFormulasFF & "\Mine_Rutasformula.F2F"
         Dim Archivo As FRMArchivo = Global.FFExplorer.My.MyProject.Forms.FRMArchivo
         Try
             BibliotecasTests.ConDialogos(Sub() Archivo.ImportarFormulas({Origen}))
             Assert.True(IO.File.Exists(Instalada))
             Assert.True(Archivo.LVFormulas.Items.ContainsKey("Rutas formula"))
+            BibliotecasTests.ConDialogos(Sub() Archivo.BorrarFormula("Rutas formula", True))
+            Assert.False(IO.File.Exists(Instalada))
+            Assert.False(Archivo.LVFormulas.Items.ContainsKey("Rutas formula"))
         Finally
             IO.File.Delete(Origen)
             IO.File.Delete(Instalada)
+            BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
+        End Try
+    End Sub
+
+    ' Un archivo de fórmula con otro nombre toma al compilar el suyo en su caso, y una importación
+    ' de la misma fórmula en otra clasificación lo sustituye tras el Sí.
+    <Fact>
+    Public Sub LaFormulaRenombradaAlCompilarLaSustituyeUnaImportacion()
+        PreparaArranque()
+        IO.Directory.CreateDirectory(Rutas.CarpetaLibrerias)
+        IO.Directory.CreateDirectory(Rutas.CarpetaFormulasFF)
+        Dim Archivo As FRMArchivo = Global.FFExplorer.My.MyProject.Forms.FRMArchivo
+        Dim Propia As String = Rutas.CarpetaFormulasFF & "\Mine_Rutasformula.F2F", Importada As String = Rutas.CarpetaFormulasFF & "\Otra_Rutasformula.F2F"
+        IO.File.Move(FormulaDeOtraCarpeta(), Rutas.CarpetaFormulasFF & "\Rutas.F2F")
+        Dim Origen As String = FormulaDeOtraCarpeta("Otra")
+        Try
+            BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
+            Assert.True(IO.File.Exists(Propia))
+            BibliotecasTests.ConDialogos(Sub() Archivo.ImportarFormulas({Origen}))
+            Assert.False(IO.File.Exists(Propia))
+            Assert.True(IO.File.Exists(Importada))
+        Finally
+            IO.File.Delete(Origen)
+            IO.File.Delete(Propia)
+            IO.File.Delete(Importada)
             BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
         End Try
     End Sub
