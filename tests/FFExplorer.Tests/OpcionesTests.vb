@@ -207,4 +207,28 @@ Public Class OpcionesTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub ElTituloDelAutomataSeVeAlCambiar()
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerDiseñadorAutomatasCelulares.PerformClick()
+        Comun.MainFormInstance.SubmenuAutomatasRestaurar.PerformClick()
+        Dim Automata = Global.FFExplorer.My.MyProject.Forms.FRMAutomataCelular
+        ' La barra de título, que Mono pinta sobre el área de cliente, tal como se ve en pantalla.
+        Dim Cliente As Rectangle = Automata.RectangleToScreen(Automata.ClientRectangle)
+        Dim Titulo As New Rectangle(Cliente.X, Cliente.Y - 18, Cliente.Width, 16)
+        Dim Captura = Function()
+                          For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
+                          Using Imagen As New Bitmap(Titulo.Width, Titulo.Height), G = Graphics.FromImage(Imagen), Datos As New IO.MemoryStream()
+                              G.CopyFromScreen(Titulo.Location, Point.Empty, Titulo.Size)
+                              Imagen.Save(Datos, Imaging.ImageFormat.Bmp)
+                              Return Datos.ToArray
+                          End Using
+                      End Function
+        Dim Antes = Captura()
+        ' Un clic en una célula cambia las células vivas del título.
+        Automata.PBCuadricula_MouseDown(Automata.PBCuadricula, New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
+        Assert.Contains("Live cells: 1 ", Automata.Text)
+        Assert.NotEqual(Antes, Captura())
+    End Sub
+
 End Class
