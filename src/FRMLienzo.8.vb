@@ -398,6 +398,11 @@ Partial Friend Class FRMLienzo
             Cursor = Cursors.Default
             PBLienzo.Enabled = True
             MaximizeBox = True
+            ' Mono pinta él mismo los botones de la barra de título de una ventana MDI hija y deja el de
+            ' maximizar inactivo (gris y sin respuesta al clic) desde que MaximizeBox fue False; volver
+            ' a True no lo reactiva, así que su estado vuelve aquí a normal (Windows no tiene WindowManager).
+            Dim GestorVentana As Object = GetType(Form).GetProperty("WindowManager", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me)
+            If GestorVentana IsNot Nothing Then GestorVentana.TitleButtons.MaximizeButton.State = ButtonState.Normal
             ControlBox = True
             ' Whether this form is active is read before any window state below is changed.
             Dim FormularioActivo As Boolean = Equals(ParentForm.ActiveMdiChild, Me)

@@ -231,4 +231,16 @@ Public Class OpcionesTests
         Assert.NotEqual(Antes, Captura())
     End Sub
 
+    <Fact>
+    Public Sub ElBotonDeMaximizarDelLienzoVuelveTrasElCalculo()
+        Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
+        ' Un clic en el botón de maximizar de su barra de título (el segundo por la derecha), como
+        ' Mono lo recibe: pulsar y soltar fuera del área de cliente, en coordenadas de pantalla.
+        Dim Boton As Point = Lienzo.Parent.PointToScreen(New Point(Lienzo.Right - 32, Lienzo.Top + 13))
+        For Each Mensaje In {&HA1, &HA2} ' WM_NCLBUTTONDOWN, WM_NCLBUTTONUP
+            GetType(Control).GetMethod("WndProc", Privado).Invoke(Lienzo, {Message.Create(Lienzo.Handle, Mensaje, New IntPtr(9), New IntPtr(Boton.Y << 16 Or Boton.X))})
+        Next
+        Assert.Equal(FormWindowState.Maximized, Lienzo.WindowState)
+    End Sub
+
 End Class
