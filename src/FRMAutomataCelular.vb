@@ -797,12 +797,6 @@ Friend Class FRMAutomataCelular
         If MainFormInstance.SubmenuVerDiseñadorAutomatasCelulares.Checked Then MainFormInstance.SubmenuVerDiseñadorAutomatasCelulares.CheckState = CheckState.Indeterminate
         MainFormInstance.MenuDiseñadorAutomatas.Visible = False
     End Sub
-    Private Sub FRMAutomataCelular_TextChanged(sender As Object, e As EventArgs) Handles Me.TextChanged
-        ' Mono pinta él mismo la barra de título de una ventana MDI hija y no la repinta cuando
-        ' cambia Text: la generación y las cifras de cada paso no se veían hasta pulsar en ella o
-        ' detener el autómata. WM_NCPAINT (&H85) la repinta con el título nuevo.
-        If IsHandleCreated Then WndProc(Message.Create(Handle, &H85, New IntPtr(1), IntPtr.Zero))
-    End Sub
 
     Private Sub FRMAutomataCelular_Closing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Ends any run loop still pumping messages inside a mouse handler.

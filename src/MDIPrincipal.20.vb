@@ -236,6 +236,7 @@ Partial Class MDIPrincipal
 
                 AddHandler Espacio.DragEnter, AddressOf EjecutaEventoMDIClientDragEnter
                 AddHandler Espacio.DragDrop, AddressOf EjecutaEventoMDIClientDragDrop
+                AddHandler Espacio.ControlAdded, Sub(s, Hija) AddHandler Hija.Control.TextChanged, AddressOf EjecutaEventoMDIHijaTextChanged
 
                 Exit For
             End If

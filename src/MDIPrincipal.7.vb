@@ -359,6 +359,13 @@ Partial Friend Class MDIPrincipal
     Friend Sub EjecutaEventoToolStripMenuItemLeave(sender As Object, e As EventArgs)
         TTInfoAlgoritmos.Hide(Espacio)
     End Sub
+    Private Sub EjecutaEventoMDIHijaTextChanged(sender As Object, e As EventArgs)
+        ' Mono pinta él mismo la barra de título de una ventana MDI hija y no la repinta cuando
+        ' cambia Text: el título nuevo (el progreso de un cálculo, la generación de un autómata) no
+        ' se veía hasta pulsar en ella. WM_NCPAINT (&H85), por su WndProc, la repinta.
+        Dim Hija = CType(sender, Form)
+        If Hija.IsHandleCreated Then Hija.WindowTarget.OnMessage(Message.Create(Hija.Handle, &H85, New IntPtr(1), IntPtr.Zero))
+    End Sub
     Private Sub EjecutaEventoMDIClientDragEnter(sender As Object, e As DragEventArgs)
         ' Only file drops get the Copy effect. Any other data keeps the default effect and is
         ' refused.

@@ -207,28 +207,39 @@ Public Class OpcionesTests
         Next
     End Sub
 
+    ' La barra de título de una ventana MDI hija, que Mono pinta sobre el área de cliente, tal como se ve en pantalla.
+    Private Shared Function CapturaTitulo(Hija As Form) As Byte()
+        Dim Cliente As Rectangle = Hija.RectangleToScreen(Hija.ClientRectangle)
+        For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
+        Using Imagen As New Bitmap(Cliente.Width, 16), G = Graphics.FromImage(Imagen), Datos As New IO.MemoryStream()
+            G.CopyFromScreen(New Point(Cliente.X, Cliente.Y - 18), Point.Empty, Imagen.Size)
+            Imagen.Save(Datos, Imaging.ImageFormat.Bmp)
+            Return Datos.ToArray
+        End Using
+    End Function
+
     <Fact>
     Public Sub ElTituloDelAutomataSeVeAlCambiar()
         InicioTests.Arranca("")
         Comun.MainFormInstance.SubmenuVerDiseñadorAutomatasCelulares.PerformClick()
         Comun.MainFormInstance.SubmenuAutomatasRestaurar.PerformClick()
         Dim Automata = Global.FFExplorer.My.MyProject.Forms.FRMAutomataCelular
-        ' La barra de título, que Mono pinta sobre el área de cliente, tal como se ve en pantalla.
-        Dim Cliente As Rectangle = Automata.RectangleToScreen(Automata.ClientRectangle)
-        Dim Titulo As New Rectangle(Cliente.X, Cliente.Y - 18, Cliente.Width, 16)
-        Dim Captura = Function()
-                          For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
-                          Using Imagen As New Bitmap(Titulo.Width, Titulo.Height), G = Graphics.FromImage(Imagen), Datos As New IO.MemoryStream()
-                              G.CopyFromScreen(Titulo.Location, Point.Empty, Titulo.Size)
-                              Imagen.Save(Datos, Imaging.ImageFormat.Bmp)
-                              Return Datos.ToArray
-                          End Using
-                      End Function
-        Dim Antes = Captura()
+        Dim Antes = CapturaTitulo(Automata)
         ' Un clic en una célula cambia las células vivas del título.
         Automata.PBCuadricula_MouseDown(Automata.PBCuadricula, New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
         Assert.Contains("Live cells: 1 ", Automata.Text)
-        Assert.NotEqual(Antes, Captura())
+        Assert.NotEqual(Antes, CapturaTitulo(Automata))
+    End Sub
+
+    <Fact>
+    Public Sub ElProgresoDelCalculoSeVeEnElTituloDelLienzo()
+        Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
+        Dim Antes = CapturaTitulo(Lienzo)
+        ' A mitad de un cálculo: la columna alcanzada es la mitad del ancho.
+        Lienzo.Interrupcion = Lienzo.MBLienzo.Width \ 2
+        Lienzo.ActualizaTituloDescriptivo()
+        Assert.StartsWith("50.00% ", Lienzo.Text)
+        Assert.NotEqual(Antes, CapturaTitulo(Lienzo))
     End Sub
 
     <Fact>
