@@ -113,7 +113,8 @@ Partial Friend Class FRMLienzo
                     Interrupcion += 1 : If InterrumpirCalculo Then Exit For
                     ' FY went down one step per row, so it is put back to the top of the area for
                     ' the next column.
-                    FX += SaltoX : FY = _Parametros.FYmax - SaltoY * Area.Y
+                    ' FX desde el número de columna, como al reanudar en Interrupcion.
+                    FX = _Parametros.FXmin + SaltoX * (CoordenadaX + 1) : FY = _Parametros.FYmax - SaltoY * Area.Y
 
                 Next
 
@@ -243,8 +244,10 @@ Partial Friend Class FRMLienzo
 
                 ' FX changes only after Parallel.For returns, so every row of a column sees the
                 ' same X; the stop flag is checked once per column.
+                ' FX se calcula desde el número de columna, como al reanudar: sumar el salto
+                ' acumulaba redondeos, y una columna reanudada no caía en la misma X.
                 ProgresoSubprocesos(NumeroHilo) = b : If InterrumpirCalculo Then Exit Sub
-                FX += SaltoX * NumeroHilos : FY = _Parametros.FYmax - SaltoY * Area.Y : ProgresoImagenRapida += 1
+                FX = _Parametros.FXmin + SaltoX * (b + NumeroHilos) : FY = _Parametros.FYmax - SaltoY * Area.Y : ProgresoImagenRapida += 1
 
             Next
 
@@ -354,8 +357,9 @@ Partial Friend Class FRMLienzo
 
                 Next
 
+                ' FX desde el número de columna, como en la versión paralela.
                 ProgresoSubprocesos(NumeroHilo) = b : If InterrumpirCalculo Then Exit Sub
-                FX += SaltoX * NumeroHilos : FY = _Parametros.FYmax - SaltoY * Area.Y : ProgresoImagenRapida += 1
+                FX = _Parametros.FXmin + SaltoX * (b + NumeroHilos) : FY = _Parametros.FYmax - SaltoY * Area.Y : ProgresoImagenRapida += 1
 
             Next
 

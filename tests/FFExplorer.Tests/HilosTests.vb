@@ -94,6 +94,51 @@ Public Class HilosTests
         End Using
     End Sub
 
+    ' Calcula desde la columna Columna: por el BackgroundWorker, con una pausa que dejó los dos
+    ' hilos en Columna y Columna + 1, o con refresco (CalcularImagen), desde Interrupcion.
+    Private Shared Function CalculaDesde(L As FRMLienzo, Imagen As Bitmap, Columna As Integer) As Bitmap
+        If Not L.Refresco Then
+            If Columna > 0 Then L.InterrupcionSub = {Columna, Columna + 1}
+            Return Calcula(L, Imagen)
+        End If
+        ' Como tras el arranque: el título con el avance ya no va a la pantalla de carga.
+        Global.FFExplorer.My.SplashScreenProperties.SplashClosing = True
+        L.MBCalculo = Imagen : L.Interrupcion = Columna
+        GetType(FRMLienzo).GetMethod("CalcularImagen", Privado).Invoke(L, Nothing)
+        Return L.MBCalculo
+    End Function
+
+    ' Burning Ship con el preset del menú Nuevo y 1000 iteraciones tecleadas (IteracionJ las
+    ' sigue), pausado en la columna 12 y continuado. Cada columna ha de caer en la misma X que
+    ' en el cálculo seguido; en el borde del conjunto un redondeo distinto cambia las
+    ' iteraciones y el color. Rutas: filas en secuencia, en paralelo y con refresco.
+    <Fact>
+    Public Sub BurningShipContinuadoIgualQueSinPausa()
+        For Each Ruta In {"Secuencia", "Paralelo", "Refresco"}
+            Using L = NuevoLienzo(AlgoritmoFractal.BURNINGSHIPM, 48, 48)
+                Using Archivo As New FRMArchivo
+                    Archivo.AplicarAlgoritmo(L, Comun.MainFormInstance.SubmenuNuevoBurningShipM.Text)
+                End Using
+                L.Paralelo = Ruta = "Paralelo" : L.Refresco = Ruta = "Refresco"
+                L._Parametros.Iteraciones = 1000 : L._Parametros.IteracionJ = 1000
+                Dim Seguido = CalculaDesde(L, New Bitmap(48, 48), 0)
+                Dim Pausado As New Bitmap(Seguido)
+                Using G = Graphics.FromImage(Pausado)
+                    G.FillRectangle(Brushes.Black, 12, 0, 36, 48)
+                End Using
+                Dim Continuado = CalculaDesde(L, Pausado, 12)
+                Assert.Equal(0, L.Interrupcion)
+                Dim Distintos As Integer = 0
+                For x = 12 To 47
+                    For y = 0 To 47
+                        If Continuado.GetPixel(x, y) <> Seguido.GetPixel(x, y) Then Distintos += 1
+                    Next
+                Next
+                Assert.True(Distintos = 0, Ruta & ": " & Distintos)
+            End Using
+        Next
+    End Sub
+
     <Fact>
     Public Sub BuddhabrotSigueLasOrbitasQueEscapanYAntibuddhabrotLasQueNo()
         ' 20 píxeles, uno cada 0,2, con la fila 0 de la imagen en y = 2: (19, 0) es la esquina
