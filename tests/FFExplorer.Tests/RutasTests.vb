@@ -153,8 +153,9 @@ Public Class RutasTests
         End Try
     End Sub
 
-    ' Un archivo de fórmula con otro nombre toma al compilar el suyo en su caso, y una importación
-    ' de la misma fórmula en otra clasificación lo sustituye tras el Sí.
+    ' Un archivo de fórmula con otro nombre toma al compilar el suyo en su caso; otra copia con un
+    ' nombre antiguo, como la copia el asistente de importación, no lo pierde en las compilaciones
+    ' siguientes; y una importación de la misma fórmula en otra clasificación lo sustituye tras el Sí.
     <Fact>
     Public Sub LaFormulaRenombradaAlCompilarLaSustituyeUnaImportacion()
         PreparaArranque()
@@ -167,6 +168,10 @@ Public Class RutasTests
         Try
             BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
             Assert.True(IO.File.Exists(Propia))
+            IO.File.Copy(Propia, Rutas.CarpetaFormulasFF & "\ANTIGUA.F2F")
+            BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
+            BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
+            Assert.True(IO.File.Exists(Propia))
             BibliotecasTests.ConDialogos(Sub() Archivo.ImportarFormulas({Origen}))
             Assert.False(IO.File.Exists(Propia))
             Assert.True(IO.File.Exists(Importada))
@@ -174,6 +179,7 @@ Public Class RutasTests
             IO.File.Delete(Origen)
             IO.File.Delete(Propia)
             IO.File.Delete(Importada)
+            IO.File.Delete(Rutas.CarpetaFormulasDuplicadasFF & "\Mine_Rutasformula.F2F")
             BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
         End Try
     End Sub
