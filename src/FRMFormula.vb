@@ -1343,15 +1343,15 @@ End Class"
                     ArchivosPrev(ArchivosPrev.Length - 1) = Archivo
 
                     ' Obtenemos el nombre de archivo asociado a la formula 
-                    Dim NombreArchivo As String = DameNombreArchivoFormula(Ejemplo, True).ToUpper
+                    Dim NombreArchivo As String = DameNombreArchivoFormula(Ejemplo, True)
 
                     ' Verificamos que el nombre del archivo esté alienado con el ID de la formula asociada en el encabezado
                     ' y renombramos los que no superen la validacionn, con el nombre en su propio caso, como lo
                     ' guardan el editor y la importación y lo buscan al borrarla o sustituirla; si ese nombre ya
                     ' existe no se pisa: uno de los dos pasa luego a Duplicate y el otro queda en la carpeta
-                    If System.IO.Path.GetFileNameWithoutExtension(Archivo).ToUpper <> NombreArchivo Then
+                    If System.IO.Path.GetFileNameWithoutExtension(Archivo) <> NombreArchivo Then
                         Dim ArchivoantiguoF2F As New IO.FileInfo(Archivo)
-                        Dim NombreNuevoF2F As New IO.FileInfo(ArchivoantiguoF2F.DirectoryName & "\" & DameNombreArchivoFormula(Ejemplo, True) & ".F2F")
+                        Dim NombreNuevoF2F As New IO.FileInfo(ArchivoantiguoF2F.DirectoryName & "\" & NombreArchivo & ".F2F")
                         If Not NombreNuevoF2F.Exists Then ArchivoantiguoF2F.MoveTo(NombreNuevoF2F.FullName)
                     End If
                 Else

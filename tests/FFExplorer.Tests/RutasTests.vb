@@ -153,7 +153,8 @@ Public Class RutasTests
         End Try
     End Sub
 
-    ' Un archivo de fórmula con otro nombre toma al compilar el suyo en su caso; otra copia con un
+    ' Un archivo de fórmula con otro nombre, o con el suyo en mayúsculas como lo dejaba una importación,
+    ' toma al compilar el suyo en su caso; otra copia con un
     ' nombre antiguo, como la copia el asistente de importación, no lo pierde en las compilaciones
     ' siguientes; y una importación de la misma fórmula en otra clasificación lo sustituye tras el Sí.
     <Fact>
@@ -163,7 +164,7 @@ Public Class RutasTests
         IO.Directory.CreateDirectory(Rutas.CarpetaFormulasFF)
         Dim Archivo As FRMArchivo = Global.FFExplorer.My.MyProject.Forms.FRMArchivo
         Dim Propia As String = Rutas.CarpetaFormulasFF & "\Mine_Rutasformula.F2F", Importada As String = Rutas.CarpetaFormulasFF & "\Otra_Rutasformula.F2F"
-        IO.File.Move(FormulaDeOtraCarpeta(), Rutas.CarpetaFormulasFF & "\Rutas.F2F")
+        IO.File.Move(FormulaDeOtraCarpeta(), Rutas.CarpetaFormulasFF & "\MINE_RUTASFORMULA.F2F")
         Dim Origen As String = FormulaDeOtraCarpeta("Otra")
         Try
             BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
