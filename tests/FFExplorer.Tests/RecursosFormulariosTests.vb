@@ -44,6 +44,29 @@ Public Class RecursosFormulariosTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ElEditorDeTrampasCabeEnElAnchoQueLeFijaSuCodigo()
+        ' Como en Tareas, CHKDecimal_CheckedChanged fija MinimumSize = MaximumSize con AnchoEstandar
+        ' (310 al abrirse desde Aplicar trampa orbital personalizada): todo control ha de caber en él.
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPersonalizado.PerformClick()
+        Application.DoEvents()
+        Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
+        Dim Pendientes As New Stack(Of Control)(Edicion.Controls.Cast(Of Control))
+        Do While Pendientes.Count > 0
+            Dim Control As Control = Pendientes.Pop()
+            Dim Derecha As Integer = Control.Right
+            Dim Padre As Control = Control.Parent
+            Do Until Padre Is Edicion
+                Derecha += Padre.Left : Padre = Padre.Parent
+            Loop
+            Assert.True(Derecha <= Edicion.ClientSize.Width, Control.Name & " " & Derecha & " " & Edicion.ClientSize.ToString)
+            If TypeOf Control Is ScrollableControl OrElse TypeOf Control Is GroupBox OrElse TypeOf Control Is TabControl Then
+                For Each Hijo As Control In Control.Controls : Pendientes.Push(Hijo) : Next
+            End If
+        Loop
+    End Sub
+
     ' Tras un arranque, añade dos trampas simples desde el editor a la ventana de trampa múltiple.
     Private Shared Function VentanaConDosTrampas() As FRMTrampa
         InicioTests.Arranca("")
