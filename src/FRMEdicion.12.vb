@@ -27,11 +27,11 @@ Partial Class FRMEdicion
         End If
 
         Me.MBTrampa = New Bitmap(Me.PBVistaPreviaTrampa.ClientSize.Width, Me.PBVistaPreviaTrampa.ClientSize.Height, PixelFormat.Format32bppArgb)
-        Dim pvGraphics As Graphics = Graphics.FromImage(MBTrampa)
+        ' El mapa nuevo ya es transparente. No se borra con Graphics.Clear: libgdiplus (Mono) lo da
+        ' entonces por vacío y, al dibujarlo, no ve los SetPixel de abajo (la vista previa salía negra).
 
 
         Me.PBVistaPreviaTrampa.BackgroundImage = My.Resources.Transparencia
-        pvGraphics.Clear(Color.FromArgb(0, 0, 0, 0))
 
         ' A key of 0 means no trap is chosen. The bitmap is left fully transparent and the labels
         ' below are blanked.

@@ -132,6 +132,26 @@ Public Class ImagenesTests
         End Using
     End Sub
 
+    ' La vista previa de una trampa simple del editor muestra la trampa: libgdiplus daba por vacío
+    ' el mapa borrado con Graphics.Clear y no pintaba los SetPixel (la caja salía negra).
+    <Fact>
+    Public Sub LaVistaPreviaDeLaTrampaSimpleMuestraLaTrampa()
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPersonalizado.PerformClick()
+        Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
+        Edicion.RBSimple.Checked = True
+        Edicion.LBTrampas.SelectedIndex = 2
+        Dim Limite As Date = Now.AddSeconds(5)
+        Do Until Edicion.PBVistaPreviaTrampa.Image IsNot Nothing AndAlso Not Edicion.TemporizadorTrampa.Enabled OrElse Now > Limite
+            Application.DoEvents()
+        Loop
+        Dim Caja As PictureBox = Edicion.PBVistaPreviaTrampa
+        Dim Vista As New Bitmap(Caja.Width, Caja.Height)
+        Caja.DrawToBitmap(Vista, New Rectangle(Point.Empty, Caja.Size))
+        Dim Centro As Color = Vista.GetPixel(Caja.Width \ 2, Caja.Height \ 2)
+        Assert.True(CInt(Centro.R) + Centro.G + Centro.B > 200, Centro.ToString)
+    End Sub
+
     <Fact>
     Public Sub PNGGuardadoConParametrosLosDevuelveAlDesesteganografiar()
         Dim Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "FFE-ImagenesTests.png")
