@@ -78,8 +78,8 @@ Partial Friend Class FRMEdicion
             ' Put the manager on whichever side of this window has more room. Free space on the
             ' right is the canvas area's client width minus this window's right edge. Example:
             ' X=100, AnchoEstandar=300, width 1200 gives 800 on the right against 100 on the left,
-            ' so Left = 400.
-            FRMTrampa.Left = Location.X + If(Location.X < (MainFormInstance.Espacio.ClientSize.Width - (Location.X + AnchoEstandar)), AnchoEstandar, -AnchoEstandar)
+            ' so Left = 400. A la izquierda se aparta el ancho del gestor, no el de esta ventana.
+            FRMTrampa.Left = Location.X + If(Location.X < (MainFormInstance.Espacio.ClientSize.Width - (Location.X + AnchoEstandar)), AnchoEstandar, -FRMTrampa.Width)
             FRMTrampa.Top = Math.Max(0, Location.Y)
             MainFormInstance.SubmenuVerEditorTrampaMultiple_Click(MainFormInstance.SubmenuVerEditorTrampaMultiple, Nothing)
         End If

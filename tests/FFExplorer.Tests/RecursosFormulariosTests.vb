@@ -107,6 +107,22 @@ Public Class RecursosFormulariosTests
     End Sub
 
     <Fact>
+    Public Sub LaVentanaMultipleSeAbreJuntoAlEditorSituadoALaDerecha()
+        ' A la izquierda del editor, MuestraGestorMulticapa aparta el gestor su propio ancho.
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPersonalizado.PerformClick()
+        Application.DoEvents()
+        Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
+        Edicion.Left = Comun.MainFormInstance.Espacio.ClientSize.Width - Edicion.Width
+        Edicion.RBSimple.Checked = True
+        Edicion.CHKMultiple.Checked = True
+        Application.DoEvents()
+        Dim Trampa As FRMTrampa = Global.FFExplorer.My.MyProject.Forms.FRMTrampa
+        Assert.True(Trampa.Visible)
+        Assert.Equal(Edicion.Left, Trampa.Right)
+    End Sub
+
+    <Fact>
     Public Sub LosPatronesIntegradosDeLaTrampaTienenPixelesOpacos()
         ' La trampa de patrón toma la imagen por su nombre (GestorImagenes.DameMB): * RINGS, y * FFE
         ' para cualquier nombre con "*", que es también la semilla integrada de los agregados.
