@@ -68,8 +68,8 @@ Public Class RecursosFormulariosTests
     End Sub
 
     ' Tras un arranque, añade dos trampas simples desde el editor a la ventana de trampa múltiple.
-    Private Shared Function VentanaConDosTrampas() As FRMTrampa
-        InicioTests.Arranca("")
+    Private Shared Function VentanaConDosTrampas(Optional Comando As String = "") As FRMTrampa
+        InicioTests.Arranca(Comando)
         Comun.MainFormInstance.SubmenuVerEditorTrampaMultiple.PerformClick()
         Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPersonalizado.PerformClick()
         Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
@@ -104,6 +104,19 @@ Public Class RecursosFormulariosTests
         Next
         Assert.Empty(Trampa.LVTrampaMultiple.SelectedIndices)
         Assert.False(Trampa.BTNEditar.Enabled OrElse Trampa.BTNEliminar.Enabled OrElse Trampa.BTNSubir.Enabled)
+    End Sub
+
+    <Theory, InlineData("en"), InlineData("es")>
+    Public Sub ElPasoDeRotacionNoCubreOtraEtiquetaDeLaVentanaMultiple(Idioma As String)
+        ' El código pone el paso ("0.01 x") a la izquierda de BTNRotarMenosDiez; su fila es la del recurso.
+        Comun.CIRecursos = New Globalization.CultureInfo(Idioma)
+        Threading.Thread.CurrentThread.CurrentUICulture = Comun.CIRecursos
+        Dim Trampa As FRMTrampa = VentanaConDosTrampas("#" & UCase(Idioma))
+        Dim Paso As Label = Trampa.LBLIncrementoRotacion
+        Assert.EndsWith(" x", Paso.Text)
+        For Each Otro As Control In Trampa.GBMulticapa.Controls
+            If Otro IsNot Paso AndAlso Otro.Visible Then Assert.False(Paso.Bounds.IntersectsWith(Otro.Bounds), Otro.Name & " " & Otro.Bounds.ToString & " " & Paso.Bounds.ToString)
+        Next
     End Sub
 
     <Fact>
