@@ -120,6 +120,16 @@ Public Class RecursosFormulariosTests
     End Sub
 
     <Fact>
+    Public Sub LaMiniaturaDeCadaFilaMuestraElColorExteriorDeSuTrampa()
+        ' MuestraInformacionTrampas dibuja trampa, color exterior, paleta y coloración en 76 x 24 del tamaño del ImageList.
+        Dim Trampa As FRMTrampa = VentanaConDosTrampas()
+        Trampa.TrampasGestor(0).ColorExterior = Color.Red
+        Trampa.MuestraInformacionTrampas(Trampa.TrampasGestor)
+        Dim Miniatura As Bitmap = CType(Trampa.ILMiniaturasTrampas.Images(Trampa.LVTrampaMultiple.Items(0).ImageKey), Bitmap)
+        Assert.Equal(Color.Red.ToArgb, Miniatura.GetPixel(30, 12).ToArgb)
+    End Sub
+
+    <Fact>
     Public Sub LaVentanaMultipleSeAbreJuntoAlEditorSituadoALaDerecha()
         ' A la izquierda del editor, MuestraGestorMulticapa aparta el gestor su propio ancho.
         InicioTests.Arranca("")
