@@ -68,8 +68,8 @@ Public Class RecursosFormulariosTests
     End Sub
 
     ' Tras un arranque, añade dos trampas simples desde el editor a la ventana de trampa múltiple.
-    Private Shared Function VentanaConDosTrampas() As FRMTrampa
-        InicioTests.Arranca("")
+    Private Shared Function VentanaConDosTrampas(Optional Comando As String = "") As FRMTrampa
+        InicioTests.Arranca(Comando)
         Comun.MainFormInstance.SubmenuVerEditorTrampaMultiple.PerformClick()
         Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPersonalizado.PerformClick()
         Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
@@ -104,6 +104,45 @@ Public Class RecursosFormulariosTests
         Next
         Assert.Empty(Trampa.LVTrampaMultiple.SelectedIndices)
         Assert.False(Trampa.BTNEditar.Enabled OrElse Trampa.BTNEliminar.Enabled OrElse Trampa.BTNSubir.Enabled)
+    End Sub
+
+    <Theory, InlineData("en"), InlineData("es")>
+    Public Sub ElPasoDeRotacionNoCubreOtraEtiquetaDeLaVentanaMultiple(Idioma As String)
+        ' El código pone el paso ("0.01 x") a la izquierda de BTNRotarMenosDiez; su fila es la del recurso.
+        Comun.CIRecursos = New Globalization.CultureInfo(Idioma)
+        Threading.Thread.CurrentThread.CurrentUICulture = Comun.CIRecursos
+        Dim Trampa As FRMTrampa = VentanaConDosTrampas("#" & UCase(Idioma))
+        Dim Paso As Label = Trampa.LBLIncrementoRotacion
+        Assert.EndsWith(" x", Paso.Text)
+        For Each Otro As Control In Trampa.GBMulticapa.Controls
+            If Otro IsNot Paso AndAlso Otro.Visible Then Assert.False(Paso.Bounds.IntersectsWith(Otro.Bounds), Otro.Name & " " & Otro.Bounds.ToString & " " & Paso.Bounds.ToString)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LaMiniaturaDeCadaFilaMuestraElColorExteriorDeSuTrampa()
+        ' MuestraInformacionTrampas dibuja trampa, color exterior, paleta y coloración en 76 x 24 del tamaño del ImageList.
+        Dim Trampa As FRMTrampa = VentanaConDosTrampas()
+        Trampa.TrampasGestor(0).ColorExterior = Color.Red
+        Trampa.MuestraInformacionTrampas(Trampa.TrampasGestor)
+        Dim Miniatura As Bitmap = CType(Trampa.ILMiniaturasTrampas.Images(Trampa.LVTrampaMultiple.Items(0).ImageKey), Bitmap)
+        Assert.Equal(Color.Red.ToArgb, Miniatura.GetPixel(30, 12).ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub LaVentanaMultipleSeAbreJuntoAlEditorSituadoALaDerecha()
+        ' A la izquierda del editor, MuestraGestorMulticapa aparta el gestor su propio ancho.
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPersonalizado.PerformClick()
+        Application.DoEvents()
+        Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
+        Edicion.Left = Comun.MainFormInstance.Espacio.ClientSize.Width - Edicion.Width
+        Edicion.RBSimple.Checked = True
+        Edicion.CHKMultiple.Checked = True
+        Application.DoEvents()
+        Dim Trampa As FRMTrampa = Global.FFExplorer.My.MyProject.Forms.FRMTrampa
+        Assert.True(Trampa.Visible)
+        Assert.Equal(Edicion.Left, Trampa.Right)
     End Sub
 
     <Fact>
