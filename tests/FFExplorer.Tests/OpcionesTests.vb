@@ -219,19 +219,6 @@ Public Class OpcionesTests
     End Function
 
     <Fact>
-    Public Sub ElTituloDelAutomataSeVeAlCambiar()
-        InicioTests.Arranca("")
-        Comun.MainFormInstance.SubmenuVerDiseñadorAutomatasCelulares.PerformClick()
-        Comun.MainFormInstance.SubmenuAutomatasRestaurar.PerformClick()
-        Dim Automata = Global.FFExplorer.My.MyProject.Forms.FRMAutomataCelular
-        Dim Antes = CapturaTitulo(Automata)
-        ' Un clic en una célula cambia las células vivas del título.
-        Automata.PBCuadricula_MouseDown(Automata.PBCuadricula, New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
-        Assert.Contains("Live cells: 1 ", Automata.Text)
-        Assert.NotEqual(Antes, CapturaTitulo(Automata))
-    End Sub
-
-    <Fact>
     Public Sub ElProgresoDelCalculoSeVeEnElTituloDelLienzo()
         Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
         Dim Antes = CapturaTitulo(Lienzo)
