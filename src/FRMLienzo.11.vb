@@ -262,7 +262,7 @@ REFRESCAR:
 
             Parallel.For(0, Imagen.Height, Sub(NY)
                                                 Dim ReajSubPosX As Double = SubPosX ' Posición inicial X de cada columna de subpixeles
-                                                Dim ReajSubPosY As Double = SubPosY ' Posición inicial Y de cada subpixel
+                                                Dim ReajSubPosY As Double = SubPosY - SaltoY * NY ' Posición inicial Y de cada subpixel
 
                                                 Dim CompColor As Color ' Componentes del color acumulado
                                                 Dim SumaRCanal As Double = 0
@@ -300,7 +300,7 @@ REFRESCAR:
                                                     ' subpixel right and Y returns to the pixel's top
                                                     ' edge. Samples start at the pixel's top-left
                                                     ' corner, not its centre.
-                                                    ReajSubPosY = SubPosY
+                                                    ReajSubPosY = SubPosY - SaltoY * NY
                                                 Next SubNY
 
                                                 ' The average of values in 0..1 stays in 0..1, so
@@ -312,9 +312,6 @@ REFRESCAR:
                                                 SumaBCanal = (SumaBCanal / Muestras) ^ (1 / 2.2) * 255
 
                                                 Imagen.SetPixel(NX, NY, Color.FromArgb(SumaRCanal, SumaGCanal, SumaBCanal))
-
-                                                '// Advances the Y coordinate as far as the height of a pixel.
-                                                SubPosY = SubPosY - SaltoY
                                             End Sub)
 
             ' The flag is read once per column, so an interruption takes effect only after the

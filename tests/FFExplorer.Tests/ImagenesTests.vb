@@ -152,6 +152,30 @@ Public Class ImagenesTests
         Assert.True(CInt(Centro.R) + Centro.G + Centro.B > 200, Centro.ToString)
     End Sub
 
+    ' El visor de Julia, con el puntero quieto en c = (-1, 0) sobre el lienzo, dibuja cada vez la
+    ' misma imagen: las filas de una columna van en paralelo, y cada una toma su Y de su número de
+    ' fila, no de una Y común que las otras filas mueven (salían franjas verticales).
+    <Fact>
+    Public Sub ElVisorDeJuliaDibujaLaMismaImagenEnCadaDibujo()
+        Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerVisorJulias.PerformClick()
+        Dim Visor As FRMLienzo = Comun.MainFormInstance.FRMLienzoVisorJulias
+        Lienzo.CoordenadasRaton = New Numerics.Complex(-1, 0)
+        Dim Dibujos As New List(Of Bitmap)
+        For Dibujo As Integer = 0 To 1
+            Comun.MainFormInstance.ConfiguraEntorno(Enumeraciones.ModoConfiguracionEntorno.LIGERO)
+            Dibujos.Add(New Bitmap(Visor.PBLienzo.Image))
+        Next
+        Dim Distintos As Integer = 0
+        For Y As Integer = 0 To Dibujos(0).Height - 1
+            For X As Integer = 0 To Dibujos(0).Width - 1
+                If Dibujos(0).GetPixel(X, Y) <> Dibujos(1).GetPixel(X, Y) Then Distintos += 1
+            Next
+        Next
+        Assert.Equal(0, Distintos)
+        Assert.InRange(Asimetricos(Dibujos(0)), 0, Dibujos(0).Width * Dibujos(0).Height \ 1000)
+    End Sub
+
     <Fact>
     Public Sub PNGGuardadoConParametrosLosDevuelveAlDesesteganografiar()
         Dim Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "FFE-ImagenesTests.png")
