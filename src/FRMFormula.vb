@@ -91,6 +91,9 @@ End Class"
         ' Configuramos los tiempos permitidos en la gestión de eventos de clic sobre la imagen miniatura asociada a la formula
         TemporizadorClic.Interval = SystemInformation.DoubleClickTime + 50
 
+        ' La casilla de ver la fórmula cambia en su clic (CHKVerFormula_Click): el de Mono marcaría la casilla indeterminada
+        CHKVerFormula.AutoCheck = False
+
         ' Configuración básica de los tooltips
         TTSelectorFormula.ShowAlways = False
         TTSelectorFormula.UseFading = True
@@ -436,11 +439,8 @@ End Class"
                     LBLObservaciones.Top = LBLOperacionesPosteriores.Top
                     TXTObservaciones.BringToFront()
 
-                    ' Configuramos las nuevas dimensiones 
-                    TXTObservaciones.Left = LimitesTXTObservaciones.Left
-                    TXTObservaciones.Top = TXTOperacionesPosteriores.Top
-                    TXTObservaciones.Width = LimitesTXTOperacionesPosteriores.Size.Width
-                    TXTObservaciones.Height = LimitesTXTObservaciones.Top + LimitesTXTObservaciones.Height - TXTObservaciones.Top
+                    ' Configuramos las nuevas dimensiones de una vez: subir solo el borde superior deja el puntero fuera de la caja y la restauraría
+                    TXTObservaciones.Bounds = New Rectangle(LimitesTXTObservaciones.Left, TXTOperacionesPosteriores.Top, LimitesTXTOperacionesPosteriores.Size.Width, LimitesTXTObservaciones.Bottom - TXTOperacionesPosteriores.Top)
             End Select
         End If
     End Sub
@@ -1608,6 +1608,11 @@ End Class"
         End If
 
     End Function
+
+    Private Sub CHKVerFormula_Click(sender As Object, e As EventArgs) Handles CHKVerFormula.Click
+        ' Como en Windows, un clic desmarca la casilla indeterminada tras una edición, que así se conserva
+        CHKVerFormula.CheckState = If(CHKVerFormula.Checked, CheckState.Unchecked, CheckState.Checked)
+    End Sub
 
     Friend Sub CHKVerFormula_CheckStateChanged(sender As Object, e As EventArgs) Handles CHKVerFormula.CheckStateChanged
         If CHKVerFormula.CheckState = CheckState.Checked Then

@@ -241,4 +241,31 @@ Public Class OpcionesTests
         Assert.Equal(FormWindowState.Maximized, Lienzo.WindowState)
     End Sub
 
+    <Fact>
+    Public Sub UnClicEnVerFormulaTrasEditarlaLaConserva()
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerEditorFormula.PerformClick()
+        Dim Formula = Global.FFExplorer.My.MyProject.Forms.FRMFormula
+        Formula.TXTNombreFormula.AppendText("XY") : Formula.CHKVerFormula.CheckState = CheckState.Indeterminate ' Como al escribir en el nombre.
+        GetType(CheckBox).GetMethod("OnClick", Privado).Invoke(Formula.CHKVerFormula, {EventArgs.Empty}) ' El clic, como Mono lo da a la casilla.
+        Assert.Equal(CheckState.Unchecked, Formula.CHKVerFormula.CheckState)
+        Assert.EndsWith("XY", Formula.TXTNombreFormula.Text)
+    End Sub
+
+    <Fact>
+    Public Sub LasNotasSiguenAbiertasBajoElPuntero()
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerEditorFormula.PerformClick()
+        Dim Formula = Global.FFExplorer.My.MyProject.Forms.FRMFormula
+        For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
+        Dim Altura = Formula.TXTObservaciones.Height
+        ' El puntero reposa sobre las notas, al pie, que no se mueve al abrirlas: su MouseHover arranca el temporizador.
+        Cursor.Position = Formula.TXTObservaciones.PointToScreen(New Point(100, Altura - 10))
+        For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
+        GetType(FRMFormula).GetMethod("TXTObservaciones_MouseHover", Privado).Invoke(Formula, {Formula.TXTObservaciones, EventArgs.Empty})
+        GetType(FRMFormula).GetMethod("TemporizadorExpansion_Tick", Privado).Invoke(Formula, {Nothing, EventArgs.Empty})
+        For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
+        Assert.True(Formula.TXTObservaciones.Height > Altura)
+    End Sub
+
 End Class
