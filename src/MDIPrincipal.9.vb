@@ -1,6 +1,14 @@
 Partial Friend Class MDIPrincipal
     Inherits System.Windows.Forms.Form
 
+    Private Sub MSPrincipal_MenuDeactivate(sender As Object, e As EventArgs) Handles MSPrincipal.MenuDeactivate
+        ' Mono cierra el menú y lanza el Click de la opción dentro del MouseUp de su desplegable, que
+        ' tiene el ratón capturado hasta que el Click vuelve: con un cálculo lanzado desde el menú, el
+        ' primer clic iba al desplegable ya oculto. La captura es una para toda la aplicación, y
+        ' tomarla y soltarla con la barra de menús la libera antes del Click.
+        MSPrincipal.Capture = True : MSPrincipal.Capture = False
+    End Sub
+
     Private Sub MenuCalculo_DropDownOpening(sender As Object, e As EventArgs) Handles MenuCalculo.DropDownOpening
         ' Not binds tighter than And, and And tighter than Or. This reads as "not visible, or (a
         ' task is running and it is not stopping)". While a task is stopping, the calculation

@@ -71,4 +71,23 @@ Public Class InicioTests
         Assert.NotEqual(Interior, Pixel(New Complex(1.5, 1.5)).ToArgb)
     End Sub
 
+    ' Cálculo > Recalcular con un clic como Mono lo recibe (mover, pulsar y soltar sobre la opción):
+    ' el cálculo corre dentro del Click, y mientras corre ninguna ventana debe tener el ratón
+    ' capturado; si no, el primer clic en la barra de menús va al desplegable ya cerrado.
+    <Fact>
+    Public Sub UnCalculoLanzadoDesdeElMenuNoRetieneElRaton()
+        Dim Lienzo As FRMLienzo = Arranca("")
+        Dim Principal As MDIPrincipal = Comun.MainFormInstance
+        Dim Captura As Object() = {New IntPtr(-1), False, Rectangle.Empty}
+        AddHandler Principal.SubmenuRecalcular.Click, Sub() GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("GrabInfo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Captura)
+        Principal.MenuCalculo.ShowDropDown()
+        Dim Desplegable As ToolStripDropDown = Principal.MenuCalculo.DropDown
+        Dim Punto As Point = Principal.SubmenuRecalcular.Bounds.Location + New Size(20, 10)
+        Cursor.Position = Desplegable.PointToScreen(Punto) ' el puntero real sobre la opción, como con un clic
+        For Each Mensaje In {&H200, &H201, &H202} ' WM_MOUSEMOVE, WM_LBUTTONDOWN, WM_LBUTTONUP
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Desplegable, {Message.Create(Desplegable.Handle, Mensaje, New IntPtr(If(Mensaje = &H201, 1, 0)), New IntPtr(Punto.Y << 16 Or Punto.X))})
+        Next
+        Assert.Equal(IntPtr.Zero, CType(Captura(0), IntPtr))
+    End Sub
+
 End Class
