@@ -489,7 +489,8 @@ Partial Friend Class FRMRenderizador
                         If Comun.MainFormInstance.WindowState <> FormWindowState.Minimized AndAlso
                             CHKPrevisualizarResolucion.Checked Then CHKPrevisualizarResolucion_CheckStateChanged(CHKPrevisualizarResolucion, Nothing)
                     End If
-                    XNumero += SaltoX
+                    ' X from the column number, as a resumed run starts, so no roundings add up.
+                    XNumero = FXmin + SaltoX * (XActual + 1)
                     YNumero = FYmax
                 Next XActual
                 Cronometro.Stop()
@@ -665,7 +666,7 @@ Partial Friend Class FRMRenderizador
                                                                   End Sub)
             ProgresoSubprocesos(Hilo) = XActual
             If Deteniendo Then Exit For
-            XNumero += SaltoX * NumeroHilos
+            XNumero = FXmin + SaltoX * (XActual + NumeroHilos)
             YNumero = FYmax
             ProgresoImagenRapida += 1
         Next
@@ -713,7 +714,7 @@ Partial Friend Class FRMRenderizador
             Next
             ProgresoSubprocesos(Hilo) = XActual
             If Deteniendo Then Exit For
-            XNumero += SaltoX * NumeroHilos
+            XNumero = FXmin + SaltoX * (XActual + NumeroHilos)
             YNumero = FYmax
             ProgresoImagenRapida += 1
         Next

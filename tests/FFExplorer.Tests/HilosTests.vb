@@ -139,6 +139,41 @@ Public Class HilosTests
         Next
     End Sub
 
+    ' El mismo Burning Ship en el renderizador, por los hilos del BackgroundWorker (filas en
+    ' secuencia y en paralelo), reanudado desde la columna 12 de un backup: cada columna ha de
+    ' caer en la misma X que en el render seguido.
+    <Fact>
+    Public Sub RenderReanudadoIgualQueSinDetener()
+        Using L = NuevoLienzo(AlgoritmoFractal.BURNINGSHIPM, 48, 48)
+            Using Archivo As New FRMArchivo
+                Archivo.AplicarAlgoritmo(L, Comun.MainFormInstance.SubmenuNuevoBurningShipM.Text)
+            End Using
+            L._Parametros.Iteraciones = 1000 : L._Parametros.IteracionJ = 1000
+            For Each Paralelo In {False, True}
+                Using R As New FRMRenderizador With {.Paralelo = Paralelo}
+                    ' Lo que ReanudaHibernacion carga del backup antes de arrancar.
+                    Dim Pon = Sub(Campo As String, Valor As Object) GetType(FRMRenderizador).GetField(Campo, Privado).SetValue(R, Valor)
+                    Dim P As New ParametrosAlgoritmo(L)
+                    Pon("_Parametros", P) : Pon("_Dibujo", New AlgoritmoDibujo(P))
+                    Pon("FXmin", P.FXmin) : Pon("FXmax", P.FXmax) : Pon("FYmin", P.FYmin) : Pon("FYmax", P.FYmax)
+                    Dim Render = Function(Columna As Integer) As Bitmap
+                                     Pon("PuntoArranque", Columna)
+                                     GetType(FRMRenderizador).GetMethod("BGW_DoWork", Privado).Invoke(R, New Object() {New BackgroundWorker, New DoWorkEventArgs(New Bitmap(48, 48))})
+                                     Return DirectCast(GetType(FRMRenderizador).GetField("MBRenderizador", Privado).GetValue(R), Bitmap)
+                                 End Function
+                    Dim Seguido = Render(0), Reanudado = Render(12)
+                    Dim Distintos As Integer = 0
+                    For x = 12 To 47
+                        For y = 0 To 47
+                            If Reanudado.GetPixel(x, y) <> Seguido.GetPixel(x, y) Then Distintos += 1
+                        Next
+                    Next
+                    Assert.True(Distintos = 0, Paralelo & ": " & Distintos)
+                End Using
+            Next
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BuddhabrotSigueLasOrbitasQueEscapanYAntibuddhabrotLasQueNo()
         ' 20 píxeles, uno cada 0,2, con la fila 0 de la imagen en y = 2: (19, 0) es la esquina
