@@ -128,16 +128,19 @@ Public Class HilosTests
                 End Using
                 Dim Continuado = CalculaDesde(L, Pausado, 12)
                 Assert.Equal(0, L.Interrupcion)
-                Dim Distintos As Integer = 0
-                For x = 12 To 47
-                    For y = 0 To 47
-                        If Continuado.GetPixel(x, y) <> Seguido.GetPixel(x, y) Then Distintos += 1
-                    Next
-                Next
+                Dim Distintos = PixelesDistintosDesde12(Continuado, Seguido)
                 Assert.True(Distintos = 0, Ruta & ": " & Distintos)
             End Using
         Next
     End Sub
+
+    Private Shared Function PixelesDistintosDesde12(A As Bitmap, B As Bitmap) As Integer
+        For x = 12 To 47
+            For y = 0 To 47
+                If A.GetPixel(x, y) <> B.GetPixel(x, y) Then PixelesDistintosDesde12 += 1
+            Next
+        Next
+    End Function
 
     ' El mismo Burning Ship en el renderizador, por los hilos del BackgroundWorker (filas en
     ' secuencia y en paralelo), reanudado desde la columna 12 de un backup: cada columna ha de
@@ -162,12 +165,7 @@ Public Class HilosTests
                                      Return DirectCast(GetType(FRMRenderizador).GetField("MBRenderizador", Privado).GetValue(R), Bitmap)
                                  End Function
                     Dim Seguido = Render(0), Reanudado = Render(12)
-                    Dim Distintos As Integer = 0
-                    For x = 12 To 47
-                        For y = 0 To 47
-                            If Reanudado.GetPixel(x, y) <> Seguido.GetPixel(x, y) Then Distintos += 1
-                        Next
-                    Next
+                    Dim Distintos = PixelesDistintosDesde12(Reanudado, Seguido)
                     Assert.True(Distintos = 0, Paralelo & ": " & Distintos)
                 End Using
             Next

@@ -241,19 +241,10 @@ Public Class OpcionesTests
         Assert.Equal(FormWindowState.Maximized, Lienzo.WindowState)
     End Sub
 
+    ' El editor de fórmulas donde Mono difiere: las notas siguen abiertas bajo el puntero, y un clic
+    ' en "Ver fórmula" tras una edición la conserva.
     <Fact>
-    Public Sub UnClicEnVerFormulaTrasEditarlaLaConserva()
-        InicioTests.Arranca("")
-        Comun.MainFormInstance.SubmenuVerEditorFormula.PerformClick()
-        Dim Formula = Global.FFExplorer.My.MyProject.Forms.FRMFormula
-        Formula.TXTNombreFormula.AppendText("XY") : Formula.CHKVerFormula.CheckState = CheckState.Indeterminate ' Como al escribir en el nombre.
-        GetType(CheckBox).GetMethod("OnClick", Privado).Invoke(Formula.CHKVerFormula, {EventArgs.Empty}) ' El clic, como Mono lo da a la casilla.
-        Assert.Equal(CheckState.Unchecked, Formula.CHKVerFormula.CheckState)
-        Assert.EndsWith("XY", Formula.TXTNombreFormula.Text)
-    End Sub
-
-    <Fact>
-    Public Sub LasNotasSiguenAbiertasBajoElPuntero()
+    Public Sub ElEditorDeFormulasConservaNotasYEdicion()
         InicioTests.Arranca("")
         Comun.MainFormInstance.SubmenuVerEditorFormula.PerformClick()
         Dim Formula = Global.FFExplorer.My.MyProject.Forms.FRMFormula
@@ -266,6 +257,11 @@ Public Class OpcionesTests
         GetType(FRMFormula).GetMethod("TemporizadorExpansion_Tick", Privado).Invoke(Formula, {Nothing, EventArgs.Empty})
         For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
         Assert.True(Formula.TXTObservaciones.Height > Altura)
+
+        Formula.TXTNombreFormula.AppendText("XY") : Formula.CHKVerFormula.CheckState = CheckState.Indeterminate ' Como al escribir en el nombre.
+        GetType(CheckBox).GetMethod("OnClick", Privado).Invoke(Formula.CHKVerFormula, {EventArgs.Empty}) ' El clic, como Mono lo da a la casilla.
+        Assert.Equal(CheckState.Unchecked, Formula.CHKVerFormula.CheckState)
+        Assert.EndsWith("XY", Formula.TXTNombreFormula.Text)
     End Sub
 
 End Class
