@@ -65,6 +65,36 @@ Public Class RecursosFormulariosTests
                 For Each Hijo As Control In Control.Controls : Pendientes.Push(Hijo) : Next
             End If
         Loop
+        ' Las listas dibujadas a mano (icono de 12 + 2 y nombre) se desplazan a lo ancho hasta el nombre entero.
+        For Each Lista As ListBox In {Edicion.LBTrampas, Edicion.LBPatrones, Edicion.LBSuperFormulas}
+            Dim Alcance As Integer = If(Lista.HorizontalScrollbar, Math.Max(Lista.HorizontalExtent, Lista.ClientSize.Width), Lista.ClientSize.Width)
+            For Each Nombre In Lista.Items
+                Assert.True(14 + TextRenderer.MeasureText(Nombre.ToString, Lista.Font).Width <= Alcance, Lista.Name & " " & Nombre.ToString)
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ElDiseñadorDeLaberintosMuestraElLaberintoEnteroEnSuVentana()
+        ' El código ajusta el área cliente al laberinto (Shown) y nunca la caja: esta la sigue y escala el laberinto en ella.
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerDiseñadorLaberintos.PerformClick()
+        Application.DoEvents()
+        Dim Laberintos As FRMLaberintos = Global.FFExplorer.My.MyProject.Forms.FRMLaberintos
+        Assert.Equal(Laberintos.ClientSize, Laberintos.PBLaberinto.Size)
+        Assert.Equal(PictureBoxSizeMode.Zoom, Laberintos.PBLaberinto.SizeMode)
+        Laberintos.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LaVistaPreviaDelEditorDePaletasCabeEnSuGrupo()
+        ' El Load le da el ancho del editor de degradado (514) y la alinea con él (PBMarcas.Left).
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerEditorPaletasPersonalizadas.PerformClick()
+        Application.DoEvents()
+        Dim Paletas As FRMPaletas = Global.FFExplorer.My.MyProject.Forms.FRMPaletas
+        Assert.True(Paletas.GBPaleta.DisplayRectangle.Contains(Paletas.PBVistaPreviaPaleta.Bounds), Paletas.PBVistaPreviaPaleta.Bounds.ToString)
+        Assert.True(Paletas.ClientRectangle.Contains(Paletas.GBPaleta.Bounds), Paletas.GBPaleta.Bounds.ToString)
     End Sub
 
     ' Tras un arranque, añade dos trampas simples desde el editor a la ventana de trampa múltiple.
