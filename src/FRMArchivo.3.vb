@@ -232,7 +232,14 @@ Partial Class FRMArchivo
                 ' The item is removed only when the name sits at the same index as in the array,
                 ' so a list filled in another order is left alone.
                 If FRMEdicion.LBPaletas.Items.IndexOf(NombrePaleta) = i Then
+                    ' Windows raises SelectedIndexChanged on a removal only when the removed entry is
+                    ' the selected one. Mono also raises it when it moves the selection off the last
+                    ' entry while the removed one is still listed, and the handler then loads the
+                    ' deleted palette, so the handler is held off when another entry is selected.
+                    Dim OtraSeleccionada As Boolean = FRMEdicion.LBPaletas.SelectedIndex <> i
+                    If OtraSeleccionada Then RemoveHandler FRMEdicion.LBPaletas.SelectedIndexChanged, AddressOf FRMEdicion.LBPaletas_SelectedIndexChanged
                     FRMEdicion.LBPaletas.Items.Remove(FRMEdicion.LBPaletas.Items(i))
+                    If OtraSeleccionada Then AddHandler FRMEdicion.LBPaletas.SelectedIndexChanged, AddressOf FRMEdicion.LBPaletas_SelectedIndexChanged
                 End If
             End If
             ' If the current colouring preview uses the deleted palette, the preview is switched

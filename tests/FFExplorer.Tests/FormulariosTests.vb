@@ -157,4 +157,28 @@ Public Class FormulariosTests
         GetType(FRMParametros).GetMethod("FRMParametros_MouseLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Parametros, {Parametros, EventArgs.Empty})
     End Sub
 
+    ' Borrar una paleta personalizada con la siguiente elegida en Edición: Mono lanzaba
+    ' SelectedIndexChanged al quitarla de la lista mientras aún la nombraba, y Edición la cargaba
+    ' (aviso de que no existe y la paleta por defecto en lugar de la elegida).
+    <Fact>
+    Public Sub BorrarUnaPaletaPersonalizadaDejaEnEdicionLaElegida()
+        IO.Directory.CreateDirectory(Rutas.CarpetaPaletasFF)
+        For Each Nombre In {"zzBrisa", "zzDuna"}
+            IO.File.WriteAllText(Rutas.CarpetaPaletasFF & "\" & Nombre & ".F2CC", "#FF,00,00;00,00,FF" & vbCrLf & "0;1" & vbTab & "FF,00,00;00,00,FF")
+        Next
+        Try
+            InicioTests.Arranca("")
+            Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDownItems("""zzBrisa").PerformClick()
+            Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDownItems("""zzDuna").PerformClick()
+            BibliotecasTests.ConDialogos(Sub() Global.FFExplorer.My.MyProject.Forms.FRMArchivo.BorrarPaleta("""zzBrisa", Enumeraciones.TipoPaleta.PERSONALIZADA))
+            Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
+            Assert.Equal("""zzDuna", Edicion.LBPaletas.SelectedItem)
+            Assert.Equal("""zzDuna", Edicion.PaletaPrincipal.Nombre)
+        Finally
+            IO.File.Delete(Rutas.CarpetaPaletasFF & "\zzBrisa.F2CC")
+            IO.File.Delete(Rutas.CarpetaPaletasFF & "\zzDuna.F2CC")
+            Global.FFExplorer.My.MyProject.Forms.FRMArchivo.BuscarArchivosPaleta()
+        End Try
+    End Sub
+
 End Class
