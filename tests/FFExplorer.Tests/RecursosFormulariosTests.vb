@@ -95,6 +95,8 @@ Public Class RecursosFormulariosTests
         Dim Paletas As FRMPaletas = Global.FFExplorer.My.MyProject.Forms.FRMPaletas
         Assert.True(Paletas.GBPaleta.DisplayRectangle.Contains(Paletas.PBVistaPreviaPaleta.Bounds), Paletas.PBVistaPreviaPaleta.Bounds.ToString)
         Assert.True(Paletas.ClientRectangle.Contains(Paletas.GBPaleta.Bounds), Paletas.GBPaleta.Bounds.ToString)
+        ' Las marcas y el degradado se dibujan en mapas de 50 px de alto (DimensionesEditor).
+        Assert.Equal({50, 50}, {Paletas.PBMarcas.ClientSize.Height, Paletas.PBEdicionDegradado.ClientSize.Height})
     End Sub
 
     ' Tras un arranque, añade dos trampas simples desde el editor a la ventana de trampa múltiple.
