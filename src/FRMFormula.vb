@@ -1614,6 +1614,11 @@ End Class"
         CHKVerFormula.CheckState = If(CHKVerFormula.Checked, CheckState.Unchecked, CheckState.Checked)
     End Sub
 
+    Private Sub CHKVerFormula_CheckedChanged(sender As Object, e As EventArgs) Handles CHKVerFormula.CheckedChanged
+        ' Como en Windows, desmarcar la casilla con Checked = False lanza CheckStateChanged, que Mono no lanza
+        If Not CHKVerFormula.Checked Then CHKVerFormula_CheckStateChanged(sender, e)
+    End Sub
+
     Friend Sub CHKVerFormula_CheckStateChanged(sender As Object, e As EventArgs) Handles CHKVerFormula.CheckStateChanged
         If CHKVerFormula.CheckState = CheckState.Checked Then
 

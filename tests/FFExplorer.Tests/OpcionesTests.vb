@@ -262,6 +262,10 @@ Public Class OpcionesTests
         GetType(CheckBox).GetMethod("OnClick", Privado).Invoke(Formula.CHKVerFormula, {EventArgs.Empty}) ' El clic, como Mono lo da a la casilla.
         Assert.Equal(CheckState.Unchecked, Formula.CHKVerFormula.CheckState)
         Assert.EndsWith("XY", Formula.TXTNombreFormula.Text)
+
+        GetType(CheckBox).GetMethod("OnClick", Privado).Invoke(Formula.CHKVerFormula, {EventArgs.Empty}) ' Vuelve a ver la fórmula: habilita Incluir ejemplo.
+        Formula.BTNLimpiar.PerformClick() ' Limpiar desmarca la casilla con Checked = False.
+        Assert.False(Formula.BTNIncluirEjemplo.Enabled)
     End Sub
 
 End Class
