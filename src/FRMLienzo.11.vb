@@ -323,7 +323,6 @@ REFRESCAR:
 
             '// Advances the X coordinate as far as the width of a pixel.
             SubPosX = SubPosX + SaltoX * NumeroHilos
-            SubPosY = _Parametros.FYmax
         Next NX
     End Sub
 
