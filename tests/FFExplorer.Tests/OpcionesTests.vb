@@ -1,4 +1,4 @@
-Imports System.Reflection
+﻿Imports System.Reflection
 Imports Xunit
 Imports FFExplorer
 
@@ -84,9 +84,12 @@ Public Class OpcionesTests
         Dim Tareas = Global.FFExplorer.My.MyProject.Forms.FRMTareas
         Tareas.CHKIncrementoC.CheckState = CheckState.Checked
         Tareas.HSBIncrementoRC.Value = 5
-        ' Un segundo clic en Iniciar, ya en marcha la tarea, la detiene.
-        Dim Parada As New Timer With {.Interval = 1000}
+        ' Un segundo clic en Iniciar, ya en marcha la tarea, la detiene: en cuanto el lienzo es un Julia
+        ' (o al minuto, para que la prueba falle en lugar de no terminar).
+        Dim Reloj = Stopwatch.StartNew()
+        Dim Parada As New Timer With {.Interval = 50}
         AddHandler Parada.Tick, Sub()
+                                    If Lienzo._Parametros.Algoritmo <> Enumeraciones.AlgoritmoFractal.JULIA AndAlso Reloj.ElapsedMilliseconds < 60000 Then Exit Sub
                                     Parada.Stop() : Tareas.BTNIniciar.PerformClick()
                                 End Sub
         Parada.Start()
