@@ -154,7 +154,7 @@ Partial Class MDIPrincipal
     End Sub
 
     Private Sub SubmenuSalir_Click(sender As Object, e As EventArgs) Handles SubmenuSalir.Click
-        Application.Exit()
+        Close()
     End Sub
 
 #End Region

@@ -90,4 +90,32 @@ Public Class InicioTests
         Assert.Equal(IntPtr.Zero, CType(Captura(0), IntPtr))
     End Sub
 
+    ' Archivo > Salir pulsado mientras un lienzo calcula (Antialias > Rejilla 8 X 8, que calcula
+    ' dentro del Click): como al cerrar la ventana principal, cuando esta se cierra (y hiberna los
+    ' lienzos que calculan con Interrupcion > 0) el lienzo ya está interrumpido. Con un archivo de
+    ' parámetros abierto la ventana principal solo se oculta y el proceso no termina.
+    <Fact>
+    Public Sub SalirInterrumpeElCalculoAntesDeHibernarlo()
+        Dim Lienzo As FRMLienzo = Arranca("")
+        Dim Principal As MDIPrincipal = Comun.MainFormInstance
+        Dim Hibernable As Boolean
+        AddHandler Principal.FormClosing, Sub() Hibernable = Lienzo.CalculandoFractal AndAlso Lienzo.Interrupcion > 0
+        Comun.ArchivoAbierto = True
+        Try
+            Using Reloj As New Timer With {.Interval = 1000}
+                AddHandler Reloj.Tick, Sub()
+                                           Reloj.Stop()
+                                           Principal.SubmenuSalir.PerformClick()
+                                       End Sub
+                Reloj.Start()
+                Principal.SubmenuRejilla8X8.PerformClick()
+            End Using
+            Assert.True(Hibernable)
+        Finally
+            Comun.ArchivoAbierto = False
+            Principal.Dispose()
+            Application.OpenForms.OfType(Of DLGMensajes).ToList.ForEach(Sub(F) F.Dispose())
+        End Try
+    End Sub
+
 End Class
