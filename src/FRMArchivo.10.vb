@@ -509,6 +509,7 @@ Partial Friend Class FRMArchivo
                 Dim TamañoLienzo As Size = MainFormInstance.DameTamañoPorDefecto()
                 Dim NuevoFractal As New FRMLienzo With {.MdiParent = MainFormInstance, .WindowState = FormWindowState.Normal, .Ancho = TamañoLienzo.Width, .Alto = TamañoLienzo.Height}
                 CargaInicial(NuevoFractal, CBFractales.SelectedItem.ToString)
+                MainFormInstance.FRMActivo = NuevoFractal ' Mono activa el lienzo cuando Load, con su primer cálculo, ha vuelto
                 NuevoFractal.Show()
                 ' CargaInicial can flag the form to close. The check runs after Show, so such a
                 ' form is shown and then closed at once.

@@ -2071,6 +2071,7 @@ End Class"
             FRMArchivo.CargaInicial(FRMLienzos, Comun.Recursos.GetString("General_Formula", Comun.CIRecursos) & " " & TXTNombreFormula.Text)
 
             ' Visualizamos el nuevo lienzo 
+            Comun.MainFormInstance.FRMActivo = FRMLienzos ' Mono activa el lienzo cuando Load, con su primer cálculo, ha vuelto
             FRMLienzos.Show()
         End If
     End Sub

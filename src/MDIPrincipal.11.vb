@@ -82,6 +82,7 @@ Partial Class MDIPrincipal
                 .MdiParent = Me, .Ancho = TamañoLienzo.Width, .Alto = TamañoLienzo.Height
             }
             FRMArchivo.CargaInicial(FRMFractal2, nombreAlgoritmo)
+            FRMActivo = FRMFractal2 ' Mono activa el lienzo cuando Load, con su primer cálculo, ha vuelto
             FRMFractal2.Show()
             Application.DoEvents()
         Next nombreAlgoritmo

@@ -125,6 +125,53 @@ Public Class FormulariosTests
         Assert.Same(Primero, Comun.MainFormInstance.FRMActivo)
     End Sub
 
+    ' Un clic en Cálculo durante el primer cálculo de cada lienzo que abre Ruta, que corre en su Load
+    ' (Mono lanza MdiChildActivate a su vuelta), ofrece Pausa para ese lienzo, y Pausa lo para.
+    Private Shared Sub PausaElPrimerCalculoDeLosLienzosNuevos(Ruta As Action)
+        Dim Principal As MDIPrincipal = Comun.MainFormInstance, Previos = Principal.MdiChildren, Pausados As New List(Of FRMLienzo), Pausa As New List(Of Boolean)
+        Using Reloj As New Timer With {.Interval = 1, .Enabled = True}
+            AddHandler Reloj.Tick, Sub()
+                                       Dim Nuevo = Principal.MdiChildren.OfType(Of FRMLienzo).FirstOrDefault(Function(L) L.CalculandoFractal AndAlso Not Previos.Contains(L) AndAlso Not Pausados.Contains(L))
+                                       If Nuevo Is Nothing Then Exit Sub
+                                       Principal.MenuCalculo.ShowDropDown()
+                                       Pausa.Add(Principal.SubmenuPausarCalculo.Enabled AndAlso Principal.FRMActivo Is Nuevo)
+                                       If Principal.SubmenuPausarCalculo.Enabled Then Principal.SubmenuPausarCalculo.PerformClick()
+                                       Principal.MenuCalculo.HideDropDown()
+                                       Pausados.Add(Nuevo)
+                                   End Sub
+            Ruta()
+        End Using
+        Assert.NotEmpty(Pausa)
+        Assert.DoesNotContain(False, Pausa)
+    End Sub
+
+    ' Archivo > Nuevo lienzo y Nuevo fractal > un tipo pasan por el botón de nuevo lienzo de Archivo.
+    <Fact>
+    Public Sub ElPrimerCalculoDeUnLienzoNuevoSePausa()
+        InicioTests.Arranca("")
+        PausaElPrimerCalculoDeLosLienzosNuevos(AddressOf Comun.MainFormInstance.SubmenuNuevo.PerformClick)
+    End Sub
+
+    <Fact>
+    Public Sub ElPrimerCalculoDeCadaLienzoDeUnaRafagaSePausa()
+        InicioTests.Arranca("")
+        PausaElPrimerCalculoDeLosLienzosNuevos(AddressOf Comun.MainFormInstance.SubmenuNuevaRafaga.PerformClick)
+    End Sub
+
+    ' Guardar y abrir del editor de fórmulas abre la fórmula guardada en un lienzo nuevo.
+    <Fact>
+    Public Sub ElPrimerCalculoDelLienzoDeUnaFormulaGuardadaSePausa()
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerEditorFormula.PerformClick()
+        Dim Formula As FRMFormula = Global.FFExplorer.My.MyProject.Forms.FRMFormula
+        Try
+            PausaElPrimerCalculoDeLosLienzosNuevos(Sub() BibliotecasTests.ConDialogos(AddressOf Formula.BTNGuardarAbrir.PerformClick))
+        Finally
+            IO.File.Delete(Rutas.CarpetaFormulasFF & "\MANDELBROT_MANDELBROT.F2F")
+            BibliotecasTests.ConDialogos(AddressOf Global.FFExplorer.My.MyProject.Forms.FRMArchivo.BuscarArchivosFormula)
+        End Try
+    End Sub
+
     ' Ver > una ventana ya abierta la trae al frente: Focus() activa una hija MDI en Windows, no en Mono.
     <Fact>
     Public Sub VerUnaVentanaYaAbiertaLaTraeAlFrente()
