@@ -27,8 +27,9 @@ Public Class InternetTests
         ' CIRecursos), y la configuración URLBase, que apunta al servidor local.
         Comun.CIRecursos = If(Comun.CIRecursos, New Globalization.CultureInfo("en"))
         Global.FFExplorer.My.MySettings.Default("URLBase") = Prefijo
-        ' La imagen de versión que pide CompruebaValidezVersion; no es la del servidor real.
-        Dim V As Version = GetType(Global.FFExplorer.My.MySettings).Assembly.GetName().Version
+        ' La imagen de versión que pide CompruebaValidezVersion; no es la del servidor real. La versión
+        ' es la de My.Application.Info, que toma el ensamblado de entrada: aquí, el proceso de pruebas.
+        Dim V As Version = Global.FFExplorer.My.MyProject.Application.Info.Version
         Directory.CreateDirectory(Path.Combine(Carpeta, "FFE", "versions"))
         File.WriteAllBytes(Path.Combine(Carpeta, "FFE", "versions", $"FFE{V.Major}.{V.Minor}.png"), {137, 80, 78, 71})
     End Sub

@@ -9,7 +9,7 @@ Public Class TextosTests
     ''' Textos de los ficheros del programa (src, sin la copia NorriVio que queda fuera de la compilación).
     ''' </summary>
     Private Shared Function Fuentes() As String()
-        Dim Carpeta As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Dim Carpeta As DirectoryInfo = New FileInfo(GetType(TextosTests).Assembly.Location).Directory
         Do Until File.Exists(Path.Combine(Carpeta.FullName, "src", "FFExplorer.vbproj"))
             Carpeta = Carpeta.Parent
         Loop
