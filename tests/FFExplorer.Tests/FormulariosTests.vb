@@ -161,6 +161,7 @@ Public Class FormulariosTests
     ' Guardar y abrir del editor de fórmulas abre la fórmula guardada en un lienzo nuevo.
     <Fact>
     Public Sub ElPrimerCalculoDelLienzoDeUnaFormulaGuardadaSePausa()
+        IO.Directory.CreateDirectory(Rutas.CarpetaLibrerias) ' La crea la compilación del programa.
         InicioTests.Arranca("")
         Comun.MainFormInstance.SubmenuVerEditorFormula.PerformClick()
         Dim Formula As FRMFormula = Global.FFExplorer.My.MyProject.Forms.FRMFormula
