@@ -113,12 +113,14 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                         ' counted. Iteracion therefore stays below MaxIteraciones, and the point
                         ' takes ordinary colouring with final value −1 after the shift.
                         If ComplexPlugin.IsNotValid(Constante) Then
-                            ' The neighbour orbits and puntoPrevio are zeroed too, so the shading
+                            ' The neighbour orbits and all previous values are zeroed too, so the shading
                             ' and the escape shape see the same state as the main value.
                             Constante = Complex.Zero
                             zAJ = Complex.Zero
                             zTJ = Complex.Zero
                             puntoPrevio = Complex.Zero
+                            puntoPrevioJ = Complex.Zero
+                            puntoPrevioTJ = Complex.Zero
                             Exit While
                         End If
 
@@ -215,6 +217,8 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                             zAJ = Complex.Zero
                             zTJ = Complex.Zero
                             puntoPrevio = Complex.Zero
+                            puntoPrevioJ = Complex.Zero
+                            puntoPrevioTJ = Complex.Zero
                             Exit While
                         End If
 
@@ -293,6 +297,8 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                         zAJ = Complex.Zero
                         zTJ = Complex.Zero
                         puntoPrevio = Complex.Zero
+                        puntoPrevioJ = Complex.Zero
+                        puntoPrevioTJ = Complex.Zero
                         Exit While
                     End If
 
