@@ -108,10 +108,10 @@ Partial Friend Class AlgoritmoDibujo
 
 					expZ1 = Complex.Pow(Zn, Exponente) - Complex.One
 					expZ2 = Complex.Pow(Zn, Exponente - 1) * Exponente
-					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * Exponente - 1)
+					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					' Halley step scaled by ConstanteR: 2·f·g / (2·g² − f·h), with f = zⁿ − 1, g =
-					' n·zⁿ⁻¹ and h = zⁿ⁻²·(n² − 1). For n = 3 the h coefficient is 8 and g's is 3.
+					' n·zⁿ⁻¹ and h = zⁿ⁻²·n·(n − 1). For n = 3 the h coefficient is 6 and g's is 3.
 					dCn = expZ1 * expZ2 * 2 / (Complex.Pow(expZ2, 2) * 2 - expZ1 * ExpZ3) * ConstanteR
 
 					' A step that is not valid is zeroed and the loop is left before contador
@@ -126,7 +126,7 @@ Partial Friend Class AlgoritmoDibujo
 
 					Ec1 = Complex.Pow(Zn_Px2, Exponente) - Complex.One
 					Ec2 = Complex.Pow(Zn_Px2, Exponente - 1) * Exponente
-					Ec3 = Complex.Pow(Zn_Px2, Exponente - 2) * (Exponente * Exponente - 1)
+					Ec3 = Complex.Pow(Zn_Px2, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					Err1Px = Ec1 * Ec2 * 2 / (Complex.Pow(Ec2, 2) * 2 - Ec1 * Ec3) * ConstanteR
 
@@ -134,7 +134,7 @@ Partial Friend Class AlgoritmoDibujo
 
 					Ec4 = Complex.Pow(Zn_Py2, Exponente) - Complex.One
 					Ec5 = Complex.Pow(Zn_Py2, Exponente - 1) * Exponente
-					Ec6 = Complex.Pow(Zn_Py2, Exponente - 2) * (Exponente * Exponente - 1)
+					Ec6 = Complex.Pow(Zn_Py2, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					Err1Py = Ec4 * Ec5 * 2 / (Complex.Pow(Ec5, 2) * 2 - Ec4 * Ec6) * ConstanteR
 
@@ -182,7 +182,7 @@ Partial Friend Class AlgoritmoDibujo
 
 					expZ1 = Complex.Pow(Zn, Exponente) - Complex.One
 					expZ2 = Complex.Pow(Zn, Exponente - 1) * Exponente
-					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * Exponente - 1)
+					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					dCn = expZ1 * expZ2 * 2 / (Complex.Pow(expZ2, 2) * 2 - expZ1 * ExpZ3) * ConstanteR
 
@@ -195,7 +195,7 @@ Partial Friend Class AlgoritmoDibujo
 
 					Ec1 = Complex.Pow(Zn_Px2, Exponente) - Complex.One
 					Ec2 = Complex.Pow(Zn_Px2, Exponente - 1) * Exponente
-					Ec3 = Complex.Pow(Zn_Px2, Exponente - 2) * (Exponente * Exponente - 1)
+					Ec3 = Complex.Pow(Zn_Px2, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					Err1Px = Ec1 * Ec2 * 2 / (Complex.Pow(Ec2, 2) * 2 - Ec1 * Ec3) * ConstanteR
 
@@ -203,7 +203,7 @@ Partial Friend Class AlgoritmoDibujo
 
 					Ec4 = Complex.Pow(Zn_Py2, Exponente) - Complex.One
 					Ec5 = Complex.Pow(Zn_Py2, Exponente - 1) * Exponente
-					Ec6 = Complex.Pow(Zn_Py2, Exponente - 2) * (Exponente * Exponente - 1)
+					Ec6 = Complex.Pow(Zn_Py2, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					Err1Py = Ec4 * Ec5 * 2 / (Complex.Pow(Ec5, 2) * 2 - Ec4 * Ec6) * ConstanteR
 
@@ -247,7 +247,7 @@ Partial Friend Class AlgoritmoDibujo
 
 					expZ1 = Complex.Pow(Zn, Exponente) - Complex.One
 					expZ2 = Complex.Pow(Zn, Exponente - 1) * Exponente
-					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * Exponente - 1)
+					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					dCn = expZ1 * expZ2 * 2 / (Complex.Pow(expZ2, 2) * 2 - expZ1 * ExpZ3) * ConstanteR
 
@@ -260,7 +260,7 @@ Partial Friend Class AlgoritmoDibujo
 
 					Ec1 = Complex.Pow(Zn_Px2, Exponente) - Complex.One
 					Ec2 = Complex.Pow(Zn_Px2, Exponente - 1) * Exponente
-					Ec3 = Complex.Pow(Zn_Px2, Exponente - 2) * (Exponente * Exponente - 1)
+					Ec3 = Complex.Pow(Zn_Px2, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					Err1Px = Ec1 * Ec2 * 2 / (Complex.Pow(Ec2, 2) * 2 - Ec1 * Ec3) * ConstanteR
 
@@ -268,7 +268,7 @@ Partial Friend Class AlgoritmoDibujo
 
 					Ec4 = Complex.Pow(Zn_Py2, Exponente) - Complex.One
 					Ec5 = Complex.Pow(Zn_Py2, Exponente - 1) * Exponente
-					Ec6 = Complex.Pow(Zn_Py2, Exponente - 2) * (Exponente * Exponente - 1)
+					Ec6 = Complex.Pow(Zn_Py2, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					Err1Py = Ec4 * Ec5 * 2 / (Complex.Pow(Ec5, 2) * 2 - Ec4 * Ec6) * ConstanteR
 
@@ -299,7 +299,7 @@ Partial Friend Class AlgoritmoDibujo
 
 					expZ1 = Complex.Pow(Zn, Exponente) - Complex.One
 					expZ2 = Complex.Pow(Zn, Exponente - 1) * Exponente
-					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * Exponente - 1)
+					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					dCn = expZ1 * expZ2 * 2 / (Complex.Pow(expZ2, 2) * 2 - expZ1 * ExpZ3) * ConstanteR
 
@@ -343,7 +343,7 @@ Partial Friend Class AlgoritmoDibujo
 
 					expZ1 = Complex.Pow(Zn, Exponente) - Complex.One
 					expZ2 = Complex.Pow(Zn, Exponente - 1) * Exponente
-					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * Exponente - 1)
+					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					dCn = expZ1 * expZ2 * 2 / (Complex.Pow(expZ2, 2) * 2 - expZ1 * ExpZ3) * ConstanteR
 
@@ -385,7 +385,7 @@ Partial Friend Class AlgoritmoDibujo
 
 					expZ1 = Complex.Pow(Zn, Exponente) - Complex.One
 					expZ2 = Complex.Pow(Zn, Exponente - 1) * Exponente
-					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * Exponente - 1)
+					ExpZ3 = Complex.Pow(Zn, Exponente - 2) * (Exponente * (Exponente - 1))
 
 					dCn = expZ1 * expZ2 * 2 / (Complex.Pow(expZ2, 2) * 2 - expZ1 * ExpZ3) * ConstanteR
 
