@@ -116,10 +116,10 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     ' Step is f/f' minus ConstanteR times f²·Fz2Tp2(0)/(2·f'³), with f = Z^n - 1
-                    ' and f' = n·Z^(n-1). For n = 3 the arrays hold Z³-1, 3Z² and 8Z. At Z = 1, f
+                    ' and f' = n·Z^(n-1). For n = 3 the arrays hold Z³-1, 3Z² and 6Z. At Z = 1, f
                     ' = 0, so the step is 0 and the next loop test ends the loop.
                     Derivada = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
@@ -135,7 +135,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z1, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z1, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z1, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z1, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Delta_1 = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
@@ -143,7 +143,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z2, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z2, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z2, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z2, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Delta_2 = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
@@ -190,7 +190,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
@@ -203,7 +203,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z1, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z1, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z1, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z1, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Delta_1 = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
@@ -211,7 +211,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z2, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z2, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z2, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z2, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Delta_2 = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
@@ -258,7 +258,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
@@ -271,7 +271,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z1, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z1, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z1, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z1, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Delta_1 = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
@@ -279,7 +279,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z2, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z2, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z2, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z2, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Delta_2 = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
@@ -311,7 +311,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
@@ -352,7 +352,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
@@ -394,7 +394,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Fz1Tp1(0) = Complex.Pow(Z, ExponenteDeZ) - Complex.One
                     Fz1Tp1(1) = Complex.Pow(Z, ExponenteDeZ - 1) * ExponenteDeZ
-                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    Fz2Tp2(0) = Complex.Pow(Z, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada = Fz1Tp1(0) / Fz1Tp1(1) - (Complex.Pow(Fz1Tp1(0), 2) * Fz2Tp2(0)) / (2 * Complex.Pow(Fz1Tp1(1), 3)) * ConstanteR
 
