@@ -119,10 +119,10 @@ Partial Friend Class AlgoritmoDibujo
                         'Calculamos el resultado de la iteración N-ésima.
                         ZAux1 = Complex.Pow(z, ExponenteZ) - Complex.One
                         ZAux2 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                        ' ZAux3 uses the factor n*n - 1. For n = 3 that gives ZAux2 = 3z^2 and
-                        ' ZAux3 = 8z. A non-integer ExponenteZ makes Complex.Pow take the
+                        ' ZAux3 uses the factor n*(n - 1). For n = 3 that gives ZAux2 = 3z^2 and
+                        ' ZAux3 = 6z. A non-integer ExponenteZ makes Complex.Pow take the
                         ' principal branch.
-                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         ' Nova step with f = z^n - 1: ZAux1 = f, ZAux2 = n*z^(n-1), and the
                         ' correction term is scaled by ContR before ContC is added. The new z is z
@@ -143,7 +143,7 @@ Partial Friend Class AlgoritmoDibujo
                         'Xpunto
                         ZAux1x = Complex.Pow(Xpunto, ExponenteZ) - Complex.One
                         ZAux2x = Complex.Pow(Xpunto, ExponenteZ - 1) * ExponenteZ
-                        ZAux3x = Complex.Pow(Xpunto, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3x = Complex.Pow(Xpunto, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         ZxNext = (ZAux1x / ZAux2x) - (Complex.Pow(ZAux1x, 2) * ZAux3x / (2 * Complex.Pow(ZAux2x, 3))) * ContR + ContC
                         ' Each neighbour takes exactly one step per step of z. This keeps the
@@ -153,7 +153,7 @@ Partial Friend Class AlgoritmoDibujo
                         'Ypunto
                         ZAux1y = Complex.Pow(Ypunto, ExponenteZ) - Complex.One
                         ZAux2y = Complex.Pow(Ypunto, ExponenteZ - 1) * ExponenteZ
-                        ZAux3y = Complex.Pow(Ypunto, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3y = Complex.Pow(Ypunto, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         ZyNext = (ZAux1y / ZAux2y) - (Complex.Pow(ZAux1y, 2) * ZAux3y / (2 * Complex.Pow(ZAux2y, 3))) * ContR + ContC
                         Ypunto = Ypunto - ZyNext
@@ -198,7 +198,7 @@ Partial Friend Class AlgoritmoDibujo
                         'Calculamos el resultado de la iteración N-ésima.
                         ZAux1 = Complex.Pow(z, ExponenteZ) - Complex.One
                         ZAux2 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         Znext = (ZAux1 / ZAux2) - (Complex.Pow(ZAux1, 2) * ZAux3 / (2 * Complex.Pow(ZAux2, 3))) * ContR + ContC
 
@@ -213,7 +213,7 @@ Partial Friend Class AlgoritmoDibujo
                         'Xpunto
                         ZAux1x = Complex.Pow(Xpunto, ExponenteZ) - Complex.One
                         ZAux2x = Complex.Pow(Xpunto, ExponenteZ - 1) * ExponenteZ
-                        ZAux3x = Complex.Pow(Xpunto, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3x = Complex.Pow(Xpunto, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         ZxNext = (ZAux1x / ZAux2x) - (Complex.Pow(ZAux1x, 2) * ZAux3x / (2 * Complex.Pow(ZAux2x, 3))) * ContR + ContC
                         Xpunto = Xpunto - ZxNext
@@ -221,7 +221,7 @@ Partial Friend Class AlgoritmoDibujo
                         'Ypunto
                         ZAux1y = Complex.Pow(Ypunto, ExponenteZ) - Complex.One
                         ZAux2y = Complex.Pow(Ypunto, ExponenteZ - 1) * ExponenteZ
-                        ZAux3y = Complex.Pow(Ypunto, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3y = Complex.Pow(Ypunto, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         ZyNext = (ZAux1y / ZAux2y) - (Complex.Pow(ZAux1y, 2) * ZAux3y / (2 * Complex.Pow(ZAux2y, 3))) * ContR + ContC
                         Ypunto = Ypunto - ZyNext
@@ -263,7 +263,7 @@ Partial Friend Class AlgoritmoDibujo
                         'Calculamos el resultado de la iteración N-ésima.
                         ZAux1 = Complex.Pow(z, ExponenteZ) - Complex.One
                         ZAux2 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         Znext = (ZAux1 / ZAux2) - (Complex.Pow(ZAux1, 2) * ZAux3 / (2 * Complex.Pow(ZAux2, 3))) * ContR + ContC
 
@@ -278,7 +278,7 @@ Partial Friend Class AlgoritmoDibujo
                         'Xpunto
                         ZAux1x = Complex.Pow(Xpunto, ExponenteZ) - Complex.One
                         ZAux2x = Complex.Pow(Xpunto, ExponenteZ - 1) * ExponenteZ
-                        ZAux3x = Complex.Pow(Xpunto, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3x = Complex.Pow(Xpunto, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         ZxNext = (ZAux1x / ZAux2x) - (Complex.Pow(ZAux1x, 2) * ZAux3x / (2 * Complex.Pow(ZAux2x, 3))) * ContR + ContC
                         Xpunto = Xpunto - ZxNext
@@ -286,7 +286,7 @@ Partial Friend Class AlgoritmoDibujo
                         'Ypunto
                         ZAux1y = Complex.Pow(Ypunto, ExponenteZ) - Complex.One
                         ZAux2y = Complex.Pow(Ypunto, ExponenteZ - 1) * ExponenteZ
-                        ZAux3y = Complex.Pow(Ypunto, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3y = Complex.Pow(Ypunto, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         ZyNext = (ZAux1y / ZAux2y) - (Complex.Pow(ZAux1y, 2) * ZAux3y / (2 * Complex.Pow(ZAux2y, 3))) * ContR + ContC
                         Ypunto = Ypunto - ZyNext
@@ -320,7 +320,7 @@ Partial Friend Class AlgoritmoDibujo
                         'Calculamos el resultado de la iteración N-ésima.
                         ZAux1 = Complex.Pow(z, ExponenteZ) - Complex.One
                         ZAux2 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         Znext = (ZAux1 / ZAux2) - (Complex.Pow(ZAux1, 2) * ZAux3 / (2 * Complex.Pow(ZAux2, 3))) * ContR + ContC
 
@@ -363,7 +363,7 @@ Partial Friend Class AlgoritmoDibujo
                         'Calculamos el resultado de la iteración N-ésima.
                         ZAux1 = Complex.Pow(z, ExponenteZ) - Complex.One
                         ZAux2 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         Znext = (ZAux1 / ZAux2) - (Complex.Pow(ZAux1, 2) * ZAux3 / (2 * Complex.Pow(ZAux2, 3))) * ContR + ContC
 
@@ -406,7 +406,7 @@ Partial Friend Class AlgoritmoDibujo
                         'Calculamos el resultado de la iteración N-ésima.
                         ZAux1 = Complex.Pow(z, ExponenteZ) - Complex.One
                         ZAux2 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                        ZAux3 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                         Znext = (ZAux1 / ZAux2) - (Complex.Pow(ZAux1, 2) * ZAux3 / (2 * Complex.Pow(ZAux2, 3))) * ContR + ContC
 
