@@ -80,7 +80,7 @@ Partial Friend Class AlgoritmoDibujo
                         ' for colouring and lighting.
                         f1 = Complex.Pow(Rz, Exponente) - Complex.One
                         f2 = Complex.Pow(Rz, Exponente - 1) * Exponente
-                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * Exponente - 1)
+                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * (Exponente - 1))
                         ' ConstanteR scales every step, for the main point and both neighbours
                         ' alike.
                         zAct = ((f1 * f2) / (Complex.Pow(f2, 2) - (f1 * f3))) * ConstanteR
@@ -96,14 +96,14 @@ Partial Friend Class AlgoritmoDibujo
                         ' the main point, because only its step decides when the loop stops.
                         f4 = Complex.Pow(Rx, Exponente) - Complex.One
                         f5 = Complex.Pow(Rx, Exponente - 1) * (Exponente)
-                        f6 = Complex.Pow(Rx, Exponente - 2) * (Exponente * Exponente - 1)
+                        f6 = Complex.Pow(Rx, Exponente - 2) * (Exponente * (Exponente - 1))
                         zRefX = ((f4 * f5) / (Complex.Pow(f5, 2) - (f4 * f6))) * ConstanteR
                         Rx = Rx - zRefX
                         ' f1 to f3 can be reused here because the main point's step has already
                         ' been taken.
                         f1 = Complex.Pow(Ry, Exponente) - Complex.One
                         f2 = Complex.Pow(Ry, Exponente - 1) * Exponente
-                        f3 = Complex.Pow(Ry, Exponente - 2) * (Exponente * Exponente - 1)
+                        f3 = Complex.Pow(Ry, Exponente - 2) * (Exponente * (Exponente - 1))
                         zRefY = ((f1 * f2) / (Complex.Pow(f2, 2) - (f1 * f3))) * ConstanteR
                         Ry = Ry - zRefY
 
@@ -140,7 +140,7 @@ Partial Friend Class AlgoritmoDibujo
                         zAv = zAct : zAuxRefX = zRefX : zAuxRefY = zRefY
                         f1 = Complex.Pow(Rz, Exponente) - Complex.One
                         f2 = Complex.Pow(Rz, Exponente - 1) * Exponente
-                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * Exponente - 1)
+                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * (Exponente - 1))
                         zAct = ((f1 * f2) / (Complex.Pow(f2, 2) - (f1 * f3))) * ConstanteR
                         If IsNotValid(zAct) Then
                             zAct = Complex.Zero
@@ -150,13 +150,13 @@ Partial Friend Class AlgoritmoDibujo
                         'For X
                         f4 = Complex.Pow(Rx, Exponente) - Complex.One
                         f5 = Complex.Pow(Rx, Exponente - 1) * (Exponente)
-                        f6 = Complex.Pow(Rx, Exponente - 2) * (Exponente * Exponente - 1)
+                        f6 = Complex.Pow(Rx, Exponente - 2) * (Exponente * (Exponente - 1))
                         zRefX = ((f4 * f5) / (Complex.Pow(f5, 2) - (f4 * f6))) * ConstanteR
                         Rx = Rx - zRefX
                         'For Y
                         f1 = Complex.Pow(Ry, Exponente) - Complex.One
                         f2 = Complex.Pow(Ry, Exponente - 1) * Exponente
-                        f3 = Complex.Pow(Ry, Exponente - 2) * (Exponente * Exponente - 1)
+                        f3 = Complex.Pow(Ry, Exponente - 2) * (Exponente * (Exponente - 1))
                         zRefY = ((f1 * f2) / (Complex.Pow(f2, 2) - (f1 * f3))) * ConstanteR
                         Ry = Ry - zRefY
 
@@ -188,7 +188,7 @@ Partial Friend Class AlgoritmoDibujo
                         zAv = zAct : zAuxRefX = zRefX : zAuxRefY = zRefY
                         f1 = Complex.Pow(Rz, Exponente) - Complex.One
                         f2 = Complex.Pow(Rz, Exponente - 1) * Exponente
-                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * Exponente - 1)
+                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * (Exponente - 1))
                         zAct = ((f1 * f2) / (Complex.Pow(f2, 2) - (f1 * f3))) * ConstanteR
                         If IsNotValid(zAct) Then
                             zAct = Complex.Zero
@@ -198,13 +198,13 @@ Partial Friend Class AlgoritmoDibujo
                         'For X
                         f4 = Complex.Pow(Rx, Exponente) - Complex.One
                         f5 = Complex.Pow(Rx, Exponente - 1) * (Exponente)
-                        f6 = Complex.Pow(Rx, Exponente - 2) * (Exponente * Exponente - 1)
+                        f6 = Complex.Pow(Rx, Exponente - 2) * (Exponente * (Exponente - 1))
                         zRefX = ((f4 * f5) / (Complex.Pow(f5, 2) - (f4 * f6))) * ConstanteR
                         Rx = Rx - zRefX
                         'For Y
                         f1 = Complex.Pow(Ry, Exponente) - Complex.One
                         f2 = Complex.Pow(Ry, Exponente - 1) * Exponente
-                        f3 = Complex.Pow(Ry, Exponente - 2) * (Exponente * Exponente - 1)
+                        f3 = Complex.Pow(Ry, Exponente - 2) * (Exponente * (Exponente - 1))
                         zRefY = ((f1 * f2) / (Complex.Pow(f2, 2) - (f1 * f3))) * ConstanteR
                         Ry = Ry - zRefY
 
@@ -229,7 +229,7 @@ Partial Friend Class AlgoritmoDibujo
                         zAv = zAct
                         f1 = Complex.Pow(Rz, Exponente) - Complex.One
                         f2 = Complex.Pow(Rz, Exponente - 1) * Exponente
-                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * Exponente - 1)
+                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * (Exponente - 1))
                         zAct = ((f1 * f2) / (Complex.Pow(f2, 2) - (f1 * f3))) * ConstanteR
                         If IsNotValid(zAct) Then
                             zAct = Complex.Zero
@@ -259,7 +259,7 @@ Partial Friend Class AlgoritmoDibujo
                         zAv = zAct
                         f1 = Complex.Pow(Rz, Exponente) - Complex.One
                         f2 = Complex.Pow(Rz, Exponente - 1) * Exponente
-                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * Exponente - 1)
+                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * (Exponente - 1))
                         zAct = ((f1 * f2) / (Complex.Pow(f2, 2) - (f1 * f3))) * ConstanteR
                         If IsNotValid(zAct) Then
                             zAct = Complex.Zero
@@ -291,7 +291,7 @@ Partial Friend Class AlgoritmoDibujo
                         zAv = zAct
                         f1 = Complex.Pow(Rz, Exponente) - Complex.One
                         f2 = Complex.Pow(Rz, Exponente - 1) * Exponente
-                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * Exponente - 1)
+                        f3 = Complex.Pow(Rz, Exponente - 2) * (Exponente * (Exponente - 1))
                         zAct = ((f1 * f2) / (Complex.Pow(f2, 2) - (f1 * f3))) * ConstanteR
                         If IsNotValid(zAct) Then
                             zAct = Complex.Zero
