@@ -751,7 +751,7 @@ Loop_Exit:
 						Zx = Math.Pow(Zx, 2) + r
 						XBx = Math.Pow(XBx, 2) + XDx
 						XDBx = Math.Pow(XDBx, 2) + XDy
-						Derivada = 2 * Zx + 1
+						Derivada = 2 * Zx
 
 				End Select
 
@@ -801,7 +801,7 @@ Loop_Exit:
 						Derivada = r - 2 * r * Zx
 					Case Enumeraciones.AlgoritmoFractal.BIFLYAPUNOVM  ' Zx ^2 + r
 						Zx = Math.Pow(Zx, 2) + r
-						Derivada = 2 * Zx + 1
+						Derivada = 2 * Zx
 				End Select
 
 				If Not Double.IsNaN(Derivada) Then
