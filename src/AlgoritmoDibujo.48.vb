@@ -410,10 +410,13 @@ Class ConteoCajas
             Dim g As Graphics = Graphics.FromImage(FondoTransparente)
             g.Clear(Color.Transparent)
             g.DrawImage(ImagenFuente, New Rectangle(New Point(CInt(FondoTransparente.Width / 2 - ImagenFuente.Width / 2), CInt(FondoTransparente.Height / 2 - ImagenFuente.Height / 2)), ImagenFuente.Size))
+            g.Dispose()
             ImagenTraspuesta = FondoTransparente.Clone
+            FondoTransparente.Dispose()
         Else
             ImagenTraspuesta = ImagenFuente.Clone
         End If
+        If ImagenFuente IsNot Imagen Then ImagenFuente.Dispose()
 
         ' Tamaño de la primera caja
         Dim Ancho As Double = ImagenTraspuesta.Width
@@ -434,8 +437,8 @@ Class ConteoCajas
                 For j As Double = 0 To ImagenTraspuesta.Height - Alto Step Alto
 
                     ' Rectángulo que incluye la caja
-                    For regionY As Double = i To i + Ancho - 1
-                        For regionX As Double = j To j + Alto - 1
+                    For regionY As Integer = CInt(Math.Ceiling(i)) To CInt(Math.Ceiling(i + Ancho)) - 1
+                        For regionX As Integer = CInt(Math.Ceiling(j)) To CInt(Math.Ceiling(j + Alto)) - 1
                             ' Only alpha is tested, so the color of a pixel does not matter.
                             If ImagenTraspuesta.GetPixel(regionY, regionX).A > 16 Then ' Más de 0: Más de 51 (20%), 128 (50%), 191 (75%)
                                 TotalCajas += 1
@@ -475,6 +478,7 @@ SalirRegion:
 
         ' En este punto, ya tenemos una serie de puntos que contienen la tendencia del fractal, así que ahora hay que cargarlos en unos
         ' buffers ordenados
+        ImagenTraspuesta.Dispose()
         _Dimension = DameDimensionFractal(NubeDispersion)
     End Sub
 
