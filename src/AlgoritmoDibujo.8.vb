@@ -258,7 +258,7 @@ Partial Friend Class AlgoritmoDibujo
                     ZZ = VectorVariablesSalida(NombreVariableT)
 
                     If ComplexPlugin.IsNotValid(ZZ) Then
-                        VectorVariablesSalida(NombreVariableP) = Complex.Zero
+                        VectorVariablesSalida(NombreVariableT) = Complex.Zero
                         Exit While
                     End If
                     ZZDX = VectorVariablesSalidaDX(NombreVariableT)
