@@ -66,7 +66,7 @@ Friend Module ComplexPlugin
     End Function
 
     Private Function IsCloseTo(ByVal ComplejoA As Complex, ByVal ComplejoB As Complex) As Boolean
-        Return Not (Math.Abs(ComplejoA.Real - ComplejoB.Real) + Math.Abs(ComplejoA.Imaginary - ComplejoB.Imaginary) < 0.001)
+        Return (Math.Abs(ComplejoA.Real - ComplejoB.Real) + Math.Abs(ComplejoA.Imaginary - ComplejoB.Imaginary) < 0.001)
     End Function
 
 #Region "                      CAMBIOS DE SISTEMAS DE COORDENADAS"
@@ -264,8 +264,8 @@ Friend Module ComplexPlugin
     Friend Function DameRotacionInversaTotal(ByVal MatrizDeRotacion() As RotacionEscenica, ByVal Complejo As Complex) As Complex
         Dim PuntoRot As Complex = Complejo
 
-        ' Each stored step is applied with its angle negated, in the same order as stored.
-        For i As Integer = 0 To MatrizDeRotacion.Length - 1
+        ' Each stored step is applied with its angle negated, in the reverse of the stored order.
+        For i As Integer = MatrizDeRotacion.Length - 1 To 0 Step -1
             PuntoRot = Rotar(PuntoRot, -MatrizDeRotacion(i).Radianes, MatrizDeRotacion(i).Centro)
         Next
 
@@ -412,21 +412,21 @@ Friend Module ComplexPlugin
             End If
 
             'Sobre el eje HORIZONTAL
-            If (GradosV <> 0) And ((Y <> 0) Or (Z <> 0)) Then
-                Radio = Math.Sqrt(Y ^ 2 + Z ^ 2)
-                Angulo = DameAngulo(Y, Z) + GradosV
-                Punto.X = X
+            If (GradosV <> 0) And ((Punto.Y <> 0) Or (Punto.Z <> 0)) Then
+                Radio = Math.Sqrt(Punto.Y ^ 2 + Punto.Z ^ 2)
+                Angulo = DameAngulo(Punto.Y, Punto.Z) + GradosV
+                Punto.X = Punto.X
                 Punto.Y = (Radio * Math.Cos(Angulo))
                 Punto.Z = (Radio * Math.Sin(Angulo))
             End If
 
             'Sobre el eje en DIAGONAL
-            If (GradosD <> 0) And ((X <> 0) Or (Y <> 0)) Then
-                Radio = Math.Sqrt(X ^ 2 + Y ^ 2)
-                Angulo = DameAngulo(X, Y) + GradosD
+            If (GradosD <> 0) And ((Punto.X <> 0) Or (Punto.Y <> 0)) Then
+                Radio = Math.Sqrt(Punto.X ^ 2 + Punto.Y ^ 2)
+                Angulo = DameAngulo(Punto.X, Punto.Y) + GradosD
                 Punto.X = (Radio * Math.Cos(Angulo))
                 Punto.Y = (Radio * Math.Sin(Angulo))
-                Punto.Z = Z
+                Punto.Z = Punto.Z
             End If
 
             Return Punto
