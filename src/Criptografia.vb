@@ -58,14 +58,14 @@ Module Criptografia
 
             End If
 
-            Dim Rijn As Aes = Aes.Create
+            Using Rijn As Aes = Aes.Create
             Rijn.Mode = CipherMode.CBC
 
             If cifrar Then
 
                 Dim crypt As MemoryStream = New MemoryStream
-                Dim trans As ICryptoTransform = Rijn.CreateEncryptor(ClaveBytes, Inicializador)
-                Dim cryptStream As CryptoStream = New CryptoStream(crypt, trans, CryptoStreamMode.Write)
+                Using trans As ICryptoTransform = Rijn.CreateEncryptor(ClaveBytes, Inicializador)
+                Using cryptStream As CryptoStream = New CryptoStream(crypt, trans, CryptoStreamMode.Write)
                 Dim textoBytes(txt.Length - 1) As Byte
                 Dim textoByte As Integer
 
@@ -74,7 +74,7 @@ Module Criptografia
                     textoByte = AscW(txt(i))
 
                     If textoByte > 255 Then
-                        textoBytes(i) = CByte(AscW(System.Text.Encoding.UTF8.GetString(System.Text.Encoding.GetEncoding("ISO-8859-8").GetBytes(txt(i)))))
+                        textoBytes(i) = System.Text.Encoding.GetEncoding("ISO-8859-8").GetBytes(txt(i))(0)
                     Else
                         textoBytes(i) = CByte(textoByte)
                     End If
@@ -84,6 +84,8 @@ Module Criptografia
                 cryptStream.Write(textoBytes, 0, textoBytes.Length)
                 cryptStream.FlushFinalBlock()
                 cryptStream.Close()
+                End Using
+                End Using
 
 
                 Select Case codificacion
@@ -95,8 +97,8 @@ Module Criptografia
             Else '' DESENCRIPCIÓN
 
                 Dim decrypt As MemoryStream = New MemoryStream
-                Dim trans As ICryptoTransform = Rijn.CreateDecryptor(ClaveBytes, Inicializador)
-                Dim cryptStream As CryptoStream = New CryptoStream(decrypt, trans, CryptoStreamMode.Write)
+                Using trans As ICryptoTransform = Rijn.CreateDecryptor(ClaveBytes, Inicializador)
+                Using cryptStream As CryptoStream = New CryptoStream(decrypt, trans, CryptoStreamMode.Write)
 
                 Dim cadenaBytes As Byte() = {}
 
@@ -120,6 +122,8 @@ Module Criptografia
                 cryptStream.Write(cadenaBytes, 0, cadenaBytes.Length)
                 cryptStream.FlushFinalBlock()
                 cryptStream.Close()
+                End Using
+                End Using
 
                 Dim resultado() As Byte = decrypt.ToArray
                 Dim cadena As String = ""
@@ -131,6 +135,7 @@ Module Criptografia
                 Return cadena
 
             End If
+            End Using
 
         Catch When Err.Number <> 0
             Return "error"
