@@ -186,26 +186,41 @@ Friend NotInheritable Class DLGAcercaDe
         Me.RTBTerminos.SelectionFont = New Font(FuenteTipoRTB, FuenteTamanoRTB, FontStyle.Bold)
 
         'Se establece la imagen
+        Dim DatosTemporales As IDataObject = Nothing
+        Dim ImagenRegionRTB As Bitmap = Nothing
         Try
-            Dim ImagenRegionRTB As Bitmap = New Bitmap(16, 16, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
-            With Graphics.FromImage(ImagenRegionRTB)
-                .Clear(Me.RTBTerminos.BackColor)
-                .DrawImage(Imagenes.AjustarTamaño(My.Resources.Smile, 16, 16), New Rectangle(New Point(0, 0), ImagenRegionRTB.Size))
-            End With
+            ImagenRegionRTB = New Bitmap(16, 16, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+            Using Sonrisa As Bitmap = My.Resources.Smile, SonrisaAjustada As Image = Imagenes.AjustarTamaño(Sonrisa, 16, 16), Grafico As Graphics = Graphics.FromImage(ImagenRegionRTB)
+                With Grafico
+                    .Clear(Me.RTBTerminos.BackColor)
+                    .DrawImage(SonrisaAjustada, New Rectangle(New Point(0, 0), ImagenRegionRTB.Size))
+                End With
+            End Using
             ' The paste replaces the current selection, which is still the ":)" picked just above,
             ' so the smiley image takes the place of that text. Any new Select call between here
             ' and the paste would move the image elsewhere. The user's clipboard contents are
             ' saved first and put back afterwards.
-            Dim DatosTemporales As IDataObject = Clipboard.GetDataObject
+            DatosTemporales = Clipboard.GetDataObject
             Clipboard.SetImage(ImagenRegionRTB)
             ' A read-only RichTextBox does not accept pasted content, so the box is writable only
             ' for the paste.
             Me.RTBTerminos.ReadOnly = False
             Me.RTBTerminos.Paste()
-            Me.RTBTerminos.ReadOnly = True
-            Clipboard.SetDataObject(DatosTemporales)
         Catch ex As Exception
             Err.Clear()
+        Finally
+            Me.RTBTerminos.ReadOnly = True
+            If DatosTemporales IsNot Nothing Then
+                Try
+                    Clipboard.SetDataObject(DatosTemporales)
+                    ' Only once the clipboard no longer holds the image may it be released. An
+                    ' empty clipboard (GetDataObject gives Nothing) keeps the image, and Mono
+                    ' reads it again at the next paste anywhere in the program.
+                    If ImagenRegionRTB IsNot Nothing Then ImagenRegionRTB.Dispose()
+                Catch ex As Exception
+                    Err.Clear()
+                End Try
+            End If
         End Try
         ' The caret goes back to the start, so the terms open scrolled to the top with nothing
         ' selected.
