@@ -459,12 +459,12 @@ Invalido:       If LVDatosAplicacion.Visible Then
                                 ' Inside the package, the .F2ZC built by the first stage is
                                 ' renamed .F2CZ, and .F2ZM is renamed .F2MZ. Every other file is
                                 ' carried over unchanged.
-                                Case RA & ".F2ZC"
+                                Case UCase(RA) & ".F2ZC"
                                     Dim ArchivoZC As New FileInfo(CarpetaTemporalDeTrabajo.FullName & "\" & RA & "\" & Archivo)
                                     ArchivoZC.MoveTo(Replace(UCase(ArchivoZC.FullName), ".F2ZC", ".F2CZ"))
                                     ReDim Preserve RF2B(0 To RF2B.Length)
                                     RF2B(RF2B.Length - 1) = CarpetaTemporalDeTrabajo.FullName & "\" & RA & "\" & RA & ".F2CZ"
-                                Case RA & ".F2ZM"
+                                Case UCase(RA) & ".F2ZM"
                                     Dim ArchivoZM As New FileInfo(CarpetaTemporalDeTrabajo.FullName & "\" & RA & "\" & Archivo)
                                     ArchivoZM.MoveTo(Replace(UCase(ArchivoZM.FullName), ".F2ZM", ".F2MZ"))
                                     ReDim Preserve RF2B(0 To RF2B.Length)
@@ -577,7 +577,7 @@ Invalido:       If LVDatosAplicacion.Visible Then
 
                         For Each Archivo As String In DameArchivosOrdenados(New DirectoryInfo(CarpetaTemporalDeTrabajo.FullName & "\" & RA), "*.*")
                             Select Case UCase(Archivo)
-                                Case RA & ".F2PH"
+                                Case UCase(RA) & ".F2PH"
                                     Dim HashUTB64Origen As String = Nothing
                                     Using RF As StreamReader = New FileInfo(CarpetaTemporalDeTrabajo.FullName & "\" & RA & "\" & Archivo).OpenText
                                         HashUTB64Origen = RF.ReadLine
@@ -872,33 +872,33 @@ Invalido:       If LVDatosAplicacion.Visible Then
                         End Select
                     Else
                         'ª<-Si queremos SIEMPRE o No las queremos nunca, lo aplicamos ################
-                        If IncluirTodasLasHibernaciones OrElse
-                                IncluirTodasLasPaletas OrElse
-                                IncluirTodosLosParametrosF2P OrElse
-                                IncluirTodosLosParametrosF2Z OrElse
-                                IncluirTodasLasClaves OrElse
+                        If (TipoAr = TipoArchivo.HIBERNACION AndAlso IncluirTodasLasHibernaciones) OrElse
+                                (TipoAr = TipoArchivo.PALETA AndAlso IncluirTodasLasPaletas) OrElse
+                                (TipoAr = TipoArchivo.PARAMETROS_F2P AndAlso IncluirTodosLosParametrosF2P) OrElse
+                                (TipoAr = TipoArchivo.PARAMETROS_F2Z AndAlso IncluirTodosLosParametrosF2Z) OrElse
+                                (TipoAr = TipoArchivo.CLAVE AndAlso IncluirTodasLasClaves) OrElse
                                 IncluirTodosLosF2EH OrElse
-                                IncluirTodasLasConfiguraciones OrElse
-                                IncluirTodosLosPDF OrElse
-                                IncluirTodasLasImagenes OrElse
-                                IncluirTodosLosF2CS OrElse
-                                IncluirTodosLosF2S OrElse
-                                IncluirTodosLosF2F OrElse
-                                IncluirNoReconocidos Then
+                                (TipoAr = TipoArchivo.CONFIGURACION AndAlso IncluirTodasLasConfiguraciones) OrElse
+                                (TipoAr = TipoArchivo.DOCUMENTO AndAlso IncluirTodosLosPDF) OrElse
+                                (TipoAr = TipoArchivo.IMAGEN AndAlso IncluirTodasLasImagenes) OrElse
+                                (TipoAr = TipoArchivo.TEMAS AndAlso IncluirTodosLosF2CS) OrElse
+                                (TipoAr = TipoArchivo.SUPERFORMULAS AndAlso IncluirTodosLosF2S) OrElse
+                                (TipoAr = TipoArchivo.FORMULAS AndAlso IncluirTodosLosF2F) OrElse
+                                (TipoAr = TipoArchivo.NO_RECONOCIDO AndAlso IncluirNoReconocidos) Then
                             Continuar = True
-                        ElseIf SaltarTodasLasHibernaciones OrElse
-                                SaltarTodasLasPaletas OrElse
-                                SaltarTodosLosParametrosF2P OrElse
-                                SaltarTodosLosParametrosF2Z OrElse
-                                SaltarTodasLasClaves OrElse
+                        ElseIf (TipoAr = TipoArchivo.HIBERNACION AndAlso SaltarTodasLasHibernaciones) OrElse
+                                (TipoAr = TipoArchivo.PALETA AndAlso SaltarTodasLasPaletas) OrElse
+                                (TipoAr = TipoArchivo.PARAMETROS_F2P AndAlso SaltarTodosLosParametrosF2P) OrElse
+                                (TipoAr = TipoArchivo.PARAMETROS_F2Z AndAlso SaltarTodosLosParametrosF2Z) OrElse
+                                (TipoAr = TipoArchivo.CLAVE AndAlso SaltarTodasLasClaves) OrElse
                                 SaltarTodosLosF2EH OrElse
-                                SaltarTodasLasConfiguraciones OrElse
-                                SaltarTodosLosPDF OrElse
-                                SaltarTodasLasImagenes OrElse
-                                SaltarTodosLosF2CS OrElse
-                                SaltarTodosLosF2S OrElse
-                                SaltarTodosLosF2F OrElse
-                                SaltarNoReconocidos Then
+                                (TipoAr = TipoArchivo.CONFIGURACION AndAlso SaltarTodasLasConfiguraciones) OrElse
+                                (TipoAr = TipoArchivo.DOCUMENTO AndAlso SaltarTodosLosPDF) OrElse
+                                (TipoAr = TipoArchivo.IMAGEN AndAlso SaltarTodasLasImagenes) OrElse
+                                (TipoAr = TipoArchivo.TEMAS AndAlso SaltarTodosLosF2CS) OrElse
+                                (TipoAr = TipoArchivo.SUPERFORMULAS AndAlso SaltarTodosLosF2S) OrElse
+                                (TipoAr = TipoArchivo.FORMULAS AndAlso SaltarTodosLosF2F) OrElse
+                                (TipoAr = TipoArchivo.NO_RECONOCIDO AndAlso SaltarNoReconocidos) Then
                             Continuar = False
                         End If
                     End If
