@@ -8,14 +8,20 @@ Friend NotInheritable Class DLGConfiguracion
             Dim Aux As String = ""
             ' A blank image and an empty tooltip are used when no algorithm's description matches
             ' the selected text.
-            Dim AuxImg As Bitmap = New Bitmap(PEficiencia.ClientSize.Width, PEficiencia.ClientSize.Height)
+            Dim AuxImg As Bitmap = Nothing
             Dim Ind As Integer = Array.FindIndex(InfoAlgoritmos, Function(s) s.DescripcionAlgoritmo = CBFractales.SelectedItem.ToString)
             If Ind >= 0 Then
                 Aux = InfoAlgoritmos(Ind).TextoEficiencia
                 AuxImg = InfoAlgoritmos(Ind).ImagenEficiencia
+            Else
+                AuxImg = New Bitmap(PEficiencia.ClientSize.Width, PEficiencia.ClientSize.Height)
             End If
             TTImgAlertaTiempoCarga.SetToolTip(PEficiencia, Aux)
+            Dim Anterior As Image = PEficiencia.BackgroundImage
             PEficiencia.BackgroundImage = AuxImg
+            If Anterior IsNot Nothing AndAlso Anterior IsNot AuxImg AndAlso Array.FindIndex(InfoAlgoritmos, Function(s) s.ImagenEficiencia Is Anterior) < 0 Then
+                Anterior.Dispose()
+            End If
         End If
     End Sub
     Private Sub DLGConfiguracion_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -199,11 +205,17 @@ Friend NotInheritable Class DLGConfiguracion
         If e.Index >= 0 And e.Index < CBFractales.Items.Count - 1 Then
             Dim BMI = New Bitmap(IconosAlgoritmos(e.Index), New Size(dimensión, dimensión))
             e.Graphics.DrawImage(BMI, New PointF(e.Bounds.Left, e.Bounds.Top))
-            e.Graphics.DrawString(NombresAlgoritmos(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + dimensión + Separación, e.Bounds.Top)
+            BMI.Dispose()
+            Using Pincel As New SolidBrush(e.ForeColor)
+                e.Graphics.DrawString(NombresAlgoritmos(e.Index), e.Font, Pincel, e.Bounds.Left + dimensión + Separación, e.Bounds.Top)
+            End Using
         ElseIf e.Index = CBFractales.Items.Count - 1 Then
             Dim BMI = New Bitmap(My.Resources.x, New Size(dimensión, dimensión))
             e.Graphics.DrawImage(BMI, New PointF(e.Bounds.Left, e.Bounds.Top))
-            e.Graphics.DrawString(Recursos.GetString("General_Ninguno", CIRecursos), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + dimensión + Separación, e.Bounds.Top)
+            BMI.Dispose()
+            Using Pincel As New SolidBrush(e.ForeColor)
+                e.Graphics.DrawString(Recursos.GetString("General_Ninguno", CIRecursos), e.Font, Pincel, e.Bounds.Left + dimensión + Separación, e.Bounds.Top)
+            End Using
         End If
         ' Widens the drop-down to fit the widest item plus the icon, the gap and, when the list
         ' scrolls, the scrollbar.
