@@ -34,6 +34,7 @@ Friend Class DLGInformacionEnlace
         Dim GraficoMiniaturaIcono As Graphics = Graphics.FromImage(bmMiniaturaIcono)
         ' Centres the icon in the box: a 48-wide box and a 32-wide icon give an offset of 8.
         GraficoMiniaturaIcono.DrawIcon(Icono, CInt((PBIcono.Width - Icono.Width) / 2), CInt((PBIcono.Height - Icono.Height) / 2))
+        GraficoMiniaturaIcono.Dispose()
         PBIcono.Image = bmMiniaturaIcono
         ' Situamos los botones en la parte inferior del formulario
         TLPBotones.Location = New Point(TLPBotones.Location.X, ClientSize.Height - TLPBotones.Height - 10)
