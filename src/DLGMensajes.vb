@@ -171,11 +171,10 @@ Friend Class DLGMensajes
             Me.Focus()
 
             If Tiempo > 0 Then
-                ' Counts 100 ms ticks. The Byte result throws OverflowException when Segundos is
-                ' above 25. For example, 5 gives 50, so the loop runs 51 ticks, about 5.1 s.
-                Dim MilisegundosTranscurridos As Byte = CByte(Tiempo * 10)
+                ' Counts 100 ms ticks. For example, 5 gives 50, so the loop runs 51 ticks, about 5.1 s.
+                Dim MilisegundosTranscurridos As Integer = CInt(Tiempo) * 10
 
-                For i As Byte = 0 To MilisegundosTranscurridos
+                For i As Integer = 0 To MilisegundosTranscurridos
 
                     ' Sleep blocks the UI thread, so DoEvents keeps the form painting and its
                     ' buttons and Escape working during the countdown.
