@@ -228,7 +228,7 @@ Friend Class DLGMensajesFormula
 
         For Each n In LineasConIndent
             If Not String.IsNullOrEmpty(RTBInformacion.Lines(n)) Then
-                RTBInformacion.Select(RTBInformacion.Find(RTBInformacion.Lines(n), RTBInformacion.GetFirstCharIndexFromLine(n), RichTextBoxFinds.None), n.ToString.Length)
+                RTBInformacion.Select(RTBInformacion.Find(RTBInformacion.Lines(n), RTBInformacion.GetFirstCharIndexFromLine(n), RichTextBoxFinds.None), RTBInformacion.Lines(n).Length)
                 ' SelectionIndent applies to every paragraph the selection touches.
                 RTBInformacion.SelectionIndent = 10
             End If
