@@ -365,32 +365,38 @@ Public Class DLGSelector
                 Case FRMEdicion.CBTipoPaletaTrampa.SelectedIndex = 0 'Integrada
                     LVElementos.LargeImageList = ILMiniaturasPaletasIntegradas
                     LVElementos.Items.Clear()
+                    If ILMiniaturasPaletasIntegradas.Images.Keys.Count = FRMEdicion.CBPaletas.Items.Count Then
                     For i As Integer = 0 To FRMEdicion.CBPaletas.Items.Count - 1
                         If String.IsNullOrEmpty(FiltroActivo) OrElse FRMEdicion.CBPaletas.Items(i).ToString.ToUpper.Contains(FiltroActivo) Then
                             LVElementos.Items.Add(FRMEdicion.CBPaletas.Items(i).ToString, FRMEdicion.CBPaletas.Items(i).ToString, ILMiniaturasPaletasIntegradas.Images.Keys(i))
                             LVElementos.Items(FRMEdicion.CBPaletas.Items(i).ToString).ToolTipText = MainFormInstance.SubmenuAplicarPaletaIntegrada.DropDown.Items(i).ToolTipText
                         End If
                     Next
+                    End If
                     Text = Comun.Recursos.GetString("DLGSelector_Paletas_Titulo", Comun.CIRecursos) & " (" & Comun.Recursos.GetString("DLGSelector_Paletas_ModoIntegrada", Comun.CIRecursos) & ")"
                 Case FRMEdicion.CBTipoPaletaTrampa.SelectedIndex = 1 'Externa
                     LVElementos.LargeImageList = ILMiniaturasPaletasExternas
                     LVElementos.Items.Clear()
+                    If ILMiniaturasPaletasExternas.Images.Keys.Count = FRMEdicion.CBPaletas.Items.Count Then
                     For i As Integer = 0 To FRMEdicion.CBPaletas.Items.Count - 1
                         If String.IsNullOrEmpty(FiltroActivo) OrElse FRMEdicion.CBPaletas.Items(i).ToString.ToUpper.Contains(FiltroActivo) Then
                             LVElementos.Items.Add(FRMEdicion.CBPaletas.Items(i).ToString, FRMEdicion.CBPaletas.Items(i).ToString, ILMiniaturasPaletasExternas.Images.Keys(i))
                             LVElementos.Items(FRMEdicion.CBPaletas.Items(i).ToString).ToolTipText = MainFormInstance.SubmenuAplicarPaletaExterna.DropDown.Items(i).ToolTipText
                         End If
                     Next
+                    End If
                     Text = Comun.Recursos.GetString("DLGSelector_Paletas_Titulo", Comun.CIRecursos) & " (" & Comun.Recursos.GetString("DLGSelector_Paletas_ModoExterna", Comun.CIRecursos) & ")"
                 Case FRMEdicion.CBTipoPaletaTrampa.SelectedIndex = 2 'Personalizada
                     LVElementos.LargeImageList = ILMiniaturasPaletasPersonalizadas
                     LVElementos.Items.Clear()
+                    If ILMiniaturasPaletasPersonalizadas.Images.Keys.Count = FRMEdicion.CBPaletas.Items.Count Then
                     For i As Integer = 0 To FRMEdicion.CBPaletas.Items.Count - 1
                         If String.IsNullOrEmpty(FiltroActivo) OrElse FRMEdicion.CBPaletas.Items(i).ToString.ToUpper.Contains(FiltroActivo) Then
                             LVElementos.Items.Add(FRMEdicion.CBPaletas.Items(i).ToString, FRMEdicion.CBPaletas.Items(i).ToString, ILMiniaturasPaletasPersonalizadas.Images.Keys(i))
                             LVElementos.Items(FRMEdicion.CBPaletas.Items(i).ToString).ToolTipText = MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items(i).ToolTipText
                         End If
                     Next
+                    End If
                     Text = Comun.Recursos.GetString("DLGSelector_Paletas_Titulo", Comun.CIRecursos) & " (" & Comun.Recursos.GetString("DLGSelector_Paletas_ModoPersonalizada", Comun.CIRecursos) & ")"
             End Select
             ' This works like the base palette check, but reads CBPaletas.
@@ -524,7 +530,7 @@ Public Class DLGSelector
 
     ''' <summary>
     ''' The title is rebuilt from its base text on each change, so the ": name" suffix does not pile
-    ''' up. ESCAPE has no branch here.
+    ''' up.
     ''' </summary>
     Private Sub LVElementos_SelectedIndexChanged(sender As Object, e As EventArgs) Handles LVElementos.SelectedIndexChanged
         If TipoElemento = TipoElementosSelector.TRAMPA Then
@@ -539,6 +545,13 @@ Public Class DLGSelector
         ElseIf TipoElemento = TipoElementosSelector.FORMA Then
             Select Case True
                 Case Not FRMEdicion.CHKFormula.Checked 'Simple
+                    Text = Comun.Recursos.GetString("DLGSelector_Formas_Titulo", Comun.CIRecursos) & " (" & Comun.Recursos.GetString("DLGSelector_Trampas_ModoForma", Comun.CIRecursos) & ")"
+                Case Else
+                    Text = Comun.Recursos.GetString("DLGSelector_Formas_Titulo", Comun.CIRecursos) & " (" & Comun.Recursos.GetString("DLGSelector_Trampas_ModoSuperForma", Comun.CIRecursos) & ")"
+            End Select
+        ElseIf TipoElemento = TipoElementosSelector.ESCAPE Then
+            Select Case True
+                Case Not FRMEdicion.RBSuperFormaEscape.Checked 'Simple
                     Text = Comun.Recursos.GetString("DLGSelector_Formas_Titulo", Comun.CIRecursos) & " (" & Comun.Recursos.GetString("DLGSelector_Trampas_ModoForma", Comun.CIRecursos) & ")"
                 Case Else
                     Text = Comun.Recursos.GetString("DLGSelector_Formas_Titulo", Comun.CIRecursos) & " (" & Comun.Recursos.GetString("DLGSelector_Trampas_ModoSuperForma", Comun.CIRecursos) & ")"
