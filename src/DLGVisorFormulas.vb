@@ -165,11 +165,14 @@ Friend Class DLGVisorFormulas
                     ' The shown image is a new Bitmap built from the resource, so SetResolution
                     ' acts on this copy.
                     Dim Ayuda As New Bitmap(Formula)
+                    Formula.Dispose()
                     Ayuda.SetResolution(PPP.Width, PPP.Height)
                     ' Sizes the client area to the image's pixel size, so the window fits the
                     ' formula exactly. The fixed border keeps the user from changing it.
                     SetClientSizeCore(Ayuda.Width, Ayuda.Height)
+                    Dim Anterior As Image = PBVisor.Image
                     PBVisor.Image = Ayuda
+                    If Anterior IsNot Nothing Then Anterior.Dispose()
 
                     'Tooltip
 
