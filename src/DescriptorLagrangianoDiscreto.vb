@@ -785,7 +785,7 @@ Friend Class DescriptorLagrangianoDiscreto
                         fp = Complex.Pow(z, e - 1) * e '(Z^(E-1))*E
                         fsf = Complex.Pow(z, e - 2) * (e * e - 1) '(Z^(E-2)*(E^2-1)
                         disc = fpf * fp * 2 / ((Complex.Pow(fp, 2)) * 2 - fpf * fsf) * rcte + c
-                        FO += ppnorm(z, disc, p)
+                        FO += ppnorm(z, z - disc, p)
                         z -= disc
                     Next
                     '###########################################################'##
@@ -814,7 +814,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         disc = (fp0 / fpp0 * (1 + fp0 * fppp0 / (2 * Complex.Pow(fpp0, 2)))) * rcte + c
 
-                        FO += ppnorm(z, disc, p)
+                        FO += ppnorm(z, z - disc, p)
 
                         z -= disc
                     Next
@@ -844,7 +844,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         disc = (fp0 * fpp0 / (Complex.Pow(fpp0, 2) - fp0 * fppp0)) * rcte + c
 
-                        FO += ppnorm(z, disc, p)
+                        FO += ppnorm(z, z - disc, p)
 
                         z -= disc
                     Next
@@ -872,7 +872,7 @@ Friend Class DescriptorLagrangianoDiscreto
                         aux3 = fp0 * fppp0 / (2 * Complex.Pow(fpp0, 2))
                         disc = (fp0 / (2 * fpp0)) * (1 - aux3 + ((1 + aux3) / (1 - (aux3 * (1 - aux3))))) * rcte + c
 
-                        FO += ppnorm(z, disc, p)
+                        FO += ppnorm(z, z - disc, p)
                         z -= disc
                     Next
 
@@ -901,7 +901,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         disc = (fp0 / fpp0) - (Complex.Pow(fp0, 2) * fppp0 / (2 * Complex.Pow(fpp0, 3))) * rcte + c
 
-                        FO += ppnorm(z, disc, p)
+                        FO += ppnorm(z, z - disc, p)
 
                         z -= disc
                     Next
@@ -1167,20 +1167,20 @@ Friend Class DescriptorLagrangianoDiscreto
                         ElseIf Z2 < mx Then
                             cx *= Re
                             cyy *= Re
-                            z *= Re
+                            x *= Re
                         ElseIf Z2 < mn And Z2 <> 0 Then
                             ' Between the two radii the factor is mn²/Z2². Example: mn = 1 and Z2
                             ' = 0.8 give 1.5625.
                             Dim rm = mn * mn / (Z2 * Z2)
                             cx *= rm
                             cyy *= rm
-                            z *= rm
+                            x *= rm
 
                         End If
 
                         cx = cx * s + c.Real
                         cyy = cyy * s + c.Imaginary
-                        z = z * s + xo
+                        x = x * s + xo
 
                         ' Here Z2 is always the squared length, whatever the variant.
                         Z2 = cx * cx + cyy * cyy + x * x
@@ -1544,7 +1544,7 @@ Friend Class DescriptorLagrangianoDiscreto
             ProgresoSubprocesosEtapa(hilo) = vv2
             ' The stop flag is checked once per column, so a stop takes effect at the next column
             ' boundary.
-            If Deteniendo Then Exit Sub
+            If Deteniendo Then barrier.RemoveParticipant() : Exit Sub
         Next
 
         '###############################################################################################
@@ -1555,7 +1555,7 @@ Friend Class DescriptorLagrangianoDiscreto
         ' reads the same columns it fills here, with the same start and stride.
         Dim campoSobel(width - 1, height - 1) As Double
         ' Progress restarts at zero for the new stage.
-        ProgresoSubprocesosEtapa = New Integer(numeroHilos - 1) {}
+        ProgresoSubprocesosEtapa(hilo) = 0
         Etapa = Enumeraciones.EtapasDLD.FILTRO_SOBEL
         For vv2 = hilo To width - 1 Step numeroHilos
             For hh2 = 0 To height - 1
@@ -1586,7 +1586,7 @@ Friend Class DescriptorLagrangianoDiscreto
                 maxSobel = Math.Max(maxSobel, magnitud)
             Next
             ProgresoSubprocesosEtapa(hilo) = vv2
-            If Deteniendo Then Exit Sub
+            If Deteniendo Then barrier.RemoveParticipant() : Exit Sub
         Next
         ' Each thread publishes its own maximum. The barrier that follows guarantees all of them
         ' are written before any thread reads the array.
@@ -1605,7 +1605,7 @@ Friend Class DescriptorLagrangianoDiscreto
         ' Crea el byteIMG con el campo filtrado, escalado y con corrección gamma
         'byteIMG <--- ( campo / escala * 255)
 
-        ProgresoSubprocesosEtapa = New Integer(numeroHilos - 1) {}
+        ProgresoSubprocesosEtapa(hilo) = 0
         Etapa = Enumeraciones.EtapasDLD.NORMALIZACION
         For vv2 = hilo To width - 1 Step numeroHilos
             For hh2 = 0 To height - 1
@@ -1628,10 +1628,10 @@ Friend Class DescriptorLagrangianoDiscreto
                 gamma = Math.Min(Math.Max(gamma, 0), 255)
 
                 byteImagen(vv2, hh2) = CByte(gamma)
-                If Deteniendo Then Exit Sub
+                If Deteniendo Then barrier.RemoveParticipant() : Exit Sub
             Next
             ProgresoSubprocesosEtapa(hilo) = vv2
-            If Deteniendo Then Exit Sub
+            If Deteniendo Then barrier.RemoveParticipant() : Exit Sub
         Next
 
         ' The final barrier keeps any thread from leaving until every column of the image is
@@ -1734,7 +1734,7 @@ Friend Class DescriptorLagrangianoDiscreto
             '###################################################################################################################################
 
             progresoSubprocesosEtapa(hilo) = vv2
-            If deteniendo Then Exit Sub
+            If deteniendo Then barrier.RemoveParticipant() : Exit Sub
         Next
         '###############################################################################################
         ' Filtro de Sobel sobre el campoDLD; cada subproceso guarda el máximo de sus columnas
@@ -1744,7 +1744,7 @@ Friend Class DescriptorLagrangianoDiscreto
         Dim bloqueoSobel As New Object
         Dim maxSobel As Double = 0
         Dim campoSobel(width - 1, height - 1) As Double
-        progresoSubprocesosEtapa = New Integer(numeroHilos - 1) {}
+        progresoSubprocesosEtapa(hilo) = 0
         etapa = Enumeraciones.EtapasDLD.FILTRO_SOBEL
         For vv2 = hilo To width - 1 Step numeroHilos
             Threading.Tasks.Parallel.For(0, height, Sub(hh2)
@@ -1774,7 +1774,7 @@ Friend Class DescriptorLagrangianoDiscreto
                     End SyncLock
                 End Sub)
             progresoSubprocesosEtapa(hilo) = vv2
-            If deteniendo Then Exit Sub
+            If deteniendo Then barrier.RemoveParticipant() : Exit Sub
         Next
         magnitudMax(hilo) = maxSobel
 
@@ -1790,7 +1790,7 @@ Friend Class DescriptorLagrangianoDiscreto
         ' Crea el byteIMG con el campo filtrado, escalado y con corrección gamma
         'byteIMG <--- ( campo / escala * 255)
 
-        progresoSubprocesosEtapa = New Integer(numeroHilos - 1) {}
+        progresoSubprocesosEtapa(hilo) = 0
         etapa = Enumeraciones.EtapasDLD.NORMALIZACION
         For vv2 = hilo To width - 1 Step numeroHilos
             ' The normalisation reads only this thread's columns of its own local campoSobel,
