@@ -27,7 +27,7 @@ Friend Class Empaquetado
                         ' Only the file name is stored, so folders are flattened. It is
                         ' URL-encoded to form a valid part URI, and Descomprimir decodes it. A
                         ' second file with the same name makes CreatePart throw, which ends
-                        ' the whole loop in the Catch.
+                        ' the whole loop, and the Catch passes the error on to the caller.
                         Dim URI As New Uri("/" & HttpUtility.UrlEncode(Path.GetFileName(Archivo)), UriKind.Relative)
                         Dim ParteZip As PackagePart = Zip.CreatePart(PackUriHelper.CreatePartUri(URI), Rutas.DameTipoMime(Archivo), CompressionOption.Normal)
 
@@ -38,7 +38,7 @@ Friend Class Empaquetado
                 Zip.Close()
             End Using
         Catch ex As Exception
-            Err().Clear()
+            Throw
         End Try
     End Sub
 
@@ -93,6 +93,8 @@ Friend Class Empaquetado
             End Using
 
         Catch ex As Exception
+            ' A failed unpack leaves the folder short or empty. The callers look for the files
+            ' they need there (GetFiles, hashes) and skip or report such a package.
             Err().Clear()
         End Try
     End Sub
