@@ -179,9 +179,8 @@ TratamientoError:  'Retorno en caso de equivocación
                                                       CInt(TamañoSello / 2 - 4),
                                                       CInt(TamañoSello / 2 - 4)))
 
-                        ' The stamp applies to this one save only; later saves have none until a
-                        ' size is chosen again.
-                        TamañoSello = TamañosDeSello.CERO
+                        GDBMP.Dispose()
+                        BrochaSello.Dispose()
 
                     End If
 
@@ -198,6 +197,10 @@ TratamientoError:  'Retorno en caso de equivocación
                         End If
                         FRMExportarParametros.ExportarParametros(MainFormInstance.FRMActivo, TipoExportacion.LOCAL, archivo.FullName, Nothing)
                     End If
+
+                    ' The stamp applies to this one save only; later saves have none until a
+                    ' size is chosen again.
+                    TamañoSello = TamañosDeSello.CERO
 
                     'Si la imagen es PNG creo los parámetros de la imagen
                     PNGImageAsJson = Nothing
@@ -300,6 +303,7 @@ TratamientoError:  'Retorno en caso de equivocación
 
             End Using
         Catch When Err.Number <> 0
+            ArchivoAbierto = False
             MsgBox(Err.Description, vbExclamation, Recursos.GetString("General_Atencion", CIRecursos))
             Return False
 
