@@ -78,8 +78,11 @@ Partial Friend Class FRMArchivo
             G.InterpolationMode = InterpolationMode.HighQualityBicubic
             G.DrawImage(ILMiniaturasPuntos.Images(TXTNombreParametros.Text), R1)
             G.DrawRectangle(Pens.Red, R1)
-            G.DrawImage(New Bitmap(MainFormInstance.FRMActivo.MBLienzo, New Size(32, 32)), R2)
+            Using BMPLienzo As New Bitmap(MainFormInstance.FRMActivo.MBLienzo, New Size(32, 32))
+                G.DrawImage(BMPLienzo, R2)
+            End Using
             G.DrawRectangle(Pens.LimeGreen, R2)
+            G.Dispose()
             Select Case New DLGMensajes(TipoDialogo.SI_NO, Replace(Recursos.GetString("FRMArchivo_Mensaje03", CIRecursos), "###", UCase(TXTNombreParametros.Text)), MB, "", 0, False).DialogResult
                 Case System.Windows.Forms.DialogResult.Yes
                     ' Actualizamos el archivo con los parámetros actuales
@@ -94,8 +97,10 @@ Partial Friend Class FRMArchivo
                     ' The environment was locked above and has to be unlocked on this exit path
                     ' too.
                     BloquearEntornoDeParametros(False)
+                    MB.Dispose()
                     Exit Sub
             End Select
+            MB.Dispose()
         End If
         RegistrarParametros(TXTNombreParametros.Text, False, ParametrosPortablesAI)
         CHKSeleccionarTodosLosParametrosRegistrados.Enabled = LVParametrosRegistrados.Items.Count > 0
@@ -140,14 +145,18 @@ Partial Friend Class FRMArchivo
                     End Try
                 Else
                     ' Finalmente, movemos el archivo al directorio temporal definitivo, si es posible
+                    DI.Refresh()
                     If Not DI.Exists Then DI.Create()
                     ' A file whose upload failed is parked in the temporary output folder so the
                     ' loop above retries it on the next registration. MoveTo fails on an existing
-                    ' target, so the old copy is deleted first.
+                    ' target, so the old copy is deleted first. A file that ExportarParametros
+                    ' already wrote there is that same file, and it stays as it is.
                     Try
                         Dim AFR_FULL As FileInfo = New FileInfo(DI.FullName + "\" + AFR.Name)
-                        If AFR_FULL.Exists Then AFR_FULL.Delete()
-                        AFR.MoveTo(AFR_FULL.FullName)
+                        If Not String.Equals(AFR_FULL.FullName, AFR.FullName, StringComparison.OrdinalIgnoreCase) Then
+                            If AFR_FULL.Exists Then AFR_FULL.Delete()
+                            AFR.MoveTo(AFR_FULL.FullName)
+                        End If
                     Catch ex As Exception
                         Err.Clear()
                     End Try
@@ -254,14 +263,20 @@ Partial Friend Class FRMArchivo
                         ' colors.
                         Dim BMPColores As Bitmap = SystemIcons.Exclamation.ToBitmap()
                         If Colores1.Length > 0 And Colores2.Length > 0 Then
+                            BMPColores.Dispose()
                             BMPColores = New Bitmap(54, 54)
                             Dim G As Graphics = Graphics.FromImage(BMPColores)
                             Dim R1 As New Rectangle(New Point((BMPColores.Width / 2) - 26, (BMPColores.Height / 2) - 26), New Size(32, 32))
                             Dim R2 As New Rectangle(New Point((BMPColores.Width / 2) - 6, (BMPColores.Height / 2) - 6), New Size(32, 32))
-                            G.DrawImage(PaletaColor.DameIconoSecuenciaColor(Colores2, 32), R1)
+                            Using Icono2 As Image = PaletaColor.DameIconoSecuenciaColor(Colores2, 32)
+                                G.DrawImage(Icono2, R1)
+                            End Using
                             G.DrawRectangle(Pens.Red, R1)
-                            G.DrawImage(PaletaColor.DameIconoSecuenciaColor(Colores1, 32), R2)
+                            Using Icono1 As Image = PaletaColor.DameIconoSecuenciaColor(Colores1, 32)
+                                G.DrawImage(Icono1, R2)
+                            End Using
                             G.DrawRectangle(Pens.LimeGreen, R2)
+                            G.Dispose()
                         End If
 
                         ' Preguntamos para sobrescribir la paleta existente
@@ -269,6 +284,7 @@ Partial Friend Class FRMArchivo
                             ' Abort stops the whole import. Retry overwrites this and every later
                             ' conflict, and Ignore skips this and every later conflict.
                             Case System.Windows.Forms.DialogResult.Abort
+                                BMPColores.Dispose()
                                 Exit For
                             Case System.Windows.Forms.DialogResult.Yes
                                 Overwrite = True
@@ -281,6 +297,7 @@ Partial Friend Class FRMArchivo
                                 Overwrite = False
                                 MaintainNoOverwrite = True
                         End Select
+                        BMPColores.Dispose()
                     End If
                     If MostrarDialogosOverwrite Then
                         Overwrite = True
@@ -344,7 +361,7 @@ Partial Friend Class FRMArchivo
             ' Prepara el directorio temporal si no se ha creado aún
             If Not DI_TMP.Exists Then DI_TMP.Create()
 
-            Using bmpx As New Bitmap(WebPDecoder.DecodeWebPToBitmap(Archivo))
+            Using bmpDecodificado As Image = WebPDecoder.DecodeWebPToBitmap(Archivo), bmpx As New Bitmap(bmpDecodificado)
                 Dim Salida As String = Path.Combine(DI_TMP.FullName, UCase(Path.GetFileName(Archivo)))
                 Salida = Microsoft.VisualBasic.Left(Salida, InStrRev(Salida, ".") - 1) + ".TMP"
                 Using BMPRecortado As Bitmap = RecortaBordesImagen(bmpx)
@@ -365,7 +382,7 @@ Partial Friend Class FRMArchivo
             If Not DI_TMP.Exists Then DI_TMP.Create()
 
             ' TamañoSVG sets the rasterisation size of the SVG.
-            Using bmpx As New Bitmap(SvgDecoder.DecodeSvgToBitmap(Archivo, TamañoSVG))
+            Using bmpDecodificado As Image = SvgDecoder.DecodeSvgToBitmap(Archivo, TamañoSVG), bmpx As New Bitmap(bmpDecodificado)
                 Dim Salida As String = Path.Combine(DI_TMP.FullName, UCase(Path.GetFileName(Archivo)))
                 Salida = Microsoft.VisualBasic.Left(Salida, InStrRev(Salida, ".") - 1) + ".TMP"
                 Using BMPRecortado As Bitmap = RecortaBordesImagen(bmpx)
@@ -388,8 +405,9 @@ Partial Friend Class FRMArchivo
 
         ' Prepara los datos de salida
         Dim Salida = New String() {}
+        Dim bmpx As Bitmap = Nothing
         Try
-            Dim bmpx As New Bitmap(Archivo)
+            bmpx = New Bitmap(Archivo)
             Dim objDimension As New System.Drawing.Imaging.FrameDimension(bmpx.FrameDimensionsList(0))
             ' Obtiene el número total de imágenes en el Gif
             Dim aFrameCount As Integer = bmpx.GetFrameCount(objDimension)
@@ -428,6 +446,8 @@ Partial Friend Class FRMArchivo
             Errores(Errores.Length - 1) = Path.GetFileName(Archivo)
             If iCarpetaTemporal.Exists Then iCarpetaTemporal.Delete(True)
             Salida = New String() {}
+        Finally
+            If bmpx IsNot Nothing Then bmpx.Dispose()
         End Try
     End Sub
 #End Region
