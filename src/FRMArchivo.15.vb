@@ -30,6 +30,7 @@ Partial Friend Class FRMArchivo
       ArchivoExistente = Nothing
       ArchivoOriginal = Nothing
       Dim TodosLosArchivosImportados() As FileInfo = {}
+      Dim ArchivosDuplicadosPendientes() As FileInfo = {}
 
       TPFormulas.Cursor = Cursors.WaitCursor
 
@@ -222,6 +223,7 @@ Partial Friend Class FRMArchivo
 
         ' This is a second check, by formula name rather than file name. The registered formula
         ' may live in a file with a different name.
+        Dim ArchivoDuplicadoPendiente As FileInfo = Nothing
         Dim FormulaDuplicada As FormulaPortable = DameFormulaPorNombre(F.Nombre)
         If Not IsNothing(FormulaDuplicada) Then
           Dim ArchivoFormulaDuplicada As New FileInfo(Rutas.CarpetaFormulasFF & "\" & FRMFormula.DameNombreArchivoFormula(FormulaDuplicada, True) & ".F2F")
@@ -272,6 +274,8 @@ Partial Friend Class FRMArchivo
 
               ' The thumbnail copy is released once the answer is read.
               If Not IsNothing(MiniaturaPorDefecto) Then MiniaturaPorDefecto.Dispose()
+              g.Dispose()
+              MiniaturaFormula.Dispose()
 
               If CortarOperaciones Then Exit For
             Else
@@ -284,13 +288,9 @@ Partial Friend Class FRMArchivo
 
             If Not AceptaSobreescribirFormula Then Continue For
 
-            ' The old file is removed before the copy, so one formula name never ends up in two
-            ' files.
-            If Not IsNothing(ArchivoFormulaDuplicada) Then
-              If ArchivoFormulaDuplicada.Exists Then
-                ArchivoFormulaDuplicada.Delete()
-              End If
-            End If
+            ' The old file is removed once the new copy compiles, so one formula name never ends
+            ' up in two files.
+            ArchivoDuplicadoPendiente = ArchivoFormulaDuplicada
           End If
         End If
 
@@ -300,6 +300,8 @@ Partial Friend Class FRMArchivo
           File.Copy(Formula, ArchivoOriginal.FullName, True)
           ReDim Preserve TodosLosArchivosImportados(0 To TodosLosArchivosImportados.Length)
           TodosLosArchivosImportados(TodosLosArchivosImportados.Length - 1) = ArchivoOriginal
+          ReDim Preserve ArchivosDuplicadosPendientes(0 To ArchivosDuplicadosPendientes.Length)
+          ArchivosDuplicadosPendientes(ArchivosDuplicadosPendientes.Length - 1) = ArchivoDuplicadoPendiente
           NumFormulasImportadas += 1
         Catch ex As Exception When Not Err.Number = Nothing
           If Err.Number = 57 Then
@@ -321,6 +323,12 @@ Partial Friend Class FRMArchivo
           ReDim Preserve FormulasIncompatibles(0 To FormulasIncompatibles.Length)
           FormulasIncompatibles(FormulasIncompatibles.Length - 1) = Path.GetFileName(Formula.FullName)
         Else
+          Dim ArchivoFormulaDuplicada As FileInfo = ArchivosDuplicadosPendientes(Array.IndexOf(TodosLosArchivosImportados, Formula))
+          If Not IsNothing(ArchivoFormulaDuplicada) Then
+            If ArchivoFormulaDuplicada.Exists Then
+              ArchivoFormulaDuplicada.Delete()
+            End If
+          End If
           Dim ArchivoFinalFormula As New FileInfo(Rutas.CarpetaFormulasFF & "\" & Formula.Name)
           If ArchivoFinalFormula.Exists Then ArchivoFinalFormula.Delete()
           Formula.MoveTo(ArchivoFinalFormula.FullName)
@@ -336,7 +344,7 @@ Partial Friend Class FRMArchivo
         BuscarArchivosFormula()
         If FRMFormula.InfoCompilacion <> "OK" Then
           For Each Archivo As FileInfo In TodosLosArchivosImportados
-            If Archivo.Exists Then Archivo.Delete()
+            If Archivo.Exists AndAlso String.Equals(Archivo.DirectoryName, Path.GetFullPath(Rutas.CarpetaTemporalFormulasFF), StringComparison.OrdinalIgnoreCase) Then Archivo.Delete()
           Next
         End If
       End If
