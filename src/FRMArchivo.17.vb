@@ -368,11 +368,16 @@ Partial Friend Class FRMArchivo
                 Dim RectPatron As New Rectangle(New Point((Icono.Width / 2) - 6, (Icono.Height / 2) - 6), New Size(24, 24))
                 Dim RectAviso As New Rectangle(New Point((Icono.Width / 2) - 26, (Icono.Height / 2) - 26), New Size(32, 32))
                 G.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-                G.FillRectangle(New TextureBrush(My.Resources.TransparenciaMini), RectPatron)
+                Using Pincel As New TextureBrush(My.Resources.TransparenciaMini)
+                    G.FillRectangle(Pincel, RectPatron)
+                End Using
                 ' Thumbnails are looked up by pattern name, so every name in the list needs an
                 ' entry in ILMiniaturasPatrones.
                 G.DrawImage(ILMiniaturasPatrones.Images(ArrayPatrones(0)), RectPatron)
-                G.DrawImage(SystemIcons.Question.ToBitmap, RectAviso)
+                Using Aviso As Bitmap = SystemIcons.Question.ToBitmap
+                    G.DrawImage(Aviso, RectAviso)
+                End Using
+                G.Dispose()
 
                 ' When only one name is left, the dialog offers Yes or No. Otherwise it offers
                 ' Yes, No, All and Cancel. Cancel and No both skip only the current name.
@@ -393,8 +398,10 @@ Partial Friend Class FRMArchivo
                     ' nothing else is deleted.
                     Case DialogResult.Abort
                         ReDim ArrayPatrones(-1)
+                        Icono.Dispose()
                         Exit Do
                 End Select
+                Icono.Dispose()
             Else : BorrarPatron(ArrayPatrones(0))
             End If
             ' The first name is dropped by shifting left and shrinking. With one name left,
