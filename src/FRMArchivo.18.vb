@@ -99,7 +99,7 @@ Partial Class FRMArchivo
                 ' Builds a 54x54 preview. The 24x24 thumbnail sits at (21,21) over a transparency
                 ' pattern, since 54/2 - 6 = 21. The 32x32 question icon sits at (1,1), overlapping
                 ' its top-left corner.
-                Dim ImagenAMostrar As New Bitmap(54, 54)
+                Using ImagenAMostrar As New Bitmap(54, 54)
                 Dim GraficosImagen As Graphics = Graphics.FromImage(ImagenAMostrar)
                 Dim RectangulodestinoIMagen As Rectangle = New Rectangle(New Point(ImagenAMostrar.Width / 2 - 6,
                                                                               ImagenAMostrar.Height / 2 - 6),
@@ -108,11 +108,16 @@ Partial Class FRMArchivo
                                                                               ImagenAMostrar.Height / 2 - 26),
                                                                     New Size(32, 32))
                 GraficosImagen.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-                GraficosImagen.FillRectangle(New TextureBrush(My.Resources.TransparenciaMini), RectangulodestinoIMagen)
+                Using Textura As Bitmap = My.Resources.TransparenciaMini, Pincel As New TextureBrush(Textura)
+                    GraficosImagen.FillRectangle(Pincel, RectangulodestinoIMagen)
+                End Using
                 ' The thumbnail is looked up by the superformula's name, so image keys must match
                 ' item texts.
                 GraficosImagen.DrawImage(ILMiniaturasSuperFormulas.Images(SuperFormulasABorrar(0)), RectangulodestinoIMagen)
-                GraficosImagen.DrawImage(SystemIcons.Question.ToBitmap, RectanguloInterrogacion)
+                Using Interrogacion As Bitmap = SystemIcons.Question.ToBitmap
+                    GraficosImagen.DrawImage(Interrogacion, RectanguloInterrogacion)
+                End Using
+                GraficosImagen.Dispose()
                 ' The dialog type depends on whether this is the last queued item.
                 Select Case New DLGMensajes(If(SuperFormulasABorrar.Length = 1, TipoDialogo.SI_NO, TipoDialogo.SI_NO_SITODO_CANCELAR),
                                             Replace(Recursos.GetString("General_MensajeV", CIRecursos),
@@ -134,6 +139,7 @@ Partial Class FRMArchivo
                         SuperFormulasABorrar = {}
                         Exit Do
                 End Select
+                End Using
             Else
                 BorrarSuperFormula(SuperFormulasABorrar(0))
             End If
@@ -334,6 +340,7 @@ Partial Class FRMArchivo
                 w.Close()
             End Using
         End If
+        Visible = True
         MsgBox("Test finalizado")
     End Sub
 
@@ -461,7 +468,6 @@ Partial Class FRMArchivo
                 CHKSeleccionarTodasLasPaletas.Enabled = LVPaletas.Items.Count > 0
         End Select
         LVPaletas.Enabled = LVPaletas.Items.Count > 0
-        LVPaletas.Enabled = True
         LVPaletas.EndUpdate()
         CBTipoPaleta.Enabled = True
         BTNImportarPaletas.Enabled = True
