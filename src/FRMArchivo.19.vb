@@ -24,9 +24,12 @@ Partial Friend Class FRMArchivo
         If e.Index >= 0 And e.Index < Me.IconosAlgoritmos.Length Then
             e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
             e.Graphics.FillRectangle(Brushes.White, New Rectangle(New Point(e.Bounds.Left - 1, e.Bounds.Top - 1), New Size(IconSize + IconWidth + 1, Me.CBFractales.ItemHeight + 1)))
-            Dim thumb As New Bitmap(Me.IconosAlgoritmos(e.Index), New Size(IconSize, IconSize))
-            e.Graphics.DrawImage(thumb, New PointF(e.Bounds.Left, e.Bounds.Top))
-            e.Graphics.DrawString(Me.NombresAlgoritmos(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + IconSize + IconWidth, e.Bounds.Top)
+            Using thumb As New Bitmap(Me.IconosAlgoritmos(e.Index), New Size(IconSize, IconSize))
+                e.Graphics.DrawImage(thumb, New PointF(e.Bounds.Left, e.Bounds.Top))
+            End Using
+            Using pincel As New SolidBrush(e.ForeColor)
+                e.Graphics.DrawString(Me.NombresAlgoritmos(e.Index), e.Font, pincel, e.Bounds.Left + IconSize + IconWidth, e.Bounds.Top)
+            End Using
 
             'Calculamos el mayor tamaño
             Dim VScrollBarVisible = If(Me.CBFractales.Items.Count > Me.CBFractales.MaxDropDownItems, SystemInformation.VerticalScrollBarWidth, 0)
