@@ -16,13 +16,15 @@ Partial Friend Class FRMArchivo
 
             ' Blank bitmap the size of the panel's client area, shown when the algorithm has no
             ' entry in InfoAlgoritmos.
-            Dim BMPPatronEficiencia As New Bitmap(PEficiencia.ClientSize.Width, PEficiencia.ClientSize.Height)
+            Dim BMPPatronEficiencia As Bitmap
             ' Exact, case-sensitive match of the displayed text against ELC; FindIndex gives -1
             ' for no match and the first index when names repeat.
             Dim AlgoritmoEncontrado As Integer = Array.FindIndex(Of InfoAlgoritmo)(InfoAlgoritmos, Function(AlgoritmoAEncontrar) (AlgoritmoAEncontrar.ELC.Equals(ILStr)))
             If AlgoritmoEncontrado >= 0 Then
                 IL = InfoAlgoritmos(AlgoritmoEncontrado).TextoEficiencia
                 BMPPatronEficiencia = InfoAlgoritmos(AlgoritmoEncontrado).ImagenEficiencia
+            Else
+                BMPPatronEficiencia = New Bitmap(PEficiencia.ClientSize.Width, PEficiencia.ClientSize.Height)
             End If
 
             TTImgAlertaTiempoCarga.SetToolTip(PEficiencia, IL)
