@@ -255,9 +255,9 @@ Partial Friend Class FRMArchivo
                     DLGSelector.ILMiniaturasSuperFormulas.Images.Add(VSF3rdParty.Nombre, VMiniatura)
                 Else
                     minipic = New Bitmap(64, 64)
-                    With Graphics.FromImage(minipic)
-                        .DrawImage(VMiniatura, New PointF(CSng(minipic.Width / 2 - VMiniatura.Width / 2), CSng(minipic.Height / 2 - VMiniatura.Height / 2)))
-                    End With
+                    Using graph = Graphics.FromImage(minipic)
+                        graph.DrawImage(VMiniatura, New PointF(CSng(minipic.Width / 2 - VMiniatura.Width / 2), CSng(minipic.Height / 2 - VMiniatura.Height / 2)))
+                    End Using
                     DLGSelector.ILMiniaturasSuperFormulas.Images.Add(VSF3rdParty.Nombre, minipic)
 
                     ' After the 64x64 canvas is added to the selector list, VMiniatura takes a
