@@ -14,6 +14,8 @@ Partial Friend Class FRMArchivo
         ' index 0.
         ReDim NombresAlgoritmos(-1)
         ReDim IconosAlgoritmos(-1)
+        ReDim DLGConfiguracion.NombresAlgoritmos(-1)
+        ReDim DLGConfiguracion.IconosAlgoritmos(-1)
         Dim Algoritmos As InfoAlgoritmo() = New InfoAlgoritmo(-1) {}
         Dim i As Integer
         ObtenerAlgoritmosMenu(MainFormInstance.SubmenuNuevoTipo, Algoritmos)
@@ -113,7 +115,7 @@ Partial Friend Class FRMArchivo
             ' An algorithm without example JSON gets no entry in the examples menu.
             If Not String.IsNullOrEmpty(Algoritmos(i).FormulaJSON) Then
                 FormulaPorEjemplo = Serializador.DeserializaFormulaDLL(Algoritmos(i).FormulaJSON)
-                StringsOperacionIter = Split(FormulaPorEjemplo.OperacionesIter, vbNewLine)
+                StringsOperacionIter = If(IsNothing(FormulaPorEjemplo), New String() {}, Split(FormulaPorEjemplo.OperacionesIter, vbNewLine))
 
                 For j As Integer = 0 To StringsOperacionIter.Length - 1
                     If StringsOperacionIter(j).Length > 32 Then
