@@ -403,6 +403,7 @@ Partial Class FRMArchivo
                 gd.InterpolationMode = InterpolationMode.HighQualityBicubic
                 gd.DrawImage(ILMiniaturasHibernaciones.Images(strLstHibernDesc(0)), rec1)
                 gd.DrawImage(SystemIcons.Question.ToBitmap, rec2)
+                gd.Dispose()
 
                 ' A single item gets Yes/No only. Several items add yes-to-all and cancel, which answers no to all.
                 Select Case New DLGMensajes(CType(If(strLstHibernDesc.Length = 1, Enumeraciones.TipoDialogo.SI_NO, Enumeraciones.TipoDialogo.SI_NO_SITODO_CANCELAR), Enumeraciones.TipoDialogo), _
@@ -424,9 +425,11 @@ Partial Class FRMArchivo
                     ' Leaves every remaining calculation in place, and the emptied array ends the
                     ' loop.
                     Case DialogResult.Abort  'No a todo
+                        imaFractalMini.Dispose()
                         ReDim strLstHibernDesc(-1)
                         Exit While
                 End Select
+                imaFractalMini.Dispose()
             Else
                 DescartarHibernacion(LVHibernaciones.Items.IndexOfKey(strLstHibernDesc(0)))
             End If
