@@ -22,7 +22,7 @@ Partial Friend Class FRMArchivo
             MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items.Remove(MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.Items(NombreSuperFormula))
             DLGSelector.ILMiniaturasSuperFormulas.Images.RemoveByKey(NombreSuperFormula) 'Borra la miniatura de la superformula. 
             Dim IndiceEscape As Integer = DLGSelector.ILMiniaturasSuperFormulasSolidas.Images.IndexOfKey(NombreSuperFormula)
-            If IndiceEscape > 0 Then
+            If IndiceEscape >= 0 Then
                 'Después, borramos la superformula explicita.
                 DLGSelector.ILMiniaturasSuperFormulasSolidas.Images.RemoveByKey(NombreSuperFormula)
                 'Removemos el objeto del combobox.
@@ -147,6 +147,7 @@ Partial Friend Class FRMArchivo
             End Using
         Catch ex As Exception When Err.Number <> 0
             MsgBox(Err.Description, MsgBoxStyle.Exclamation, Recursos.GetString("General_Atencion", CIRecursos))
+            ArchivoAbierto = False
             Exit Sub
         End Try
         ArchivoAbierto = False
