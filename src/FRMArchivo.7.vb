@@ -260,8 +260,11 @@ Partial Friend Class FRMArchivo
                             ' Descifra los parámetros
                             Dim sCadenaExportada As String = Criptografia.Cifrado(False, Criptografia.CambiaTerminacionB64(Microsoft.VisualBasic.Left(sCadenaLeida, sCadenaLeida.Length - 28), False), Nothing, Nothing, Criptografia.Codificacion.B64)
                             If Not sCadenaExportada = "error" Then
-                                ReDim Preserve MainFormInstance.RegistroParametros(MainFormInstance.RegistroParametros.Length) ' Ampliamos el array
-                                MainFormInstance.RegistroParametros(MainFormInstance.RegistroParametros.Length - 1) = Serializador.DeserializaParametrosPortables(SanearParametros(sCadenaExportada))
+                                Dim ParPortLeido As ParametrosPortables = Serializador.DeserializaParametrosPortables(SanearParametros(sCadenaExportada))
+                                If Not IsNothing(ParPortLeido) Then
+                                    ReDim Preserve MainFormInstance.RegistroParametros(MainFormInstance.RegistroParametros.Length) ' Ampliamos el array
+                                    MainFormInstance.RegistroParametros(MainFormInstance.RegistroParametros.Length - 1) = ParPortLeido
+                                End If
                             End If
                         End If
                         sCadenaLeida = swFichero.ReadLine
