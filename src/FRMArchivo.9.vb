@@ -259,7 +259,7 @@ Partial Friend Class FRMArchivo
         Dim Archivos() As String = Directory.GetFiles(Rutas.CarpetaPaletasFF, "*.F2C")
 
         'Descartamos los archivos que no terminan en .F2C
-        Dim posicionPrimerArchivo As Integer
+        Dim posicionPrimerArchivo As Integer = Archivos.Length
         ' Directory.GetFiles with a three-letter extension pattern also returns longer extensions
         ' that start with it, so "*.F2C" also lists the custom .F2CC files. The checks below drop
         ' those, so they are not shown as external palettes.
@@ -478,26 +478,27 @@ Partial Friend Class FRMArchivo
 
                 Dim ObjetoIcono As Bitmap = PaletaColor.DameIconoSecuenciaColor(Paleta, 64)
                 Dim OBJIMGP As Bitmap = Imagenes.AjustarTamaño(ObjetoIcono, 24, 24)
+                Dim Nombre As String = Replace(NombreArchivo, "&", "&&") ' EVITAMOS EL SUBRAYADO DE LAS PALETAS
 
-                Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(NombreArchivo, OBJIMGP, ManejadorEventoBorrarPaleta, NombreArchivo))
+                Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(Nombre, OBJIMGP, ManejadorEventoBorrarPaleta, NombreArchivo))
                 Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.PERSONALIZADA
                 AddHandler Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
                 AddHandler Comun.MainFormInstance.SubmenuBorrarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
-                Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(NombreArchivo, OBJIMGP, ManejadorEventoAplicaPaleta, NombreArchivo))
+                Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(Nombre, OBJIMGP, ManejadorEventoAplicaPaleta, NombreArchivo))
                 Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.PERSONALIZADA
                 AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
                 AddHandler Comun.MainFormInstance.SubmenuAplicarPaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
-                Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(NombreArchivo, OBJIMGP, ManejadorEventoAplicaPaletaALineal, NombreArchivo))
+                Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(Nombre, OBJIMGP, ManejadorEventoAplicaPaletaALineal, NombreArchivo))
                 Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.PERSONALIZADA
                 AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
                 AddHandler Comun.MainFormInstance.SubmenuLinealesColorearLineaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseLeave, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
-                Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(NombreArchivo, OBJIMGP, ManejadorEventoAplicaPaletaAAutomata, NombreArchivo))
+                Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Add(New ToolStripMenuItem(Nombre, OBJIMGP, ManejadorEventoAplicaPaletaAAutomata, NombreArchivo))
                 Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).ToolTipText = Paleta.Length & " " & Comun.Recursos.GetString("FRMArchivo_Colores", Comun.CIRecursos)
                 Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).Tag = Enumeraciones.TipoPaleta.PERSONALIZADA
                 AddHandler Comun.MainFormInstance.SubmenuAutomatasColorearEstelaDePaletaPersonalizada.DropDown.Items.Item(NombreArchivo).MouseHover, Comun.MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
