@@ -128,6 +128,7 @@ Friend Class FRMAutomataCelular
                     ' start alive.
                     EstadoActual(iX)(0) = CByte((Rnd() * 1))
                 Next
+                MuestraEstadoActual()
             Case ModoAutomata.MULTIESTADO_1, ModoAutomata.MULTIESTADO_2
                 Dim MaxEstado As Byte = If(Modo = ModoAutomata.MULTIESTADO_1, 2, 4)
                 For iX As Integer = 0 To NumCeldasH - 1
@@ -239,12 +240,15 @@ Friend Class FRMAutomataCelular
         PaddingH = (PBCuadricula.ClientSize.Width - TamañoLienzo.Width) / 2
         PaddingV = (PBCuadricula.ClientSize.Height - TamañoLienzo.Height) / 2
         PBCuadricula.Padding = New Padding(CInt(PaddingH), CInt(PaddingV), 0, 0)
+        If GRCuadricula IsNot Nothing Then GRCuadricula.Dispose()
+        Dim BitmapAnterior As Bitmap = MBCuadricula
         MBCuadricula = New Bitmap(TamañoLienzo.Width, TamañoLienzo.Height)
         GRCuadricula = Graphics.FromImage(MBCuadricula)
         ' A new Graphics starts with default smoothing, so circles need it set again here.
         If CelulaRedonda Then GRCuadricula.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
         DibujaCuadricula()
         PBCuadricula.Image = MBCuadricula
+        If BitmapAnterior IsNot Nothing Then BitmapAnterior.Dispose()
         NumCeldasH = Math.Floor(TamañoLienzo.Width / TamañoCelula)
         NumCeldasV = Math.Floor(TamañoLienzo.Height / TamañoCelula)
         NumTotales = NumCeldasH * NumCeldasV
@@ -343,7 +347,9 @@ Friend Class FRMAutomataCelular
             ' Rows below the seed are computed, so clicking them in REGLA mode only shows a hint.
             If Modo = ModoAutomata.REGLA AndAlso PY > 0 AndAlso PX >= 0 AndAlso PX < NumCeldasH Then
                 Dim AyudaTexto As String = Recursos.GetString("FRMAutomataCelular_AyudaReglaCuadricula", CIRecursos)
-                TTAyudaRegla.Show(AyudaTexto, PBCuadricula, New Point((PBCuadricula.Width / 2) - (PBCuadricula.CreateGraphics.MeasureString(AyudaTexto, SystemInformation.MenuFont).Width / 2), CInt(PBCuadricula.Top + PaddingV + TamañoCelula)), 6000)
+                Using GRMedida As Graphics = PBCuadricula.CreateGraphics
+                    TTAyudaRegla.Show(AyudaTexto, PBCuadricula, New Point((PBCuadricula.Width / 2) - (GRMedida.MeasureString(AyudaTexto, SystemInformation.MenuFont).Width / 2), CInt(PBCuadricula.Top + PaddingV + TamañoCelula)), 6000)
+                End Using
             End If
             MainFormInstance.SubmenuAutomatasLimpiar.Enabled = True
             MainFormInstance.SubmenuAutomatasIniciar.Enabled = True
@@ -427,11 +433,13 @@ Friend Class FRMAutomataCelular
                                 End If
                             End If
                             NumeroVivas += NuevoEstado(X)(Y)
-                            If CelulaRedonda Then
-                                GRCuadricula.FillEllipse(New SolidBrush(CeldaColor), New RectangleF(New PointF((X * TamañoCelula) + ReductorCirculo, (Y * TamañoCelula) + ReductorCirculo), New SizeF(TamañoCelula - 2.8, TamañoCelula - 2.8)))
-                            Else
-                                GRCuadricula.FillRectangle(New SolidBrush(CeldaColor), New Rectangle(New Point((X * TamañoCelula) + GrosorLinea, (Y * TamañoCelula) + GrosorLinea), New Size(CByte(TamañoCelula - GrosorLinea), CByte(TamañoCelula - GrosorLinea))))
-                            End If
+                            Using PincelCelda As New SolidBrush(CeldaColor)
+                                If CelulaRedonda Then
+                                    GRCuadricula.FillEllipse(PincelCelda, New RectangleF(New PointF((X * TamañoCelula) + ReductorCirculo, (Y * TamañoCelula) + ReductorCirculo), New SizeF(TamañoCelula - 2.8, TamañoCelula - 2.8)))
+                                Else
+                                    GRCuadricula.FillRectangle(PincelCelda, New Rectangle(New Point((X * TamañoCelula) + GrosorLinea, (Y * TamañoCelula) + GrosorLinea), New Size(CByte(TamañoCelula - GrosorLinea), CByte(TamañoCelula - GrosorLinea))))
+                                End If
+                            End Using
                         Next
                     Next
                     ' Array.Clone copies only the outer array, so EstadoActual shares its rows
@@ -743,6 +751,7 @@ Friend Class FRMAutomataCelular
         End If
     End Sub
     Private Sub PBCuadricula_MouseUp(sender As Object, e As MouseEventArgs) Handles PBCuadricula.MouseUp
+        TemporizadorDibujo.Stop()
         Dibujando = False
     End Sub
     Private Sub InicializaMatrizByte(ByRef Matriz()() As Byte, DimensionA As Integer, DimensionB As Integer)
@@ -849,10 +858,11 @@ Friend Class FRMAutomataCelular
         End If
     End Sub
     Friend Sub CambiarColorEstela(Color As Color)
+        If Color = Nothing AndAlso CDColor.ShowDialog <> DialogResult.OK Then Exit Sub
         UtilizarPaleta = False
         ' Color.Empty (Nothing) asks the user through the colour dialog. A colour with alpha 0
         ' turns trails off.
-        If Color = Nothing AndAlso CDColor.ShowDialog = DialogResult.OK Then
+        If Color = Nothing Then
             ColorEstela = CDColor.Color
         Else
             ColorEstela = Color
@@ -867,7 +877,8 @@ Friend Class FRMAutomataCelular
         MuestraEstadoActual()
     End Sub
     Friend Sub CambiarColorFondo(Color As Color)
-        If Color = Nothing AndAlso CDColor.ShowDialog = DialogResult.OK Then
+        If Color = Nothing AndAlso CDColor.ShowDialog <> DialogResult.OK Then Exit Sub
+        If Color = Nothing Then
             ColorFondo = CDColor.Color
         Else
             ColorFondo = Color
@@ -877,7 +888,8 @@ Friend Class FRMAutomataCelular
         If Detenido Then MuestraEstadoActual()
     End Sub
     Friend Sub CambiarColorCuadricula(Color As Color)
-        If Color = Nothing AndAlso CDColor.ShowDialog = DialogResult.OK Then
+        If Color = Nothing AndAlso CDColor.ShowDialog <> DialogResult.OK Then Exit Sub
+        If Color = Nothing Then
             ColorCuadricula = CDColor.Color
         Else
             ' A transparent colour hides the grid lines instead of drawing them.
@@ -892,7 +904,8 @@ Friend Class FRMAutomataCelular
         If Detenido Then MuestraEstadoActual()
     End Sub
     Friend Sub CambiarColorCelula(Color As Color)
-        If Color = Nothing AndAlso CDColor.ShowDialog = DialogResult.OK Then
+        If Color = Nothing AndAlso CDColor.ShowDialog <> DialogResult.OK Then Exit Sub
+        If Color = Nothing Then
             ColorCelula = CDColor.Color
         Else
             ColorCelula = Color
