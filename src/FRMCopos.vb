@@ -58,6 +58,8 @@ Public Class FRMCopos
 
         ' The editor bitmap takes the PictureBox size. The flake bitmap is 4W by 2H, e.g. 100x200
         ' gives 400x400.
+        If GRPatron IsNot Nothing Then GRPatron.Dispose()
+        If MBPatron IsNot Nothing Then MBPatron.Dispose()
         MBPatron = New Bitmap(PBVistaPreviaPatron.Width, PBVistaPreviaPatron.Height)
         GRPatron = Graphics.FromImage(MBPatron)
         GRPatron.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
@@ -120,8 +122,10 @@ Public Class FRMCopos
         If Me.IsHandleCreated Then
             ' Zoom makes four pattern widths equal the preview width. For example, 400 / 4 / 100 =
             ' 1. VB "/" divides as Double, so no step truncates.
-            MBCopo = DameCopo(DamePatron(PBVistaPreviaCopo.Width / 4 / Copo.Dimensiones.Width))
+            Dim MBCopoAnterior As Bitmap = MBCopo
+            MBCopo = DameCopoConZoom(PBVistaPreviaCopo.Width / 4 / Copo.Dimensiones.Width)
             PBVistaPreviaCopo.Image = MBCopo
+            If MBCopoAnterior IsNot Nothing Then MBCopoAnterior.Dispose()
             PBVistaPreviaCopo.Refresh()
 
             If CHKPrevisualizarCopos.Checked Then
@@ -138,8 +142,10 @@ Public Class FRMCopos
 
             PColorInterior.BackColor = ColorInterior
 
-            MBCopo = DameCopo(DamePatron(PBVistaPreviaCopo.Width / 4 / Copo.Dimensiones.Width))
+            Dim MBCopoAnterior As Bitmap = MBCopo
+            MBCopo = DameCopoConZoom(PBVistaPreviaCopo.Width / 4 / Copo.Dimensiones.Width)
             PBVistaPreviaCopo.Image = MBCopo
+            If MBCopoAnterior IsNot Nothing Then MBCopoAnterior.Dispose()
             PBVistaPreviaCopo.Refresh()
 
             If CHKPrevisualizarCopos.Checked Then
@@ -156,8 +162,10 @@ Public Class FRMCopos
 
             PColorExterior.BackColor = ColorExterior
 
-            MBCopo = DameCopo(DamePatron(PBVistaPreviaCopo.Width / 4 / Copo.Dimensiones.Width))
+            Dim MBCopoAnterior As Bitmap = MBCopo
+            MBCopo = DameCopoConZoom(PBVistaPreviaCopo.Width / 4 / Copo.Dimensiones.Width)
             PBVistaPreviaCopo.Image = MBCopo
+            If MBCopoAnterior IsNot Nothing Then MBCopoAnterior.Dispose()
             PBVistaPreviaCopo.Refresh()
 
             If CHKPrevisualizarCopos.Checked Then
@@ -217,7 +225,7 @@ Public Class FRMCopos
 
             ' The same zoom rule at the chosen output width. For example, 1920 / 4 / 100 gives
             ' 4.8.
-            Using BACopos As Bitmap = DameCopo(DamePatron(FRMTamaño.Resoluciones100(CBTamaños.SelectedIndex).Width / 4 / Copo.Dimensiones.Width))
+            Using BACopos As Bitmap = DameCopoConZoom(FRMTamaño.Resoluciones100(CBTamaños.SelectedIndex).Width / 4 / Copo.Dimensiones.Width)
                 If Not IsNothing(BACopos) Then
                     If MainFormInstance.WindowState <> FormWindowState.Minimized Then
                         MainFormInstance.Espacio.BackgroundImage = Imagenes.DameVistaPrevia(BACopos, New Size(MainFormInstance.ClientSize.Width, MainFormInstance.ClientSize.Height - MainFormInstance.MSPrincipal.Height))
@@ -320,6 +328,7 @@ Public Class FRMCopos
                             Exit For
                         End If
                     Next
+                    If SecundarioTocado >= 0 Then Exit For
                 End If
             Next
 
@@ -433,13 +442,14 @@ Public Class FRMCopos
         GRPatron.Clear(Color.Transparent)
 
         Dim PGrosor As New Pen(ColorInterior, CSng(Copo.Grosor * Zoom))
+        Dim BGrosor As New SolidBrush(ColorInterior)
         Dim RGrosor As Double = Copo.Grosor / 2
 
         ' The axis starts one thickness below Eje(0), and the cap circle is centred at that same
         ' shifted point.
         GRPatron.DrawLine(PGrosor, New PointF(CSng(Copo.Eje(0).X * Zoom), CSng((Copo.Eje(0).Y + Copo.Grosor) * Zoom)),
             New PointF(CSng(Copo.Eje(1).X * Zoom), CSng(Copo.Eje(1).Y * Zoom)))
-        GRPatron.FillEllipse(New SolidBrush(ColorInterior), New RectangleF(New PointF(CSng((Copo.Eje(0).X - RGrosor) * Zoom), CSng((Copo.Eje(0).Y + RGrosor) * Zoom)),
+        GRPatron.FillEllipse(BGrosor, New RectangleF(New PointF(CSng((Copo.Eje(0).X - RGrosor) * Zoom), CSng((Copo.Eje(0).Y + RGrosor) * Zoom)),
             New SizeF(CSng(Copo.Grosor * Zoom), CSng(Copo.Grosor * Zoom))))
 
         For Each Primario As ParametrosPatronCopoPortable.PuntoPrimario In Copo.Primarios
@@ -448,15 +458,18 @@ Public Class FRMCopos
                     New PointF(CSng(Primario.Coordenadas.X * Zoom), CSng(Primario.Coordenadas.Y * Zoom)))
                 ' Each segment gets a filled circle of the pen's width at its end, so joins look
                 ' round at any zoom.
-                GRPatron.FillEllipse(New SolidBrush(ColorInterior), New RectangleF(New PointF(CSng((Secundario.X - RGrosor) * Zoom), CSng((Secundario.Y - RGrosor) * Zoom)),
+                GRPatron.FillEllipse(BGrosor, New RectangleF(New PointF(CSng((Secundario.X - RGrosor) * Zoom), CSng((Secundario.Y - RGrosor) * Zoom)),
                 New SizeF(CSng(Copo.Grosor * Zoom), CSng(Copo.Grosor * Zoom))))
             Next
             GRPatron.DrawLine(PGrosor, New PointF(CSng(Primario.Coordenadas.X * Zoom), CSng(Primario.Coordenadas.Y * Zoom)),
                 New PointF(CSng(Primario.Anclaje.X * Zoom), CSng(Primario.Anclaje.Y * Zoom)))
-            GRPatron.FillEllipse(New SolidBrush(ColorInterior), New RectangleF(New PointF(CSng((Primario.Coordenadas.X - RGrosor) * Zoom), CSng((Primario.Coordenadas.Y - RGrosor) * Zoom)),
+            GRPatron.FillEllipse(BGrosor, New RectangleF(New PointF(CSng((Primario.Coordenadas.X - RGrosor) * Zoom), CSng((Primario.Coordenadas.Y - RGrosor) * Zoom)),
                 New SizeF(CSng(Copo.Grosor * Zoom), CSng(Copo.Grosor * Zoom))))
         Next
 
+        BGrosor.Dispose()
+        PGrosor.Dispose()
+        GRPatron.Dispose()
         Return BMPatron
     End Function
 
@@ -474,14 +487,18 @@ Public Class FRMCopos
             MBPatronInvertido.RotateFlip(RotateFlipType.RotateNoneFlipX)
             GRCopo.DrawImage(MBPatronInvertido, New RectangleF(New PointF(CSng(BMCopo.Width / 2), 0), New SizeF(BMCopo.Width, BMCopo.Height)),
                  New RectangleF(New PointF(0, 0), New SizeF(BMCopo.Width, BMCopo.Height)), GraphicsUnit.Pixel)
+            MBPatronInvertido.Dispose()
 
             ' The rotations copy this snapshot of the single mirrored branch, not the growing
             ' result. Otherwise each pass would rotate earlier rotations. The five copies at
             ' 60..300 degrees plus the original make six arms.
             Dim BMCopoRotable As Bitmap = CType(BMCopo.Clone, Bitmap)
             For i = 1 To 5
-                GRCopo.DrawImage(Imagenes.RotaImagen(BMCopoRotable, 60 * i), New PointF(0, 0))
+                Using BMRotada = Imagenes.RotaImagen(BMCopoRotable, 60 * i)
+                    GRCopo.DrawImage(BMRotada, New PointF(0, 0))
+                End Using
             Next
+            BMCopoRotable.Dispose()
             ' Alpha 255 means the outer-colour box is ticked. The flake is cloned first because
             ' Clear wipes it; it is then redrawn over the solid background.
             If ColorExterior.A = 255 Then
@@ -494,11 +511,19 @@ Public Class FRMCopos
         Return BMCopo
     End Function
 
+    Private Function DameCopoConZoom(Zoom As Double) As Bitmap
+        Using BMPatronZoom = DamePatron(Zoom)
+            Return DameCopo(BMPatronZoom)
+        End Using
+    End Function
+
     Private Sub PBVistaPreviaPatron_MouseUp(sender As Object, e As MouseEventArgs) Handles PBVistaPreviaPatron.MouseUp
         DameVistaPreviaPatron()
 
-        MBCopo = DameCopo(DamePatron(PBVistaPreviaCopo.Width / 4 / Copo.Dimensiones.Width))
+        Dim MBCopoAnterior As Bitmap = MBCopo
+        MBCopo = DameCopoConZoom(PBVistaPreviaCopo.Width / 4 / Copo.Dimensiones.Width)
         PBVistaPreviaCopo.Image = MBCopo
+        If MBCopoAnterior IsNot Nothing Then MBCopoAnterior.Dispose()
         PBVistaPreviaCopo.Refresh()
 
         ' The full flake is rebuilt only on release. MouseMove redraws just the pattern editor.
@@ -567,8 +592,10 @@ Public Class FRMCopos
     Private Sub TBGrosor_Scroll(sender As Object, e As EventArgs) Handles TBGrosor.Scroll
         Copo.Grosor = 2 ^ TBGrosor.Value
 
-        MBCopo = DameCopo(DamePatron(PBVistaPreviaCopo.Width / 4 / Copo.Dimensiones.Width))
+        Dim MBCopoAnterior As Bitmap = MBCopo
+        MBCopo = DameCopoConZoom(PBVistaPreviaCopo.Width / 4 / Copo.Dimensiones.Width)
         PBVistaPreviaCopo.Image = MBCopo
+        If MBCopoAnterior IsNot Nothing Then MBCopoAnterior.Dispose()
         PBVistaPreviaCopo.Refresh()
 
         CHKPrevisualizarCopos_CheckStateChanged(CHKPrevisualizarCopos, Nothing)
@@ -600,7 +627,9 @@ Public Class FRMCopos
                 End If
             End If
             ' Saving renders at the selected resolution, not at the preview size.
-            FRMArchivo.GuardaImagenEnArchivo(DameCopo(DamePatron(FRMTamaño.Resoluciones100(CBTamaños.SelectedIndex).Width / 4 / Copo.Dimensiones.Width)), SFDGuardarCopo.FileName, CopoSerializado)
+            Using BMCopoGuardado = DameCopoConZoom(FRMTamaño.Resoluciones100(CBTamaños.SelectedIndex).Width / 4 / Copo.Dimensiones.Width)
+                FRMArchivo.GuardaImagenEnArchivo(BMCopoGuardado, SFDGuardarCopo.FileName, CopoSerializado)
+            End Using
             ' The next dialog opens in the folder just used.
             SFDGuardarCopo.InitialDirectory = Path.GetDirectoryName(SFDGuardarCopo.FileName)
         End If
