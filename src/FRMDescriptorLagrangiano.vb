@@ -308,11 +308,23 @@ Public Class FRMDescriptorLagrangiano
         Dim help As BackgroundWorker = TryCast(sender, BackgroundWorker)
 
         'COMENTAR LÍNEAS SEGUIDAS PARA INTERRUMPIR EL PROCESO
-        Me.mbDLD = CalculoMultiHilo(DirectCast(e.Argument, Bitmap), help, e)
+        e.Result = CalculoMultiHilo(DirectCast(e.Argument, Bitmap), help, e)
 
     End Sub
 
     Private Sub BGW_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+
+        If IsNothing(e.Error) = False Then
+            ' A failed calculation leaves no usable image, so it is handled like a stopped run.
+            If Deteniendo = False Then
+                MsgBox(e.Error.Message, vbOKOnly + vbExclamation, Me.Text & " - " & Recursos.GetString("General_Atencion", CIRecursos))
+            End If
+            Deteniendo = True
+        ElseIf e.Cancelled = False Then
+            Dim anterior As Bitmap = Me.mbDLD
+            Me.mbDLD = DirectCast(e.Result, Bitmap)
+            If IsNothing(anterior) = False Then anterior.Dispose()
+        End If
 
         ' FinBGW is the only signal IniciarCalculoAsincrono waits on.
         FinBGW = True
@@ -388,13 +400,14 @@ Public Class FRMDescriptorLagrangiano
 
                 Try
 
-                    ' Any exception from the threads, cancellation included, is dropped here;
-                    ' colouring then runs on whatever valores holds.
+                    ' Any exception from the threads, cancellation included, is passed on to the
+                    ' worker, so colouring never runs on partly filled valores.
                     Parallel.Invoke(accionesHilo)
 
                 Catch exc As Exception
 
                     Err.Clear()
+                    Throw
 
                 End Try
 
@@ -406,6 +419,9 @@ Public Class FRMDescriptorLagrangiano
                 Dim stride As Integer = bmpData.Stride
                 Dim strideAbs As Integer = Abs(stride)
                 Dim bufferSize As Integer = strideAbs * vImagenRapida.Height
+
+                bmpDatos1.UnlockBits(bmpData)
+                bmpDatos1.Dispose()
 
                 Etapa = EtapasDLD.RENDERIZADO
 
@@ -550,10 +566,12 @@ Public Class FRMDescriptorLagrangiano
 
             ConfiguraControles()
 
-            ' Stop was confirmed during the run, so the result is discarded.
+            ' Stop was confirmed during the run, or the calculation failed, so the result is discarded.
             If Deteniendo = True Then
 
                 BTNDescartar_Click(Nothing, Nothing)
+                Me.BTNResetearValores.Enabled = True
+                Me.BTNIniciar.Text = Recursos.GetString("General_Iniciar", CIRecursos)
                 GoTo RestaurarCursor
 
             End If
@@ -600,7 +618,7 @@ Public Class FRMDescriptorLagrangiano
                 Select Case MsgBox(Recursos.GetString("General_ProcesoMensaje02", CIRecursos), vbOKCancel + vbInformation, Me.Text & " - " & Recursos.GetString("General_Atencion", CIRecursos))
 
                     Case MsgBoxResult.Ok
-                        BTNGuardarImagen_Click(sender, Nothing)
+                        BTNGuardarImagen_Click(Me.BTNGuardarImagen, Nothing)
 
                     Case MsgBoxResult.Cancel
 
@@ -656,6 +674,7 @@ RestaurarCursor:
         ' Always ends up telling whether an image was passed, whatever the caller set before.
         MostrandoImagen = Not IsNothing(Imagen)
 
+        If IsNothing(mbVistaPrevia) = False Then mbVistaPrevia.Dispose()
         mbVistaPrevia = New Bitmap(PBVistaPreviaDLD.ClientSize.Width, PBVistaPreviaDLD.ClientSize.Height)
         Dim g As Graphics = Graphics.FromImage(mbVistaPrevia)
         g.Clear(Color.FromArgb(160, 255, 255, 255))
@@ -669,9 +688,12 @@ RestaurarCursor:
                 tamañoVista.Height = Max(CInt(tamañoVista.Width / relacionAspecto), 1)
             End If
 
+            Dim imagenProvisional As Boolean = IsNothing(Imagen)
             If IsNothing(Imagen) Then
                 Imagen = New Bitmap(tamañoVista.Width, tamañoVista.Height)
-                Graphics.FromImage(Imagen).Clear(Color.White)
+                Using gProvisional As Graphics = Graphics.FromImage(Imagen)
+                    gProvisional.Clear(Color.White)
+                End Using
             End If
 
             Dim rect As New Rectangle(New Point(CInt(mbVistaPrevia.Width / 2 - tamañoVista.Width / 2), CInt(mbVistaPrevia.Height / 2 - tamañoVista.Height / 2)), tamañoVista)
@@ -684,7 +706,12 @@ RestaurarCursor:
             g.Clear(Color.Transparent)
             g.DrawImage(Imagen, rect)
 
+            regActivo.Dispose()
+            If imagenProvisional Then Imagen.Dispose()
+
         End If
+
+        g.Dispose()
 
         Return mbVistaPrevia
 
