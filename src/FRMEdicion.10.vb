@@ -24,6 +24,8 @@ Partial Friend Class FRMEdicion
                 End If
                 ' Each hover draws on a fresh copy, so MBTrampa stays the clean base and old
                 ' highlights never build up.
+                If Not IsNothing(GraficosMBTrampaCopia) Then GraficosMBTrampaCopia.Dispose()
+                If Not IsNothing(MBTrampaCopia) AndAlso MBTrampaCopia IsNot MBTrampa Then MBTrampaCopia.Dispose()
                 MBTrampaCopia = New Bitmap(MBTrampa)
                 GraficosMBTrampaCopia = Graphics.FromImage(MBTrampaCopia)
                 GraficosMBTrampaCopia.SmoothingMode = SmoothingMode.HighQuality
@@ -31,49 +33,65 @@ Partial Friend Class FRMEdicion
                 ' to the earlier zone.
                 If RectanguloSueriorIzquierdo.Contains(PBVistaPreviaTrampa.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampa.Cursor = Cursors.PanNW
-                    GraficosMBTrampaCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloSueriorIzquierdo)
+                    Using BrochaZona As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                        GraficosMBTrampaCopia.FillRectangle(BrochaZona, RectanguloSueriorIzquierdo)
+                    End Using
                     GraficosMBTrampaCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloSueriorIzquierdo)
                     PBVistaPreviaTrampa.Image = MBTrampaCopia
                     TTSelectorTrampa.Hide(PBVistaPreviaTrampa)
                 ElseIf RectanguloSuerior.Contains(PBVistaPreviaTrampa.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampa.Cursor = Cursors.PanNorth
-                    GraficosMBTrampaCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloSuerior)
+                    Using BrochaZona As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                        GraficosMBTrampaCopia.FillRectangle(BrochaZona, RectanguloSuerior)
+                    End Using
                     GraficosMBTrampaCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloSuerior)
                     PBVistaPreviaTrampa.Image = MBTrampaCopia
                     TTSelectorTrampa.Hide(PBVistaPreviaTrampa)
                 ElseIf RectanguloSueriorDerecho.Contains(PBVistaPreviaTrampa.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampa.Cursor = Cursors.PanNE
-                    GraficosMBTrampaCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloSueriorDerecho)
+                    Using BrochaZona As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                        GraficosMBTrampaCopia.FillRectangle(BrochaZona, RectanguloSueriorDerecho)
+                    End Using
                     GraficosMBTrampaCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloSueriorDerecho)
                     PBVistaPreviaTrampa.Image = MBTrampaCopia
                     TTSelectorTrampa.Hide(PBVistaPreviaTrampa)
                 ElseIf RectanguloDerecho.Contains(PBVistaPreviaTrampa.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampa.Cursor = Cursors.PanEast
-                    GraficosMBTrampaCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloDerecho)
+                    Using BrochaZona As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                        GraficosMBTrampaCopia.FillRectangle(BrochaZona, RectanguloDerecho)
+                    End Using
                     GraficosMBTrampaCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloDerecho)
                     PBVistaPreviaTrampa.Image = MBTrampaCopia
                     TTSelectorTrampa.Hide(PBVistaPreviaTrampa)
                 ElseIf RectanguloInferiorDerecho.Contains(PBVistaPreviaTrampa.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampa.Cursor = Cursors.PanSE
-                    GraficosMBTrampaCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloInferiorDerecho)
+                    Using BrochaZona As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                        GraficosMBTrampaCopia.FillRectangle(BrochaZona, RectanguloInferiorDerecho)
+                    End Using
                     GraficosMBTrampaCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloInferiorDerecho)
                     PBVistaPreviaTrampa.Image = MBTrampaCopia
                     TTSelectorTrampa.Hide(PBVistaPreviaTrampa)
                 ElseIf RectanguloInferior.Contains(PBVistaPreviaTrampa.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampa.Cursor = Cursors.PanSouth
-                    GraficosMBTrampaCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloInferior)
+                    Using BrochaZona As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                        GraficosMBTrampaCopia.FillRectangle(BrochaZona, RectanguloInferior)
+                    End Using
                     GraficosMBTrampaCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloInferior)
                     PBVistaPreviaTrampa.Image = MBTrampaCopia
                     TTSelectorTrampa.Hide(PBVistaPreviaTrampa)
                 ElseIf RectanguloInferiorIzquierdo.Contains(PBVistaPreviaTrampa.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampa.Cursor = Cursors.PanSW
-                    GraficosMBTrampaCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloInferiorIzquierdo)
+                    Using BrochaZona As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                        GraficosMBTrampaCopia.FillRectangle(BrochaZona, RectanguloInferiorIzquierdo)
+                    End Using
                     GraficosMBTrampaCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloInferiorIzquierdo)
                     PBVistaPreviaTrampa.Image = MBTrampaCopia
                     TTSelectorTrampa.Hide(PBVistaPreviaTrampa)
                 ElseIf RectanguloIzquierdo.Contains(PBVistaPreviaTrampa.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampa.Cursor = Cursors.PanWest
-                    GraficosMBTrampaCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloIzquierdo)
+                    Using BrochaZona As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                        GraficosMBTrampaCopia.FillRectangle(BrochaZona, RectanguloIzquierdo)
+                    End Using
                     GraficosMBTrampaCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloIzquierdo)
                     PBVistaPreviaTrampa.Image = MBTrampaCopia
                     TTSelectorTrampa.Hide(PBVistaPreviaTrampa)
