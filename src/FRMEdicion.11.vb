@@ -190,18 +190,24 @@ Partial Friend Class FRMEdicion
         ' so MBRotacion stays unmarked and can be shown again as soon as the pointer leaves a side
         ' area.
         If e.Button = Windows.Forms.MouseButtons.None Then
+            Dim MBRotacionCopiaAnterior As Image = MBRotacionCopia
+            If Not IsNothing(GraficosMBRotacionCopia) Then GraficosMBRotacionCopia.Dispose()
             MBRotacionCopia = New Bitmap(MBRotacion)
             GraficosMBRotacionCopia = Graphics.FromImage(MBRotacionCopia)
             GraficosMBRotacionCopia.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
 
             If RectanguloDerechoExtendido.Contains(PBVistaPreviaRotacion.PointToClient(Cursor.Position)) Then
                 PBVistaPreviaRotacion.Cursor = Cursors.PanEast
-                GraficosMBRotacionCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloDerechoExtendido)
+                Using Pincel As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                    GraficosMBRotacionCopia.FillRectangle(Pincel, RectanguloDerechoExtendido)
+                End Using
                 GraficosMBRotacionCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloDerechoExtendido)
                 PBVistaPreviaRotacion.Image = MBRotacionCopia
             ElseIf RectanguloIzquierdoExtendido.Contains(PBVistaPreviaRotacion.PointToClient(Cursor.Position)) Then
                 PBVistaPreviaRotacion.Cursor = Cursors.PanWest
-                GraficosMBRotacionCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloIzquierdoExtendido)
+                Using Pincel As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                    GraficosMBRotacionCopia.FillRectangle(Pincel, RectanguloIzquierdoExtendido)
+                End Using
                 GraficosMBRotacionCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloIzquierdoExtendido)
                 PBVistaPreviaRotacion.Image = MBRotacionCopia
             Else
@@ -217,6 +223,8 @@ Partial Friend Class FRMEdicion
                     PBVistaPreviaRotacion.Cursor = Cursors.NoMoveHoriz
                 End If
             End If
+
+            If Not IsNothing(MBRotacionCopiaAnterior) Then MBRotacionCopiaAnterior.Dispose()
         Else
             ' Synthetic events from held buttons always pass. Real mouse moves are ignored while a
             ' held-button repeat is running, so the two inputs cannot both drive the angle.
@@ -284,22 +292,26 @@ Partial Friend Class FRMEdicion
 
                 PBVistaPreviaRotacion.BackColor = Color.White
 
+                Dim MBRotacionAnterior As Image = MBRotacion
+
                 If RBEje.Checked Then
                     ' The preview is rotated by the pending total minus the canvas's current
                     ' rotation, converted from radians to degrees. When the active canvas is
                     ' hidden, that rotation counts as 0.
-                    MBRotacion = RotaImagen(New Bitmap(My.Resources.EjeCoordenadas), DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
+                    MBRotacion = RotaRecurso(My.Resources.EjeCoordenadas, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
                     PBVistaPreviaRotacion.Image = MBRotacion
                 ElseIf RBEstrella.Checked Then
-                    MBRotacion = RotaImagen(New Bitmap(My.Resources.PuntosCardinales), DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
+                    MBRotacion = RotaRecurso(My.Resources.PuntosCardinales, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
                     PBVistaPreviaRotacion.Image = MBRotacion
                 ElseIf RBMapa.Checked Then
-                    MBRotacion = RotaImagen(New Bitmap(My.Resources.Mapamundi), DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
+                    MBRotacion = RotaRecurso(My.Resources.Mapamundi, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
                     PBVistaPreviaRotacion.Image = MBRotacion
                 ElseIf RBMandelbrot.Checked Then
-                    MBRotacion = RotaImagen(New Bitmap(My.Resources.MandelbrotByN), DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
+                    MBRotacion = RotaRecurso(My.Resources.MandelbrotByN, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
                     PBVistaPreviaRotacion.Image = MBRotacion
                 End If
+
+                If Not IsNothing(MBRotacionAnterior) AndAlso MBRotacionAnterior IsNot MBRotacion Then MBRotacionAnterior.Dispose()
 
                 Dim ValorItem As Double = DesplazamientoRotacion + NuevoDesplazamientoRotacion
 
@@ -323,6 +335,15 @@ Partial Friend Class FRMEdicion
         End If
 
     End Sub
+
+    Private Function RotaRecurso(ByVal Recurso As Bitmap, ByVal Grados As Double) As Bitmap
+        Using Recurso
+            Dim Copia As New Bitmap(Recurso)
+            Dim Resultado As Bitmap = RotaImagen(Copia, Grados)
+            If Resultado IsNot Copia Then Copia.Dispose()
+            Return Resultado
+        End Using
+    End Function
 
     Private Sub PBVistaPreviaRotacion_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PBVistaPreviaRotacion.MouseUp
 
@@ -480,8 +501,11 @@ Partial Friend Class FRMEdicion
         For X = 0 To MBTiraColor.Width - 1
             ' Each pixel column is one vertical line coloured by the palette entry at the
             ' rounded-down index.
-            GraphicMB.DrawLine(New Pen(PaletaTrampa.DameColor(Floor(X * Relacion)), 1), X, 0, X, MBTiraColor.Height - 1)
+            Using Lapiz As New Pen(PaletaTrampa.DameColor(Floor(X * Relacion)), 1)
+                GraphicMB.DrawLine(Lapiz, X, 0, X, MBTiraColor.Height - 1)
+            End Using
         Next
+        GraphicMB.Dispose()
 
         PBVistaPreviaTiraColor.Image = MBTiraColor
 
