@@ -112,7 +112,7 @@ Partial Friend Class FRMEdicion
                 End If
             End If
         End If
-        TTLBPatrones.Hide(LBPaletas)
+        TTLBPatrones.Hide(LBPatrones)
         ConfiguraPestañaTrampa()
     End Sub
 
@@ -614,7 +614,7 @@ FinProceso:
                 If LBSuperFormulas.SelectedIndex = -1 Then
                     LBSuperFormulas.SelectedIndex = 0
                 Else
-                    LBTrampas_SelectedIndexChanged(Nothing, Nothing)
+                    LBSuperFormulas_SelectedIndexChanged(Nothing, Nothing)
                 End If
             End If
             LBSuperFormulas.Focus()
