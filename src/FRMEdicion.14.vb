@@ -419,7 +419,7 @@ Partial Friend Class FRMEdicion
                 ' none. Indeterminate leaves everything as it is.
                 If (CBPaletas.SelectedIndex > -1 AndAlso CBPaletas.SelectedItem.ToString() = Recursos.GetString("General_STRPorDefecto", CIRecursos)) OrElse (DameClaveTipoTrampaNombre(DameNombreTrampaConfigurada()) <> AlgoritmoTrampaOrbital.PATRON AndAlso CByte(DameClaveTipoTrampaNombre(DameNombreTrampaConfigurada())) <> 0) Then
 
-                    If CBPaletas.SelectedItem.ToString() = Recursos.GetString("General_STRPorDefecto", CIRecursos) Then
+                    If CBPaletas.SelectedIndex > -1 AndAlso CBPaletas.SelectedItem.ToString() = Recursos.GetString("General_STRPorDefecto", CIRecursos) Then
                         PaletaTrampa = PaletaColor.DamePaleta(Recursos.GetString("General_STRPorDefecto", CIGuardar), MainFormInstance.FRMActivo._Parametros.Algoritmo, True, 0, Nothing)
                         PaletaTrampa.Desplazamiento = DesplazamientoPaletaTrampa
                     End If
@@ -454,6 +454,7 @@ Partial Friend Class FRMEdicion
     ''' </summary>
     Private Sub HSBOpacidadTrampa_MouseEnter(sender As Object, e As EventArgs) Handles HSBOpacidadTrampa.MouseEnter
         TTAlpha.RemoveAll()
+        TTAlpha.Dispose()
         TTAlpha = New ToolTip With {
             .InitialDelay = 1000,
             .AutoPopDelay = 10000,
