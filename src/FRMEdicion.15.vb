@@ -192,7 +192,9 @@ Partial Friend Class FRMEdicion
             auxAnguloReferenciaTrampaOrbital = Divisores360(HSBDivisorTrampa.Value)
             ' Bold marks divisors that split the circle into an even number of parts: 45 gives 8
             ' (bold), 120 gives 3 (regular).
+            Dim FuenteAnterior As Font = LBLValorDivisorTrampa.Font
             LBLValorDivisorTrampa.Font = If((360 / Divisores360(HSBDivisorTrampa.Value)) Mod 2 = 0, New Font(LBLValorDivisorTrampa.Font, FontStyle.Bold), New Font(LBLValorDivisorTrampa.Font, FontStyle.Regular))
+            If Not IsNothing(LBLValorDivisorTrampa.Parent) AndAlso FuenteAnterior IsNot LBLValorDivisorTrampa.Parent.Font Then FuenteAnterior.Dispose()
             LBLValorDivisorTrampa.Text = Divisores360(HSBDivisorTrampa.Value) & " º"
             LBLValorDivisorTrampa.Left = HSBDivisorTrampa.Left - LBLValorDivisorTrampa.Width
             LBLValorDivisorTrampa.Visible = True
@@ -321,7 +323,7 @@ Partial Friend Class FRMEdicion
         ' nothing.
         If DesplazamientoRotacion = 0 OrElse Math.Abs(DesplazamientoRotacion) = 360 Then
         ElseIf FRMActivo.Interrupcion = 0 AndAlso (Math.Abs(CInt(DesplazamientoRotacion)) = 180 Or (FRMActivo.MBLienzo.Width = FRMActivo.MBLienzo.Height AndAlso Math.Abs(CInt(DesplazamientoRotacion)) Mod 90 = 0)) Then
-            RotarSinCalcular(DesplazamientoRotacion, MainFormInstance.FRMActivo)
+            RotarSinCalcular(DesplazamientoRotacion, FRMActivo)
         Else
             ' Rotates about the centre of the current bounds, first taken through the applied
             ' rotation, by the net turn converted to radians with its sign flipped.
@@ -411,7 +413,7 @@ Partial Friend Class FRMEdicion
             ' Either snaps to an XMin..XMax by YMin..YMax window around the current centre, or
             ' moves every edge out by half that extent. With XMin..XMax = -2..2 each X edge moves
             ' 2, so the width grows by 4.
-            If FRMActivo._Parametros.FXmin > XFMin OrElse FRMActivo._Parametros.FXmax < XFMax AndAlso FRMActivo._Parametros.FYmin > YFMin AndAlso FRMActivo._Parametros.FYmax < YFMax Then
+            If (FRMActivo._Parametros.FXmin > XFMin OrElse FRMActivo._Parametros.FXmax < XFMax) AndAlso FRMActivo._Parametros.FYmin > YFMin AndAlso FRMActivo._Parametros.FYmax < YFMax Then
                 FRMActivo._Parametros.FXmin = XFMin
                 FRMActivo._Parametros.FXmax = XFMax
                 FRMActivo._Parametros.FYmin = YFMin
