@@ -389,19 +389,25 @@ Partial Friend Class FRMEdicion
 		PBVistaPreviaRotacion.BackColor = Color.White
 		If RBEje.Checked = True Then
 			' MBRotacion keeps the last rotated image so that MouseLeave can put it back.
-			MBRotacion = Imagenes.RotaImagen(New Bitmap(My.Resources.EjeCoordenadas), DesplazamientoRotacion - AnguloActual)
-			PBVistaPreviaRotacion.Image = MBRotacion
+			PonRotacion(My.Resources.EjeCoordenadas, DesplazamientoRotacion - AnguloActual)
 		ElseIf RBEstrella.Checked = True Then
-			MBRotacion = Imagenes.RotaImagen(New Bitmap(My.Resources.PuntosCardinales), DesplazamientoRotacion - AnguloActual)
-			PBVistaPreviaRotacion.Image = MBRotacion
+			PonRotacion(My.Resources.PuntosCardinales, DesplazamientoRotacion - AnguloActual)
 		ElseIf RBMapa.Checked = True Then
-			MBRotacion = Imagenes.RotaImagen(New Bitmap(My.Resources.Mapamundi), DesplazamientoRotacion - AnguloActual)
-			PBVistaPreviaRotacion.Image = MBRotacion
+			PonRotacion(My.Resources.Mapamundi, DesplazamientoRotacion - AnguloActual)
 		ElseIf RBMandelbrot.Checked = True Then
-			MBRotacion = Imagenes.RotaImagen(New Bitmap(My.Resources.MandelbrotByN), DesplazamientoRotacion - AnguloActual)
-			PBVistaPreviaRotacion.Image = MBRotacion
+			PonRotacion(My.Resources.MandelbrotByN, DesplazamientoRotacion - AnguloActual)
 		End If
 		TemporizadorRotacion.Stop()
+	End Sub
+	Private Sub PonRotacion(ByVal Recurso As Bitmap, ByVal Angulo As Double)
+		Dim Anterior = MBRotacion
+		Using Recurso
+			Using Copia As New Bitmap(Recurso)
+				MBRotacion = Imagenes.RotaImagen(Copia, Angulo)
+			End Using
+		End Using
+		PBVistaPreviaRotacion.Image = MBRotacion
+		If Anterior IsNot Nothing AndAlso Anterior IsNot MBRotacion Then Anterior.Dispose()
 	End Sub
 #End Region
 
