@@ -205,7 +205,9 @@ Partial Class FRMEdicion
 
             ' Bold means 360 / AnguloReferencia is an even number. For example, 45 gives 8 and is
             ' bold, 120 gives 3 and is regular, and 50 gives 7.2 and is regular.
+            Dim FuenteAnterior As Font = LBLValorDivisor.Font
             LBLValorDivisor.Font = If(((360 / AnguloReferencia) Mod 2) = 0, New Font(LBLValorDivisor.Font, FontStyle.Bold), New Font(LBLValorDivisor.Font, FontStyle.Regular))
+            If LBLValorDivisor.Parent IsNot Nothing AndAlso FuenteAnterior IsNot LBLValorDivisor.Parent.Font Then FuenteAnterior.Dispose()
             LBLValorDivisor.Text = AnguloReferencia & " º"
             ' Right-align the value 4 pixels left of the info panel. This is set after the text so
             ' the width of the new text is used.
@@ -399,7 +401,9 @@ Partial Class FRMEdicion
     Private Sub DibujaColoracion()
 
         'Dibuja la ventana para mostrar la previsualización
+        Dim MBAnterior = MBColoracion
         MBColoracion = New Bitmap(PBVistaPreviaColoracion.ClientSize.Width, PBVistaPreviaColoracion.ClientSize.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+        Dim MBInicial As Bitmap = MBColoracion
         Dim Renderizador As Graphics = Graphics.FromImage(MBColoracion)
 
         ' Start from opaque black. The escape strip draws over it, and the other modes replace
@@ -511,7 +515,7 @@ Partial Class FRMEdicion
                 ' Parallel.For has finished by this point, so every row of the column used the
                 ' same FrX.
                 FrX += DeltaX
-                FrY = ParamTemp.FYmax - DeltaY
+                FrY = FYmax
 
             Next
 
@@ -675,14 +679,18 @@ Partial Class FRMEdicion
 
                 If CHKSuavizadoColoracion.Checked Then
 
-                    Renderizador.DrawLine(New Pen(PaletaColoracion.DameColorSuave((xCoord * TmpInterpolacion), PaletaColoracion.Longitud), 1),
-                                          xCoord, 0, xCoord, MBColoracion.Height - 1)
+                    Using Lapiz As New Pen(PaletaColoracion.DameColorSuave((xCoord * TmpInterpolacion), PaletaColoracion.Longitud), 1)
+                        Renderizador.DrawLine(Lapiz,
+                                              xCoord, 0, xCoord, MBColoracion.Height - 1)
+                    End Using
 
                 Else
 
                     ' Floor keeps the index below Longitud, because (Width - 1) × Longitud / Width
                     ' is always less than Longitud.
-                    Renderizador.DrawLine(New Pen(PaletaColoracion.DameColor(CInt(Math.Floor(xCoord * TmpInterpolacion))), 1), xCoord, 0, xCoord, MBColoracion.Height - 1)
+                    Using Lapiz As New Pen(PaletaColoracion.DameColor(CInt(Math.Floor(xCoord * TmpInterpolacion))), 1)
+                        Renderizador.DrawLine(Lapiz, xCoord, 0, xCoord, MBColoracion.Height - 1)
+                    End Using
 
                 End If
 
@@ -690,8 +698,12 @@ Partial Class FRMEdicion
 
         End If
 
+        Renderizador.Dispose()
+        If MBInicial IsNot MBColoracion Then MBInicial.Dispose()
+
         'Dibuja la ventana para mostrar la previsualización
         PBVistaPreviaColoracion.Image = MBColoracion
+        If MBAnterior IsNot Nothing AndAlso MBAnterior IsNot MBColoracion Then MBAnterior.Dispose()
 
     End Sub
 
