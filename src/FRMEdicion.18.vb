@@ -468,6 +468,7 @@ Partial Friend Class FRMEdicion
                 NombrePaletaActiva = TraduceCadena(NombrePaletaActiva)
                 If Not IsNothing(PPaletaColoracion.Tag) AndAlso NombrePaletaActiva <> PPaletaColoracion.Tag.ToString Then
                     Dim existeenloscambios = True
+                    Dim ImagenAnterior As System.Drawing.Image = PPaletaColoracion.BackgroundImage
                     ' Comparing with True reduces each test to IndexOfKey > -1. Built-in, external
                     ' and custom lists are searched in that order, and the first hit wins.
                     If existeenloscambios = (FRMArchivo.ILMiniaturasPaletasIntegradas.Images.IndexOfKey(NombrePaletaActiva) > -1) Then
@@ -476,6 +477,9 @@ Partial Friend Class FRMEdicion
                         PPaletaColoracion.BackgroundImage = New Bitmap(FRMArchivo.ILMiniaturasPaletasExternas.Images(NombrePaletaActiva), New Size(18, 18))
                     ElseIf existeenloscambios = (FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images.IndexOfKey(NombrePaletaActiva) > -1) Then
                         PPaletaColoracion.BackgroundImage = New Bitmap(FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images(NombrePaletaActiva), New Size(18, 18))
+                    End If
+                    If ImagenAnterior IsNot Nothing AndAlso ImagenAnterior IsNot PPaletaColoracion.BackgroundImage Then
+                        ImagenAnterior.Dispose()
                     End If
                     ' Tag is updated even when no list holds the name, and the previous image then
                     ' stays.
@@ -487,12 +491,16 @@ Partial Friend Class FRMEdicion
                 NombrePaletaActiva = TraduceCadena(NombrePaletaActiva)
                 If Not IsNothing(PPaletaColoracion.Tag) AndAlso NombrePaletaActiva <> PPaletaColoracion.Tag.ToString Then
                     Dim existeenloscambios = True
+                    Dim ImagenAnterior As System.Drawing.Image = PPaletaColoracion.BackgroundImage
                     If existeenloscambios = (FRMArchivo.ILMiniaturasPaletasIntegradas.Images.IndexOfKey(NombrePaletaActiva) > -1) Then
                         PPaletaColoracion.BackgroundImage = New Bitmap(FRMArchivo.ILMiniaturasPaletasIntegradas.Images(NombrePaletaActiva), New Size(18, 18))
                     ElseIf existeenloscambios = (FRMArchivo.ILMiniaturasPaletasExternas.Images.IndexOfKey(NombrePaletaActiva) > -1) Then
                         PPaletaColoracion.BackgroundImage = New Bitmap(FRMArchivo.ILMiniaturasPaletasExternas.Images(NombrePaletaActiva), New Size(18, 18))
                     ElseIf existeenloscambios = (FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images.IndexOfKey(NombrePaletaActiva) > -1) Then
                         PPaletaColoracion.BackgroundImage = New Bitmap(FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images(NombrePaletaActiva), New Size(18, 18))
+                    End If
+                    If ImagenAnterior IsNot Nothing AndAlso ImagenAnterior IsNot PPaletaColoracion.BackgroundImage Then
+                        ImagenAnterior.Dispose()
                     End If
                     PPaletaColoracion.Tag = NombrePaletaActiva
                     PPaletaColoracion.Refresh()
