@@ -22,8 +22,7 @@ Partial Friend Class FRMEdicion
                     InterrumpirSelector = False
                     ' The drag draws only on this fresh copy, so MBColoracion stays the untouched
                     ' base that each frame is redrawn from.
-                    MBColoracionCopia = New Bitmap(MBColoracion)
-                    GraficosMBColoracionCopia = Graphics.FromImage(MBColoracionCopia)
+                    RenuevaCopiaColoracion()
                     ' Start and current points both begin at the press position, so the first move
                     ' measures its offset from here.
                     X1C = e.X
@@ -69,8 +68,7 @@ Partial Friend Class FRMEdicion
                 ' extended left and right zones.
                 If sender.ToString = "AccesoDirecto" OrElse RectanguloInteriorExtendido.Contains(PBVistaPreviaColoracion.PointToClient(Cursor.Position)) Then
                     InterrumpirSelector = False
-                    MBColoracionCopia = New Bitmap(MBColoracion)
-                    GraficosMBColoracionCopia = Graphics.FromImage(MBColoracionCopia)
+                    RenuevaCopiaColoracion()
                     X1C = e.X
                     Y1C = e.Y
                     X2C = e.X
@@ -115,8 +113,7 @@ Partial Friend Class FRMEdicion
                 End If
                 ' A fresh copy on every hover event means only the current zone's highlight is
                 ' ever visible.
-                MBColoracionCopia = New Bitmap(MBColoracion)
-                GraficosMBColoracionCopia = Graphics.FromImage(MBColoracionCopia)
+                RenuevaCopiaColoracion()
                 GraficosMBColoracionCopia.SmoothingMode = SmoothingMode.HighQuality
                 If RectanguloSueriorIzquierdo.Contains(PBVistaPreviaColoracion.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaColoracion.Cursor = Cursors.PanNW
@@ -177,8 +174,7 @@ Partial Friend Class FRMEdicion
                 If IsNothing(MBColoracion) Then
                     MBColoracion = New Bitmap(PBVistaPreviaColoracion.ClientSize.Width, PBVistaPreviaColoracion.ClientSize.Height, Imaging.PixelFormat.Format32bppArgb)
                 End If
-                MBColoracionCopia = New Bitmap(MBColoracion)
-                GraficosMBColoracionCopia = Graphics.FromImage(MBColoracionCopia)
+                RenuevaCopiaColoracion()
                 GraficosMBColoracionCopia.SmoothingMode = SmoothingMode.HighQuality
                 If RectanguloDerechoExtendido.Contains(PBVistaPreviaColoracion.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaColoracion.Cursor = Cursors.PanEast
@@ -356,6 +352,7 @@ Partial Friend Class FRMEdicion
                         X1C = X2C
                     Else
                         TocadoBordeDerecho = False
+                        TocadoBordeIzquierdo = False
                     End If
                     ' The index changes only on a full step of exactly ±1. Fractional progress
                     ' only waits.
@@ -392,6 +389,21 @@ Partial Friend Class FRMEdicion
                     End If
                 End If
             End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Replaces MBColoracionCopia and its Graphics with a fresh copy of MBColoracion and frees the
+    ''' previous ones. If the previous copy is on screen, the new copy is shown in its place first.
+    ''' </summary>
+    Private Sub RenuevaCopiaColoracion()
+        Dim CopiaAnterior As Image = MBColoracionCopia
+        If Not IsNothing(GraficosMBColoracionCopia) Then GraficosMBColoracionCopia.Dispose()
+        MBColoracionCopia = New Bitmap(MBColoracion)
+        GraficosMBColoracionCopia = Graphics.FromImage(MBColoracionCopia)
+        If Not IsNothing(CopiaAnterior) Then
+            If PBVistaPreviaColoracion.Image Is CopiaAnterior Then PBVistaPreviaColoracion.Image = MBColoracionCopia
+            CopiaAnterior.Dispose()
         End If
     End Sub
 
