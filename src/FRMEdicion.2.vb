@@ -98,7 +98,7 @@ Partial Friend Class FRMEdicion
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(disposing As Boolean)
-        ' The bitmaps, pen and components are released only on an explicit Dispose, not from the
+        ' The bitmaps, pens and components are released only on an explicit Dispose, not from the
         ' finalizer path.
         If disposing Then
             If MBPaleta IsNot Nothing Then
@@ -115,6 +115,12 @@ Partial Friend Class FRMEdicion
             End If
             If LapizBlancoDiscontinuoPersonalizadoLargo IsNot Nothing Then
                 LapizBlancoDiscontinuoPersonalizadoLargo.Dispose()
+            End If
+            If LapizBlancoDiscontinuoPersonalizadoCorto IsNot Nothing Then
+                LapizBlancoDiscontinuoPersonalizadoCorto.Dispose()
+            End If
+            If LapizAzulDiscontinuoPersonalizado IsNot Nothing Then
+                LapizAzulDiscontinuoPersonalizado.Dispose()
             End If
             If components IsNot Nothing Then
                 components.Dispose()
