@@ -348,21 +348,24 @@ Partial Friend Class FRMEdicion
                 Case Enumeraciones.TipoPaleta.INTEGRADA
                     ' An index past the image list draws only the background and the white block.
                     If e.Index < FRMArchivo.ILMiniaturasPaletasIntegradas.Images.Count Then
-                        Dim imagen As Bitmap = New Bitmap(FRMArchivo.ILMiniaturasPaletasIntegradas.Images(e.Index), New Size(LADO_MINIATURA, LADO_MINIATURA))
-                        e.Graphics.DrawImage(imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
-                        e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasIntegradas.Images.Keys(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + LADO_MINIATURA + MARGEN_IMAGEN, e.Bounds.Top)
+                        Using imagen As Bitmap = New Bitmap(FRMArchivo.ILMiniaturasPaletasIntegradas.Images(e.Index), New Size(LADO_MINIATURA, LADO_MINIATURA)), pincel As New SolidBrush(e.ForeColor)
+                            e.Graphics.DrawImage(imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                            e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasIntegradas.Images.Keys(e.Index), e.Font, pincel, e.Bounds.Left + LADO_MINIATURA + MARGEN_IMAGEN, e.Bounds.Top)
+                        End Using
                     End If
                 Case Enumeraciones.TipoPaleta.EXTERNA
                     If e.Index < FRMArchivo.ILMiniaturasPaletasExternas.Images.Count Then
-                        Dim imagen As Bitmap = New Bitmap(FRMArchivo.ILMiniaturasPaletasExternas.Images(e.Index), New Size(LADO_MINIATURA, LADO_MINIATURA))
-                        e.Graphics.DrawImage(imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
-                        e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasExternas.Images.Keys(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + LADO_MINIATURA + MARGEN_IMAGEN, e.Bounds.Top)
+                        Using imagen As Bitmap = New Bitmap(FRMArchivo.ILMiniaturasPaletasExternas.Images(e.Index), New Size(LADO_MINIATURA, LADO_MINIATURA)), pincel As New SolidBrush(e.ForeColor)
+                            e.Graphics.DrawImage(imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                            e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasExternas.Images.Keys(e.Index), e.Font, pincel, e.Bounds.Left + LADO_MINIATURA + MARGEN_IMAGEN, e.Bounds.Top)
+                        End Using
                     End If
                 Case Enumeraciones.TipoPaleta.PERSONALIZADA
                     If e.Index < FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images.Count Then
-                        Dim imagen As Bitmap = New Bitmap(FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images(e.Index), New Size(LADO_MINIATURA, LADO_MINIATURA))
-                        e.Graphics.DrawImage(imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
-                        e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images.Keys(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + LADO_MINIATURA + MARGEN_IMAGEN, e.Bounds.Top)
+                        Using imagen As Bitmap = New Bitmap(FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images(e.Index), New Size(LADO_MINIATURA, LADO_MINIATURA)), pincel As New SolidBrush(e.ForeColor)
+                            e.Graphics.DrawImage(imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                            e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images.Keys(e.Index), e.Font, pincel, e.Bounds.Left + LADO_MINIATURA + MARGEN_IMAGEN, e.Bounds.Top)
+                        End Using
                     End If
             End Select
             ' Ajusto ancho combo
