@@ -31,7 +31,10 @@ Partial Friend Class FRMEdicion
                 Dim DimensionesTexto As Size = TextRenderer.MeasureText(FRMArchivo.ILMiniaturasPaletasIntegradas.Images.Keys(e.Index), e.Font)
 
                 e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
-                e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasIntegradas.Images.Keys(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+                Using PincelTexto As New SolidBrush(e.ForeColor)
+                    e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasIntegradas.Images.Keys(e.Index), e.Font, PincelTexto, e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+                End Using
+                Imagen.Dispose()
 
                 ' The recorded width is icon + gap + text, so text 80 px wide gives 94.
                 AnchoItemsLBPaletas(e.Index) = AnchoImagen + AnchoEspacio + DimensionesTexto.Width
@@ -72,7 +75,10 @@ Partial Friend Class FRMEdicion
         Dim DimensionesTexto As Size = TextRenderer.MeasureText(FRMArchivo.ILMiniaturasPatrones.Images.Keys(e.Index), e.Font)
 
         e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
-        e.Graphics.DrawString(FRMArchivo.ILMiniaturasPatrones.Images.Keys(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+        Using PincelTexto As New SolidBrush(e.ForeColor)
+            e.Graphics.DrawString(FRMArchivo.ILMiniaturasPatrones.Images.Keys(e.Index), e.Font, PincelTexto, e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+        End Using
+        Imagen.Dispose()
 
         AnchoItemsLBPatrones(e.Index) = AnchoImagen + AnchoEspacio + DimensionesTexto.Width
     End Sub
@@ -101,13 +107,13 @@ Partial Friend Class FRMEdicion
     Private Sub CBSuperFormasEscape_DrawItem(sender As Object, e As DrawItemEventArgs) Handles CBSuperFormasEscape.DrawItem
         Dim AnchoImagen As Byte = 12
         Dim AnchoEspacio As Byte = 2
-        ReDim Preserve AnchoItemsCBFormulasEscape(LBSuperFormulas.Items.Count - 1)
+        ReDim Preserve AnchoItemsCBFormulasEscape(CBSuperFormasEscape.Items.Count - 1)
         e.DrawBackground()
 
         If e.Index < 0 Then Return
 
         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-        e.Graphics.FillRectangle(Brushes.White, New Rectangle(New Point(e.Bounds.Left - 1, e.Bounds.Top - 1), New Size(AnchoImagen + AnchoEspacio + 1, LBSuperFormulas.ItemHeight + 1)))
+        e.Graphics.FillRectangle(Brushes.White, New Rectangle(New Point(e.Bounds.Left - 1, e.Bounds.Top - 1), New Size(AnchoImagen + AnchoEspacio + 1, CBSuperFormasEscape.ItemHeight + 1)))
 
         If e.Index >= DLGSelector.ILMiniaturasSuperFormulasSolidas.Images.Count Then Return
         Dim Imagen As Image = Imagenes.AjustarTamaño(DLGSelector.ILMiniaturasSuperFormulasSolidas.Images(e.Index), AnchoImagen, AnchoImagen)
@@ -128,7 +134,7 @@ Partial Friend Class FRMEdicion
         If e.Index < 0 Then Return
 
         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-        e.Graphics.FillRectangle(Brushes.White, New Rectangle(New Point(e.Bounds.Left - 1, e.Bounds.Top - 1), New Size(AnchoImagen + AnchoEspacio + 1, LBSuperFormulas.ItemHeight + 1)))
+        e.Graphics.FillRectangle(Brushes.White, New Rectangle(New Point(e.Bounds.Left - 1, e.Bounds.Top - 1), New Size(AnchoImagen + AnchoEspacio + 1, LBFormulas.ItemHeight + 1)))
 
         If e.Index >= FRMArchivo.ILMiniaturasSuperFormulas.Images.Count Then Return
         Dim Imagen As Image = New Bitmap(FRMArchivo.ILMiniaturasSuperFormulas.Images(e.Index), New Size(AnchoImagen, AnchoImagen))
@@ -260,6 +266,8 @@ Partial Friend Class FRMEdicion
             'Si la imagen de vista previa de la tira de color no se ha generado, se genera
             If IsNothing(MBTiraColor) Then MBTiraColor = New Bitmap(PBVistaPreviaTiraColor.ClientSize.Width, PBVistaPreviaTiraColor.ClientSize.Height, Imaging.PixelFormat.Format32bppArgb)
             'Se establece la imagen de vista previa de la tira de color como la del gestor de memoria de bloques
+            If Not IsNothing(GraficosMBTiraColorCopia) Then GraficosMBTiraColorCopia.Dispose()
+            If Not IsNothing(MBTiraColorCopia) Then MBTiraColorCopia.Dispose()
             MBTiraColorCopia = New Bitmap(MBTiraColor)
             'Enlaza la clase Graphics al Bitmap
             GraficosMBTiraColorCopia = Graphics.FromImage(MBTiraColorCopia)
@@ -368,10 +376,14 @@ Partial Friend Class FRMEdicion
             GraficosMBTiraColorCopia.DrawImage(MBTiraColor, New Point(0, 0))
 
             'Se dibuja fuera de pantalla el efecto de desplazamiento
-            GraficosMBTiraColorCopia.DrawLine(New Pen(Brushes.DarkOrange, 2), New Point(LimiteIzquierdo, 0), New Point(LimiteIzquierdo, MBTiraColorCopia.Height - 1))
+            Using LapizNaranja As New Pen(Brushes.DarkOrange, 2)
+                GraficosMBTiraColorCopia.DrawLine(LapizNaranja, New Point(LimiteIzquierdo, 0), New Point(LimiteIzquierdo, MBTiraColorCopia.Height - 1))
+            End Using
             GraficosMBTiraColorCopia.DrawLine(LapizBlancoDiscontinuoPersonalizadoCorto, New Point(LimiteIzquierdo, 0), New Point(LimiteIzquierdo, MBTiraColorCopia.Height - 1))
 
-            GraficosMBTiraColorCopia.DrawLine(New Pen(Brushes.Lime, 2), New Point(LimiteDerecho, 0), New Point(LimiteDerecho, MBTiraColorCopia.Height - 1))
+            Using LapizVerde As New Pen(Brushes.Lime, 2)
+                GraficosMBTiraColorCopia.DrawLine(LapizVerde, New Point(LimiteDerecho, 0), New Point(LimiteDerecho, MBTiraColorCopia.Height - 1))
+            End Using
             GraficosMBTiraColorCopia.DrawLine(LapizBlancoDiscontinuoPersonalizadoCorto, New Point(LimiteDerecho, 0), New Point(LimiteDerecho, MBTiraColorCopia.Height - 1))
 
             'Se actualiza la imagen de vista previa de la tira de color
