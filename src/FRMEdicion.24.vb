@@ -182,6 +182,10 @@ Partial Friend Class FRMEdicion
             MainFormInstance.FRMActivo.UltimosParametrosAplicadosJSON = FRMExportarParametros.DameParametrosJSON(TipoParametros.CONFIGURADOS, MainFormInstance.FRMActivo, False, "", "", "")
             MainFormInstance.FRMActivo.ActualizaHistorial(False, PosicionOrigen)
 
+            ' Only the old Graphics is released: the old MBLienzo can still be shown by other
+            ' panels (File, Export parameters) until they refresh.
+            Dim GraficoAnterior As Graphics = MainFormInstance.FRMActivo.GRMBLienzo
+
             ' Gamma is applied to a clone of MBCalculo, so the unadjusted bitmap stays the source.
             ' Repeated changes do not compound. The result keeps AjustarGamma's 32-bit ARGB: Mono's
             ' picture box does not show a 24-bit bitmap.
@@ -190,6 +194,8 @@ Partial Friend Class FRMEdicion
             ' The Graphics object is recreated because MBLienzo now points to a new bitmap.
             MainFormInstance.FRMActivo.GRMBLienzo = Graphics.FromImage(MainFormInstance.FRMActivo.MBLienzo)
             MainFormInstance.FRMActivo.PBLienzo.Image = MainFormInstance.FRMActivo.MBLienzo
+
+            If Not IsNothing(GraficoAnterior) Then GraficoAnterior.Dispose()
 
             ' The Julia viewers are refreshed only when their forms are available.
             If MainFormInstance.FRMLienzoDisponible(MainFormInstance.FRMLienzoVisorJulias) Then MainFormInstance.FRMLienzoVisorJulias.ConfiguraFormulario_VisorJulia(ModoConfiguracionFormularios.ACTUALIZADO)
