@@ -400,6 +400,7 @@ Partial Friend Class FRMEdicion
         ' them are hidden here.
         TTLBTrampas.Hide(LBTrampas)
         TTLBTrampas.Hide(LBFormas)
+        TTLBTrampas.Hide(LBFormulas)
         TTLBPaletas.Hide(LBPaletas)
         TTLBPatrones.Hide(LBPatrones)
         TTLBSuperFormulas.Hide(LBSuperFormulas)
