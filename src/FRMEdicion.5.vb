@@ -555,23 +555,19 @@ Partial Friend Class FRMEdicion
 
                 If RBEje.Checked Then
 
-                    MBRotacion = Imagenes.RotaImagen(New Bitmap(My.Resources.EjeCoordenadas), DesplazamientoRotacion)
-                    PBVistaPreviaRotacion.Image = MBRotacion
+                    MuestraRotacionRecurso(My.Resources.EjeCoordenadas)
 
                 ElseIf RBEstrella.Checked Then
 
-                    MBRotacion = Imagenes.RotaImagen(New Bitmap(My.Resources.PuntosCardinales), DesplazamientoRotacion)
-                    PBVistaPreviaRotacion.Image = MBRotacion
+                    MuestraRotacionRecurso(My.Resources.PuntosCardinales)
 
                 ElseIf RBMapa.Checked Then
 
-                    MBRotacion = Imagenes.RotaImagen(New Bitmap(My.Resources.Mapamundi), DesplazamientoRotacion)
-                    PBVistaPreviaRotacion.Image = MBRotacion
+                    MuestraRotacionRecurso(My.Resources.Mapamundi)
 
                 ElseIf RBMandelbrot.Checked Then
 
-                    MBRotacion = Imagenes.RotaImagen(New Bitmap(My.Resources.MandelbrotByN), DesplazamientoRotacion)
-                    PBVistaPreviaRotacion.Image = MBRotacion
+                    MuestraRotacionRecurso(My.Resources.MandelbrotByN)
 
                 End If
 
@@ -580,6 +576,22 @@ Partial Friend Class FRMEdicion
             End If
 
         End If
+
+    End Sub
+
+    ' Rota la imagen de recurso indicada, la muestra en la vista previa y libera las imágenes que ya no se usan.
+    Private Sub MuestraRotacionRecurso(ByVal imRecurso As Image)
+
+        Dim imAnterior As Image = MBRotacion
+
+        Using bmCopia As New Bitmap(imRecurso)
+            MBRotacion = Imagenes.RotaImagen(bmCopia, DesplazamientoRotacion)
+        End Using
+        imRecurso.Dispose()
+
+        PBVistaPreviaRotacion.Image = MBRotacion
+
+        If imAnterior IsNot Nothing AndAlso imAnterior IsNot MBRotacion Then imAnterior.Dispose()
 
     End Sub
 
