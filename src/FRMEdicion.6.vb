@@ -337,7 +337,7 @@ Partial Friend Class FRMEdicion
             ' Reloads when the stored palette is volatile, when the selected name differs from the
             ' stored one, or when only the offset changed. The list text goes through
             ' TraduceCadena before it is compared with the stored name.
-            If Consultas.EsPaletaVolatil(MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre) OrElse (LBPaletas.SelectedIndex > -1 AndAlso TraduceCadena(LBPaletas.SelectedItem.ToString) <> MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre) OrElse MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Desplazamiento <> DesplazamientoPaletaPrincipal Then
+            If LBPaletas.SelectedIndex > -1 AndAlso (Consultas.EsPaletaVolatil(MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre) OrElse TraduceCadena(LBPaletas.SelectedItem.ToString) <> MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre OrElse MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Desplazamiento <> DesplazamientoPaletaPrincipal) Then
                 Dim PaletaSeleccionada = PaletaColor.DamePaleta(TraduceCadena(LBPaletas.SelectedItem.ToString), MainFormInstance.FRMActivo._Parametros.Algoritmo, True, -1, Nothing)
 
                 PaletaSeleccionada.Desplazamiento = DesplazamientoPaletaPrincipal
