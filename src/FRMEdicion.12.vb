@@ -172,8 +172,10 @@ Partial Class FRMEdicion
 
                 ' The label is bold when 360 / divisor is even. A divisor of 45 gives 8, so it is
                 ' bold; 120 gives 3, so it is regular.
+                Dim pvFuenteAnterior As Font = Me.LBLValorDivisorTrampa.Font
                 If (360 / Me.Divisores360(Me.HSBDivisorTrampa.Value)) Mod 2 = 0 Then Me.LBLValorDivisorTrampa.Font = New Font(Me.LBLValorDivisorTrampa.Font, FontStyle.Bold) _
                     Else Me.LBLValorDivisorTrampa.Font = New Font(Me.LBLValorDivisorTrampa.Font, FontStyle.Regular)
+                If Me.LBLValorDivisorTrampa.Parent IsNot Nothing AndAlso pvFuenteAnterior IsNot Me.LBLValorDivisorTrampa.Parent.Font Then pvFuenteAnterior.Dispose()
 
                 Me.LBLValorDivisorTrampa.Text = Me.Divisores360(Me.HSBDivisorTrampa.Value) & " º"
 
