@@ -229,4 +229,24 @@ Public Class FormulariosTests
         End Try
     End Sub
 
+    ' La vista previa de la coloración por distancia empieza cada columna en la fila de arriba (FYmax):
+    ' con la forma por defecto, cuya distancia no depende de x, todas las columnas salen iguales.
+    <Fact>
+    Public Sub LaVistaPreviaDeDistanciaTieneTodasLasColumnasALaMismaAltura()
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerEdicion.PerformClick()
+        Dim Edicion As FRMEdicion = Global.FFExplorer.My.MyProject.Forms.FRMEdicion
+        Edicion.TCEdicion.SelectedIndex = 1
+        Edicion.RBDistancia.Checked = True
+        For i = 1 To 30 ' la vista previa se dibuja con un temporizador
+            Threading.Thread.Sleep(100)
+            Application.DoEvents()
+        Next
+        Dim Vista As New Bitmap(Edicion.PBVistaPreviaColoracion.Image)
+        For y = 0 To Vista.Height - 1
+            Assert.Equal(Vista.GetPixel(0, y), Vista.GetPixel(1, y))
+            Assert.Equal(Vista.GetPixel(0, y), Vista.GetPixel(Vista.Width - 1, y))
+        Next
+    End Sub
+
 End Class
