@@ -130,11 +130,10 @@ Partial Friend Class AlgoritmoDibujo
 
 						potencia = Complex.Pow(puntoRotacion, exponenteZ) - Complex.One
 						Dim derivada As Complex = Complex.Pow(puntoRotacion, exponenteZ - 1) * exponenteZ
-						potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+						potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 						' Square root of f'^2 - 2·f·potencia1, with f = z^n - 1 and f' =
 						' n·z^(n-1). Example for z = 2 and exponent 2: f = 3, f' = 4,
-						' potencia1 = 3, so the radicand is 16 - 18 = -2 and the root is about
-						' 1.414i.
+						' potencia1 = 2, so the radicand is 16 - 12 = 4 and the root is 2.
 						raizPot = Complex.Sqrt(Complex.Pow(derivada, 2) - potencia * potencia1 * 2)
 						sumaRaiz = derivada + raizPot
 						restaRaiz = derivada - raizPot
@@ -160,7 +159,7 @@ Partial Friend Class AlgoritmoDibujo
 
 						potencia = Complex.Pow(puntoRotacion1, exponenteZ) - Complex.One
 						Dim derivada1 As Complex = Complex.Pow(puntoRotacion1, exponenteZ - 1) * exponenteZ
-						potencia1 = Complex.Pow(puntoRotacion1, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+						potencia1 = Complex.Pow(puntoRotacion1, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 						raizPot = Complex.Sqrt(Complex.Pow(derivada1, 2) - potencia * potencia1 * 2)
 						sumaRaiz = derivada1 + raizPot
 						restaRaiz = derivada1 - raizPot
@@ -172,7 +171,7 @@ Partial Friend Class AlgoritmoDibujo
 
 						potencia = Complex.Pow(puntoRotacion2, exponenteZ) - Complex.One
 						Dim derivada2 As Complex = Complex.Pow(puntoRotacion2, exponenteZ - 1) * exponenteZ
-						potencia1 = Complex.Pow(puntoRotacion2, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+						potencia1 = Complex.Pow(puntoRotacion2, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 						raizPot = Complex.Sqrt(Complex.Pow(derivada2, 2) - potencia * potencia1 * 2)
 						sumaRaiz = derivada2 + raizPot
 						restaRaiz = derivada2 - raizPot
@@ -224,7 +223,7 @@ Partial Friend Class AlgoritmoDibujo
 
 						potencia = Complex.Pow(puntoRotacion, exponenteZ) - Complex.One
 						Dim derivada As Complex = Complex.Pow(puntoRotacion, exponenteZ - 1) * exponenteZ
-						potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+						potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 						raizPot = Complex.Sqrt(Complex.Pow(derivada, 2) - potencia * potencia1 * 2)
 						sumaRaiz = derivada + raizPot
 						restaRaiz = derivada - raizPot
@@ -241,7 +240,7 @@ Partial Friend Class AlgoritmoDibujo
 
 						potencia = Complex.Pow(puntoRotacion1, exponenteZ) - Complex.One
 						Dim derivada1 As Complex = Complex.Pow(puntoRotacion1, exponenteZ - 1) * exponenteZ
-						potencia1 = Complex.Pow(puntoRotacion1, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+						potencia1 = Complex.Pow(puntoRotacion1, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 						raizPot = Complex.Sqrt(Complex.Pow(derivada1, 2) - potencia * potencia1 * 2)
 						sumaRaiz = derivada1 + raizPot
 						restaRaiz = derivada1 - raizPot
@@ -252,7 +251,7 @@ Partial Friend Class AlgoritmoDibujo
 
 						potencia = Complex.Pow(puntoRotacion2, exponenteZ) - Complex.One
 						Dim derivada2 As Complex = Complex.Pow(puntoRotacion2, exponenteZ - 1) * exponenteZ
-						potencia1 = Complex.Pow(puntoRotacion2, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+						potencia1 = Complex.Pow(puntoRotacion2, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 						raizPot = Complex.Sqrt(Complex.Pow(derivada2, 2) - potencia * potencia1 * 2)
 						sumaRaiz = derivada2 + raizPot
 						restaRaiz = derivada2 - raizPot
@@ -295,7 +294,7 @@ Partial Friend Class AlgoritmoDibujo
 
 						potencia = Complex.Pow(puntoRotacion, exponenteZ) - Complex.One
 						Dim derivada As Complex = Complex.Pow(puntoRotacion, exponenteZ - 1) * exponenteZ
-						potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+						potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 						raizPot = Complex.Sqrt(Complex.Pow(derivada, 2) - potencia * potencia1 * 2)
 						sumaRaiz = derivada + raizPot
 						restaRaiz = derivada - raizPot
@@ -312,7 +311,7 @@ Partial Friend Class AlgoritmoDibujo
 
 						potencia = Complex.Pow(puntoRotacion1, exponenteZ) - Complex.One
 						Dim derivada1 As Complex = Complex.Pow(puntoRotacion1, exponenteZ - 1) * exponenteZ
-						potencia1 = Complex.Pow(puntoRotacion1, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+						potencia1 = Complex.Pow(puntoRotacion1, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 						raizPot = Complex.Sqrt(Complex.Pow(derivada1, 2) - potencia * potencia1 * 2)
 						sumaRaiz = derivada1 + raizPot
 						restaRaiz = derivada1 - raizPot
@@ -325,7 +324,7 @@ Partial Friend Class AlgoritmoDibujo
 
 						potencia = Complex.Pow(puntoRotacion2, exponenteZ) - Complex.One
 						Dim derivada2 As Complex = Complex.Pow(puntoRotacion2, exponenteZ - 1) * exponenteZ
-						potencia1 = Complex.Pow(puntoRotacion2, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+						potencia1 = Complex.Pow(puntoRotacion2, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 						raizPot = Complex.Sqrt(Complex.Pow(derivada2, 2) - potencia * potencia1 * 2)
 						sumaRaiz = derivada2 + raizPot
 						restaRaiz = derivada2 - raizPot
@@ -358,7 +357,7 @@ Partial Friend Class AlgoritmoDibujo
 
 				potencia = Complex.Pow(puntoRotacion, exponenteZ) - Complex.One
 				Dim derivada As Complex = Complex.Pow(puntoRotacion, exponenteZ - 1) * exponenteZ
-				potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+				potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 				raizPot = Complex.Sqrt(Complex.Pow(derivada, 2) - potencia * potencia1 * 2)
 				sumaRaiz = derivada + raizPot
 				restaRaiz = derivada - raizPot
@@ -405,7 +404,7 @@ Partial Friend Class AlgoritmoDibujo
 
 						potencia = Complex.Pow(puntoRotacion, exponenteZ) - Complex.One
 						Dim derivada As Complex = Complex.Pow(puntoRotacion, exponenteZ - 1) * exponenteZ
-						potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+						potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 						raizPot = Complex.Sqrt(Complex.Pow(derivada, 2) - potencia * potencia1 * 2)
 						sumaRaiz = derivada + raizPot
 						restaRaiz = derivada - raizPot
@@ -447,7 +446,7 @@ Partial Friend Class AlgoritmoDibujo
 
 						potencia = Complex.Pow(puntoRotacion, exponenteZ) - Complex.One
 						Dim derivada As Complex = Complex.Pow(puntoRotacion, exponenteZ - 1) * exponenteZ
-						potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * exponenteZ - 1)
+						potencia1 = Complex.Pow(puntoRotacion, exponenteZ - 2) * (exponenteZ * (exponenteZ - 1))
 						raizPot = Complex.Sqrt(Complex.Pow(derivada, 2) - potencia * potencia1 * 2)
 						sumaRaiz = derivada + raizPot
 						restaRaiz = derivada - raizPot

@@ -97,7 +97,7 @@ Partial Friend Class AlgoritmoDibujo
                     '---------------------------------------------------
                     z2 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ) - Numerics.Complex.One
                     z3 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     ' Halley-shaped step 2·f·f' / (2·f'² − f·f''), with z2, z3 and z4 in the roles
                     ' of f, f' and f'' for f = z^ExponenteDeZ − 1.
                     modulo = z2 * z3 * 2 / (Numerics.Complex.Pow(z3, 2) * 2 - z2 * z4)
@@ -118,13 +118,13 @@ Partial Friend Class AlgoritmoDibujo
                     '******************************
                     z2X = Numerics.Complex.Pow(ZX, ExponenteDeZ) - Numerics.Complex.One
                     z3X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 1) * ExponenteDeZ
-                    z4X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    z4X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloX = z2X * z3X * 2 / (Numerics.Complex.Pow(z3X, 2) * 2 - z2X * z4X)
                     moduloX = moduloX * constante + NY
                     ZX = ZX - moduloX
                     z2Y = Numerics.Complex.Pow(ZY, ExponenteDeZ) - Numerics.Complex.One
                     z3Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 1) * ExponenteDeZ
-                    z4Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    z4Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloY = z2Y * z3Y * 2 / (Numerics.Complex.Pow(z3Y, 2) * 2 - z2Y * z4Y)
                     moduloY = moduloY * constante + NX
                     ZY = ZY - moduloY
@@ -185,7 +185,7 @@ Partial Friend Class AlgoritmoDibujo
                     '---------------------------------------------------
                     z2 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ) - Numerics.Complex.One
                     z3 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     modulo = z2 * z3 * 2 / (Numerics.Complex.Pow(z3, 2) * 2 - z2 * z4)
                     If ComplexPlugin.IsNotValid(modulo) Then
                         modulo = Numerics.Complex.Zero
@@ -198,13 +198,13 @@ Partial Friend Class AlgoritmoDibujo
                     '******************************
                     z2X = Numerics.Complex.Pow(ZX, ExponenteDeZ) - Numerics.Complex.One
                     z3X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 1) * ExponenteDeZ
-                    z4X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    z4X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloX = z2X * z3X * 2 / (Numerics.Complex.Pow(z3X, 2) * 2 - z2X * z4X)
                     moduloX = moduloX * constante + NY
                     ZX = ZX - moduloX
                     z2Y = Numerics.Complex.Pow(ZY, ExponenteDeZ) - Numerics.Complex.One
                     z3Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 1) * ExponenteDeZ
-                    z4Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    z4Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloY = z2Y * z3Y * 2 / (Numerics.Complex.Pow(z3Y, 2) * 2 - z2Y * z4Y)
                     moduloY = moduloY * constante + NX
                     ZY = ZY - moduloY
@@ -249,7 +249,7 @@ Partial Friend Class AlgoritmoDibujo
                     '---------------------------------------------------
                     z2 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ) - Numerics.Complex.One
                     z3 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     modulo = z2 * z3 * 2 / (Numerics.Complex.Pow(z3, 2) * 2 - z2 * z4)
                     If ComplexPlugin.IsNotValid(modulo) Then
                         modulo = Numerics.Complex.Zero
@@ -262,13 +262,13 @@ Partial Friend Class AlgoritmoDibujo
                     '******************************
                     z2X = Numerics.Complex.Pow(ZX, ExponenteDeZ) - Numerics.Complex.One
                     z3X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 1) * ExponenteDeZ
-                    z4X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    z4X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloX = z2X * z3X * 2 / (Numerics.Complex.Pow(z3X, 2) * 2 - z2X * z4X)
                     moduloX = moduloX * constante + NY
                     ZX = ZX - moduloX
                     z2Y = Numerics.Complex.Pow(ZY, ExponenteDeZ) - Numerics.Complex.One
                     z3Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 1) * ExponenteDeZ
-                    z4Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    z4Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloY = z2Y * z3Y * 2 / (Numerics.Complex.Pow(z3Y, 2) * 2 - z2Y * z4Y)
                     moduloY = moduloY * constante + NX
                     ZY = ZY - moduloY
@@ -308,7 +308,7 @@ Partial Friend Class AlgoritmoDibujo
                     moduloAnterior = modulo
                     z2 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ) - Numerics.Complex.One
                     z3 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     modulo = z2 * z3 * 2 / (Numerics.Complex.Pow(z3, 2) * 2 - z2 * z4)
                     If ComplexPlugin.IsNotValid(modulo) Then
                         modulo = Numerics.Complex.Zero
@@ -343,7 +343,7 @@ Partial Friend Class AlgoritmoDibujo
                         moduloAnterior = modulo
                         z2 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ) - Numerics.Complex.One
                         z3 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                        z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                        z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                         modulo = z2 * z3 * 2 / (Numerics.Complex.Pow(z3, 2) * 2 - z2 * z4)
                         If ComplexPlugin.IsNotValid(modulo) Then
                             modulo = Numerics.Complex.Zero
@@ -379,7 +379,7 @@ Partial Friend Class AlgoritmoDibujo
                         moduloAnterior = modulo
                         z2 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ) - Numerics.Complex.One
                         z3 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                        z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                        z4 = Numerics.Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                         modulo = z2 * z3 * 2 / (Numerics.Complex.Pow(z3, 2) * 2 - z2 * z4)
                         If ComplexPlugin.IsNotValid(modulo) Then
                             modulo = Numerics.Complex.Zero

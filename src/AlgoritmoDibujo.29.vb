@@ -80,7 +80,7 @@ Partial Class AlgoritmoDibujo
                     Zy_prev = Zy1
                     Num = Complex.Pow(Z, auxExponenteDeZ) - Complex.One
                     Den = Complex.Pow(Z, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     ' This is a Halley-style step built from N = z^e - 1 and D = e*z^(e-1).
                     Zp = Num * Den * 2 / (Complex.Pow(Den, 2) * 2 - Num * ZP2Den)
                     ' If the step is NaN or infinite, the loop stops with a zero step and contador
@@ -97,13 +97,13 @@ Partial Class AlgoritmoDibujo
                     ' orbit's loop and stop counting with it.
                     p = Complex.Pow(Zx, auxExponenteDeZ) - Complex.One
                     Z2Den = Complex.Pow(Zx, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP3Den = Complex.Pow(Zx, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP3Den = Complex.Pow(Zx, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     Zx1 = p * Z2Den * 2 / (Complex.Pow(Z2Den, 2) * 2 - p * ZP3Den)
                     Zx1 = Zx1 * auxConstanteR + auxConstanteC
                     Zx -= Zx1
                     p = Complex.Pow(Zy, auxExponenteDeZ) - Complex.One
                     Z2Den = Complex.Pow(Zy, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP3Den = Complex.Pow(Zy, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP3Den = Complex.Pow(Zy, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     Zy1 = p * Z2Den * 2 / (Complex.Pow(Z2Den, 2) * 2 - p * ZP3Den)
                     Zy1 = Zy1 * auxConstanteR + auxConstanteC
                     Zy -= Zy1
@@ -143,7 +143,7 @@ Partial Class AlgoritmoDibujo
                     Zy_prev = Zy1
                     Num = Complex.Pow(Z, auxExponenteDeZ) - Complex.One
                     Den = Complex.Pow(Z, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     Zp = Num * Den * 2 / (Complex.Pow(Den, 2) * 2 - Num * ZP2Den)
                     If ComplexPlugin.IsNotValid(Zp) Then
                         Zp = Complex.Zero
@@ -153,13 +153,13 @@ Partial Class AlgoritmoDibujo
                     Z -= Zp
                     p = Complex.Pow(Zx, auxExponenteDeZ) - Complex.One
                     Z2Den = Complex.Pow(Zx, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP3Den = Complex.Pow(Zx, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP3Den = Complex.Pow(Zx, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     Zx1 = p * Z2Den * 2 / (Complex.Pow(Z2Den, 2) * 2 - p * ZP3Den)
                     Zx1 = Zx1 * auxConstanteR + auxConstanteC
                     Zx -= Zx1
                     p = Complex.Pow(Zy, auxExponenteDeZ) - Complex.One
                     Z2Den = Complex.Pow(Zy, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP3Den = Complex.Pow(Zy, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP3Den = Complex.Pow(Zy, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     Zy1 = p * Z2Den * 2 / (Complex.Pow(Z2Den, 2) * 2 - p * ZP3Den)
                     Zy1 = Zy1 * auxConstanteR + auxConstanteC
                     Zy -= Zy1
@@ -196,7 +196,7 @@ Partial Class AlgoritmoDibujo
                     Zy_prev = Zy1
                     Num = Complex.Pow(Z, auxExponenteDeZ) - Complex.One
                     Den = Complex.Pow(Z, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     Zp = Num * Den * 2 / (Complex.Pow(Den, 2) * 2 - Num * ZP2Den)
                     If ComplexPlugin.IsNotValid(Zp) Then
                         Zp = Complex.Zero
@@ -206,13 +206,13 @@ Partial Class AlgoritmoDibujo
                     Z -= Zp
                     p = Complex.Pow(Zx, auxExponenteDeZ) - Complex.One
                     Z2Den = Complex.Pow(Zx, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP3Den = Complex.Pow(Zx, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP3Den = Complex.Pow(Zx, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     Zx1 = p * Z2Den * 2 / (Complex.Pow(Z2Den, 2) * 2 - p * ZP3Den)
                     Zx1 = Zx1 * auxConstanteR + auxConstanteC
                     Zx -= Zx1
                     p = Complex.Pow(Zy, auxExponenteDeZ) - Complex.One
                     Z2Den = Complex.Pow(Zy, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP3Den = Complex.Pow(Zy, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP3Den = Complex.Pow(Zy, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     Zy1 = p * Z2Den * 2 / (Complex.Pow(Z2Den, 2) * 2 - p * ZP3Den)
                     Zy1 = Zy1 * auxConstanteR + auxConstanteC
                     Zy -= Zy1
@@ -237,7 +237,7 @@ Partial Class AlgoritmoDibujo
                     Zp_prev = Zp
                     Num = Complex.Pow(Z, auxExponenteDeZ) - Complex.One
                     Den = Complex.Pow(Z, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     Zp = Num * Den * 2 / (Complex.Pow(Den, 2) * 2 - Num * ZP2Den) * auxConstanteR + auxConstanteC
                     If ComplexPlugin.IsNotValid(Zp) Then
                         Zp = Complex.Zero
@@ -267,7 +267,7 @@ Partial Class AlgoritmoDibujo
                     Zp_prev = Zp
                     Num = Complex.Pow(Z, auxExponenteDeZ) - Complex.One
                     Den = Complex.Pow(Z, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     Zp = Num * Den * 2 / (Complex.Pow(Den, 2) * 2 - Num * ZP2Den) * auxConstanteR + auxConstanteC
                     If ComplexPlugin.IsNotValid(Zp) Then
                         Zp = Complex.Zero
@@ -297,7 +297,7 @@ Partial Class AlgoritmoDibujo
                     Zp_prev = Zp
                     Num = Complex.Pow(Z, auxExponenteDeZ) - Complex.One
                     Den = Complex.Pow(Z, auxExponenteDeZ - 1) * auxExponenteDeZ
-                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * auxExponenteDeZ - 1)
+                    ZP2Den = Complex.Pow(Z, auxExponenteDeZ - 2) * (auxExponenteDeZ * (auxExponenteDeZ - 1))
                     Zp = Num * Den * 2 / (Complex.Pow(Den, 2) * 2 - Num * ZP2Den) * auxConstanteR + auxConstanteC
                     If ComplexPlugin.IsNotValid(Zp) Then
                         Zp = Complex.Zero

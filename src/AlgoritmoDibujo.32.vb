@@ -97,7 +97,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                         zO = Numerics.Complex.Pow(Z, Grado) - Numerics.Complex.One
                         df = Numerics.Complex.Pow(Z, Grado - 1) * Grado
-                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * (Grado * (Grado - 1))
                         ' Each step is BK = zO/df - zO²·ddf/(2·df³)·Relajacion + zR, and then Z -=
                         ' BK. Relajacion scales only the second term. With Grado 3 and Z = 1, zO
                         ' is 0, so BK equals zR and Z becomes 1 - zR.
@@ -119,14 +119,14 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                         zO_X = Numerics.Complex.Pow(Z_X, Grado) - Numerics.Complex.One
                         df_X = Numerics.Complex.Pow(Z_X, Grado - 1) * Grado
-                        ddf_X = Numerics.Complex.Pow(Z_X, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf_X = Numerics.Complex.Pow(Z_X, Grado - 2) * (Grado * (Grado - 1))
                         BK_X = zO_X / df_X - Numerics.Complex.Pow(zO_X, 2) * ddf_X / (2 * Numerics.Complex.Pow(df_X, 3)) * Relajacion + zR_X
 
                         Z_X -= BK_X
 
                         zO_Y = Numerics.Complex.Pow(Z_Y, Grado) - Numerics.Complex.One
                         df_Y = Numerics.Complex.Pow(Z_Y, Grado - 1) * Grado
-                        ddf_Y = Numerics.Complex.Pow(Z_Y, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf_Y = Numerics.Complex.Pow(Z_Y, Grado - 2) * (Grado * (Grado - 1))
                         BK_Y = zO_Y / df_Y - Numerics.Complex.Pow(zO_Y, 2) * ddf_Y / (2 * Numerics.Complex.Pow(df_Y, 3)) * Relajacion + zR_Y
 
                         Z_Y -= BK_Y
@@ -198,7 +198,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                         zO = Numerics.Complex.Pow(Z, Grado) - Numerics.Complex.One
                         df = Numerics.Complex.Pow(Z, Grado - 1) * Grado
-                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * (Grado * (Grado - 1))
                         BK = zO / df - Numerics.Complex.Pow(zO, 2) * ddf / (2 * Numerics.Complex.Pow(df, 3)) * Relajacion + zR
 
                         If ComplexPlugin.IsNotValid(BK) Then
@@ -210,14 +210,14 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                         zO_X = Numerics.Complex.Pow(Z_X, Grado) - Numerics.Complex.One
                         df_X = Numerics.Complex.Pow(Z_X, Grado - 1) * Grado
-                        ddf_X = Numerics.Complex.Pow(Z_X, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf_X = Numerics.Complex.Pow(Z_X, Grado - 2) * (Grado * (Grado - 1))
                         BK_X = zO_X / df_X - Numerics.Complex.Pow(zO_X, 2) * ddf_X / (2 * Numerics.Complex.Pow(df_X, 3)) * Relajacion + zR_X
 
                         Z_X -= BK_X
 
                         zO_Y = Numerics.Complex.Pow(Z_Y, Grado) - Numerics.Complex.One
                         df_Y = Numerics.Complex.Pow(Z_Y, Grado - 1) * Grado
-                        ddf_Y = Numerics.Complex.Pow(Z_Y, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf_Y = Numerics.Complex.Pow(Z_Y, Grado - 2) * (Grado * (Grado - 1))
                         BK_Y = zO_Y / df_Y - Numerics.Complex.Pow(zO_Y, 2) * ddf_Y / (2 * Numerics.Complex.Pow(df_Y, 3)) * Relajacion + zR_Y
 
                         Z_Y -= BK_Y
@@ -277,7 +277,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                         zO = Numerics.Complex.Pow(Z, Grado) - Numerics.Complex.One
                         df = Numerics.Complex.Pow(Z, Grado - 1) * Grado
-                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * (Grado * (Grado - 1))
                         BK = zO / df - Numerics.Complex.Pow(zO, 2) * ddf / (2 * Numerics.Complex.Pow(df, 3)) * Relajacion + zR
 
                         If ComplexPlugin.IsNotValid(BK) Then
@@ -289,14 +289,14 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                         zO_X = Numerics.Complex.Pow(Z_X, Grado) - Numerics.Complex.One
                         df_X = Numerics.Complex.Pow(Z_X, Grado - 1) * Grado
-                        ddf_X = Numerics.Complex.Pow(Z_X, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf_X = Numerics.Complex.Pow(Z_X, Grado - 2) * (Grado * (Grado - 1))
                         BK_X = zO_X / df_X - Numerics.Complex.Pow(zO_X, 2) * ddf_X / (2 * Numerics.Complex.Pow(df_X, 3)) * Relajacion + zR_X
 
                         Z_X -= BK_X
 
                         zO_Y = Numerics.Complex.Pow(Z_Y, Grado) - Numerics.Complex.One
                         df_Y = Numerics.Complex.Pow(Z_Y, Grado - 1) * Grado
-                        ddf_Y = Numerics.Complex.Pow(Z_Y, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf_Y = Numerics.Complex.Pow(Z_Y, Grado - 2) * (Grado * (Grado - 1))
                         BK_Y = zO_Y / df_Y - Numerics.Complex.Pow(zO_Y, 2) * ddf_Y / (2 * Numerics.Complex.Pow(df_Y, 3)) * Relajacion + zR_Y
 
                         Z_Y -= BK_Y
@@ -341,7 +341,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                         zO = Numerics.Complex.Pow(Z, Grado) - Numerics.Complex.One
                         df = Numerics.Complex.Pow(Z, Grado - 1) * Grado
-                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * (Grado * (Grado - 1))
                         BK = zO / df - Numerics.Complex.Pow(zO, 2) * ddf / (2 * Numerics.Complex.Pow(df, 3)) * Relajacion + zR
 
                         If ComplexPlugin.IsNotValid(BK) Then
@@ -392,7 +392,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                         zO = Numerics.Complex.Pow(Z, Grado) - Numerics.Complex.One
                         df = Numerics.Complex.Pow(Z, Grado - 1) * Grado
-                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * (Grado * (Grado - 1))
                         BK = zO / df - Numerics.Complex.Pow(zO, 2) * ddf / (2 * Numerics.Complex.Pow(df, 3)) * Relajacion + zR
 
                         If ComplexPlugin.IsNotValid(BK) Then
@@ -445,7 +445,7 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
 
                         zO = Numerics.Complex.Pow(Z, Grado) - Numerics.Complex.One
                         df = Numerics.Complex.Pow(Z, Grado - 1) * Grado
-                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * ((Grado * Grado) - 1)
+                        ddf = Numerics.Complex.Pow(Z, Grado - 2) * (Grado * (Grado - 1))
                         BK = zO / df - Numerics.Complex.Pow(zO, 2) * ddf / (2 * Numerics.Complex.Pow(df, 3)) * Relajacion + zR
 
                         If ComplexPlugin.IsNotValid(BK) Then

@@ -100,12 +100,12 @@ Partial Friend Class AlgoritmoDibujo
                         EinsteinPxY = FUNCION_R3
 
                         ' The step is f/f' * (1 + f*D3 / (2*f'^2)) * R, where f = z^n - 1, f' =
-                        ' n*z^(n-1), D3 = (n*n - 1)*z^(n-2) and n is Exponente_z. R scales the
+                        ' n*z^(n-1), D3 = n*(n - 1)*z^(n-2) and n is Exponente_z. R scales the
                         ' whole step, so R = 1 leaves it unchanged. The orbit ends once the step's
                         ' norm falls below Tolerancia.
                         Dim FUNCION_Z_Halley_Derivada1 As Complex = Complex.Pow(PuntoRotado, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_Derivada2 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 1) * Exponente_z
-                        Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                        Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                         FUNCION_R1 = (FUNCION_Z_Halley_Derivada1 / FUNCION_Z_Halley_Derivada2) * (1 + ((FUNCION_Z_Halley_Derivada1 * FUNCION_Z_Halley_Derivada3) / (2 * Complex.Pow(FUNCION_Z_Halley_Derivada2, 2)))) * R
 
                         ' A step flagged by IsNotValid ends the orbit without moving the point or
@@ -125,14 +125,14 @@ Partial Friend Class AlgoritmoDibujo
                         ' IsNotValid.
                         Dim FUNCION_Z_Halley_DerivadaPx1 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_DerivadaPx2 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z - 1) * Exponente_z
-                        Dim FUNCION_Z_Halley_DerivadaPx3 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                        Dim FUNCION_Z_Halley_DerivadaPx3 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                         FUNCION_R2 = (FUNCION_Z_Halley_DerivadaPx1 / FUNCION_Z_Halley_DerivadaPx2) * (1 + ((FUNCION_Z_Halley_DerivadaPx1 * FUNCION_Z_Halley_DerivadaPx3) / (2 * Complex.Pow(FUNCION_Z_Halley_DerivadaPx2, 2)))) * R
 
                         PuntoRotadoPxX -= FUNCION_R2
 
                         Dim FUNCION_Z_Halley_DerivadaPy1 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_DerivadaPy2 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z - 1) * Exponente_z
-                        Dim FUNCION_Z_Halley_DerivadaPy3 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                        Dim FUNCION_Z_Halley_DerivadaPy3 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                         FUNCION_R3 = (FUNCION_Z_Halley_DerivadaPy1 / FUNCION_Z_Halley_DerivadaPy2) * (1 + ((FUNCION_Z_Halley_DerivadaPy1 * FUNCION_Z_Halley_DerivadaPy3) / (2 * Complex.Pow(FUNCION_Z_Halley_DerivadaPy2, 2)))) * R
 
                         PuntoRotadoPxY -= FUNCION_R3
@@ -181,7 +181,7 @@ Partial Friend Class AlgoritmoDibujo
 
                         Dim FUNCION_Z_Halley_Derivada1 As Complex = Complex.Pow(PuntoRotado, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_Derivada2 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 1) * Exponente_z
-                        Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                        Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                         FUNCION_R1 = (FUNCION_Z_Halley_Derivada1 / FUNCION_Z_Halley_Derivada2) * (1 + ((FUNCION_Z_Halley_Derivada1 * FUNCION_Z_Halley_Derivada3) / (2 * Complex.Pow(FUNCION_Z_Halley_Derivada2, 2)))) * R
 
                         If (ComplexPlugin.IsNotValid(FUNCION_R1)) Then
@@ -193,14 +193,14 @@ Partial Friend Class AlgoritmoDibujo
 
                         Dim FUNCION_Z_Halley_DerivadaPx1 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_DerivadaPx2 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z - 1) * Exponente_z
-                        Dim FUNCION_Z_Halley_DerivadaPx3 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                        Dim FUNCION_Z_Halley_DerivadaPx3 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                         FUNCION_R2 = (FUNCION_Z_Halley_DerivadaPx1 / FUNCION_Z_Halley_DerivadaPx2) * (1 + ((FUNCION_Z_Halley_DerivadaPx1 * FUNCION_Z_Halley_DerivadaPx3) / (2 * Complex.Pow(FUNCION_Z_Halley_DerivadaPx2, 2)))) * R
 
                         PuntoRotadoPxX -= FUNCION_R2
 
                         Dim FUNCION_Z_Halley_DerivadaPy1 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_DerivadaPy2 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z - 1) * Exponente_z
-                        Dim FUNCION_Z_Halley_DerivadaPy3 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                        Dim FUNCION_Z_Halley_DerivadaPy3 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                         FUNCION_R3 = (FUNCION_Z_Halley_DerivadaPy1 / FUNCION_Z_Halley_DerivadaPy2) * (1 + ((FUNCION_Z_Halley_DerivadaPy1 * FUNCION_Z_Halley_DerivadaPy3) / (2 * Complex.Pow(FUNCION_Z_Halley_DerivadaPy2, 2)))) * R
 
                         PuntoRotadoPxY -= FUNCION_R3
@@ -247,7 +247,7 @@ Partial Friend Class AlgoritmoDibujo
 
                         Dim FUNCION_Z_Halley_Derivada1 As Complex = Complex.Pow(PuntoRotado, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_Derivada2 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 1) * Exponente_z
-                        Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                        Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                         FUNCION_R1 = (FUNCION_Z_Halley_Derivada1 / FUNCION_Z_Halley_Derivada2) * (1 + ((FUNCION_Z_Halley_Derivada1 * FUNCION_Z_Halley_Derivada3) / (2 * Complex.Pow(FUNCION_Z_Halley_Derivada2, 2)))) * R
 
                         If (ComplexPlugin.IsNotValid(FUNCION_R1)) Then
@@ -259,14 +259,14 @@ Partial Friend Class AlgoritmoDibujo
 
                         Dim FUNCION_Z_Halley_DerivadaPx1 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_DerivadaPx2 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z - 1) * Exponente_z
-                        Dim FUNCION_Z_Halley_DerivadaPx3 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                        Dim FUNCION_Z_Halley_DerivadaPx3 As Complex = Complex.Pow(PuntoRotadoPxX, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                         FUNCION_R2 = (FUNCION_Z_Halley_DerivadaPx1 / FUNCION_Z_Halley_DerivadaPx2) * (1 + ((FUNCION_Z_Halley_DerivadaPx1 * FUNCION_Z_Halley_DerivadaPx3) / (2 * Complex.Pow(FUNCION_Z_Halley_DerivadaPx2, 2)))) * R
 
                         PuntoRotadoPxX -= FUNCION_R2
 
                         Dim FUNCION_Z_Halley_DerivadaPy1 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_DerivadaPy2 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z - 1) * Exponente_z
-                        Dim FUNCION_Z_Halley_DerivadaPy3 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                        Dim FUNCION_Z_Halley_DerivadaPy3 As Complex = Complex.Pow(PuntoRotadoPxY, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                         FUNCION_R3 = (FUNCION_Z_Halley_DerivadaPy1 / FUNCION_Z_Halley_DerivadaPy2) * (1 + ((FUNCION_Z_Halley_DerivadaPy1 * FUNCION_Z_Halley_DerivadaPy3) / (2 * Complex.Pow(FUNCION_Z_Halley_DerivadaPy2, 2)))) * R
 
                         PuntoRotadoPxY -= FUNCION_R3
@@ -300,7 +300,7 @@ Partial Friend Class AlgoritmoDibujo
 
                         Dim FUNCION_Z_Halley_Derivada1 As Complex = Complex.Pow(PuntoRotado, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_Derivada2 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 1) * Exponente_z
-                        Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                        Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                         FUNCION_R1 = (FUNCION_Z_Halley_Derivada1 / FUNCION_Z_Halley_Derivada2) * (1 + ((FUNCION_Z_Halley_Derivada1 * FUNCION_Z_Halley_Derivada3) / (2 * Complex.Pow(FUNCION_Z_Halley_Derivada2, 2)))) * R
 
                         If (ComplexPlugin.IsNotValid(FUNCION_R1)) Then
@@ -344,7 +344,7 @@ Partial Friend Class AlgoritmoDibujo
 
                         Dim FUNCION_Z_Halley_Derivada1 As Complex = Complex.Pow(PuntoRotado, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_Derivada2 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 1) * Exponente_z
-                        Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                        Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                         FUNCION_R1 = (FUNCION_Z_Halley_Derivada1 / FUNCION_Z_Halley_Derivada2) * (1 + ((FUNCION_Z_Halley_Derivada1 * FUNCION_Z_Halley_Derivada3) / (2 * Complex.Pow(FUNCION_Z_Halley_Derivada2, 2)))) * R
 
                         If (ComplexPlugin.IsNotValid(FUNCION_R1)) Then
@@ -392,7 +392,7 @@ Partial Friend Class AlgoritmoDibujo
 
                 Dim FUNCION_Z_Halley_Derivada1 As Complex = Complex.Pow(PuntoRotado, Exponente_z) - Complex.One
                 Dim FUNCION_Z_Halley_Derivada2 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 1) * Exponente_z
-                Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * Exponente_z - 1)
+                Dim FUNCION_Z_Halley_Derivada3 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 2) * (Exponente_z * (Exponente_z - 1))
                 FUNCION_R1 = (FUNCION_Z_Halley_Derivada1 / FUNCION_Z_Halley_Derivada2) * (1 + ((FUNCION_Z_Halley_Derivada1 * FUNCION_Z_Halley_Derivada3) / (2 * Complex.Pow(FUNCION_Z_Halley_Derivada2, 2)))) * R
 
                 If (ComplexPlugin.IsNotValid(FUNCION_R1)) Then

@@ -140,11 +140,11 @@ Partial Class AlgoritmoDibujo
 
                     ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
                     DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     ' The step is p/p' scaled by (1 + p·q/(2·p'²)), times ConstanteR, plus ValorZ.
                     ' Here p = z^n − 1, p' = n·z^(n−1) and q is as computed above. For n = 2 and z
-                    ' = 2: p = 3, p' = 4, q = 3, so the step is 0.75 · (1 + 9/32) = 0.9609375
+                    ' = 2: p = 3, p' = 4, q = 2, so the step is 0.75 · (1 + 6/32) = 0.890625
                     ' times ConstanteR, plus ValorZ.
                     Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
                     ' When IsNotValid rejects the step, it is replaced by zero so the colouring
@@ -162,7 +162,7 @@ Partial Class AlgoritmoDibujo
 
                     OtraDerivadaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ) - 1
                     OtraDerivadaPrimaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada1 = Complex.Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraSegundaDerivada1 = Complex.Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada1 = OtraDerivadaPrima1 / OtraDerivadaPrimaPrima1 * (1 + OtraDerivadaPrima1 * OtraSegundaDerivada1 / (2 * Complex.Pow(OtraDerivadaPrimaPrima1, 2))) * ConstanteR + ValorZ1
 
@@ -170,7 +170,7 @@ Partial Class AlgoritmoDibujo
 
                     OtraDerivadaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ) - 1
                     OtraDerivadaPrimaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada2 = Complex.Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraSegundaDerivada2 = Complex.Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada2 = OtraDerivadaPrima2 / OtraDerivadaPrimaPrima2 * (1 + OtraDerivadaPrima2 * OtraSegundaDerivada2 / (2 * Complex.Pow(OtraDerivadaPrimaPrima2, 2))) * ConstanteR + ValorZ2
 
@@ -247,7 +247,7 @@ Partial Class AlgoritmoDibujo
 
                     ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
                     DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
                     If IsNotValid(Derivada) Then
@@ -260,7 +260,7 @@ Partial Class AlgoritmoDibujo
 
                     OtraDerivadaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ) - 1
                     OtraDerivadaPrimaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada1 = Complex.Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraSegundaDerivada1 = Complex.Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada1 = OtraDerivadaPrima1 / OtraDerivadaPrimaPrima1 * (1 + OtraDerivadaPrima1 * OtraSegundaDerivada1 / (2 * Complex.Pow(OtraDerivadaPrimaPrima1, 2))) * ConstanteR + ValorZ1
 
@@ -268,7 +268,7 @@ Partial Class AlgoritmoDibujo
 
                     OtraDerivadaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ) - 1
                     OtraDerivadaPrimaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada2 = Complex.Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraSegundaDerivada2 = Complex.Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada2 = OtraDerivadaPrima2 / OtraDerivadaPrimaPrima2 * (1 + OtraDerivadaPrima2 * OtraSegundaDerivada2 / (2 * Complex.Pow(OtraDerivadaPrimaPrima2, 2))) * ConstanteR + ValorZ2
 
@@ -327,7 +327,7 @@ Partial Class AlgoritmoDibujo
 
                     ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
                     DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
                     If IsNotValid(Derivada) Then
@@ -340,7 +340,7 @@ Partial Class AlgoritmoDibujo
 
                     OtraDerivadaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ) - 1
                     OtraDerivadaPrimaPrima1 = Complex.Pow(ValorZa, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada1 = Complex.Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraSegundaDerivada1 = Complex.Pow(ValorZa, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada1 = OtraDerivadaPrima1 / OtraDerivadaPrimaPrima1 * (1 + OtraDerivadaPrima1 * OtraSegundaDerivada1 / (2 * Complex.Pow(OtraDerivadaPrimaPrima1, 2))) * ConstanteR + ValorZ1
 
@@ -348,7 +348,7 @@ Partial Class AlgoritmoDibujo
 
                     OtraDerivadaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ) - 1
                     OtraDerivadaPrimaPrima2 = Complex.Pow(ValorZb, ExponenteDeZ - 1) * ExponenteDeZ
-                    OtraSegundaDerivada2 = Complex.Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    OtraSegundaDerivada2 = Complex.Pow(ValorZb, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada2 = OtraDerivadaPrima2 / OtraDerivadaPrimaPrima2 * (1 + OtraDerivadaPrima2 * OtraSegundaDerivada2 / (2 * Complex.Pow(OtraDerivadaPrimaPrima2, 2))) * ConstanteR + ValorZ2
 
@@ -401,7 +401,7 @@ Partial Class AlgoritmoDibujo
 
                     ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
                     DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
 
@@ -458,7 +458,7 @@ Partial Class AlgoritmoDibujo
 
                     ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
                     DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
 
@@ -515,7 +515,7 @@ Partial Class AlgoritmoDibujo
 
                     ProductoDerivadas = Complex.Pow(ZInicial, ExponenteDeZ) - 1
                     DerivadaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    DerivadaPrimaPrima = Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     Derivada = ProductoDerivadas / DerivadaPrima * (1 + ProductoDerivadas * DerivadaPrimaPrima / (2 * Complex.Pow(DerivadaPrima, 2))) * ConstanteR + ValorZ
 

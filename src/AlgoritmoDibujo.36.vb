@@ -158,12 +158,12 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDif = (Complex.Pow(Cabeza, ExponenteDeZ - 1) * ExponenteDeZ)
 
-                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     ' One step of the Nova-type iteration: (f/f') * (1 + f*g / (2*f'^2)) * R + C,
-                    ' where f = z^n - 1, f' = n*z^(n-1) and g = z^(n-2) * (n*n - 1). For n = 2, z
-                    ' = 2, R = 1 and C = 0 this gives f = 3, f' = 4 and g = 3, so the step is 0.75
-                    ' * (1 + 9/32) = 0.9609375 and z becomes 1.0390625.
+                    ' where f = z^n - 1, f' = n*z^(n-1) and g = z^(n-2) * n*(n - 1). For n = 2, z
+                    ' = 2, R = 1 and C = 0 this gives f = 3, f' = 4 and g = 2, so the step is 0.75
+                    ' * (1 + 6/32) = 0.890625 and z becomes 1.109375.
                     DxZoUltimaIteracionDif = (Zo / DyZoUltimaIteracionDif) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDif, 2))) * ValorR + ValorC
 
                     ' A step that is not a valid number is replaced by zero and ends the loop.
@@ -183,7 +183,7 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDifDesplazadoX = Complex.Pow(CabezaZoDifDesplazadoX, ExponenteDeZ - 1) * ExponenteDeZ
 
-                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoX, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     CabezaZoUltimaIteracionDifDesplazadoX = (Zo / DyZoUltimaIteracionDifDesplazadoX) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDifDesplazadoX, 2))) * ValorR + ValorC
 
@@ -195,7 +195,7 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDifDesplazadoY = Complex.Pow(CabezaZoDifDesplazadoY, ExponenteDeZ - 1) * ExponenteDeZ
 
-                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoY, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     CabezaZoUltimaIteracionDifDesplazadoY = (Zo / DyZoUltimaIteracionDifDesplazadoY) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDifDesplazadoY, 2))) * ValorR + ValorC
 
@@ -257,7 +257,7 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDif = Complex.Pow(Cabeza, ExponenteDeZ - 1) * ExponenteDeZ
 
-                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     DxZoUltimaIteracionDif = (Zo / DyZoUltimaIteracionDif) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDif, 2))) * ValorR + ValorC
 
@@ -274,7 +274,7 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDifDesplazadoX = Complex.Pow(CabezaZoDifDesplazadoX, ExponenteDeZ - 1) * ExponenteDeZ
 
-                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoX, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     CabezaZoUltimaIteracionDifDesplazadoX = (Zo / DyZoUltimaIteracionDifDesplazadoX) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDifDesplazadoX, 2))) * ValorR + ValorC
 
@@ -286,7 +286,7 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDifDesplazadoY = Complex.Pow(CabezaZoDifDesplazadoY, ExponenteDeZ - 1) * ExponenteDeZ
 
-                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoY, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     CabezaZoUltimaIteracionDifDesplazadoY = (Zo / DyZoUltimaIteracionDifDesplazadoY) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDifDesplazadoY, 2))) * ValorR + ValorC
 
@@ -347,7 +347,7 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDif = (Complex.Pow(Cabeza, ExponenteDeZ - 1) * ExponenteDeZ)
 
-                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     DxZoUltimaIteracionDif = (Zo / DyZoUltimaIteracionDif) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDif, 2))) * ValorR + ValorC
 
@@ -364,7 +364,7 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDifDesplazadoX = Complex.Pow(CabezaZoDifDesplazadoX, ExponenteDeZ - 1) * ExponenteDeZ
 
-                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoX, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     CabezaZoUltimaIteracionDifDesplazadoX = (Zo / DyZoUltimaIteracionDifDesplazadoX) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDifDesplazadoX, 2))) * ValorR + ValorC
 
@@ -376,7 +376,7 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDifDesplazadoY = Complex.Pow(CabezaZoDifDesplazadoY, ExponenteDeZ - 1) * ExponenteDeZ
 
-                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoY, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(CabezaZoDifDesplazadoY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     CabezaZoUltimaIteracionDifDesplazadoY = (Zo / DyZoUltimaIteracionDifDesplazadoY) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDifDesplazadoY, 2))) * ValorR + ValorC
 
@@ -422,7 +422,7 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDif = (Complex.Pow(Cabeza, ExponenteDeZ - 1) * ExponenteDeZ)
 
-                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     DxZoUltimaIteracionDif = (Zo / DyZoUltimaIteracionDif) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDif, 2))) * ValorR + ValorC
 
@@ -474,7 +474,7 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDif = Complex.Pow(Cabeza, ExponenteDeZ - 1) * ExponenteDeZ
 
-                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     DxZoUltimaIteracionDif = (Zo / DyZoUltimaIteracionDif) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDif, 2))) * ValorR + ValorC
 
@@ -528,7 +528,7 @@ Partial Friend Class AlgoritmoDibujo
                     'derivada(z1)=2*z0
                     DyZoUltimaIteracionDif = (Complex.Pow(Cabeza, ExponenteDeZ - 1) * ExponenteDeZ)
 
-                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    CabezaZoDif = Complex.Pow(Cabeza, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
 
                     DxZoUltimaIteracionDif = (Zo / DyZoUltimaIteracionDif) * (1 + (Zo * CabezaZoDif) / (2 * Complex.Pow(DyZoUltimaIteracionDif, 2))) * ValorR + ValorC
 

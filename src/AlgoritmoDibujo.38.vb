@@ -121,7 +121,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1 = (Complex.Pow(ZInicial, ExponenteDeZ) - Complex.One)
                     Nam2 = (Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     ' Step = ConstanteR * f*f' / (f'^2 - f*Nam3) + point, with f = z^n - 1 and f'
                     ' = n*z^(n-1).
@@ -144,7 +144,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1x = (Complex.Pow(z0x, ExponenteDeZ) - Complex.One)
                     Nam2x = (Complex.Pow(z0x, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3x = (Complex.Pow(z0x, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3x = (Complex.Pow(z0x, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     dzx = Nam1x * Nam2x / (Complex.Pow(Nam2x, 2) - Nam1x * Nam3x) * ConstanteR + Punto_Rotadox
 
@@ -152,7 +152,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1y = (Complex.Pow(z0y, ExponenteDeZ) - Complex.One)
                     Nam2y = (Complex.Pow(z0y, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3y = (Complex.Pow(z0y, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3y = (Complex.Pow(z0y, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     dzy = Nam1y * Nam2y / (Complex.Pow(Nam2y, 2) - Nam1y * Nam3y) * ConstanteR + Punto_Rotadoy
 
@@ -239,7 +239,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1 = (Complex.Pow(ZInicial, ExponenteDeZ) - Complex.One)
                     Nam2 = (Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     deltaz_anterior = Nam1 * Nam2 / (Complex.Pow(Nam2, 2) - Nam1 * Nam3) * ConstanteR + Punto_Rotado
 
@@ -255,7 +255,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1x = (Complex.Pow(z0x, ExponenteDeZ) - Complex.One)
                     Nam2x = (Complex.Pow(z0x, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3x = (Complex.Pow(z0x, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3x = (Complex.Pow(z0x, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     dzx = Nam1x * Nam2x / (Complex.Pow(Nam2x, 2) - Nam1x * Nam3x) * ConstanteR + Punto_Rotadox
 
@@ -263,7 +263,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1y = (Complex.Pow(z0y, ExponenteDeZ) - Complex.One)
                     Nam2y = (Complex.Pow(z0y, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3y = (Complex.Pow(z0y, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3y = (Complex.Pow(z0y, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     dzy = Nam1y * Nam2y / (Complex.Pow(Nam2y, 2) - Nam1y * Nam3y) * ConstanteR + Punto_Rotadoy
 
@@ -349,7 +349,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1 = (Complex.Pow(ZInicial, ExponenteDeZ) - Complex.One)
                     Nam2 = (Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     deltaz_anterior = Nam1 * Nam2 / (Complex.Pow(Nam2, 2) - Nam1 * Nam3) * ConstanteR + Punto_Rotado
 
@@ -365,7 +365,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1x = (Complex.Pow(z0x, ExponenteDeZ) - Complex.One)
                     Nam2x = (Complex.Pow(z0x, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3x = (Complex.Pow(z0x, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3x = (Complex.Pow(z0x, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     dzx = Nam1x * Nam2x / (Complex.Pow(Nam2x, 2) - Nam1x * Nam3x) * ConstanteR + Punto_Rotadox
 
@@ -373,7 +373,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1y = (Complex.Pow(z0y, ExponenteDeZ) - Complex.One)
                     Nam2y = (Complex.Pow(z0y, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3y = (Complex.Pow(z0y, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3y = (Complex.Pow(z0y, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     dzy = Nam1y * Nam2y / (Complex.Pow(Nam2y, 2) - Nam1y * Nam3y) * ConstanteR + Punto_Rotadoy
 
@@ -441,7 +441,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1 = (Complex.Pow(ZInicial, ExponenteDeZ) - Complex.One)
                     Nam2 = (Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     deltaz_anterior = Nam1 * Nam2 / (Complex.Pow(Nam2, 2) - Nam1 * Nam3) * ConstanteR + Punto_Rotado
 
@@ -506,7 +506,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1 = (Complex.Pow(ZInicial, ExponenteDeZ) - Complex.One)
                     Nam2 = (Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     deltaz_anterior = Nam1 * Nam2 / (Complex.Pow(Nam2, 2) - Nam1 * Nam3) * ConstanteR + Punto_Rotado
 
@@ -580,7 +580,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Nam1 = (Complex.Pow(ZInicial, ExponenteDeZ) - Complex.One)
                     Nam2 = (Complex.Pow(ZInicial, ExponenteDeZ - 1) * ExponenteDeZ)
-                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1))
+                    Nam3 = (Complex.Pow(ZInicial, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1)))
 
                     deltaz_anterior = Nam1 * Nam2 / (Complex.Pow(Nam2, 2) - Nam1 * Nam3) * ConstanteR + Punto_Rotado
 

@@ -144,12 +144,12 @@ Partial Friend Class AlgoritmoDibujo
 
                     PrimeraDerivada = Complex.Pow(Znn, Exponent) - Complex.One
                     Fraccion = Complex.Pow(Znn, Exponent - 1) * Exponent
-                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * (Exponent * (Exponent - 1))
 
                     ' Relaxed Newton step in the form f·f'/(f'² − f·f''), scaled by R and then
                     ' shifted by C. PrimeraDerivada holds z^n − 1 and Fraccion holds n·z^(n−1).
-                    ' SegundaDerivada holds (n² − 1)·z^(n−2). With n = 3 the coefficients are 3
-                    ' and 8.
+                    ' SegundaDerivada holds n·(n − 1)·z^(n−2). With n = 3 the coefficients are 3
+                    ' and 6.
                     H = ((PrimeraDerivada * Fraccion) / ((Complex.Pow(Fraccion, 2) - (PrimeraDerivada * SegundaDerivada)))) * R + C
 
                     ' The invalid step is replaced by zero and Znn is left unmoved, so the
@@ -168,7 +168,7 @@ Partial Friend Class AlgoritmoDibujo
                     'Lumi1
                     PrimeraDerivada1 = Complex.Pow(Punto1, Exponent) - Complex.One
                     Fraccion1 = Complex.Pow(Punto1, Exponent - 1) * Exponent
-                    SegundaDerivada1 = Complex.Pow(Punto1, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada1 = Complex.Pow(Punto1, Exponent - 2) * (Exponent * (Exponent - 1))
 
                     h1 = ((PrimeraDerivada1 * Fraccion1) / ((Complex.Pow(Fraccion1, 2) - (PrimeraDerivada1 * SegundaDerivada1)))) * R + C
 
@@ -179,7 +179,7 @@ Partial Friend Class AlgoritmoDibujo
                     'Lumi2
                     PrimeraDerivada2 = Complex.Pow(Punto2, Exponent) - Complex.One
                     Fraccion2 = Complex.Pow(Punto2, Exponent - 1) * Exponent
-                    SegundaDerivada2 = Complex.Pow(Punto2, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada2 = Complex.Pow(Punto2, Exponent - 2) * (Exponent * (Exponent - 1))
 
                     h2 = ((PrimeraDerivada2 * Fraccion2) / ((Complex.Pow(Fraccion2, 2) - (PrimeraDerivada2 * SegundaDerivada2)))) * R + C
 
@@ -235,7 +235,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     PrimeraDerivada = Complex.Pow(Znn, Exponent) - Complex.One
                     Fraccion = Complex.Pow(Znn, Exponent - 1) * Exponent
-                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * (Exponent * (Exponent - 1))
 
                     H = ((PrimeraDerivada * Fraccion) / ((Complex.Pow(Fraccion, 2) - (PrimeraDerivada * SegundaDerivada)))) * R + C
 
@@ -251,7 +251,7 @@ Partial Friend Class AlgoritmoDibujo
                     'Lumi1
                     PrimeraDerivada1 = Complex.Pow(Punto1, Exponent) - Complex.One
                     Fraccion1 = Complex.Pow(Punto1, Exponent - 1) * Exponent
-                    SegundaDerivada1 = Complex.Pow(Punto1, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada1 = Complex.Pow(Punto1, Exponent - 2) * (Exponent * (Exponent - 1))
 
                     h1 = ((PrimeraDerivada1 * Fraccion1) / ((Complex.Pow(Fraccion1, 2) - (PrimeraDerivada1 * SegundaDerivada1)))) * R + C
 
@@ -260,7 +260,7 @@ Partial Friend Class AlgoritmoDibujo
                     'Lumi2
                     PrimeraDerivada2 = Complex.Pow(Punto2, Exponent) - Complex.One
                     Fraccion2 = Complex.Pow(Punto2, Exponent - 1) * Exponent
-                    SegundaDerivada2 = Complex.Pow(Punto2, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada2 = Complex.Pow(Punto2, Exponent - 2) * (Exponent * (Exponent - 1))
 
                     h2 = ((PrimeraDerivada2 * Fraccion2) / ((Complex.Pow(Fraccion2, 2) - (PrimeraDerivada2 * SegundaDerivada2)))) * R + C
 
@@ -307,7 +307,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     PrimeraDerivada = Complex.Pow(Znn, Exponent) - Complex.One
                     Fraccion = Complex.Pow(Znn, Exponent - 1) * Exponent
-                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * (Exponent * (Exponent - 1))
 
                     H = ((PrimeraDerivada * Fraccion) / ((Complex.Pow(Fraccion, 2) - (PrimeraDerivada * SegundaDerivada)))) * R + C
 
@@ -323,7 +323,7 @@ Partial Friend Class AlgoritmoDibujo
                     'Lumi1
                     PrimeraDerivada1 = Complex.Pow(Punto1, Exponent) - Complex.One
                     Fraccion1 = Complex.Pow(Punto1, Exponent - 1) * Exponent
-                    SegundaDerivada1 = Complex.Pow(Punto1, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada1 = Complex.Pow(Punto1, Exponent - 2) * (Exponent * (Exponent - 1))
 
                     h1 = ((PrimeraDerivada1 * Fraccion1) / ((Complex.Pow(Fraccion1, 2) - (PrimeraDerivada1 * SegundaDerivada1)))) * R + C
 
@@ -332,7 +332,7 @@ Partial Friend Class AlgoritmoDibujo
                     'Lumi2
                     PrimeraDerivada2 = Complex.Pow(Punto2, Exponent) - Complex.One
                     Fraccion2 = Complex.Pow(Punto2, Exponent - 1) * Exponent
-                    SegundaDerivada2 = Complex.Pow(Punto2, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada2 = Complex.Pow(Punto2, Exponent - 2) * (Exponent * (Exponent - 1))
 
                     h2 = ((PrimeraDerivada2 * Fraccion2) / ((Complex.Pow(Fraccion2, 2) - (PrimeraDerivada2 * SegundaDerivada2)))) * R + C
 
@@ -367,7 +367,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     PrimeraDerivada = Complex.Pow(Znn, Exponent) - Complex.One
                     Fraccion = Complex.Pow(Znn, Exponent - 1) * Exponent
-                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * (Exponent * (Exponent - 1))
                     ' This uses the same step formula as the lighting branch. The different
                     ' parentheses give the same result, since * and / evaluate left to right.
                     H = ((PrimeraDerivada * Fraccion / (Complex.Pow(Fraccion, 2) - (PrimeraDerivada * SegundaDerivada))) * R) + C
@@ -409,7 +409,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     PrimeraDerivada = Complex.Pow(Znn, Exponent) - Complex.One
                     Fraccion = Complex.Pow(Znn, Exponent - 1) * Exponent
-                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * (Exponent * (Exponent - 1))
                     H = ((PrimeraDerivada * Fraccion / (Complex.Pow(Fraccion, 2) - (PrimeraDerivada * SegundaDerivada))) * R) + C
 
                     If ComplexPlugin.IsNotValid(H) Then
@@ -449,7 +449,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     PrimeraDerivada = Complex.Pow(Znn, Exponent) - Complex.One
                     Fraccion = Complex.Pow(Znn, Exponent - 1) * Exponent
-                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * ((Exponent * Exponent) - 1)
+                    SegundaDerivada = Complex.Pow(Znn, Exponent - 2) * (Exponent * (Exponent - 1))
                     H = ((PrimeraDerivada * Fraccion / (Complex.Pow(Fraccion, 2) - (PrimeraDerivada * SegundaDerivada))) * R) + C
 
                     If ComplexPlugin.IsNotValid(H) Then

@@ -171,10 +171,10 @@ Partial Friend Class AlgoritmoDibujo
 
                     temp = Complex.Pow(auxZ, ExponenteDeZ) - New Complex(1, 0)
                     DerivadaPrimeraDerivadaSegunda = Complex.Pow(auxZ, ExponenteDeZ - 1) * ExponenteDeZ
-                    PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     PrimeraDerivadaSegunda = temp * PrimeraDerivadaTercera / (2 * Complex.Pow(DerivadaPrimeraDerivadaSegunda, 2))
                     ' Step size is f/(2f') times a correction built from L =
-                    ' f·(z^(n-2)·(n·n-1))/(2f'²), with f = z^n - 1 and f' = n·z^(n-1), then scaled
+                    ' f·(z^(n-2)·n·(n-1))/(2f'²), with f = z^n - 1 and f' = n·z^(n-1), then scaled
                     ' by ConstanteR. With n = 3 and z = 1, f is 0, so the step is 0 and the next
                     ' test ends the loop at that root.
                     DifP = temp / (2 * DerivadaPrimeraDerivadaSegunda) * (1 - PrimeraDerivadaSegunda + (1 + PrimeraDerivadaSegunda) / (1 - PrimeraDerivadaSegunda * (1 - PrimeraDerivadaSegunda))) * ConstanteR 'Principal
@@ -194,14 +194,14 @@ Partial Friend Class AlgoritmoDibujo
                     ' or not they have converged themselves.
                     temp1 = Complex.Pow(auxDifSaltoX, ExponenteDeZ) - New Complex(1, 0)
                     DerivadaPrimeraSaltoX = Complex.Pow(auxDifSaltoX, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaSegundaSaltoX = Complex.Pow(auxDifSaltoX, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    DerivadaSegundaSaltoX = Complex.Pow(auxDifSaltoX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     DerivadaPrimeraDerivadaSegundaSaltoX = temp1 * DerivadaSegundaSaltoX / (2 * Complex.Pow(DerivadaPrimeraSaltoX, 2))
                     auxDifP = temp1 / (2 * DerivadaPrimeraSaltoX) * (1 - DerivadaPrimeraDerivadaSegundaSaltoX + (1 + DerivadaPrimeraDerivadaSegundaSaltoX) / (1 - DerivadaPrimeraDerivadaSegundaSaltoX * (1 - DerivadaPrimeraDerivadaSegundaSaltoX))) * ConstanteR 'SaltoX
                     auxDifSaltoX = auxDifSaltoX - auxDifP
 
                     temp2 = Complex.Pow(auxDifSaltoY, ExponenteDeZ) - New Complex(1, 0)
                     DerivadaPrimeraSaltoY = Complex.Pow(auxDifSaltoY, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaSegundaSaltoY = Complex.Pow(auxDifSaltoY, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    DerivadaSegundaSaltoY = Complex.Pow(auxDifSaltoY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     DerivadaPrimeraDerivadaSegundaSaltoY = temp2 * DerivadaSegundaSaltoY / (2 * Complex.Pow(DerivadaPrimeraSaltoY, 2))
                     auxDifPM1 = temp2 / (2 * DerivadaPrimeraSaltoY) * (1 - DerivadaPrimeraDerivadaSegundaSaltoY + (1 + DerivadaPrimeraDerivadaSegundaSaltoY) / (1 - DerivadaPrimeraDerivadaSegundaSaltoY * (1 - DerivadaPrimeraDerivadaSegundaSaltoY))) * ConstanteR 'SaltoY
                     auxDifSaltoY = auxDifSaltoY - auxDifPM1
@@ -265,7 +265,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     temp = Complex.Pow(auxZ, ExponenteDeZ) - New Complex(1, 0)
                     DerivadaPrimeraDerivadaSegunda = Complex.Pow(auxZ, ExponenteDeZ - 1) * ExponenteDeZ
-                    PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     PrimeraDerivadaSegunda = temp * PrimeraDerivadaTercera / (2 * Complex.Pow(DerivadaPrimeraDerivadaSegunda, 2))
                     DifP = temp / (2 * DerivadaPrimeraDerivadaSegunda) * (1 - PrimeraDerivadaSegunda + (1 + PrimeraDerivadaSegunda) / (1 - PrimeraDerivadaSegunda * (1 - PrimeraDerivadaSegunda))) * ConstanteR 'Principal
 
@@ -278,14 +278,14 @@ Partial Friend Class AlgoritmoDibujo
 
                     temp1 = Complex.Pow(auxDifSaltoX, ExponenteDeZ) - New Complex(1, 0)
                     DerivadaPrimeraSaltoX = Complex.Pow(auxDifSaltoX, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaSegundaSaltoX = Complex.Pow(auxDifSaltoX, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    DerivadaSegundaSaltoX = Complex.Pow(auxDifSaltoX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     DerivadaPrimeraDerivadaSegundaSaltoX = temp1 * DerivadaSegundaSaltoX / (2 * Complex.Pow(DerivadaPrimeraSaltoX, 2))
                     auxDifP = temp1 / (2 * DerivadaPrimeraSaltoX) * (1 - DerivadaPrimeraDerivadaSegundaSaltoX + (1 + DerivadaPrimeraDerivadaSegundaSaltoX) / (1 - DerivadaPrimeraDerivadaSegundaSaltoX * (1 - DerivadaPrimeraDerivadaSegundaSaltoX))) * ConstanteR 'SaltoX
                     auxDifSaltoX = auxDifSaltoX - auxDifP
 
                     temp2 = Complex.Pow(auxDifSaltoY, ExponenteDeZ) - New Complex(1, 0)
                     DerivadaPrimeraSaltoY = Complex.Pow(auxDifSaltoY, ExponenteDeZ - 1) * ExponenteDeZ
-                    DerivadaSegundaSaltoY = Complex.Pow(auxDifSaltoY, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                    DerivadaSegundaSaltoY = Complex.Pow(auxDifSaltoY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     DerivadaPrimeraDerivadaSegundaSaltoY = temp2 * DerivadaSegundaSaltoY / (2 * Complex.Pow(DerivadaPrimeraSaltoY, 2))
                     auxDifPM1 = temp2 / (2 * DerivadaPrimeraSaltoY) * (1 - DerivadaPrimeraDerivadaSegundaSaltoY + (1 + DerivadaPrimeraDerivadaSegundaSaltoY) / (1 - DerivadaPrimeraDerivadaSegundaSaltoY * (1 - DerivadaPrimeraDerivadaSegundaSaltoY))) * ConstanteR 'SaltoY
                     auxDifSaltoY = auxDifSaltoY - auxDifPM1
@@ -347,7 +347,7 @@ Partial Friend Class AlgoritmoDibujo
 
                 temp = Complex.Pow(auxZ, ExponenteDeZ) - New Complex(1, 0)
                 DerivadaPrimeraDerivadaSegunda = Complex.Pow(auxZ, ExponenteDeZ - 1) * ExponenteDeZ
-                PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                 PrimeraDerivadaSegunda = temp * PrimeraDerivadaTercera / (2 * Complex.Pow(DerivadaPrimeraDerivadaSegunda, 2))
                 DifP = temp / (2 * DerivadaPrimeraDerivadaSegunda) * (1 - PrimeraDerivadaSegunda + (1 + PrimeraDerivadaSegunda) / (1 - PrimeraDerivadaSegunda * (1 - PrimeraDerivadaSegunda))) * ConstanteR 'Principal
 
@@ -360,14 +360,14 @@ Partial Friend Class AlgoritmoDibujo
 
                 temp1 = Complex.Pow(auxDifSaltoX, ExponenteDeZ) - New Complex(1, 0)
                 DerivadaPrimeraSaltoX = Complex.Pow(auxDifSaltoX, ExponenteDeZ - 1) * ExponenteDeZ
-                DerivadaSegundaSaltoX = Complex.Pow(auxDifSaltoX, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                DerivadaSegundaSaltoX = Complex.Pow(auxDifSaltoX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                 DerivadaPrimeraDerivadaSegundaSaltoX = temp1 * DerivadaSegundaSaltoX / (2 * Complex.Pow(DerivadaPrimeraSaltoX, 2))
                 auxDifP = temp1 / (2 * DerivadaPrimeraSaltoX) * (1 - DerivadaPrimeraDerivadaSegundaSaltoX + (1 + DerivadaPrimeraDerivadaSegundaSaltoX) / (1 - DerivadaPrimeraDerivadaSegundaSaltoX * (1 - DerivadaPrimeraDerivadaSegundaSaltoX))) * ConstanteR 'SaltoX
                 auxDifSaltoX = auxDifSaltoX - auxDifP
 
                 temp2 = Complex.Pow(auxDifSaltoY, ExponenteDeZ) - New Complex(1, 0)
                 DerivadaPrimeraSaltoY = Complex.Pow(auxDifSaltoY, ExponenteDeZ - 1) * ExponenteDeZ
-                DerivadaSegundaSaltoY = Complex.Pow(auxDifSaltoY, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                DerivadaSegundaSaltoY = Complex.Pow(auxDifSaltoY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                 DerivadaPrimeraDerivadaSegundaSaltoY = temp2 * DerivadaSegundaSaltoY / (2 * Complex.Pow(DerivadaPrimeraSaltoY, 2))
                 auxDifPM1 = temp2 / (2 * DerivadaPrimeraSaltoY) * (1 - DerivadaPrimeraDerivadaSegundaSaltoY + (1 + DerivadaPrimeraDerivadaSegundaSaltoY) / (1 - DerivadaPrimeraDerivadaSegundaSaltoY * (1 - DerivadaPrimeraDerivadaSegundaSaltoY))) * ConstanteR 'SaltoY
                 auxDifSaltoY = auxDifSaltoY - auxDifPM1
@@ -410,7 +410,7 @@ Partial Friend Class AlgoritmoDibujo
 
                 temp = Complex.Pow(auxZ, ExponenteDeZ) - New Complex(1, 0)
                 DerivadaPrimeraDerivadaSegunda = Complex.Pow(auxZ, ExponenteDeZ - 1) * ExponenteDeZ
-                PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                 PrimeraDerivadaSegunda = temp * PrimeraDerivadaTercera / (2 * Complex.Pow(DerivadaPrimeraDerivadaSegunda, 2))
                 DifP = temp / (2 * DerivadaPrimeraDerivadaSegunda) * (1 - PrimeraDerivadaSegunda + (1 + PrimeraDerivadaSegunda) / (1 - PrimeraDerivadaSegunda * (1 - PrimeraDerivadaSegunda))) * ConstanteR 'Principal
 
@@ -469,7 +469,7 @@ Partial Friend Class AlgoritmoDibujo
 
                 temp = Complex.Pow(auxZ, ExponenteDeZ) - New Complex(1, 0)
                 DerivadaPrimeraDerivadaSegunda = Complex.Pow(auxZ, ExponenteDeZ - 1) * ExponenteDeZ
-                PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+                PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                 PrimeraDerivadaSegunda = temp * PrimeraDerivadaTercera / (2 * Complex.Pow(DerivadaPrimeraDerivadaSegunda, 2))
                 DifP = temp / (2 * DerivadaPrimeraDerivadaSegunda) * (1 - PrimeraDerivadaSegunda + (1 + PrimeraDerivadaSegunda) / (1 - PrimeraDerivadaSegunda * (1 - PrimeraDerivadaSegunda))) * ConstanteR 'Principal
 
@@ -533,7 +533,7 @@ Partial Friend Class AlgoritmoDibujo
 
             temp = Complex.Pow(auxZ, ExponenteDeZ) - New Complex(1, 0)
             DerivadaPrimeraDerivadaSegunda = Complex.Pow(auxZ, ExponenteDeZ - 1) * ExponenteDeZ
-            PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * ExponenteDeZ - 1)
+            PrimeraDerivadaTercera = Complex.Pow(auxZ, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
             PrimeraDerivadaSegunda = temp * PrimeraDerivadaTercera / (2 * Complex.Pow(DerivadaPrimeraDerivadaSegunda, 2))
             DifP = temp / (2 * DerivadaPrimeraDerivadaSegunda) * (1 - PrimeraDerivadaSegunda + (1 + PrimeraDerivadaSegunda) / (1 - PrimeraDerivadaSegunda * (1 - PrimeraDerivadaSegunda))) * ConstanteR 'Principal
 

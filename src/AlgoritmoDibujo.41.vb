@@ -99,7 +99,7 @@ Partial Friend Class AlgoritmoDibujo
                     ' the step below.
                     Dim z_FE As Complex = Complex.Pow(z, ExponenteZ) - Complex.One
                     zd1 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                    zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                    zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                     FOrden2 = (z_FE * zd2) / (2 * Complex.Pow(zd1, 2))
 
@@ -123,7 +123,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Dim zp_FE As Complex = Complex.Pow(zp, ExponenteZ) - Complex.One
                     zpd1 = Complex.Pow(zp, ExponenteZ - 1) * ExponenteZ
-                    zpd2 = Complex.Pow(zp, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                    zpd2 = Complex.Pow(zp, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                     FactorA = (zp_FE * zpd2) / (2 * Complex.Pow(zpd1, 2))
 
@@ -134,7 +134,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Dim zp1_FE As Complex = Complex.Pow(zp1, ExponenteZ) - Complex.One
                     zp1d1 = Complex.Pow(zp1, ExponenteZ - 1) * ExponenteZ
-                    zp1d2 = Complex.Pow(zp1, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                    zp1d2 = Complex.Pow(zp1, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                     FactorB = (zp1_FE * zp1d2) / (2 * Complex.Pow(zp1d1, 2))
 
@@ -201,7 +201,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Dim z_FE As Complex = Complex.Pow(z, ExponenteZ) - Complex.One
                     zd1 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                    zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                    zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                     FOrden2 = (z_FE * zd2) / (2 * Complex.Pow(zd1, 2))
 
@@ -216,7 +216,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Dim zp_FE As Complex = Complex.Pow(zp, ExponenteZ) - Complex.One
                     zpd1 = Complex.Pow(zp, ExponenteZ - 1) * ExponenteZ
-                    zpd2 = Complex.Pow(zp, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                    zpd2 = Complex.Pow(zp, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                     FactorA = (zp_FE * zpd2) / (2 * Complex.Pow(zpd1, 2))
 
@@ -227,7 +227,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Dim zp1_FE As Complex = Complex.Pow(zp1, ExponenteZ) - Complex.One
                     zp1d1 = Complex.Pow(zp1, ExponenteZ - 1) * ExponenteZ
-                    zp1d2 = Complex.Pow(zp1, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                    zp1d2 = Complex.Pow(zp1, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                     FactorB = (zp1_FE * zp1d2) / (2 * Complex.Pow(zp1d1, 2))
 
@@ -285,7 +285,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Dim z_FE As Complex = Complex.Pow(z, ExponenteZ) - Complex.One
                     zd1 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                    zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                    zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                     FOrden2 = (z_FE * zd2) / (2 * Complex.Pow(zd1, 2))
 
@@ -300,7 +300,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Dim zp_FE As Complex = Complex.Pow(zp, ExponenteZ) - Complex.One
                     zpd1 = Complex.Pow(zp, ExponenteZ - 1) * ExponenteZ
-                    zpd2 = Complex.Pow(zp, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                    zpd2 = Complex.Pow(zp, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                     FactorA = (zp_FE * zpd2) / (2 * Complex.Pow(zpd1, 2))
 
@@ -311,7 +311,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Dim zp1_FE As Complex = Complex.Pow(zp1, ExponenteZ) - Complex.One
                     zp1d1 = Complex.Pow(zp1, ExponenteZ - 1) * ExponenteZ
-                    zp1d2 = Complex.Pow(zp1, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                    zp1d2 = Complex.Pow(zp1, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                     FactorB = (zp1_FE * zp1d2) / (2 * Complex.Pow(zp1d1, 2))
 
@@ -360,7 +360,7 @@ Partial Friend Class AlgoritmoDibujo
 
                 Dim z_FE As Complex = Complex.Pow(z, ExponenteZ) - Complex.One
                 zd1 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                 FOrden2 = (z_FE * zd2) / (2 * Complex.Pow(zd1, 2))
 
@@ -410,7 +410,7 @@ Partial Friend Class AlgoritmoDibujo
 
                 Dim z_FE As Complex = Complex.Pow(z, ExponenteZ) - Complex.One
                 zd1 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                 FOrden2 = (z_FE * zd2) / (2 * Complex.Pow(zd1, 2))
 
@@ -463,7 +463,7 @@ Partial Friend Class AlgoritmoDibujo
 
                 Dim z_FE As Complex = Complex.Pow(z, ExponenteZ) - Complex.One
                 zd1 = Complex.Pow(z, ExponenteZ - 1) * ExponenteZ
-                zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * ExponenteZ - 1)
+                zd2 = Complex.Pow(z, ExponenteZ - 2) * (ExponenteZ * (ExponenteZ - 1))
 
                 FOrden2 = (z_FE * zd2) / (2 * Complex.Pow(zd1, 2))
 

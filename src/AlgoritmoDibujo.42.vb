@@ -103,7 +103,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Funcion, Z) - Numerics.Complex.One
 
                     DerivDoblePrevia = Numerics.Complex.Pow(Funcion, Z - 1) * Z
-                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * Z - 1)
+                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * (Z - 1))
 
                     Fn = FuncioAux1 * DerivN / (2 * Numerics.Complex.Pow(DerivDoblePrevia, 2))
 
@@ -126,7 +126,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Fni, Z) - Numerics.Complex.One
 
                     DerivDobleI = Numerics.Complex.Pow(Fni, Z - 1) * Z
-                    DerivNI = Numerics.Complex.Pow(Fni, Z - 2) * (Z * Z - 1)
+                    DerivNI = Numerics.Complex.Pow(Fni, Z - 2) * (Z * (Z - 1))
 
                     FAi = FuncioAux1 * DerivNI / (2 * Numerics.Complex.Pow(DerivDobleI, 2))
 
@@ -137,7 +137,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Fnj, Z) - Numerics.Complex.One
 
                     DerivDobleJ = Numerics.Complex.Pow(Fnj, Z - 1) * Z
-                    DerivNJ = Numerics.Complex.Pow(Fnj, Z - 2) * (Z * Z - 1)
+                    DerivNJ = Numerics.Complex.Pow(Fnj, Z - 2) * (Z * (Z - 1))
 
                     FAj = FuncioAux1 * DerivNJ / (2 * Numerics.Complex.Pow(DerivDobleJ, 2))
 
@@ -194,7 +194,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Funcion, Z) - Numerics.Complex.One
 
                     DerivDoblePrevia = Numerics.Complex.Pow(Funcion, Z - 1) * Z
-                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * Z - 1)
+                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * (Z - 1))
 
                     Fn = FuncioAux1 * DerivN / (2 * Numerics.Complex.Pow(DerivDoblePrevia, 2))
 
@@ -210,7 +210,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Fni, Z) - Numerics.Complex.One
 
                     DerivDobleI = Numerics.Complex.Pow(Fni, Z - 1) * Z
-                    DerivNI = Numerics.Complex.Pow(Fni, Z - 2) * (Z * Z - 1)
+                    DerivNI = Numerics.Complex.Pow(Fni, Z - 2) * (Z * (Z - 1))
 
                     FAi = FuncioAux1 * DerivNI / (2 * Numerics.Complex.Pow(DerivDobleI, 2))
 
@@ -220,7 +220,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Fnj, Z) - Numerics.Complex.One
 
                     DerivDobleJ = Numerics.Complex.Pow(Fnj, Z - 1) * Z
-                    DerivNJ = Numerics.Complex.Pow(Fnj, Z - 2) * (Z * Z - 1)
+                    DerivNJ = Numerics.Complex.Pow(Fnj, Z - 2) * (Z * (Z - 1))
 
                     FAj = FuncioAux1 * DerivNJ / (2 * Numerics.Complex.Pow(DerivDobleJ, 2))
 
@@ -274,7 +274,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Funcion, Z) - Numerics.Complex.One
 
                     DerivDoblePrevia = Numerics.Complex.Pow(Funcion, Z - 1) * Z
-                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * Z - 1)
+                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * (Z - 1))
 
                     Fn = FuncioAux1 * DerivN / (2 * Numerics.Complex.Pow(DerivDoblePrevia, 2))
 
@@ -291,7 +291,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Fni, Z) - Numerics.Complex.One
 
                     DerivDobleI = Numerics.Complex.Pow(Fni, Z - 1) * Z
-                    DerivNI = Numerics.Complex.Pow(Fni, Z - 2) * (Z * Z - 1)
+                    DerivNI = Numerics.Complex.Pow(Fni, Z - 2) * (Z * (Z - 1))
 
                     FAi = FuncioAux1 * DerivNI / (2 * Numerics.Complex.Pow(DerivDobleI, 2))
 
@@ -302,7 +302,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Fnj, Z) - Numerics.Complex.One
 
                     DerivDobleJ = Numerics.Complex.Pow(Fnj, Z - 1) * Z
-                    DerivNJ = Numerics.Complex.Pow(Fnj, Z - 2) * (Z * Z - 1)
+                    DerivNJ = Numerics.Complex.Pow(Fnj, Z - 2) * (Z * (Z - 1))
 
                     FAj = FuncioAux1 * DerivNJ / (2 * Numerics.Complex.Pow(DerivDobleJ, 2))
 
@@ -337,7 +337,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Funcion, Z) - Numerics.Complex.One
 
                     DerivDoblePrevia = Numerics.Complex.Pow(Funcion, Z - 1) * Z
-                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * Z - 1)
+                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * (Z - 1))
 
                     Fn = FuncioAux1 * DerivN / (2 * Numerics.Complex.Pow(DerivDoblePrevia, 2))
 
@@ -383,7 +383,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Funcion, Z) - Numerics.Complex.One
 
                     DerivDoblePrevia = Numerics.Complex.Pow(Funcion, Z - 1) * Z
-                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * Z - 1)
+                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * (Z - 1))
 
                     Fn = FuncioAux1 * DerivN / (2 * Numerics.Complex.Pow(DerivDoblePrevia, 2))
 
@@ -430,7 +430,7 @@ Partial Friend Class AlgoritmoDibujo
                     FuncioAux1 = Numerics.Complex.Pow(Funcion, Z) - Numerics.Complex.One
 
                     DerivDoblePrevia = Numerics.Complex.Pow(Funcion, Z - 1) * Z
-                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * Z - 1)
+                    DerivN = Numerics.Complex.Pow(Funcion, Z - 2) * (Z * (Z - 1))
 
                     Fn = FuncioAux1 * DerivN / (2 * Numerics.Complex.Pow(DerivDoblePrevia, 2))
 

@@ -132,7 +132,7 @@ Partial Friend Class AlgoritmoDibujo
                     ' = 12/7.
                     Numerador1 = Numerics.Complex.Pow(NuevoPunto, Exp) - 1
                     Denominador1 = (Exp * Numerics.Complex.Pow(NuevoPunto, (Exp - 1))) / Numerador1
-                    Denominador2 = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
+                    Denominador2 = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
                     V1 = Numerics.Complex.Pow(Denominador1, 2) - Denominador2 / Numerador1
                     Raiz1 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * V1 - Numerics.Complex.Pow(Denominador1, 2)))
                     ultimoradio2 = Denominador1 + Raiz1
@@ -152,7 +152,7 @@ Partial Friend Class AlgoritmoDibujo
                     ' and is then reused for the chosen denominator.
                     GX = Numerics.Complex.Pow(NuevoPuntoX, Exp) - 1
                     FinX2 = (Exp * Numerics.Complex.Pow(NuevoPuntoX, (Exp - 1))) / GX
-                    V1X = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPuntoX, (Exp - 2))
+                    V1X = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPuntoX, (Exp - 2))
                     LadoRaizX2 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * (Numerics.Complex.Pow(FinX2, 2) - V1X / GX) - Numerics.Complex.Pow(FinX2, 2)))
                     RaizX1 = FinX2 + LadoRaizX2
                     RaizX2 = FinX2 - LadoRaizX2
@@ -163,7 +163,7 @@ Partial Friend Class AlgoritmoDibujo
                     ' Same step for the Y neighbour, reusing FinY2 the same way.
                     GY = Numerics.Complex.Pow(NuevoPuntoY, Exp) - 1
                     FinY2 = (Exp * Numerics.Complex.Pow(NuevoPuntoY, (Exp - 1))) / GY
-                    V2Y = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPuntoY, (Exp - 2))
+                    V2Y = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPuntoY, (Exp - 2))
                     LadoRaizY2 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * (Numerics.Complex.Pow(FinY2, 2) - V2Y / GY) - Numerics.Complex.Pow(FinY2, 2)))
                     RaizY1 = FinY2 + LadoRaizY2
                     RaizY2 = FinY2 - LadoRaizY2
@@ -217,7 +217,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Numerador1 = Numerics.Complex.Pow(NuevoPunto, Exp) - 1
                     Denominador1 = (Exp * Numerics.Complex.Pow(NuevoPunto, (Exp - 1))) / Numerador1
-                    Denominador2 = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
+                    Denominador2 = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
                     V1 = Numerics.Complex.Pow(Denominador1, 2) - Denominador2 / Numerador1
                     Raiz1 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * V1 - Numerics.Complex.Pow(Denominador1, 2)))
                     ultimoradio2 = Denominador1 + Raiz1
@@ -229,7 +229,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     GX = Numerics.Complex.Pow(NuevoPuntoX, Exp) - 1
                     FinX2 = (Exp * Numerics.Complex.Pow(NuevoPuntoX, (Exp - 1))) / GX
-                    V1X = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPuntoX, (Exp - 2))
+                    V1X = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPuntoX, (Exp - 2))
                     LadoRaizX2 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * (Numerics.Complex.Pow(FinX2, 2) - V1X / GX) - Numerics.Complex.Pow(FinX2, 2)))
                     RaizX1 = FinX2 + LadoRaizX2
                     RaizX2 = FinX2 - LadoRaizX2
@@ -239,7 +239,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     GY = Numerics.Complex.Pow(NuevoPuntoY, Exp) - 1
                     FinY2 = (Exp * Numerics.Complex.Pow(NuevoPuntoY, (Exp - 1))) / GY
-                    V2Y = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPuntoY, (Exp - 2))
+                    V2Y = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPuntoY, (Exp - 2))
                     LadoRaizY2 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * (Numerics.Complex.Pow(FinY2, 2) - V2Y / GY) - Numerics.Complex.Pow(FinY2, 2)))
                     RaizY1 = FinY2 + LadoRaizY2
                     RaizY2 = FinY2 - LadoRaizY2
@@ -290,7 +290,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Numerador1 = Numerics.Complex.Pow(NuevoPunto, Exp) - 1
                     Denominador1 = (Exp * Numerics.Complex.Pow(NuevoPunto, (Exp - 1))) / Numerador1
-                    Denominador2 = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
+                    Denominador2 = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
                     V1 = Numerics.Complex.Pow(Denominador1, 2) - Denominador2 / Numerador1
                     Raiz1 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * V1 - Numerics.Complex.Pow(Denominador1, 2)))
                     ultimoradio2 = Denominador1 + Raiz1
@@ -302,7 +302,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     GX = Numerics.Complex.Pow(NuevoPuntoX, Exp) - 1
                     FinX2 = (Exp * Numerics.Complex.Pow(NuevoPuntoX, (Exp - 1))) / GX
-                    V1X = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPuntoX, (Exp - 2))
+                    V1X = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPuntoX, (Exp - 2))
                     LadoRaizX2 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * (Numerics.Complex.Pow(FinX2, 2) - V1X / GX) - Numerics.Complex.Pow(FinX2, 2)))
                     RaizX1 = FinX2 + LadoRaizX2
                     RaizX2 = FinX2 - LadoRaizX2
@@ -312,7 +312,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     GY = Numerics.Complex.Pow(NuevoPuntoY, Exp) - 1
                     FinY2 = (Exp * Numerics.Complex.Pow(NuevoPuntoY, (Exp - 1))) / GY
-                    V2Y = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPuntoY, (Exp - 2))
+                    V2Y = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPuntoY, (Exp - 2))
                     LadoRaizY2 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * (Numerics.Complex.Pow(FinY2, 2) - V2Y / GY) - Numerics.Complex.Pow(FinY2, 2)))
                     RaizY1 = FinY2 + LadoRaizY2
                     RaizY2 = FinY2 - LadoRaizY2
@@ -353,7 +353,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Numerador1 = Numerics.Complex.Pow(NuevoPunto, Exp) - 1
                     Denominador1 = (Exp * Numerics.Complex.Pow(NuevoPunto, (Exp - 1))) / Numerador1
-                    Denominador2 = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
+                    Denominador2 = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
                     V1 = Numerics.Complex.Pow(Denominador1, 2) - Denominador2 / Numerador1
                     Raiz1 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * V1 - Numerics.Complex.Pow(Denominador1, 2)))
                     ultimoradio2 = Denominador1 + Raiz1
@@ -398,7 +398,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Numerador1 = Numerics.Complex.Pow(NuevoPunto, Exp) - 1
                     Denominador1 = (Exp * Numerics.Complex.Pow(NuevoPunto, (Exp - 1))) / Numerador1
-                    Denominador2 = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
+                    Denominador2 = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
                     V1 = Numerics.Complex.Pow(Denominador1, 2) - Denominador2 / Numerador1
                     Raiz1 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * V1 - Numerics.Complex.Pow(Denominador1, 2)))
                     ultimoradio2 = Denominador1 + Raiz1
@@ -445,7 +445,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     Numerador1 = Numerics.Complex.Pow(NuevoPunto, Exp) - 1
                     Denominador1 = (Exp * Numerics.Complex.Pow(NuevoPunto, (Exp - 1))) / Numerador1
-                    Denominador2 = (Exp * Exp - 1) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
+                    Denominador2 = (Exp * (Exp - 1)) * Numerics.Complex.Pow(NuevoPunto, (Exp - 2))
                     V1 = Numerics.Complex.Pow(Denominador1, 2) - Denominador2 / Numerador1
                     Raiz1 = Numerics.Complex.Sqrt((Exp - 1) * (Exp * V1 - Numerics.Complex.Pow(Denominador1, 2)))
                     ultimoradio2 = Denominador1 + Raiz1
