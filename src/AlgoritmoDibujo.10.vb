@@ -98,7 +98,7 @@ Partial Friend Class AlgoritmoDibujo
                     ' orbits are set to zero and the loop ends before the count is increased.
                     ' The pixel is then coloured as escaping at that count, from a zero point.
                     If ComplexPlugin.IsNotValid(constanteC) = True Then
-                        constanteC = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero
+                        constanteC = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero : ZPuntoAncAnterior = Complex.Zero : ZPuntoAbjAnterior = Complex.Zero
                         Exit Do
                     End If
 
@@ -181,7 +181,7 @@ Partial Friend Class AlgoritmoDibujo
                     ZAnterior = constanteC
                     constanteC = ZPunto * constanteC * (Complex.One - Complex.Pow(constanteC, exponente))
                     If ComplexPlugin.IsNotValid(constanteC) = True Then
-                        constanteC = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero
+                        constanteC = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero : ZPuntoAncAnterior = Complex.Zero : ZPuntoAbjAnterior = Complex.Zero
                         Exit Do
                     End If
 
@@ -241,7 +241,7 @@ Partial Friend Class AlgoritmoDibujo
                     ZAnterior = constanteC
                     constanteC = ZPunto * constanteC * (Complex.One - Complex.Pow(constanteC, exponente))
                     If ComplexPlugin.IsNotValid(constanteC) = True Then
-                        constanteC = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero
+                        constanteC = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero : ZPuntoAncAnterior = Complex.Zero : ZPuntoAbjAnterior = Complex.Zero
                         Exit Do
                     End If
 
@@ -470,7 +470,7 @@ Partial Friend Class AlgoritmoDibujo
                     ' the loop before the count is increased. The pixel is then coloured as
                     ' escaping at that count.
                     If ComplexPlugin.IsNotValid(ZPunto) = True Then
-                        ZPunto = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero
+                        ZPunto = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero : ZPuntoAncAnterior = Complex.Zero : ZPuntoAbjAnterior = Complex.Zero
                         Exit Do
                     End If
 
@@ -529,7 +529,7 @@ Partial Friend Class AlgoritmoDibujo
                     ZAnterior = ZPunto
                     ZPunto = constanteC * ZPunto * (Complex.One - Complex.Pow(ZPunto, exponente))
                     If ComplexPlugin.IsNotValid(ZPunto) = True Then
-                        ZPunto = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero
+                        ZPunto = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero : ZPuntoAncAnterior = Complex.Zero : ZPuntoAbjAnterior = Complex.Zero
                         Exit Do
                     End If
 
@@ -581,7 +581,7 @@ Partial Friend Class AlgoritmoDibujo
                     ZAnterior = ZPunto
                     ZPunto = constanteC * ZPunto * (Complex.One - Complex.Pow(ZPunto, exponente))
                     If ComplexPlugin.IsNotValid(ZPunto) = True Then
-                        ZPunto = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero
+                        ZPunto = Complex.Zero : ZPuntoAnc = Complex.Zero : ZPuntoAbj = Complex.Zero : ZAnterior = Complex.Zero : ZPuntoAncAnterior = Complex.Zero : ZPuntoAbjAnterior = Complex.Zero
                         Exit Do
                     End If
 

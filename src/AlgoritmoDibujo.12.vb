@@ -94,6 +94,8 @@ Partial Friend Class AlgoritmoDibujo
                         Zpu = Numerics.Complex.Zero
                         Zpl = Numerics.Complex.Zero
                         Zant = Numerics.Complex.Zero
+                        Zant_pu = Numerics.Complex.Zero
+                        Zant_pl = Numerics.Complex.Zero
                         Exit While
                     End If
 
@@ -165,6 +167,8 @@ Partial Friend Class AlgoritmoDibujo
                         Zpu = Numerics.Complex.Zero
                         Zpl = Numerics.Complex.Zero
                         Zant = Numerics.Complex.Zero
+                        Zant_pu = Numerics.Complex.Zero
+                        Zant_pl = Numerics.Complex.Zero
                         Exit While
                     End If
 
@@ -226,6 +230,8 @@ Partial Friend Class AlgoritmoDibujo
                     Zpu = Numerics.Complex.Zero
                     Zpl = Numerics.Complex.Zero
                     Zant = Numerics.Complex.Zero
+                    Zant_pu = Numerics.Complex.Zero
+                    Zant_pl = Numerics.Complex.Zero
                     Exit While
                 End If
 

@@ -103,7 +103,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     ' An invalid result is replaced by zero and ends the orbit before the count is
                     ' incremented, so the failed step is neither counted nor seen by the traps.
-                    ' The neighbours and the previous value are reset as well, so the relief never
+                    ' The neighbours and all previous values are reset as well, so the relief never
                     ' mixes valid and invalid points.
                     If ComplexPlugin.IsNotValid(Pixel) Then
                         Pixel = Complex.Zero
@@ -111,6 +111,8 @@ Partial Friend Class AlgoritmoDibujo
                         PixelSaltoY = Complex.Zero
 
                         DifPixel = Complex.Zero
+                        DifPixelSaltoX = Complex.Zero
+                        DifPixelSaltoY = Complex.Zero
                         Exit While
                     End If
 
@@ -197,6 +199,8 @@ Partial Friend Class AlgoritmoDibujo
                         PixelSaltoY = Complex.Zero
 
                         DifPixel = Complex.Zero
+                        DifPixelSaltoX = Complex.Zero
+                        DifPixelSaltoY = Complex.Zero
                         Exit While
                     End If
 
@@ -271,6 +275,8 @@ Partial Friend Class AlgoritmoDibujo
                         PixelSaltoY = Complex.Zero
 
                         DifPixel = Complex.Zero
+                        DifPixelSaltoX = Complex.Zero
+                        DifPixelSaltoY = Complex.Zero
                         Exit While
                     End If
 

@@ -154,6 +154,8 @@ Partial Friend Class AlgoritmoDibujo
                         Z_dif = Complex.Zero
                         Z_df2 = Complex.Zero
                         Z_1 = Complex.Zero
+                        Z_df3 = Complex.Zero
+                        Z_df4 = Complex.Zero
                         Exit While
                     End If
 
@@ -273,6 +275,8 @@ Partial Friend Class AlgoritmoDibujo
                         Z_dif = Complex.Zero
                         Z_df2 = Complex.Zero
                         Z_1 = Complex.Zero
+                        Z_df3 = Complex.Zero
+                        Z_df4 = Complex.Zero
                         Exit While
                     End If
 
@@ -371,6 +375,8 @@ Partial Friend Class AlgoritmoDibujo
                         Z_dif = Complex.Zero
                         Z_df2 = Complex.Zero
                         Z_1 = Complex.Zero
+                        Z_df3 = Complex.Zero
+                        Z_df4 = Complex.Zero
                         Exit While
                     End If
 

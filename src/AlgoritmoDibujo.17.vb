@@ -93,6 +93,8 @@ Partial Friend Class AlgoritmoDibujo
                         Zup = Complex.Zero
                         Zlp = Complex.Zero
                         auxPuntoRadio = Complex.Zero
+                        ZupP = Complex.Zero
+                        ZlpP = Complex.Zero
                         Exit While
                     End If
 
@@ -179,6 +181,8 @@ Partial Friend Class AlgoritmoDibujo
                         Zup = Complex.Zero
                         Zlp = Complex.Zero
                         auxPuntoRadio = Complex.Zero
+                        ZupP = Complex.Zero
+                        ZlpP = Complex.Zero
                         Exit While
                     End If
 
@@ -247,6 +251,8 @@ Partial Friend Class AlgoritmoDibujo
                         Zup = Complex.Zero
                         Zlp = Complex.Zero
                         auxPuntoRadio = Complex.Zero
+                        ZupP = Complex.Zero
+                        ZlpP = Complex.Zero
                         Exit While
                     End If
 

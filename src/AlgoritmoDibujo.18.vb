@@ -89,6 +89,8 @@ Partial Friend Class AlgoritmoDibujo
                             zdx1 = Complex.Zero
                             zdy1 = Complex.Zero
                             z0 = Complex.Zero
+                            zdx0 = Complex.Zero
+                            zdy0 = Complex.Zero
                             Exit Do
                         End If
                         ' The neighbour orbits advance only after the main value passes the
@@ -148,7 +150,7 @@ Partial Friend Class AlgoritmoDibujo
                         (EscapePorNumeroImaginario AndAlso CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoDeFase)
                         z0 = z1
                         z1 = Complex.Pow(ppz, Potencia) + pppz + ConstanteC
-                        If ComplexPlugin.IsNotValid(z1) Then z1 = Complex.Zero : zdx1 = Complex.Zero : zdy1 = Complex.Zero : z0 = Complex.Zero : Exit Do
+                        If ComplexPlugin.IsNotValid(z1) Then z1 = Complex.Zero : zdx1 = Complex.Zero : zdy1 = Complex.Zero : z0 = Complex.Zero : zdx0 = Complex.Zero : zdy0 = Complex.Zero : Exit Do
                         zdx0 = zdx1
                         zdy0 = zdy1
                         zdx1 = Complex.Pow(ppzdx, Potencia) + pppzdx + ConstanteC
@@ -190,7 +192,7 @@ Partial Friend Class AlgoritmoDibujo
                         (EscapePorNumeroImaginario AndAlso CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoDeFase)
                         z0 = z1
                         z1 = Complex.Pow(ppz, Potencia) + pppz + ConstanteC
-                        If ComplexPlugin.IsNotValid(z1) Then z1 = Complex.Zero : zdx1 = Complex.Zero : zdy1 = Complex.Zero : z0 = Complex.Zero : Exit Do
+                        If ComplexPlugin.IsNotValid(z1) Then z1 = Complex.Zero : zdx1 = Complex.Zero : zdy1 = Complex.Zero : z0 = Complex.Zero : zdx0 = Complex.Zero : zdy0 = Complex.Zero : Exit Do
                         zdx0 = zdx1
                         zdy0 = zdy1
                         zdx1 = Complex.Pow(ppzdx, Potencia) + pppzdx + ConstanteC

@@ -136,6 +136,8 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                         SPIDER2 = Complex.Zero
                         SPIDER3 = Complex.Zero
                         ZAnterior = Complex.Zero
+                        SPIDER2ANT = Complex.Zero
+                        SPIDER3ANT = Complex.Zero
                         Exit Do
 
                     End If
@@ -257,6 +259,8 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                         SPIDER2 = Complex.Zero
                         SPIDER3 = Complex.Zero
                         ZAnterior = Complex.Zero
+                        SPIDER2ANT = Complex.Zero
+                        SPIDER3ANT = Complex.Zero
                         Exit Do
 
                     End If
@@ -365,6 +369,8 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                         SPIDER2 = Complex.Zero
                         SPIDER3 = Complex.Zero
                         ZAnterior = Complex.Zero
+                        SPIDER2ANT = Complex.Zero
+                        SPIDER3ANT = Complex.Zero
                         Exit Do
 
                     End If

@@ -86,6 +86,8 @@ Partial Friend Class AlgoritmoDibujo
                         PuntoMasExtra = Complex.Zero
                         PuntoMas0 = Complex.Zero
                         PosicionUltimaIteracion2 = Complex.Zero
+                        PuntoMasAux = Complex.Zero
+                        PuntoMas0Aux = Complex.Zero
                         Exit While
                     End If
                     ' These are saved before the neighbours advance. After the loop they hold the
@@ -141,6 +143,8 @@ Partial Friend Class AlgoritmoDibujo
                         PuntoMasExtra = Complex.Zero
                         PuntoMas0 = Complex.Zero
                         PosicionUltimaIteracion2 = Complex.Zero
+                        PuntoMasAux = Complex.Zero
+                        PuntoMas0Aux = Complex.Zero
                         Exit While
                     End If
                     PuntoMasAux = PuntoMasExtra
@@ -184,6 +188,8 @@ Partial Friend Class AlgoritmoDibujo
                     PuntoMasExtra = Complex.Zero
                     PuntoMas0 = Complex.Zero
                     PosicionUltimaIteracion2 = Complex.Zero
+                    PuntoMasAux = Complex.Zero
+                    PuntoMas0Aux = Complex.Zero
                     Exit While
                 End If
                 PuntoMasAux = PuntoMasExtra

@@ -96,7 +96,8 @@ Partial Friend Class AlgoritmoDibujo
                     ' expression, or the lighting samples stop matching the centre.
                     pZ = (7 * pZ + 2 - (5 * pZ + 2) * Complex.Cos(pZ * Math.PI)) / 4
 
-                    ' On a non-finite value the orbit, both neighbours and d are reset to zero.
+                    ' On a non-finite value the orbit, both neighbours and their previous values
+                    ' d, dDerecha and dArriba are reset to zero.
                     ' The loop stops with z at the steps already done, so colouring still gets
                     ' finite input.
                     If ComplexPlugin.IsNotValid(pZ) Then
@@ -104,6 +105,8 @@ Partial Friend Class AlgoritmoDibujo
                         pDerecha = Complex.Zero
                         pArriba = Complex.Zero
                         d = Complex.Zero
+                        dDerecha = Complex.Zero
+                        dArriba = Complex.Zero
                         Exit While
                     End If
 
@@ -170,6 +173,8 @@ Partial Friend Class AlgoritmoDibujo
                         pDerecha = Complex.Zero
                         pArriba = Complex.Zero
                         d = Complex.Zero
+                        dDerecha = Complex.Zero
+                        dArriba = Complex.Zero
                         Exit While
                     End If
 
@@ -225,6 +230,8 @@ Partial Friend Class AlgoritmoDibujo
                         pDerecha = Complex.Zero
                         pArriba = Complex.Zero
                         d = Complex.Zero
+                        dDerecha = Complex.Zero
+                        dArriba = Complex.Zero
                         Exit While
                     End If
 

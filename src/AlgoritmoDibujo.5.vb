@@ -177,6 +177,8 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                         ArgumentosPunto2(NombreVariableI) = [Complex].Zero
                         ArgumentosPunto3(NombreVariableI) = [Complex].Zero
                         ZActual = [Complex].Zero
+                        ZAnteriorPunto2 = [Complex].Zero
+                        ZAnteriorPunto3 = [Complex].Zero
                         Exit Do
                     Else
                         ' The previous neighbour values are saved before advancing, to mirror
@@ -269,6 +271,8 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                         ArgumentosPunto2(NombreVariableI) = [Complex].Zero
                         ArgumentosPunto3(NombreVariableI) = [Complex].Zero
                         ZActual = [Complex].Zero
+                        ZAnteriorPunto2 = [Complex].Zero
+                        ZAnteriorPunto3 = [Complex].Zero
                         Exit Do
                     Else
                         ZAnteriorPunto2 = ZPunto2
@@ -339,6 +343,8 @@ Partial Friend Class AlgoritmoDibujo : Implements IDisposable
                         ArgumentosPunto2(NombreVariableI) = [Complex].Zero
                         ArgumentosPunto3(NombreVariableI) = [Complex].Zero
                         ZActual = [Complex].Zero
+                        ZAnteriorPunto2 = [Complex].Zero
+                        ZAnteriorPunto3 = [Complex].Zero
                         Exit Do
                     Else
                         ZAnteriorPunto2 = ZPunto2

@@ -158,12 +158,15 @@ Partial Friend Class AlgoritmoDibujo
                             ' The loop leaves before the counter is incremented, so an invalid
                             ' value never reaches the last-iteration colour. The iterated variable
                             ' is zeroed in all three dictionaries, so POST starts from zero. zPrev
-                            ' is cleared so the escape-shape measure is taken at zero.
+                            ' and the neighbours' zPrevFX and zPrevFY are cleared so the three
+                            ' escape-shape measures are taken at zero.
                             Argumentos(NombreVariableI) = Complex.Zero
                             ArgumentosFX(NombreVariableI) = Complex.Zero
                             ArgumentosFY(NombreVariableI) = Complex.Zero
 
                             zPrev = Complex.Zero
+                            zPrevFX = Complex.Zero
+                            zPrevFY = Complex.Zero
 
                             Exit While
                         End If
@@ -248,6 +251,8 @@ Partial Friend Class AlgoritmoDibujo
                             ArgumentosFY(NombreVariableI) = Complex.Zero
 
                             zPrev = Complex.Zero
+                            zPrevFX = Complex.Zero
+                            zPrevFY = Complex.Zero
 
                             Exit While
                         End If
@@ -324,6 +329,8 @@ Partial Friend Class AlgoritmoDibujo
                             ArgumentosFY(NombreVariableI) = Complex.Zero
 
                             zPrev = Complex.Zero
+                            zPrevFX = Complex.Zero
+                            zPrevFY = Complex.Zero
 
                             Exit While
                         End If

@@ -100,6 +100,8 @@ Partial Friend Class AlgoritmoDibujo
                         UltimoZnX = 0
                         UltimoZnY = 0
                         POSTZ = 0
+                        PreUltimoZnX = 0
+                        PreUltimoZnY = 0
                         Exit While
                     End If
                     ' Saved before stepping, so PreUltimoZnX and PreUltimoZnY stay one step
@@ -163,6 +165,8 @@ Partial Friend Class AlgoritmoDibujo
                         UltimoZnX = 0
                         UltimoZnY = 0
                         POSTZ = 0
+                        PreUltimoZnX = 0
+                        PreUltimoZnY = 0
                         Exit While
                     End If
                     PreUltimoZnX = UltimoZnX 'Z de la iteración actual con el incremento de la posición X'
@@ -227,6 +231,8 @@ Partial Friend Class AlgoritmoDibujo
                         UltimoZnX = 0
                         UltimoZnY = 0
                         POSTZ = 0
+                        PreUltimoZnX = 0
+                        PreUltimoZnY = 0
                         Exit While
                     End If
                     PreUltimoZnX = UltimoZnX 'Z de la iteración actual con el incremento de la posición X'
@@ -448,6 +454,8 @@ FINAL:
                         UltimoZnX = 0
                         UltimoZnY = 0
                         POSTZ = 0
+                        PreUltimoZnX = 0
+                        PreUltimoZnY = 0
                         Exit While
                     End If
                     ' These stay one step behind the neighbour orbits, in step with POSTZ.
@@ -499,6 +507,8 @@ FINAL:
                         UltimoZnX = 0
                         UltimoZnY = 0
                         POSTZ = 0
+                        PreUltimoZnX = 0
+                        PreUltimoZnY = 0
                         Exit While
                     End If
                     PreUltimoZnX = UltimoZnX 'Z de la iteración actual con el incremento de la posición X'
@@ -552,6 +562,8 @@ FINAL:
                         UltimoZnX = 0
                         UltimoZnY = 0
                         POSTZ = 0
+                        PreUltimoZnX = 0
+                        PreUltimoZnY = 0
                         Exit While
                     End If
                     PreUltimoZnX = UltimoZnX 'Z de la iteración actual con el incremento de la posición X'
