@@ -252,6 +252,18 @@ Public Class HilosTests
         End Using
     End Sub
 
+    ' Lyapunov de x ← x² + r en 21 x 21 sobre [-2, 2] x [-2, 2], con la corona blanca. En el
+    ' píxel (10, 10), r = 0: x = 0 es un punto fijo de derivada 2x = 0, así que el exponente es
+    ' -infinito y el píxel, negro (con la derivada 2x + 1 salía 0 y quedaba el blanco de la corona).
+    <Fact>
+    Public Sub LyapunovCuadraticoPintaDeNegroElPuntoFijoSuperatractor()
+        Using L = NuevoLienzo(AlgoritmoFractal.BIFLYAPUNOVM, 21, 21)
+            L._Parametros.ColorUltimaIteracion = Color.White
+            Dim Imagen = Calcula(L, New Bitmap(21, 21))
+            Assert.True(Negro(Imagen.GetPixel(10, 10)))
+        End Using
+    End Sub
+
     ' Esfera de 41 x 41 (disco de radio 20 centrado en (20, 20)) con el preset de Mandelbrot del
     ' menú Nuevo, el lienzo desplazado para centrarlo en (-0,75; 0,1) sin cambiar su anchura de 4.
     ' El radio de la esfera es esa anchura entre la del plano inicial, 1. En la cara inferior el
