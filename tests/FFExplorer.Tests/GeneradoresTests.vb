@@ -109,4 +109,23 @@ Public Class GeneradoresTests
         End Using
     End Sub
 
+    ' Cancelar el diálogo de un color personalizado del autómata deja el color que había: las
+    ' células vivas no pasan a transparentes ni la estela pierde su paleta.
+    <Fact>
+    Public Sub CancelarElColorPersonalizadoDelAutomataDejaElQueHabia()
+        Using Automata As New FRMAutomataCelular, Reloj As New Timer With {.Interval = 100}
+            AddHandler Reloj.Tick, Sub()
+                                       For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal).ToList()
+                                           F.Close()
+                                       Next
+                                   End Sub
+            Automata.Show()
+            Reloj.Start()
+            Automata.CambiarColorCelula(Nothing)
+            Automata.CambiarColorEstela(Nothing)
+            Assert.Equal(Color.White.ToArgb, Automata.ColorCelula.ToArgb)
+            Assert.True(Automata.UtilizarPaleta AndAlso Automata.MostrarEstela)
+        End Using
+    End Sub
+
 End Class

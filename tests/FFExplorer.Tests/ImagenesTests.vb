@@ -91,6 +91,23 @@ Public Class ImagenesTests
         End Using
     End Sub
 
+    ' Al pulsar un secundario sobre el que cae el punto de otra rama, el arrastre mueve ese
+    ' secundario y no uno de la otra rama.
+    <Fact>
+    Public Sub ArrastrarUnSecundarioDelCopoMueveEseSecundario()
+        Dim Privado As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Using Copos As New FRMCopos()
+            Copos.Show()
+            Dim Patron = Serializador.DeserializaPatronCopo(Global.FFExplorer.My.Resources.JSON_COPO_POR_DEFECTO)
+            Patron.Primarios(0).Coordenadas = Patron.Primarios(1).Secundarios(0)
+            Copos.CargaPatron(Patron)
+            GetType(FRMCopos).GetMethod("PBVistaPreviaPatron_MouseDown", Privado).Invoke(Copos, {Copos.PBVistaPreviaPatron, New MouseEventArgs(MouseButtons.Left, 1, 60, 60, 0)})
+            GetType(FRMCopos).GetMethod("PBVistaPreviaPatron_MouseMove", Privado).Invoke(Copos, {Copos.PBVistaPreviaPatron, New MouseEventArgs(MouseButtons.Left, 0, 30, 150, 0)})
+            Assert.Equal(New PointF(30, 150), Patron.Primarios(1).Secundarios(0))
+            Assert.Equal(New PointF(70, 35), Patron.Primarios(0).Secundarios(0))
+        End Using
+    End Sub
+
     ' El triángulo del caleidoscopio se refleja bajo sí mismo: la textura, de una imagen roja
     ' arriba y azul abajo, es simétrica respecto a su fila central.
     <Fact>
