@@ -44,7 +44,10 @@ Partial Friend Class FRMEdicion
                 Dim DimensionesTexto As Size = TextRenderer.MeasureText(FRMArchivo.ILMiniaturasPaletasExternas.Images.Keys(e.Index), e.Font)
 
                 e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
-                e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasExternas.Images.Keys(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+                Using PincelTexto As New SolidBrush(e.ForeColor)
+                    e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasExternas.Images.Keys(e.Index), e.Font, PincelTexto, e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+                End Using
+                Imagen.Dispose()
 
                 AnchoItemsLBPaletas(e.Index) = AnchoImagen + AnchoEspacio + DimensionesTexto.Width
             Case 2
@@ -53,7 +56,10 @@ Partial Friend Class FRMEdicion
                 Dim DimensionesTexto As Size = TextRenderer.MeasureText(FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images.Keys(e.Index), e.Font)
 
                 e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
-                e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images.Keys(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+                Using PincelTexto As New SolidBrush(e.ForeColor)
+                    e.Graphics.DrawString(FRMArchivo.ILMiniaturasPaletasPersonalizadas.Images.Keys(e.Index), e.Font, PincelTexto, e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+                End Using
+                Imagen.Dispose()
 
                 AnchoItemsLBPaletas(e.Index) = AnchoImagen + AnchoEspacio + DimensionesTexto.Width
         End Select
@@ -99,7 +105,10 @@ Partial Friend Class FRMEdicion
         Dim DimensionesTexto As Size = TextRenderer.MeasureText(DLGSelector.ILMiniaturasSuperFormulas.Images.Keys(e.Index), e.Font)
 
         e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
-        e.Graphics.DrawString(DLGSelector.ILMiniaturasSuperFormulas.Images.Keys(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+        Using PincelTexto As New SolidBrush(e.ForeColor)
+            e.Graphics.DrawString(DLGSelector.ILMiniaturasSuperFormulas.Images.Keys(e.Index), e.Font, PincelTexto, e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+        End Using
+        Imagen.Dispose()
 
         AnchoItemsLBSuperFormulas(e.Index) = AnchoImagen + AnchoEspacio + DimensionesTexto.Width
     End Sub
@@ -120,7 +129,10 @@ Partial Friend Class FRMEdicion
         Dim DimensionesTexto As Size = TextRenderer.MeasureText(DLGSelector.ILMiniaturasSuperFormulasSolidas.Images.Keys(e.Index), e.Font)
 
         e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
-        e.Graphics.DrawString(DLGSelector.ILMiniaturasSuperFormulasSolidas.Images.Keys(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+        Using PincelTexto As New SolidBrush(e.ForeColor)
+            e.Graphics.DrawString(DLGSelector.ILMiniaturasSuperFormulasSolidas.Images.Keys(e.Index), e.Font, PincelTexto, e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+        End Using
+        Imagen.Dispose()
 
         AnchoItemsCBFormulasEscape(e.Index) = AnchoImagen + AnchoEspacio + DimensionesTexto.Width
     End Sub
@@ -141,7 +153,10 @@ Partial Friend Class FRMEdicion
         Dim DimensionesTexto As Size = TextRenderer.MeasureText(FRMArchivo.ILMiniaturasSuperFormulas.Images.Keys(e.Index), e.Font)
 
         e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
-        e.Graphics.DrawString(FRMArchivo.ILMiniaturasSuperFormulas.Images.Keys(e.Index), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+        Using PincelTexto As New SolidBrush(e.ForeColor)
+            e.Graphics.DrawString(FRMArchivo.ILMiniaturasSuperFormulas.Images.Keys(e.Index), e.Font, PincelTexto, e.Bounds.Left + AnchoImagen + AnchoEspacio, e.Bounds.Top)
+        End Using
+        Imagen.Dispose()
 
         AnchoItemsLBFormulas(e.Index) = AnchoImagen + AnchoEspacio + DimensionesTexto.Width
     End Sub
