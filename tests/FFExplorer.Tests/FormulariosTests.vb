@@ -205,6 +205,20 @@ Public Class FormulariosTests
         GetType(FRMParametros).GetMethod("FRMParametros_MouseLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Parametros, {Parametros, EventArgs.Empty})
     End Sub
 
+    ' Una ventana de Edición nueva trae en el combo de superformas de escape sus elementos de diseño
+    ' y la lista de superfórmulas vacía: dibujar un elemento del combo guarda su ancho en un array
+    ' que se dimensionaba con la lista, no con el combo (IndexOutOfRangeException).
+    <Fact>
+    Public Sub ElComboDeSuperformasDeEscapeDibujaSuPrimerElemento()
+        InicioTests.Arranca("")
+        Using Edicion As New FRMEdicion(), Imagen As New Bitmap(200, 20), G As Graphics = Graphics.FromImage(Imagen)
+            Assert.True(Edicion.CBSuperFormasEscape.Items.Count > Edicion.LBSuperFormulas.Items.Count)
+            Assert.NotEqual(0, Global.FFExplorer.My.MyProject.Forms.DLGSelector.ILMiniaturasSuperFormulasSolidas.Images.Count)
+            Dim Dibuja = GetType(FRMEdicion).GetMethod("CBSuperFormasEscape_DrawItem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dibuja.Invoke(Edicion, {Edicion.CBSuperFormasEscape, New DrawItemEventArgs(G, Edicion.Font, New Rectangle(0, 0, 200, 15), 0, DrawItemState.None)})
+        End Using
+    End Sub
+
     ' Borrar una paleta personalizada con la siguiente elegida en Edición: Mono lanzaba
     ' SelectedIndexChanged al quitarla de la lista mientras aún la nombraba, y Edición la cargaba
     ' (aviso de que no existe y la paleta por defecto en lugar de la elegida).
