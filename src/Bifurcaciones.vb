@@ -82,8 +82,9 @@ Class Bifurcaciones
             ' entry per thread.
             indiceI = interrupcionSub(hilo)
         Else
-            ' Otherwise each thread starts hilo columns past the interruption point.
-            indiceI = interrupcion + hilo
+            ' Otherwise every thread starts at the interruption point: each one fills all the
+            ' columns of its own colour component.
+            indiceI = interrupcion
         End If
         ' La imagen representa el parámetro 'C' en el eje horizontal
         Dim C1 As Double = FXmin + IncrementoC * indiceI
