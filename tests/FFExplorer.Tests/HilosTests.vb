@@ -264,6 +264,24 @@ Public Class HilosTests
         End Using
     End Sub
 
+    ' Descriptor lagrangiano de 8 x 8 con dos hilos y una barrera: el hilo 0 se detiene tras su
+    ' primera columna y el 1 termina las suyas (1, 3, 5 y 7) y sigue por las tres etapas. El
+    ' hilo que se detiene ha de dejar la barrera, o el otro espera en ella para siempre.
+    <Fact>
+    Public Sub DescriptorLagrangianoDetenidoNoBloqueaElOtroHilo()
+        Using L = NuevoLienzo(AlgoritmoFractal.MANDELBROT, 8, 8)
+            L._Parametros.Iteraciones = 20
+            Dim DLD As New DescriptorLagrangianoDiscreto(8, 8, New ParametrosAlgoritmo(L), 4, 0.25)
+            Dim Barrera As New Threading.Barrier(2)
+            Dim Imagen(7, 7) As Byte, Campo(7, 7) As Double, Maximos(1) As Double, Progreso(1) As Integer
+            Dim Etapa As EtapasDLD, Detenido As Boolean = True, Sigue As Boolean = False
+            Dim Hilos = {Threading.Tasks.Task.Run(Sub() DLD.CalculaDLD(Detenido, Progreso, Etapa, Barrera, Imagen, Campo, Maximos, False, 0, 2)),
+                         Threading.Tasks.Task.Run(Sub() DLD.CalculaDLD(Sigue, Progreso, Etapa, Barrera, Imagen, Campo, Maximos, False, 1, 2))}
+            Assert.True(Threading.Tasks.Task.WaitAll(Hilos, 20000))
+            Assert.Equal(EtapasDLD.NINGUNA, Etapa)
+        End Using
+    End Sub
+
     ' Esfera de 41 x 41 (disco de radio 20 centrado en (20, 20)) con el preset de Mandelbrot del
     ' menú Nuevo, el lienzo desplazado para centrarlo en (-0,75; 0,1) sin cambiar su anchura de 4.
     ' El radio de la esfera es esa anchura entre la del plano inicial, 1. En la cara inferior el
