@@ -1465,7 +1465,7 @@ SonoRatnik:     Select Case New DLGMensajes(Enumeraciones.TipoDialogo.SI_NO_DESC
                     ' for another run.
                     Case vbOK
                         'Guarda la imagen
-                        BTNGuardarAgregado_Click(sender, Nothing)
+                        BTNGuardarAgregado_Click(BTNGuardarAgregado, Nothing)
 
                     Case vbCancel
                         'Continúa hasta la siguiente iteración

@@ -539,7 +539,7 @@ Friend Class FRMRuido
                     If MainFormInstance.WindowState = FormWindowState.Minimized Then MainFormInstance.WindowState = MainFormInstance.AnteriorEstadoVentana
                     Select Case MsgBox(Recursos.GetString("General_ProcesoMensaje02", CIRecursos), MsgBoxStyle.Information + MsgBoxStyle.OkCancel, Me.Text & " - " & Recursos.GetString("General_Atencion", CIRecursos))
                         Case MsgBoxResult.Ok
-                            BTNGuardarRuido_Click(sender, Nothing)
+                            BTNGuardarRuido_Click(BTNGuardarRuido, Nothing)
                         Case MsgBoxResult.Cancel
                     End Select
                     GBRuido.Enabled = True
