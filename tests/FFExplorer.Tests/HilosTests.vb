@@ -238,7 +238,8 @@ Public Class HilosTests
     <Fact>
     Public Sub DiagramaLogisticoConvergeAlPuntoFijo()
         ' C de 2,5 a 4 en 31 columnas (la 6 es C = 2,8) y x de 1 a 0 en 21 filas. Para C = 2,8 la
-        ' órbita tiende a x = 1 - 1/C = 0,643 (fila 7) y no vuelve a x = 0,175 (fila 16).
+        ' órbita tiende a x = 1 - 1/C = 0,643 (fila 7) y no vuelve a x = 0,175 (fila 16). Cada hilo
+        ' llena todas las columnas de su componente de color, así que las primeras salen grises.
         Using L = NuevoLienzo(AlgoritmoFractal.BIFLOGISTICA, 31, 21)
             With L._Parametros
                 .FXmin = 2.5 : .FXmax = 4 : .FYmin = 0 : .FYmax = 1
@@ -249,6 +250,11 @@ Public Class HilosTests
             Assert.True(Negro(Imagen.GetPixel(6, 16)))
             Assert.Equal(0, L.Interrupcion)
             Assert.Empty(L.InterrupcionSub)
+            For x = 0 To 2
+                Dim P = Imagen.GetPixel(x, 7)
+                Assert.False(Negro(P), x.ToString)
+                Assert.True(P.R = P.G AndAlso P.G = P.B, x & ": " & P.ToString)
+            Next
         End Using
     End Sub
 
