@@ -428,7 +428,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         fpf = Complex.Pow(z, e) - Complex.One '(Z^E)-1
                         fp = Complex.Pow(z, e - 1) * e '(Z^(E-1))*E
-                        fsf = Complex.Pow(z, e - 2) * (e * e - 1) '(Z^(E-2)*(E^2-1)
+                        fsf = Complex.Pow(z, e - 2) * (e * (e - 1)) '(Z^(E-2)*E*(E-1)
                         disc = fpf * fp * 2 / ((Complex.Pow(fp, 2)) * 2 - fpf * fsf) * rcte
 
                         newZ = z - disc
@@ -489,7 +489,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         fp0 = Complex.Pow(z, e) - Complex.One '(Z^E)-1
                         fpp0 = Complex.Pow(z, e - 1) * e '(Z^(E-1))*E
-                        fppp0 = Complex.Pow(z, e - 2) * (e * e - 1) '(Z^(E-2)*(E^2-1)
+                        fppp0 = Complex.Pow(z, e - 2) * (e * (e - 1)) '(Z^(E-2)*E*(E-1)
 
                         disc = (fp0 / fpp0 * (1 + fp0 * fppp0 / (2 * Complex.Pow(fpp0, 2)))) * rcte
 
@@ -517,7 +517,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         fp0 = Complex.Pow(z, e) - Complex.One '(Z^E)-1
                         fpp0 = Complex.Pow(z, e - 1) * e '(Z^(E-1))*E
-                        fppp0 = Complex.Pow(z, e - 2) * (e * e - 1) '(Z^(E-2)*(E^2-1)
+                        fppp0 = Complex.Pow(z, e - 2) * (e * (e - 1)) '(Z^(E-2)*E*(E-1)
 
                         disc = (fp0 * fpp0 / (Complex.Pow(fpp0, 2) - fp0 * fppp0)) * rcte
 
@@ -573,7 +573,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         fx0 = Complex.Pow(z, e) - Complex.One
                         g = Complex.Pow(z, e - 1) * e / fx0
-                        h = Complex.Pow(z, e - 2) * (e * e - 1)
+                        h = Complex.Pow(z, e - 2) * (e * (e - 1))
 
                         GH_raiz = Complex.Pow(g, 2) - h / fx0
                         raiz = Complex.Sqrt((e - 1) * ((e * GH_raiz) - Complex.Pow(g, 2)))
@@ -654,7 +654,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         aux0 = Complex.Pow(z, e) - Complex.One
                         Dim aux1A = Complex.Pow(z, e - 1) * e
-                        aux2 = Complex.Pow(z, e - 2) * (e * e - 1)
+                        aux2 = Complex.Pow(z, e - 2) * (e * (e - 1))
                         aux3 = Complex.Sqrt(Complex.Pow(aux1A, 2) - (aux0 * aux2 * 2))
                         Dim Suma = aux1A + aux3
                         Dim Res = aux1A - aux3
@@ -686,7 +686,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         aux0 = Complex.Pow(z, e) - Complex.One
                         aux1 = Complex.Pow(z, e - 1) * e
-                        aux2 = Complex.Pow(z, e - 2) * (e * e - 1)
+                        aux2 = Complex.Pow(z, e - 2) * (e * (e - 1))
                         aux3 = aux0 * aux2 / (2 * Complex.Pow(aux1, 2))
                         disc = (aux0 / (2 * aux1)) * (1 - aux3 + ((1 + aux3) / (1 - (aux3 * (1 - aux3))))) * rcte
 
@@ -713,7 +713,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         aux0 = Complex.Pow(z, e) - Complex.One
                         aux1 = Complex.Pow(z, e - 1) * e
-                        aux2 = Complex.Pow(z, e - 2) * (e * e - 1)
+                        aux2 = Complex.Pow(z, e - 2) * (e * (e - 1))
                         disc = (aux0 / aux1) - (Complex.Pow(aux0, 2) * aux2 / (2 * Complex.Pow(aux1, 3))) * rcte
 
                         newZ = z - disc
@@ -783,7 +783,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         fpf = Complex.Pow(z, e) - Complex.One '(Z^E)-1
                         fp = Complex.Pow(z, e - 1) * e '(Z^(E-1))*E
-                        fsf = Complex.Pow(z, e - 2) * (e * e - 1) '(Z^(E-2)*(E^2-1)
+                        fsf = Complex.Pow(z, e - 2) * (e * (e - 1)) '(Z^(E-2)*E*(E-1)
                         disc = fpf * fp * 2 / ((Complex.Pow(fp, 2)) * 2 - fpf * fsf) * rcte + c
                         FO += ppnorm(z, z - disc, p)
                         z -= disc
@@ -810,7 +810,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         fp0 = Complex.Pow(z, e) - Complex.One '(Z^E)-1
                         fpp0 = Complex.Pow(z, e - 1) * e '(Z^(E-1))*E
-                        fppp0 = Complex.Pow(z, e - 2) * (e * e - 1) '(Z^(E-2)*(E^2-1)
+                        fppp0 = Complex.Pow(z, e - 2) * (e * (e - 1)) '(Z^(E-2)*E*(E-1)
 
                         disc = (fp0 / fpp0 * (1 + fp0 * fppp0 / (2 * Complex.Pow(fpp0, 2)))) * rcte + c
 
@@ -840,7 +840,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         fp0 = Complex.Pow(z, e) - Complex.One '(Z^E)-1
                         fpp0 = Complex.Pow(z, e - 1) * e '(Z^(E-1))*E
-                        fppp0 = Complex.Pow(z, e - 2) * (e * e - 1) '(Z^(E-2)*(E^2-1)
+                        fppp0 = Complex.Pow(z, e - 2) * (e * (e - 1)) '(Z^(E-2)*E*(E-1)
 
                         disc = (fp0 * fpp0 / (Complex.Pow(fpp0, 2) - fp0 * fppp0)) * rcte + c
 
@@ -868,7 +868,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         fp0 = Complex.Pow(z, e) - Complex.One
                         fpp0 = Complex.Pow(z, e - 1) * e
-                        fppp0 = Complex.Pow(z, e - 2) * (e * e - 1)
+                        fppp0 = Complex.Pow(z, e - 2) * (e * (e - 1))
                         aux3 = fp0 * fppp0 / (2 * Complex.Pow(fpp0, 2))
                         disc = (fp0 / (2 * fpp0)) * (1 - aux3 + ((1 + aux3) / (1 - (aux3 * (1 - aux3))))) * rcte + c
 
@@ -897,7 +897,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         fp0 = Complex.Pow(z, e) - Complex.One '(Z^E)-1
                         fpp0 = Complex.Pow(z, e - 1) * e '(Z^(E-1))*E
-                        fppp0 = Complex.Pow(z, e - 2) * (e * e - 1) '(Z^(E-2)*(E^2-1)
+                        fppp0 = Complex.Pow(z, e - 2) * (e * (e - 1)) '(Z^(E-2)*E*(E-1)
 
                         disc = (fp0 / fpp0) - (Complex.Pow(fp0, 2) * fppp0 / (2 * Complex.Pow(fpp0, 3))) * rcte + c
 
@@ -1001,7 +1001,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                         Case Enumeraciones.AlgoritmoFractal.BIFLYAPUNOVM
                             zinit = zinit ^ 2 + zn
-                            deriv = 2.0 * zinit + 1 ' derivada
+                            deriv = 2.0 * zinit ' derivada
                     End Select
 
                     If Not Double.IsNaN(deriv) AndAlso i >= burnIn Then
