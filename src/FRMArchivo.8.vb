@@ -86,6 +86,7 @@ Partial Friend Class FRMArchivo
 
             Catch Impl As Exception When Err.Number <> 0
 
+                Comun.ArchivoAbierto = False
                 MsgBox(Err.Description, vbExclamation, Comun.Recursos.GetString("General_Atencion", Comun.CIRecursos))
 
                 Exit Sub
