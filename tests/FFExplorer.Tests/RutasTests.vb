@@ -119,11 +119,12 @@ Public Class RutasTests
     End Sub
 
     ' Un archivo de fórmula en otra carpeta, cifrado como lo guarda el editor: la fórmula de
-    ' Mandelbrot con el nombre "Rutas formula" y la clasificación Clase.
-    Private Shared Function FormulaDeOtraCarpeta(Optional Clase As String = "Mine") As String
+    ' Mandelbrot con el nombre "Rutas formula", la clasificación Clase y el bucle Bucle.
+    Private Shared Function FormulaDeOtraCarpeta(Optional Clase As String = "Mine", Optional Bucle As String = "Z = Z * Z + C") As String
         Dim Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "RutasFormula.F2F")
         Dim JSON As String = Replace(Replace(Global.FFExplorer.My.Resources.Resources.JSON_FORMULA_001_MANDELBROT,
                                              """_Nombre"":""MANDELBROT""", """_Nombre"":""Rutas formula"""), """Clasificacion"":""MANDELBROT""", """Clasificacion"":""" & Clase & """")
+        JSON = Replace(JSON, "Z = Z * Z + C", Bucle)
         Dim Linea As String = Criptografia.CambiaTerminacionB64(Criptografia.Cifrado(True, JSON, Nothing, Nothing, Criptografia.Codificacion.B64), True)
         IO.File.WriteAllText(Ruta, Linea & Criptografia.ObtieneHashDeCadena(Linea, Criptografia.Codificacion.B64) & vbNewLine)
         Return Ruta
@@ -181,6 +182,30 @@ Public Class RutasTests
             IO.File.Delete(Propia)
             IO.File.Delete(Importada)
             IO.File.Delete(Rutas.CarpetaFormulasDuplicadasFF & "\Mine_Rutasformula.F2F")
+            BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
+        End Try
+    End Sub
+
+    ' Si la fórmula importada con el nombre de una instalada no compila tras el Sí, la instalada
+    ' sigue en su archivo.
+    <Fact>
+    Public Sub LaFormulaQueNoCompilaNoBorraLaInstaladaConSuNombre()
+        PreparaArranque()
+        IO.Directory.CreateDirectory(Rutas.CarpetaLibrerias)
+        IO.Directory.CreateDirectory(Rutas.CarpetaFormulasFF)
+        Dim Archivo As FRMArchivo = Global.FFExplorer.My.MyProject.Forms.FRMArchivo
+        Dim Propia As String = Rutas.CarpetaFormulasFF & "\Mine_Rutasformula.F2F", Importada As String = Rutas.CarpetaFormulasFF & "\Otra_Rutasformula.F2F"
+        IO.File.Move(FormulaDeOtraCarpeta(), Propia)
+        Dim Origen As String = FormulaDeOtraCarpeta("Otra", "Z = Z * Z + NoDeclarada")
+        Try
+            BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
+            BibliotecasTests.ConDialogos(Sub() Archivo.ImportarFormulas({Origen}))
+            Assert.True(IO.File.Exists(Propia))
+            Assert.False(IO.File.Exists(Importada))
+        Finally
+            IO.File.Delete(Origen)
+            IO.File.Delete(Propia)
+            IO.File.Delete(Importada)
             BibliotecasTests.ConDialogos(AddressOf Archivo.BuscarArchivosFormula)
         End Try
     End Sub
