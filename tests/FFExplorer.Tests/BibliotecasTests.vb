@@ -144,14 +144,7 @@ Public Class BibliotecasTests
         Directory.CreateDirectory(Path.Combine(Vieja, "Usuario", "Imagenes"))
         File.WriteAllBytes(Path.Combine(Vieja, "FF", "Patrones", Nombre & ".png"), {1, 2, 3})
         File.WriteAllBytes(Path.Combine(Vieja, "Usuario", "Imagenes", Nombre & ".png"), {4, 5, 6})
-        Dim Ejecutable = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("Vieja"), AssemblyBuilderAccess.Save, Vieja)
-        For Each Dato In {(GetType(AssemblyTitleAttribute), "FFExplorer"), (GetType(AssemblyCompanyAttribute), "GarvoTix"),
-                          (GetType(AssemblyFileVersionAttribute), "8.2.0.0"), (GetType(AssemblyInformationalVersionAttribute), "8.2.0.0")}
-            Ejecutable.SetCustomAttribute(New CustomAttributeBuilder(Dato.Item1.GetConstructor({GetType(String)}), {Dato.Item2}))
-        Next
-        Ejecutable.DefineDynamicModule("FFExplorer.exe", "FFExplorer.exe")
-        Ejecutable.DefineVersionInfoResource()
-        Ejecutable.Save("FFExplorer.exe")
+        GuardaEjecutable82(Vieja)
         Dim Patron As String = Rutas.CarpetaPatronesFF & "\" & Nombre & ".png"
         Dim Imagen As String = Rutas.CarpetaImagenesUsuario & "\" & Nombre & ".png"
         Creados.AddRange({Patron, Imagen})
@@ -168,6 +161,67 @@ Public Class BibliotecasTests
         End Using
         Assert.Equal({1, 2, 3}, File.ReadAllBytes(Patron).Select(Function(B) CInt(B)))
         Assert.Equal({4, 5, 6}, File.ReadAllBytes(Imagen).Select(Function(B) CInt(B)))
+    End Sub
+
+    ' Guarda en Vieja un FFExplorer.exe de la versión 8.2, como el de una instalación anterior.
+    Private Shared Sub GuardaEjecutable82(Vieja As String)
+        Dim Ejecutable = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("Vieja"), AssemblyBuilderAccess.Save, Vieja)
+        For Each Dato In {(GetType(AssemblyTitleAttribute), "FFExplorer"), (GetType(AssemblyCompanyAttribute), "GarvoTix"),
+                          (GetType(AssemblyFileVersionAttribute), "8.2.0.0"), (GetType(AssemblyInformationalVersionAttribute), "8.2.0.0")}
+            Ejecutable.SetCustomAttribute(New CustomAttributeBuilder(Dato.Item1.GetConstructor({GetType(String)}), {Dato.Item2}))
+        Next
+        Ejecutable.DefineDynamicModule("FFExplorer.exe", "FFExplorer.exe")
+        Ejecutable.DefineVersionInfoResource()
+        Ejecutable.Save("FFExplorer.exe")
+    End Sub
+
+    <Fact>
+    Public Sub AsistenteRespetaElNoATodoDeUnTipoTrasElSiATodoDeOtro()
+        ' Instalación 8.2 con una imagen y dos PDF que esta instalación ya tiene. A la imagen se
+        ' responde Sí a todo (Retry) y al primer PDF No a todo (Ignore): el segundo PDF tampoco
+        ' se reemplaza, aunque las imágenes se incluyan todas.
+        Dim Vieja As String = Path.Combine(Carpeta, "Vieja")
+        Dim Nombre As String = Path.GetFileNameWithoutExtension(Carpeta)
+        Directory.CreateDirectory(Path.Combine(Vieja, "Usuario", "Imagenes"))
+        Directory.CreateDirectory(Path.Combine(Vieja, "FF", "Documentacion"))
+        File.WriteAllBytes(Path.Combine(Vieja, "Usuario", "Imagenes", Nombre & ".png"), {4, 5, 6})
+        For Each Letra In {"a", "b"}
+            File.WriteAllBytes(Path.Combine(Vieja, "FF", "Documentacion", Nombre & Letra & ".pdf"), {1, 2, 3})
+        Next
+        GuardaEjecutable82(Vieja)
+        Dim Imagen As String = Rutas.CarpetaImagenesUsuario & "\" & Nombre & ".png"
+        Dim PDFs As String() = {Rutas.CarpetaDocumentacionFF & "\" & Nombre & "a.pdf", Rutas.CarpetaDocumentacionFF & "\" & Nombre & "b.pdf"}
+        Directory.CreateDirectory(Rutas.CarpetaImagenesUsuario)
+        Directory.CreateDirectory(Rutas.CarpetaDocumentacionFF)
+        For Each Archivo In PDFs.Append(Imagen)
+            Creados.Add(Archivo)
+            File.WriteAllBytes(Archivo, {9})
+        Next
+
+        Dim Respuestas As New Queue(Of DialogResult)({DialogResult.Retry, DialogResult.Ignore})
+        Dim Respondidos As New List(Of Form)
+        Using Asistente As New DLGAsistenteImportacion
+            Asistente.Show()
+            Asistente.OFDVersion.InitialDirectory = Vieja
+            ConDialogos(Sub() GetType(DLGAsistenteImportacion).GetMethod("BTNExaminar_Click", Privado).Invoke(Asistente, {Nothing, EventArgs.Empty}),
+                        Path.Combine(Vieja, "FFExplorer.exe"))
+            Asistente.RBTodo.Checked = True
+            Using Reloj As New Timer With {.Interval = 100}
+                AddHandler Reloj.Tick, Sub()
+                                           For Each F In Application.OpenForms.OfType(Of DLGMensajes).Where(Function(X) Not Respondidos.Contains(X)).ToList()
+                                               Respondidos.Add(F)
+                                               If F.Modal Then F.DialogResult = If(Respuestas.Count > 0, Respuestas.Dequeue(), DialogResult.Yes) Else F.Close()
+                                           Next
+                                       End Sub
+                Reloj.Start()
+                GetType(DLGAsistenteImportacion).GetMethod("BTNImportar_Click", Privado).Invoke(Asistente, {Nothing, EventArgs.Empty})
+            End Using
+        End Using
+        Assert.Empty(Respuestas)
+        Assert.Equal({4, 5, 6}, File.ReadAllBytes(Imagen).Select(Function(B) CInt(B)))
+        For Each PDF In PDFs
+            Assert.Equal({9}, File.ReadAllBytes(PDF).Select(Function(B) CInt(B)))
+        Next
     End Sub
 
 End Class
