@@ -13,6 +13,16 @@ Public Class CriptografiaTests
     End Sub
 
     <Fact>
+    Public Sub CifradoAceptaUnTextoConLetrasHebreas()
+        ' Un nombre de parámetros en hebreo: cada letra se cifra como su byte de ISO-8859-8, como
+        ' los demás caracteres por encima de 255, en lugar de dar "error" y perderse al guardar.
+        Dim Texto As String = "{""Nombre"":""שלום""}"
+        Dim Cifrado As String = FFExplorer.Criptografia.Cifrado(True, Texto)
+        Assert.NotEqual("error", Cifrado)
+        Assert.Equal("{""Nombre"":""" & ChrW(&HF9) & ChrW(&HEC) & ChrW(&HE5) & ChrW(&HED) & """}", FFExplorer.Criptografia.Cifrado(False, Cifrado))
+    End Sub
+
+    <Fact>
     Public Sub ValidaHashCadenaRechazaUnaLineaAlterada()
         Dim Linea As String = FFExplorer.Criptografia.Cifrado(True, "Parametros")
         Dim Firmada As String = Linea & FFExplorer.Criptografia.ObtieneHashDeCadena(Linea)
