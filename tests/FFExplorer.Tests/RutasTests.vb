@@ -266,4 +266,35 @@ Public Class RutasTests
         End Try
     End Sub
 
+    ' Una línea del archivo de puntos firmada y descifrable que no es un punto (de otra versión o
+    ' dañada) se salta al leer el archivo en el arranque: el punto guardado tras ella se lista.
+    <Fact>
+    Public Sub ElPuntoGuardadoSeListaTrasUnaLineaQueNoEsUnPunto()
+        PreparaArranque()
+        Dim Archivo As FRMArchivo = Global.FFExplorer.My.MyProject.Forms.FRMArchivo
+        Dim Ruta As String = Rutas.ArchivoParametrosFF
+        Dim Anterior As Byte() = If(IO.File.Exists(Ruta), IO.File.ReadAllBytes(Ruta), Nothing)
+        Dim Miniatura As String
+        Using Imagen As New Bitmap(24, 24), Flujo As New IO.MemoryStream
+            Imagen.Save(Flujo, ImageFormat.Png)
+            Miniatura = Convert.ToBase64String(Flujo.ToArray)
+        End Using
+        Dim Punto As String = Replace(Replace(Global.FFExplorer.My.Resources.Resources.JSON_MANDELBROT, """###""", """" & Miniatura & """"),
+                                      """NombreParametros"":""MANDELBROT""", """NombreParametros"":""RutasPunto""")
+        Dim Lineas As String = ""
+        For Each Texto In {"Parametros", Punto}
+            Dim Linea As String = Criptografia.CambiaTerminacionB64(Criptografia.Cifrado(True, Texto, Nothing, Nothing, Criptografia.Codificacion.B64), True)
+            Lineas &= Linea & Criptografia.ObtieneHashDeCadena(Linea, Criptografia.Codificacion.B64) & vbNewLine
+        Next
+        Try
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(New IO.FileInfo(Ruta).FullName))
+            IO.File.WriteAllText(Ruta, Lineas)
+            Archivo.LeerArchivoParametros()
+            Assert.Equal({"RutasPunto"}, Comun.MainFormInstance.RegistroParametros.Select(Function(P) P.Informacion.NombreParametros))
+            Assert.True(Archivo.LVParametrosRegistrados.Items.ContainsKey("RutasPunto"))
+        Finally
+            If Anterior Is Nothing Then IO.File.Delete(Ruta) Else IO.File.WriteAllBytes(Ruta, Anterior)
+        End Try
+    End Sub
+
 End Class
