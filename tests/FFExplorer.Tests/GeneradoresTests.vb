@@ -82,12 +82,7 @@ Public Class GeneradoresTests
             Archivo.AplicarAlgoritmo(L, Comun.MainFormInstance.SubmenuNuevoMandelbrot.Text)
         End Using
         L._Parametros.Iteraciones = 8
-        Using R As New FRMRiemann, Reloj As New Timer With {.Interval = 100}
-            AddHandler Reloj.Tick, Sub()
-                                       For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal).ToList()
-                                           F.Close()
-                                       Next
-                                   End Sub
+        Using R As New FRMRiemann, Reloj = RelojQueCierraLosModales()
             GetType(FRMRiemann).GetMethod("FRMRiemann_Load", Privado).Invoke(R, New Object() {R, EventArgs.Empty})
             GetType(FRMRiemann).GetField("_Parametros", Privado).SetValue(R, New ParametrosAlgoritmo(L))
             R.CBTamaños.SelectedIndex = 0
@@ -113,12 +108,7 @@ Public Class GeneradoresTests
     ' células vivas no pasan a transparentes ni la estela pierde su paleta.
     <Fact>
     Public Sub CancelarElColorPersonalizadoDelAutomataDejaElQueHabia()
-        Using Automata As New FRMAutomataCelular, Reloj As New Timer With {.Interval = 100}
-            AddHandler Reloj.Tick, Sub()
-                                       For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal).ToList()
-                                           F.Close()
-                                       Next
-                                   End Sub
+        Using Automata As New FRMAutomataCelular, Reloj = RelojQueCierraLosModales()
             Automata.Show()
             Reloj.Start()
             Automata.CambiarColorCelula(Nothing)
@@ -127,5 +117,16 @@ Public Class GeneradoresTests
             Assert.True(Automata.UtilizarPaleta AndAlso Automata.MostrarEstela)
         End Using
     End Sub
+
+    ' Un reloj que, una vez en marcha, cierra cada 100 ms los diálogos modales abiertos.
+    Private Shared Function RelojQueCierraLosModales() As Timer
+        Dim Reloj As New Timer With {.Interval = 100}
+        AddHandler Reloj.Tick, Sub()
+                                   For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal).ToList()
+                                       F.Close()
+                                   Next
+                               End Sub
+        Return Reloj
+    End Function
 
 End Class
