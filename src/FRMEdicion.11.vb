@@ -292,26 +292,19 @@ Partial Friend Class FRMEdicion
 
                 PBVistaPreviaRotacion.BackColor = Color.White
 
-                Dim MBRotacionAnterior As Image = MBRotacion
-
                 If RBEje.Checked Then
                     ' The preview is rotated by the pending total minus the canvas's current
                     ' rotation, converted from radians to degrees. When the active canvas is
                     ' hidden, that rotation counts as 0.
-                    MBRotacion = RotaRecurso(My.Resources.EjeCoordenadas, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
-                    PBVistaPreviaRotacion.Image = MBRotacion
+                    PonRotacion(My.Resources.EjeCoordenadas, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
                 ElseIf RBEstrella.Checked Then
-                    MBRotacion = RotaRecurso(My.Resources.PuntosCardinales, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
-                    PBVistaPreviaRotacion.Image = MBRotacion
+                    PonRotacion(My.Resources.PuntosCardinales, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
                 ElseIf RBMapa.Checked Then
-                    MBRotacion = RotaRecurso(My.Resources.Mapamundi, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
-                    PBVistaPreviaRotacion.Image = MBRotacion
+                    PonRotacion(My.Resources.Mapamundi, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
                 ElseIf RBMandelbrot.Checked Then
-                    MBRotacion = RotaRecurso(My.Resources.MandelbrotByN, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
-                    PBVistaPreviaRotacion.Image = MBRotacion
+                    PonRotacion(My.Resources.MandelbrotByN, DesplazamientoRotacion + NuevoDesplazamientoRotacion - GradosRotacionActual)
                 End If
 
-                If Not IsNothing(MBRotacionAnterior) AndAlso MBRotacionAnterior IsNot MBRotacion Then MBRotacionAnterior.Dispose()
 
                 Dim ValorItem As Double = DesplazamientoRotacion + NuevoDesplazamientoRotacion
 
@@ -336,14 +329,6 @@ Partial Friend Class FRMEdicion
 
     End Sub
 
-    Private Function RotaRecurso(ByVal Recurso As Bitmap, ByVal Grados As Double) As Bitmap
-        Using Recurso
-            Dim Copia As New Bitmap(Recurso)
-            Dim Resultado As Bitmap = RotaImagen(Copia, Grados)
-            If Resultado IsNot Copia Then Copia.Dispose()
-            Return Resultado
-        End Using
-    End Function
 
     Private Sub PBVistaPreviaRotacion_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PBVistaPreviaRotacion.MouseUp
 

@@ -399,6 +399,7 @@ Partial Friend Class FRMEdicion
 		End If
 		TemporizadorRotacion.Stop()
 	End Sub
+	' Rota una copia de la imagen de recurso, la muestra en la vista previa y libera el recurso y la rotación anterior.
 	Private Sub PonRotacion(ByVal Recurso As Bitmap, ByVal Angulo As Double)
 		Dim Anterior = MBRotacion
 		Using Recurso

@@ -555,19 +555,19 @@ Partial Friend Class FRMEdicion
 
                 If RBEje.Checked Then
 
-                    MuestraRotacionRecurso(My.Resources.EjeCoordenadas)
+                    PonRotacion(My.Resources.EjeCoordenadas, DesplazamientoRotacion)
 
                 ElseIf RBEstrella.Checked Then
 
-                    MuestraRotacionRecurso(My.Resources.PuntosCardinales)
+                    PonRotacion(My.Resources.PuntosCardinales, DesplazamientoRotacion)
 
                 ElseIf RBMapa.Checked Then
 
-                    MuestraRotacionRecurso(My.Resources.Mapamundi)
+                    PonRotacion(My.Resources.Mapamundi, DesplazamientoRotacion)
 
                 ElseIf RBMandelbrot.Checked Then
 
-                    MuestraRotacionRecurso(My.Resources.MandelbrotByN)
+                    PonRotacion(My.Resources.MandelbrotByN, DesplazamientoRotacion)
 
                 End If
 
@@ -579,21 +579,6 @@ Partial Friend Class FRMEdicion
 
     End Sub
 
-    ' Rota la imagen de recurso indicada, la muestra en la vista previa y libera las imágenes que ya no se usan.
-    Private Sub MuestraRotacionRecurso(ByVal imRecurso As Image)
-
-        Dim imAnterior As Image = MBRotacion
-
-        Using bmCopia As New Bitmap(imRecurso)
-            MBRotacion = Imagenes.RotaImagen(bmCopia, DesplazamientoRotacion)
-        End Using
-        imRecurso.Dispose()
-
-        PBVistaPreviaRotacion.Image = MBRotacion
-
-        If imAnterior IsNot Nothing AndAlso imAnterior IsNot MBRotacion Then imAnterior.Dispose()
-
-    End Sub
 
     ' Esta función se lanza cuando el valor de CHKDecimal se modifica, por lo tanto cuando el formulario se muestra
     ' mediante la interfaz Ampliada o cuando se colapsa la interfaz para mostrar la interfaz Modo Decimal.
