@@ -23,9 +23,11 @@ Partial Class FRMEdicion
         TTLBPaletas.Hide(LBPaletas)
 
         ' The editor button turns bold while the Editor palette is selected.
+        Dim FuenteAnterior As System.Drawing.Font = BTNEditor.Font
         BTNEditor.Font = If(LBPaletas.SelectedIndex > -1 AndAlso LBPaletas.SelectedItem.ToString = Comun.Recursos.GetString("General_PaletaEditor", Comun.CIRecursos),
                             New System.Drawing.Font(BTNEditor.Font, FontStyle.Bold),
                             New System.Drawing.Font(BTNEditor.Font, FontStyle.Regular))
+        If FuenteAnterior IsNot System.Windows.Forms.Control.DefaultFont AndAlso (BTNEditor.Parent Is Nothing OrElse FuenteAnterior IsNot BTNEditor.Parent.Font) Then FuenteAnterior.Dispose()
 
         With LBPaletas
             Select Case .SelectedIndex
@@ -70,15 +72,15 @@ Partial Class FRMEdicion
                     Case Comun.Recursos.GetString("General_PaletaAleatoriaRGB", Comun.CIRecursos)
                         PaletaPrincipal = If(CHKVerPaletaActual.Checked, MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaAleatoriaRGB", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing))
                     Case Comun.Recursos.GetString("General_PaletaAleatoriaR", Comun.CIRecursos)
-                        PaletaPrincipal = If(CHKVerPaletaActual.Checked And NombrePaleta = MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaAleatoriaR", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing))
+                        PaletaPrincipal = If(CHKVerPaletaActual.Checked And TraduceCadena(NombrePaleta) = MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaAleatoriaR", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing))
                     Case Comun.Recursos.GetString("General_PaletaAleatoriaG", Comun.CIRecursos)
-                        PaletaPrincipal = If(CHKVerPaletaActual.Checked And NombrePaleta = MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaAleatoriaG", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing))
+                        PaletaPrincipal = If(CHKVerPaletaActual.Checked And TraduceCadena(NombrePaleta) = MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaAleatoriaG", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing))
                     Case Comun.Recursos.GetString("General_PaletaAleatoriaB", Comun.CIRecursos)
-                        PaletaPrincipal = If(CHKVerPaletaActual.Checked And NombrePaleta = MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaAleatoriaB", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing))
+                        PaletaPrincipal = If(CHKVerPaletaActual.Checked And TraduceCadena(NombrePaleta) = MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaAleatoriaB", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing))
                     Case Comun.Recursos.GetString("General_PaletaAleatoriaBYN", Comun.CIRecursos)
-                        PaletaPrincipal = If(CHKVerPaletaActual.Checked And NombrePaleta = MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaAleatoriaBYN", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing))
+                        PaletaPrincipal = If(CHKVerPaletaActual.Checked And TraduceCadena(NombrePaleta) = MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaAleatoriaBYN", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing))
                     Case Comun.Recursos.GetString("General_PaletaEditor", Comun.CIRecursos)
-                        PaletaPrincipal = If(CHKVerPaletaActual.Checked And NombrePaleta = MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaEditor", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing))
+                        PaletaPrincipal = If(CHKVerPaletaActual.Checked And TraduceCadena(NombrePaleta) = MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Nombre, MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaEditor", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing))
                     Case Comun.Recursos.GetString("General_PaletaBandeadaV0", Comun.CIRecursos)
                         PaletaPrincipal = PaletaColor.DamePaleta(Comun.Recursos.GetString("General_PaletaBandeadaV0", Comun.CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, True, -1, Nothing)
                     Case Comun.Recursos.GetString("General_PaletaContinuaV0", Comun.CIRecursos)
