@@ -19,19 +19,25 @@ Partial Friend Class FRMEdicion
 
             ' The highlight goes on a fresh copy each move so earlier highlights do not pile up on
             ' the base image.
+            If Not IsNothing(GraficosMBPaletaCopia) Then GraficosMBPaletaCopia.Dispose()
+            If Not IsNothing(MBPaletaCopia) Then MBPaletaCopia.Dispose()
             MBPaletaCopia = New Bitmap(MBPaleta)
 
             GraficosMBPaletaCopia = Graphics.FromImage(MBPaletaCopia)
             GraficosMBPaletaCopia.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
             If RectanguloDerechoExtendido.Contains(PBVistaPreviaPaleta.PointToClient(Cursor.Position)) Then
                 PBVistaPreviaPaleta.Cursor = Cursors.PanEast
-                GraficosMBPaletaCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloDerechoExtendido)
+                Using PincelResalte As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                    GraficosMBPaletaCopia.FillRectangle(PincelResalte, RectanguloDerechoExtendido)
+                End Using
                 GraficosMBPaletaCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloDerechoExtendido)
                 PBVistaPreviaPaleta.Image = MBPaletaCopia
                 TTSelectorPaleta.Hide(PBVistaPreviaPaleta)
             ElseIf RectanguloIzquierdoExtendido.Contains(PBVistaPreviaPaleta.PointToClient(Cursor.Position)) Then
                 PBVistaPreviaPaleta.Cursor = Cursors.PanWest
-                GraficosMBPaletaCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B)), RectanguloIzquierdoExtendido)
+                Using PincelResalte As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
+                    GraficosMBPaletaCopia.FillRectangle(PincelResalte, RectanguloIzquierdoExtendido)
+                End Using
                 GraficosMBPaletaCopia.DrawRectangle(LapizAzulDiscontinuoPersonalizado, RectanguloIzquierdoExtendido)
                 PBVistaPreviaPaleta.Image = MBPaletaCopia
                 TTSelectorPaleta.Hide(PBVistaPreviaPaleta)
@@ -135,9 +141,13 @@ Partial Friend Class FRMEdicion
 
             ' Drawing the base image first erases the lines from the previous move.
             GraficosMBPaletaCopia.DrawImage(MBPaleta, New Point(0, 0))
-            GraficosMBPaletaCopia.DrawLine(New Pen(Brushes.DarkOrange, 2), PCentro, PInicial)
+            Using LapizInicial As New Pen(Brushes.DarkOrange, 2)
+                GraficosMBPaletaCopia.DrawLine(LapizInicial, PCentro, PInicial)
+            End Using
             GraficosMBPaletaCopia.DrawLine(LapizBlancoDiscontinuoPersonalizadoLargo, PCentro, PInicial)
-            GraficosMBPaletaCopia.DrawLine(New Pen(Brushes.Lime, 2), PCentro, PFinal)
+            Using LapizFinal As New Pen(Brushes.Lime, 2)
+                GraficosMBPaletaCopia.DrawLine(LapizFinal, PCentro, PFinal)
+            End Using
             GraficosMBPaletaCopia.DrawLine(LapizBlancoDiscontinuoPersonalizadoLargo, PCentro, PFinal)
             PBVistaPreviaPaleta.Image = MBPaletaCopia
 
