@@ -767,7 +767,10 @@ Partial Friend Class FRMFractalesLineales
         GraphicsVistaPrevia.DrawImage(MBFractal, New Rectangle(New Point(0, 0), Tamaño))
         GraphicsVistaPrevia.DrawImage(MBPatron, New Rectangle(New Point(0, 0), Tamaño))
 
+        GraphicsVistaPrevia.Dispose()
+        Dim ImagenAnterior As Image = PBLineal.Image
         PBLineal.Image = VistaPrevia
+        If ImagenAnterior IsNot Nothing Then ImagenAnterior.Dispose()
         ' Forces an immediate repaint so drags show at once, without waiting for the message
         ' queue.
         PBLineal.Refresh()
@@ -827,6 +830,8 @@ Partial Friend Class FRMFractalesLineales
 
             ' Guardamos el fractal
             FRMArchivo.GuardaImagenEnArchivo(VistaPrevia, SFDGuardarLineal.FileName, Parámetros)
+            GraphicsVistaPrevia.Dispose()
+            VistaPrevia.Dispose()
 
             ' The next save dialog opens in the folder last used.
             SFDGuardarLineal.InitialDirectory = Path.GetDirectoryName(SFDGuardarLineal.FileName)
@@ -944,16 +949,19 @@ Partial Friend Class FRMFractalesLineales
                         'Se dibuja a partir de aquí
                         If Not UtilizarPaleta Then
 
+                            Using LapizSegmento As New Pen(ColorLinea, 1)
                             For j As Integer = 1 To Patron.Length - 1
 
                                 ' Plane to bitmap: x = (Real - XMin) * PixelesPorPuntoX, and y is
                                 ' measured down from YMax because screen y grows downward.
-                                GRFractal.DrawLine(New Pen(ColorLinea, 1), New PointF((Patron(j - 1).Real - XMin) * PixelesPorPuntoX, (YMax - Patron(j - 1).Imaginary) * PixelesPorPuntoY), New PointF((Patron(j).Real - XMin) * PixelesPorPuntoX, (YMax - Patron(j).Imaginary) * PixelesPorPuntoY))
+                                GRFractal.DrawLine(LapizSegmento, New PointF((Patron(j - 1).Real - XMin) * PixelesPorPuntoX, (YMax - Patron(j - 1).Imaginary) * PixelesPorPuntoY), New PointF((Patron(j).Real - XMin) * PixelesPorPuntoX, (YMax - Patron(j).Imaginary) * PixelesPorPuntoY))
 
                             Next
+                            End Using
 
                         Else
 
+                            Using LapizSegmento As New Pen(ColoresPaleta(((ColoresPaleta.Length - 1) / Iteraciones) * Iteracion), 1)
                             For j As Integer = 1 To Patron.Length - 1
 
                                 ' The colour index climbs linearly from 0 at the top level to
@@ -961,9 +969,10 @@ Partial Friend Class FRMFractalesLineales
                                 ' the step is 31.875, so level 3 gives 95.6, which rounds to 96.
                                 ' Iteracion never exceeds Iteraciones here, so the index stays in
                                 ' range.
-                                GRFractal.DrawLine(New Pen(ColoresPaleta(((ColoresPaleta.Length - 1) / Iteraciones) * Iteracion), 1), New PointF((Patron(j - 1).Real - XMin) * PixelesPorPuntoX, (YMax - Patron(j - 1).Imaginary) * PixelesPorPuntoY), New PointF((Patron(j).Real - XMin) * PixelesPorPuntoX, (YMax - Patron(j).Imaginary) * PixelesPorPuntoY))
+                                GRFractal.DrawLine(LapizSegmento, New PointF((Patron(j - 1).Real - XMin) * PixelesPorPuntoX, (YMax - Patron(j - 1).Imaginary) * PixelesPorPuntoY), New PointF((Patron(j).Real - XMin) * PixelesPorPuntoX, (YMax - Patron(j).Imaginary) * PixelesPorPuntoY))
 
                             Next
+                            End Using
 
                         End If
 
