@@ -413,11 +413,13 @@ Friend Class FRMImportarParametros
 
                             Else    '   Formato modo 1 y modo 3
 
-                                If String.IsNullOrEmpty(DatosF2P) Then
-                                    MsgBox(Comun.Recursos.GetString("FRMImportarParametros_Mensaje03", Comun.CIRecursos), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, Comun.Recursos.GetString("General_Importando", Comun.CIRecursos) & ": " & System.IO.Path.GetFileName(RutaArchivo))
-                                End If
+                                MsgBox(Comun.Recursos.GetString("FRMImportarParametros_Mensaje03", Comun.CIRecursos), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, Comun.Recursos.GetString("General_Importando", Comun.CIRecursos) & ": " & System.IO.Path.GetFileName(RutaArchivo))
 
                             End If
+
+                        ElseIf String.IsNullOrEmpty(DatosF2P) Then
+
+                            MsgBox(Comun.Recursos.GetString("FRMImportarParametros_Mensaje03", Comun.CIRecursos), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, Comun.Recursos.GetString("General_Importando", Comun.CIRecursos) & ": " & System.IO.Path.GetFileName(RutaArchivo))
 
                         End If
 
