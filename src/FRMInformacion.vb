@@ -428,6 +428,8 @@ Friend Class FRMInformacion
                     TXTXMin.Clear()
                     TXTYMax.Clear()
                     TXTYMin.Clear()
+                    TXTCoordenadaXPuntero.Clear()
+                    TXTCoordenadaYPuntero.Clear()
                     'Y desabilitamos la barra de progreso
                     PFondo.BackColor = Color.FromArgb(222, 222, 222)
                     PBLimiteZoom.Maximum = 0
