@@ -165,7 +165,9 @@ Class FRMLaberintos
                     graphics.FillEllipse(brush, rectCeldaSiguiente)
                 End Using
             End Using
+            Dim imagenAnterior As Image = PBLaberinto.Image
             PBLaberinto.Image = imagenSalida
+            If imagenAnterior IsNot Nothing AndAlso imagenAnterior IsNot imagenOriginal Then imagenAnterior.Dispose()
             indiceActual += 1
 
             ' Replace with Count 1 fills one placeholder at a time: the first "###" gets
@@ -362,7 +364,9 @@ Class FRMLaberintos
                 End Using
             End Using
 
+            Dim imagenAnterior As Image = PBLaberinto.Image
             PBLaberinto.Image = imagenSalida
+            If imagenAnterior IsNot Nothing AndAlso imagenAnterior IsNot imagenOriginal Then imagenAnterior.Dispose()
             Me.Text = Replace(Recursos.GetString("FRMLaberintos_NumeroCeldas", CIRecursos), "###", NumeroCeldas.ToString) &
                     " - " & Replace(Recursos.GetString("FRMLaberintos_BuscandoSalida", CIRecursos), "###", DameCadenaTiempo(Cronometro.ElapsedMilliseconds, Nothing))
 
