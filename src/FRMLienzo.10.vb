@@ -145,7 +145,9 @@ Partial Friend Class FRMLienzo
         ' Iteraciones = 0 means a fresh render, so the canvas is cleared. Otherwise the previous
         ' image is kept underneath.
         If _Parametros.Iteraciones = 0 Then
-            Graphics.FromImage(Imagen).Clear(Color.Black)
+            Using GR As Graphics = Graphics.FromImage(Imagen)
+                GR.Clear(Color.Black)
+            End Using
         End If
 
 
@@ -295,7 +297,9 @@ Partial Friend Class FRMLienzo
     ''' Here h is Height - 1, so h - y gives the same flip as h - 1 - y in the render.
     ''' </summary>
     Friend Sub DibujaMatrices_Buddhabrot()
-        Graphics.FromImage(MBLienzo).Clear(Color.Black)
+        Using GR As Graphics = Graphics.FromImage(MBLienzo)
+            GR.Clear(Color.Black)
+        End Using
 
 
         Dim mult1 As Double = 561 / maxValorA
@@ -318,7 +322,9 @@ Partial Friend Class FRMLienzo
     Private Function CalculoMultiHilo_ATRACTORES(ByVal Imagen As Bitmap, ByVal Worker As BackgroundWorker, ByVal e As DoWorkEventArgs, ByVal color As Color, ByVal usarColor As Boolean) As Bitmap
         ' A fresh render clears the canvas, as in the Buddhabrot path.
         If _Parametros.Iteraciones = 0 Then
-            Graphics.FromImage(Imagen).Clear(Color.Black)
+            Using GR As Graphics = Graphics.FromImage(Imagen)
+                GR.Clear(Color.Black)
+            End Using
         End If
 
 
@@ -498,11 +504,13 @@ Partial Friend Class FRMLienzo
     ''' only MatrizA and MatrizB, matching the render's allocation.
     ''' </summary>
     Friend Sub DibujaMatrices_Atractor()
-        Graphics.FromImage(MBLienzo).Clear(Color.Black)
+        Using GR As Graphics = Graphics.FromImage(MBLienzo)
+            GR.Clear(Color.Black)
+        End Using
 
 
-        Dim w As Integer = MBLienzo.Width - 1
-        Dim h As Integer = MBLienzo.Height - 1
+        Dim w As Integer = MBLienzo.Width
+        Dim h As Integer = MBLienzo.Height
 
         Dim cU As Color = _Parametros.ColorUltimaIteracion
         Dim mUC As Boolean = _Parametros.ColoracionUltimaIteracion = Enumeraciones.ModoColoracionUltimaIteracion.PERSONALIZADA
@@ -571,7 +579,9 @@ Partial Friend Class FRMLienzo
     Private Function CalculoMultiHilo_IFS(ByVal Imagen As Bitmap, ByVal Worker As BackgroundWorker, ByVal e As DoWorkEventArgs) As Bitmap
         ' The canvas is always cleared, even on resume, because the image is rebuilt entirely from
         ' MatrizA.
-        Graphics.FromImage(Imagen).Clear(Color.Black)
+        Using GR As Graphics = Graphics.FromImage(Imagen)
+            GR.Clear(Color.Black)
+        End Using
 
 
         Using CM As FastImage = FastImage.Create(Imagen)
@@ -655,7 +665,9 @@ Partial Friend Class FRMLienzo
     End Function
 
     Friend Sub DibujaHistograma()
-        Graphics.FromImage(MBLienzo).Clear(Color.Black)
+        Using GR As Graphics = Graphics.FromImage(MBLienzo)
+            GR.Clear(Color.Black)
+        End Using
 
 
         Dim w As Integer = MBLienzo.Width - 1
@@ -668,7 +680,7 @@ Partial Friend Class FRMLienzo
                 If MatrizA(x, y) > 0 AndAlso maxValorA > 1 Then
                     Dim L As Double = Math.Log(MatrizA(x, y), maxValorA)
                     Dim C As Color = Color.FromArgb(CInt(L * _Parametros.ColorUltimaIteracion.R), CInt(L * _Parametros.ColorUltimaIteracion.G), CInt(L * _Parametros.ColorUltimaIteracion.B))
-                    MBCalculo.SetPixel(x, y, C)
+                    MBLienzo.SetPixel(x, y, C)
                 End If
             Next
         Next
