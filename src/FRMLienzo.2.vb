@@ -7,6 +7,8 @@ Partial Friend Class FRMLienzo
 
 #Region "Variables"
 
+    Private TTDivisorResize As ToolTip
+
 #End Region
 
 #End Region
@@ -52,7 +54,7 @@ Partial Friend Class FRMLienzo
                         ' (INCREMENTO And FRMTareas.Deteniendo). Only those two cases skip the
                         ' task prompt.
                         If Not (Tarea = TipoTarea.NINGUNA Or Tarea = TipoTarea.INCREMENTO And FRMTareas.Deteniendo) Then
-                            If MsgBox(Replace(Recursos.GetString("FRMLienzo_Mensaje03", CIRecursos), "###", IdentificadorFRM), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, Recursos.GetString("General_Atencion", CIRecursos)) = MsgBoxResult.Yes Then
+                            If MsgBox(Replace(Recursos.GetString("FRMLienzo_Mensaje03", CIRecursos), "###", IdentificadorFRM), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, Recursos.GetString("General_Atencion", CIRecursos)) = MsgBoxResult.Yes Then
                                 ' Yes with any task other than INCREMENTO leaves the window open
                                 ' and asks nothing about hibernation.
                                 If Tarea <> TipoTarea.INCREMENTO Then Exit Sub
@@ -197,6 +199,10 @@ Partial Friend Class FRMLienzo
             LapizVerdeDiscontinuo.Dispose()
             LapizVerdeDiscontinuo = Nothing
         End If
+        If Not IsNothing(TTDivisorResize) Then
+            TTDivisorResize.Dispose()
+            TTDivisorResize = Nothing
+        End If
 
         _Parametros.Dispose()
         ' A collection is forced so the memory of the released bitmaps is reclaimed at once.
@@ -286,8 +292,8 @@ Partial Friend Class FRMLienzo
         If Interrupcion <> MBLienzo.Width AndAlso CompruebaLimiteRedimensionado(_Parametros.FYmin, _Parametros.FYmax, _Parametros.FXmin, _Parametros.FXmax) Then
             If WindowState = FormWindowState.Maximized Then
                 WindowState = FormWindowState.Normal
-                ' A new ToolTip is created for each event and shown for 2000 ms.
-                Dim TTDivisorResize As New ToolTip
+                ' A single ToolTip is created on first use and shown for 2000 ms.
+                If IsNothing(TTDivisorResize) Then TTDivisorResize = New ToolTip
                 TTDivisorResize.Show(Recursos.GetString("FRMLienzo_LimiteDeZoom", CIRecursos), PBLienzo, 0, 0, 2000)
             Else
                 Text = Recursos.GetString("FRMLienzo_LimiteDeZoom", CIRecursos) & " " & TamañoImagen
@@ -333,6 +339,8 @@ Partial Friend Class FRMLienzo
                 If WindowState = FormWindowState.Normal Then ControlBox = False
                 ' MBOperaciones is a copy of MBLienzo, so the frame never reaches the canvas
                 ' image.
+                If Not IsNothing(GRMBOperaciones) Then GRMBOperaciones.Dispose()
+                If Not IsNothing(MBOperaciones) Then MBOperaciones.Dispose()
                 MBOperaciones = New Bitmap(MBLienzo)
                 GRMBOperaciones = Graphics.FromImage(MBOperaciones)
                 ' The dashed blue pen is drawn over a solid white one on the same border, so the
