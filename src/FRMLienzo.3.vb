@@ -172,6 +172,9 @@ Partial Friend Class FRMLienzo
 
         ' The canvas is rebuilt from a clone of MBCalculo on every call, so an earlier orbit is
         ' wiped before the new one is drawn.
+        ' Only the old Graphics is released: the old MBLienzo can still be shown by other
+        ' panels (File, Export parameters) until they refresh.
+        If GRMBLienzo IsNot Nothing Then GRMBLienzo.Dispose()
         MBLienzo = Imagenes.AjustarGamma(CType(MBCalculo.Clone(), Bitmap), _Parametros.CorreccionGamma)
         GRMBLienzo = Graphics.FromImage(MBLienzo)
         GRMBLienzo.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
@@ -197,6 +200,7 @@ Partial Friend Class FRMLienzo
         If e.KeyCode = Keys.Escape OrElse e.KeyCode = Keys.J OrElse e.KeyCode = Keys.F Then
             If Windows.Forms.Control.MouseButtons <> System.Windows.Forms.MouseButtons.None Then
                 PBLienzo.Cursor = Cursors.Default : InterrumpirSelector = True : CreandoSeleccion = False
+                If GRMBOperaciones IsNot Nothing Then GRMBOperaciones.Dispose()
                 GRMBOperaciones = Graphics.FromImage(MBOperaciones)
                 GRMBOperaciones.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                 GRMBOperaciones.DrawImage(MBLienzo, 0, 0)
