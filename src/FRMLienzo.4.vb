@@ -303,7 +303,7 @@ Partial Friend Class FRMLienzo
                                        MapaDeBitsVisorEspecialAzul.Size)
                GRMBOperaciones.DrawImage(MapaDeBitsVisorEspecialAzul, RectanguloUbicacionVisorEspecial)
 
-               GRMBOperaciones.DrawEllipse(New Pen(Color.White), RectanguloUbicacionVisorEspecial)
+               GRMBOperaciones.DrawEllipse(Pens.White, RectanguloUbicacionVisorEspecial)
 
             ElseIf ((e.Button = Windows.Forms.MouseButtons.Left) And (My.Computer.Keyboard.CtrlKeyDown AndAlso (Not My.Computer.Keyboard.ShiftKeyDown And Not My.Computer.Keyboard.AltKeyDown))) Then
 
@@ -389,6 +389,9 @@ Partial Friend Class FRMLienzo
                                              New Point(R3.Real, R3.Imaginary),
                                              New Point(R4.Real, R4.Imaginary)}
 
+                  Dim MBAnterior As Image = MBOperaciones
+                  Dim GRAnterior As Graphics = GRMBOperaciones
+
                   If My.Computer.Keyboard.ShiftKeyDown Then
                      ' Shift rotates the preview about the drag start; Ctrl uses RotaImagen's own
                      ' default pivot.
@@ -400,6 +403,8 @@ Partial Friend Class FRMLienzo
                   ' MBOperaciones is now a new bitmap, so the Graphics is rebuilt on it; the
                   ' outline, marker and guides below are drawn through it.
                   GRMBOperaciones = Graphics.FromImage(MBOperaciones)
+                  GRAnterior.Dispose()
+                  If MBAnterior IsNot MBLienzo Then MBAnterior.Dispose()
                   GRMBOperaciones.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
 
                   GRMBOperaciones.DrawPolygon(Pens.White, myPoints)
@@ -407,7 +412,7 @@ Partial Friend Class FRMLienzo
 
                   GRMBOperaciones.DrawImage(MapaDeBitsVisorEspecialAzul, RectanguloUbicacionVisorEspecial)
 
-                  GRMBOperaciones.DrawEllipse(New Pen(Color.White), RectanguloUbicacionVisorEspecial)
+                  GRMBOperaciones.DrawEllipse(Pens.White, RectanguloUbicacionVisorEspecial)
 
                Else
 
@@ -488,7 +493,7 @@ Partial Friend Class FRMLienzo
 
                   '      Gráfico del visor del punto central.
                   GRMBOperaciones.DrawImage(MapaDeBitsVisorVerde, RectanguloUbicacionVisor)
-                  GRMBOperaciones.DrawEllipse(New Pen(Color.White), RectanguloUbicacionVisor)
+                  GRMBOperaciones.DrawEllipse(Pens.White, RectanguloUbicacionVisor)
 
                End If
 
@@ -555,7 +560,7 @@ Partial Friend Class FRMLienzo
 
                   '  Gráfico del visor del punto central.
                   GRMBOperaciones.DrawImage(MapaDeBitsVisorRojo, RectanguloUbicacionVisor)
-                  GRMBOperaciones.DrawEllipse(New Pen(Color.White), RectanguloUbicacionVisor)
+                  GRMBOperaciones.DrawEllipse(Pens.White, RectanguloUbicacionVisor)
 
                End If
 
@@ -576,7 +581,7 @@ Partial Friend Class FRMLienzo
                                                                      (Rectangulo.Y + (Rectangulo.Height / 2)) - (MapaDeBitsVisorAmbar.Height / 2)),
                                                                      MapaDeBitsVisorAmbar.Size)
                   GRMBOperaciones.DrawImage(MapaDeBitsVisorAmbar, RectanguloUbicacionVisor)
-                  GRMBOperaciones.DrawEllipse(New Pen(Color.White), RectanguloUbicacionVisor)
+                  GRMBOperaciones.DrawEllipse(Pens.White, RectanguloUbicacionVisor)
 
                End If
 
@@ -603,6 +608,8 @@ Partial Friend Class FRMLienzo
    ''' selection overlay.
    ''' </summary>
    Private Sub PBLienzo_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles PBLienzo.MouseHover
+
+      If IsNothing(MBLienzo) Then Exit Sub
 
       MBOperaciones = New Bitmap(MBLienzo)
 
