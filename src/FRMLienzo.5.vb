@@ -268,9 +268,10 @@ Partial Friend Class FRMLienzo
                         End If
                     Else
                         ' Any other combination changes nothing. This includes Ctrl or Shift with
-                        ' the right button on an algorithm without rotation. It leaves without the
-                        ' final reset below.
-                        Exit Sub
+                        ' the right button on an algorithm without rotation. It puts the stored
+                        ' image back and goes on to the final reset below.
+                        PBLienzo.Image = MBLienzo
+                        SinCambio = True
                     End If
                 End If
 
@@ -299,7 +300,7 @@ Partial Friend Class FRMLienzo
                         If Modo = ModoLienzo.NORMAL Then
                             Icon = If(DesplazamientoRapido, My.Resources.FRMActivoNaranjaBlanco, My.Resources.FRMActivoNaranja)
                         End If
-                        Dim Aviso As New ToolTip()
+                        Static Aviso As New ToolTip()
                         Aviso.Show(Comun.Recursos.GetString("FRMLienzo_LimiteDeZoom", Comun.CIRecursos), PBLienzo, 0, 0, 2000)
                     End If
                 End If
@@ -326,8 +327,14 @@ Partial Friend Class FRMLienzo
         CoordenadasRaton = Nothing
         If PBLienzo.Enabled AndAlso Not IsNothing(MBLienzo) Then
             ' This makes a separate copy, so drawing on MBOperaciones leaves MBLienzo as it is.
+            Dim Anterior As Image = MBOperaciones
+            GRMBOperaciones?.Dispose()
             MBOperaciones = New Bitmap(MBLienzo)
+            GRMBOperaciones = Graphics.FromImage(MBOperaciones)
             PBLienzo.Image = MBOperaciones
+            If Anterior IsNot Nothing AndAlso Anterior IsNot MBLienzo Then
+                Anterior.Dispose()
+            End If
             If Modo = ModoLienzo.NORMAL Then
                 ComunicaEstado(True)
             End If
