@@ -140,20 +140,32 @@ Partial Friend Class FRMLienzo
     Private Sub DibujaVisoresExploracion()
         ' The shared Graphics is pointed at each marker bitmap in turn. All four bitmaps must
         ' exist before this runs.
+        If GraficosVisores IsNot Nothing Then GraficosVisores.Dispose()
         GraficosVisores = Graphics.FromImage(MapaDeBitsVisorVerde)
         RectanguloVisores = New Rectangle(New Point(0, 0), MapaDeBitsVisorVerde.Size)
         ' Alpha 128 makes each marker half transparent. The ellipse fills the whole marker bitmap,
         ' so the marker's size is the bitmap's size.
-        GraficosVisores.FillEllipse(New SolidBrush(Color.FromArgb(128, 0, 128, 0)), RectanguloVisores)
+        Using Pincel As New SolidBrush(Color.FromArgb(128, 0, 128, 0))
+            GraficosVisores.FillEllipse(Pincel, RectanguloVisores)
+        End Using
+        GraficosVisores.Dispose()
         GraficosVisores = Graphics.FromImage(MapaDeBitsVisorRojo)
         RectanguloVisores = New Rectangle(New Point(0, 0), MapaDeBitsVisorRojo.Size)
-        GraficosVisores.FillEllipse(New SolidBrush(Color.FromArgb(128, 255, 0, 0)), RectanguloVisores)
+        Using Pincel As New SolidBrush(Color.FromArgb(128, 255, 0, 0))
+            GraficosVisores.FillEllipse(Pincel, RectanguloVisores)
+        End Using
+        GraficosVisores.Dispose()
         GraficosVisores = Graphics.FromImage(MapaDeBitsVisorAmbar)
         RectanguloVisores = New Rectangle(New Point(0, 0), MapaDeBitsVisorAmbar.Size)
-        GraficosVisores.FillEllipse(New SolidBrush(Color.FromArgb(128, 255, 222, 0)), RectanguloVisores)
+        Using Pincel As New SolidBrush(Color.FromArgb(128, 255, 222, 0))
+            GraficosVisores.FillEllipse(Pincel, RectanguloVisores)
+        End Using
+        GraficosVisores.Dispose()
         GraficosVisores = Graphics.FromImage(MapaDeBitsVisorEspecialAzul)
         RectanguloVisores = New Rectangle(New Point(0, 0), MapaDeBitsVisorEspecialAzul.Size)
-        GraficosVisores.FillEllipse(New SolidBrush(Color.FromArgb(128, 0, 0, 255)), RectanguloVisores)
+        Using Pincel As New SolidBrush(Color.FromArgb(128, 0, 0, 255))
+            GraficosVisores.FillEllipse(Pincel, RectanguloVisores)
+        End Using
     End Sub
 
 
@@ -202,6 +214,7 @@ Partial Friend Class FRMLienzo
                 ' The offset is taken from the returned bitmap's own size, so the spiral stays
                 ' centred. When it is larger than the canvas, the offset goes negative.
                 GRMBOperaciones.DrawImage(BMASunto, New PointF(CSng(MBOperaciones.Width / 2 - BMASunto.Width / 2), CSng(MBOperaciones.Height / 2 - BMASunto.Height / 2)))
+                BMASunto.Dispose()
             Else
                 If MBOperaciones.Height / MBOperaciones.Width < Fibonacci.Phi Then
                     Diametro = MBOperaciones.Height
@@ -213,6 +226,7 @@ Partial Friend Class FRMLienzo
                 ' to stand upright.
                 BMASunto.RotateFlip(RotateFlipType.Rotate90FlipNone)
                 GRMBOperaciones.DrawImage(BMASunto, New PointF(CSng(MBOperaciones.Width / 2 - BMASunto.Width / 2), CSng(MBOperaciones.Height / 2 - BMASunto.Height / 2)))
+                BMASunto.Dispose()
             End If
         End If
 
@@ -228,6 +242,7 @@ Partial Friend Class FRMLienzo
                 ' one.
                 Dim BMASunto As Bitmap = Fibonacci.DibujaEspiralAurea(Diametro, True)
                 GRMBOperaciones.DrawImage(BMASunto, New PointF(CSng(MBOperaciones.Width / 2 - BMASunto.Width / 2), CSng(MBOperaciones.Height / 2 - BMASunto.Height / 2)))
+                BMASunto.Dispose()
             Else
                 If MBOperaciones.Height / MBOperaciones.Width < Fibonacci.Phi Then
                     Diametro = MBOperaciones.Height
@@ -237,6 +252,7 @@ Partial Friend Class FRMLienzo
                 Dim BMASunto As Bitmap = Fibonacci.DibujaEspiralAurea(Diametro, True)
                 BMASunto.RotateFlip(RotateFlipType.Rotate90FlipNone)
                 GRMBOperaciones.DrawImage(BMASunto, New PointF(CSng(MBOperaciones.Width / 2 - BMASunto.Width / 2), CSng(MBOperaciones.Height / 2 - BMASunto.Height / 2)))
+                BMASunto.Dispose()
             End If
         End If
 
