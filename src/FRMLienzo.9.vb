@@ -35,6 +35,9 @@ Partial Friend Class FRMLienzo
         ' MBOperaciones and is reused on the next call. If the two shared one bitmap, that call
         ' would draw MBLienzo onto itself.
         MBLienzo = CType(MBOperaciones.Clone(), Bitmap)
+        ' Only the old Graphics is released: other panels (File, Export parameters) can still show
+        ' the old MBLienzo until they refresh.
+        GRMBLienzo?.Dispose()
         GRMBLienzo = Graphics.FromImage(MBLienzo)
 
         ' The copy is needed because clearing MBCalculo through its own Graphics would wipe the
@@ -450,7 +453,7 @@ Partial Friend Class FRMLienzo
             Loop
             ' MBLienzo is checked because it can be Nothing once the loop ends.
             If Not IsNothing(MBLienzo) Then
-                ActualizaTituloDescriptivo(Comun.FormateaNumero(100 * ProgresoImagenRapida / MBLienzo.Width, 2, False) & "% " & Comun.DameCadenaTiempo(InicializadorCronometro + Cronometro.ElapsedMilliseconds, Nothing))
+                ActualizaTituloDescriptivo(Comun.FormateaNumero(100 * ProgresoImagenRapida / Limite, 2, False) & "% " & Comun.DameCadenaTiempo(InicializadorCronometro + Cronometro.ElapsedMilliseconds, Nothing))
             End If
         Else
             Do While FinBGW = False
