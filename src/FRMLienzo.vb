@@ -254,6 +254,8 @@ Partial Friend Class FRMLienzo
             LapizAzulDiscontinuoPersonalizado?.Dispose()
             LapizRojoDiscontinuo?.Dispose()
             LapizVerdeDiscontinuo?.Dispose()
+            LapizBlancoDiscontinuo?.Dispose()
+            LapizGrisPizarraDiscontinuo?.Dispose()
 
             MBOperaciones?.Dispose()
 
