@@ -270,7 +270,9 @@ Refrescar:
                     If Not IsNothing(MBLienzo) Then
                         ' The PictureBox gets a copy, so the next render can replace MBLienzo
                         ' without touching the displayed image.
+                        Dim ImagenAnterior As Image = Me.PBLienzo.Image
                         Me.PBLienzo.Image = DirectCast(MBLienzo.Clone(), Bitmap)
+                        If Not IsNothing(ImagenAnterior) AndAlso ImagenAnterior IsNot MBLienzo AndAlso ImagenAnterior IsNot MBOperaciones Then ImagenAnterior.Dispose()
                     End If
 
                 End If
@@ -534,6 +536,7 @@ ComprobarRefresco:
         If Not IsNothing(MBLienzo) Then
 
             ' --> Configura el trabajador en segundo plano
+            Dim LienzoAnterior As Image = MBLienzo
             Me.FinBGW_VisorJuliter = False
             ' A new bitmap of the canvas size is passed to the worker, and the finished image
             ' replaces MBLienzo from DoWork.
@@ -543,6 +546,8 @@ ComprobarRefresco:
             Do Until Me.FinBGW_VisorJuliter
                 Application.DoEvents()
             Loop
+
+            If Not IsNothing(LienzoAnterior) AndAlso LienzoAnterior IsNot MBLienzo Then LienzoAnterior.Dispose()
 
         End If
 
@@ -635,7 +640,7 @@ ComprobarRefresco:
 
             Else
 
-                Return New Bitmap(Me.ClientSize.Width, Me.ClientSize.Width)
+                Return New Bitmap(Me.ClientSize.Width, Me.ClientSize.Height)
 
             End If
 
@@ -780,6 +785,7 @@ ComprobarRefresco:
         ' The tooltip is rebuilt on each entry, so it shows the current value instead of the text
         ' set at an earlier entry.
         TTDivisor.RemoveAll()
+        TTDivisor.Dispose()
         TTDivisor = New System.Windows.Forms.ToolTip() With {
                .InitialDelay = 1000, .AutoPopDelay = 10000, .ReshowDelay = 0
               }
