@@ -355,6 +355,7 @@ Friend Class FRMMapaJulias
     ''' </summary>
     Private Function DameVistaPreviaMapaJulias(Optional Imagen As Bitmap = Nothing, Optional Limpiar As Boolean = False) As Bitmap
         'Construyo un bitmap del tamaño del viewer
+        If Not IsNothing(MBVistaPrevia) AndAlso MBVistaPrevia IsNot PBVistaPreviaMapa.BackgroundImage Then MBVistaPrevia.Dispose()
         MBVistaPrevia = New Bitmap(PBVistaPreviaMapa.ClientSize.Width, PBVistaPreviaMapa.ClientSize.Height)
         Dim Lienzo As Graphics = Graphics.FromImage(MBVistaPrevia)
 
@@ -395,6 +396,7 @@ Friend Class FRMMapaJulias
             Lienzo.DrawImage(Imagen, Zona_Dibujo)
         End If
 
+        Lienzo.Dispose()
         Return MBVistaPrevia
     End Function
 
@@ -479,8 +481,11 @@ Friend Class FRMMapaJulias
                     ' A new cell bitmap is created for every cell. IniciarCalculoAsincrono returns
                     ' only once MBCelda holds the finished cell, so the DrawImage that follows
                     ' always draws a completed cell.
+                    If Not IsNothing(MBCelda) Then MBCelda.Dispose()
                     MBCelda = New Bitmap(TamañoCelda.Width, TamañoCelda.Height, Imaging.PixelFormat.Format24bppRgb)
+                    Dim CeldaVacia As Bitmap = MBCelda
                     IniciarCalculoAsincrono()
+                    If CeldaVacia IsNot MBCelda Then CeldaVacia.Dispose()
 
                     'Dibujo la imagen
                     Gr.DrawImage(MBCelda, ZonaDibujo)
@@ -773,9 +778,13 @@ CancelarProceso:
         Dim LienzoAUX As Graphics = Graphics.FromImage(VistaPreviaAUX)
 
         'Borro la imagen
-        LienzoAUX.FillRectangle(New TextureBrush(My.Resources.Transparencia), New Rectangle(New Point(0, 0), VistaPreviaAUX.Size))
+        Using Textura As New TextureBrush(My.Resources.Transparencia)
+            LienzoAUX.FillRectangle(Textura, New Rectangle(New Point(0, 0), VistaPreviaAUX.Size))
+        End Using
         'Incremento la transparencia
-        LienzoAUX.FillRectangle(New SolidBrush(Color.FromArgb(160, 255, 255, 255)), New Rectangle(New Point(0, 0), VistaPreviaAUX.Size))
+        Using Velo As New SolidBrush(Color.FromArgb(160, 255, 255, 255))
+            LienzoAUX.FillRectangle(Velo, New Rectangle(New Point(0, 0), VistaPreviaAUX.Size))
+        End Using
 
         'Compruebo qué escala es mayor para asignarle un valor u otro
         Dim Zona_Dibujo As New Rectangle
@@ -821,16 +830,23 @@ CancelarProceso:
         ' Running 0 To n draws n + 1 lines, so both outer borders appear. ImagenAUX is one pixel
         ' larger than TamañoVZoom so the last line, at the full width or height, still falls
         ' inside the bitmap.
-        For a As Integer = 0 To CInt(HSBNumeroCeldas.Value)
-            'Creo las celdas
-            LienzoIAUX.DrawLine(New Pen(Color.FromArgb(255, 128, 128), 1), New Point(CInt(a * TamañoCeldaPreliminar.Width), 0), New Point(CInt(a * TamañoCeldaPreliminar.Width), ImagenAUX.Height - 1)) 'Vertical
-            LienzoIAUX.DrawLine(New Pen(Color.FromArgb(255, 128, 128), 1), New Point(0, CInt(a * TamañoCeldaPreliminar.Height)), New Point(ImagenAUX.Width - 1, CInt(a * TamañoCeldaPreliminar.Height))) 'Horizontal
-        Next
+        Using LapizRejilla As New Pen(Color.FromArgb(255, 128, 128), 1)
+            For a As Integer = 0 To CInt(HSBNumeroCeldas.Value)
+                'Creo las celdas
+                LienzoIAUX.DrawLine(LapizRejilla, New Point(CInt(a * TamañoCeldaPreliminar.Width), 0), New Point(CInt(a * TamañoCeldaPreliminar.Width), ImagenAUX.Height - 1)) 'Vertical
+                LienzoIAUX.DrawLine(LapizRejilla, New Point(0, CInt(a * TamañoCeldaPreliminar.Height)), New Point(ImagenAUX.Width - 1, CInt(a * TamañoCeldaPreliminar.Height))) 'Horizontal
+            Next
+        End Using
 
         LienzoAUX.DrawImage(ImagenAUX, Zona_Dibujo)
+        LienzoIAUX.Dispose()
+        ImagenAUX.Dispose()
 
         'Pinto el contorno de la imagen
-        LienzoAUX.DrawRectangle(New Pen(Color.FromArgb(0, 0, 0), 1), New Rectangle(Zona_Dibujo.Location, New Size(Zona_Dibujo.Size.Width - 1, Zona_Dibujo.Size.Height - 1)))
+        Using LapizContorno As New Pen(Color.FromArgb(0, 0, 0), 1)
+            LienzoAUX.DrawRectangle(LapizContorno, New Rectangle(Zona_Dibujo.Location, New Size(Zona_Dibujo.Size.Width - 1, Zona_Dibujo.Size.Height - 1)))
+        End Using
+        LienzoAUX.Dispose()
 
         'Pinto el contorno del visor: Lo pinto en el controlo nativo para dejar VistaPrevia para presentaciones futuras del mapa
         PBVistaPreviaMapa.BackgroundImageLayout = ImageLayout.Stretch
