@@ -230,7 +230,7 @@ Friend Class FRMOpciones
     Private Sub CHKRefresco_CheckStateChanged(sender As Object, e As EventArgs) Handles CHKRefresco.CheckStateChanged
         If Me.CHKRefresco.Checked Then
             If Not Comun.TraspasandoEstado Then
-                Select Case MsgBox(Comun.Recursos.GetString("General_MensajeS", Comun.CIRecursos), vbCritical + vbYesNo + MsgBoxStyle.Question, Comun.Recursos.GetString("General_Atencion", Comun.CIRecursos))
+                Select Case MsgBox(Comun.Recursos.GetString("General_MensajeS", Comun.CIRecursos), vbYesNo + MsgBoxStyle.Question, Comun.Recursos.GetString("General_Atencion", Comun.CIRecursos))
                     Case MsgBoxResult.Yes
                         Comun.MainFormInstance.FRMActivo.Refresco = True
                         If Comun.MainFormInstance.FRMActivo.CalculandoFractal And Me.CHKRefresco.Checked Then
