@@ -200,7 +200,7 @@ Partial Friend Class FRMPaletas
         Me.Icon = My.Resources.CuadradoSi
 
         'Alineamos los controles para que queden perfectamente alineados en el editor
-        PBMarcas.Left = PBMarcas.Left
+        PBMarcas.Left = PBEdicionDegradado.Left
         PBVistaPreviaPaleta.Left = PBMarcas.Left
 
         'Aumentamos el ancho del PBEditorDegradado para que ser igual al PBEditor
@@ -290,6 +290,7 @@ Partial Friend Class FRMPaletas
                     Me.MezcladorColor.Colors(Indice) = Me.CDColor.Color
                 End If
                 DibujaDegradado(True)
+                PBEdicionDegradado_MouseEnter(Nothing, Nothing)
             End If
         End If
 
@@ -504,6 +505,8 @@ Partial Friend Class FRMPaletas
         PosicionCursor = CInt(Clamp(PosicionCursor, 1, Me.DimensionesEditor.Width - 1))
         If Not Equals(sender, Me.PBMarcas) Or (Equals(sender, Me.PBMarcas) And Me.PBMarcas.Cursor = Cursors.NoMoveHoriz) Then
             'Eliminamos el resto de marcas
+            If Not IsNothing(Me.GRLinea) Then Me.GRLinea.Dispose()
+            Dim LineaAnterior As Bitmap = Me.MBLinea
             Me.MBLinea = New Bitmap(Me.PBEdicionDegradado.ClientRectangle.Width, Me.PBEdicionDegradado.ClientRectangle.Height)
             Me.GRLinea = Graphics.FromImage(Me.MBLinea)
             Me.GRLinea.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
@@ -512,6 +515,7 @@ Partial Friend Class FRMPaletas
             Me.GRLinea.DrawLine(New Pen(Brushes.Black, 1), New PointF(Clamp(e.X - 1, 0, Me.MBLinea.Width - 1), 0), New PointF(Clamp(e.X - 1, 0, Me.MBLinea.Width - 1), Me.MBLinea.Height))
             Me.GRLinea.DrawLine(Me.LapizBlancoDiscontinuo, New PointF(Clamp(e.X - 1, 0, Me.MBLinea.Width - 1), 0), New PointF(Clamp(e.X - 1, 0, Me.MBLinea.Width - 1), Me.MBLinea.Height))
             Me.PBEdicionDegradado.Image = Me.MBLinea
+            If Not IsNothing(LineaAnterior) Then LineaAnterior.Dispose()
             Me.PBEdicionDegradado.Refresh()
         End If
         If Not Equals(sender, Me.PBMarcas) Then
@@ -609,7 +613,12 @@ Partial Friend Class FRMPaletas
                 Gr.DrawEllipse(Pens.Black, New RectangleF(New PointF(e.X - 2, 0), New SizeF(4, 4)))
                 Gr.FillEllipse(Brushes.White, New RectangleF(New PointF(Me.PosicionMarcasPx(Me.IndiceSeleccionado) - 2, 0), New SizeF(4, 4)))
                 Gr.DrawEllipse(Pens.Black, New RectangleF(New PointF(Me.PosicionMarcasPx(Me.IndiceSeleccionado) - 2, 0), New SizeF(4, 4)))
+                Gr.Dispose()
+                Dim Anterior As Image = Me.PBMarcas.BackgroundImage
                 Me.PBMarcas.BackgroundImage = Bmp
+                If Anterior IsNot Nothing AndAlso Anterior IsNot Me.MBMarcas Then
+                    Anterior.Dispose()
+                End If
             End If
         Else
             ' With no drag in progress, moving over the marks reruns the hit test so the cursor
@@ -804,8 +813,8 @@ Partial Friend Class FRMPaletas
                         'Actualizamos el último valor de los parámetros aplicados en el formulario actual
                         'ya que al modificar el nombre de la paleta se asigna a cero el objeto correspondiente
                         'de parámetros en el historial.
-                        Comun.MainFormInstance.FRMActivo.UltimosParametrosAplicadosJSON = FRMExportarParametros.DameParametrosJSON(Enumeraciones.TipoParametros.CONFIGURADOS, FRM, False, "", FRM._Parametros.Comentario, "")
-                        FRM.DameHistorialActivo.ActualizarDatosPosicionActual(Comun.MainFormInstance.FRMActivo.UltimosParametrosAplicadosJSON)
+                        FRM.UltimosParametrosAplicadosJSON = FRMExportarParametros.DameParametrosJSON(Enumeraciones.TipoParametros.CONFIGURADOS, FRM, False, "", FRM._Parametros.Comentario, "")
+                        FRM.DameHistorialActivo.ActualizarDatosPosicionActual(FRM.UltimosParametrosAplicadosJSON)
                         FRM.DameHistorialActivo.ActualizarObjetosPosicionActual(ObjetosHistorial)
 
                         'Si el lienzo es el activo, ponemos el foco en su botón asociado en la barra de iconos
@@ -1342,6 +1351,7 @@ Partial Friend Class FRMPaletas
         Try
             Using FS As StreamReader = (New FileInfo(RutaArchivo)).OpenText()
                 Dim tc() As String = Split(Replace(Replace(FS.ReadLine(), ",", ""), ";", ";#"), ";")
+                If UBound(tc) < 1 Then Return Nothing
                 ReDim Mezclador.Colors(UBound(tc) + 1 - 1)
                 ReDim Mezclador.Positions(UBound(tc) + 1 - 1)
                 ' Needs at least two colours so that the step 1 / (n - 1) is finite.
@@ -1468,6 +1478,7 @@ Partial Friend Class FRMPaletas
         For Each s As String In Me.CBTemas.Items
             NewWidth = Math.Max(CInt(g.MeasureString(s, font).Width) + vertScrollBarWidth + Miniatura + Offset, NewWidth)
         Next
+        g.Dispose()
         Me.CBTemas.DropDownWidth = NewWidth
 
     End Sub
@@ -1686,7 +1697,7 @@ Partial Friend Class FRMPaletas
         Dim Mezclador As New Drawing2D.ColorBlend() With {.Colors = DirectCast(Me.MezcladorColor.Colors.Clone(), Color()), .Positions = DirectCast(Me.MezcladorColor.Positions.Clone(), Single())}
         If Me.CHKProbarComoPaletaPrincipal.Checked Then
             Dim Desplazamiento As Integer = Comun.MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Desplazamiento
-            Dim PaletaPrincipal As New PaletaColor.Paleta(Comun.Recursos.GetString("General_PaletaEditor", Comun.CIRecursos), Me.ColoresMuestra, Desplazamiento, Mezclador, -1)
+            Dim PaletaPrincipal As New PaletaColor.Paleta(Comun.Recursos.GetString("General_PaletaEditor", Comun.CIGuardar), Me.ColoresMuestra, Desplazamiento, Mezclador, -1)
             If Not PaletaColor.Equals(PaletaPrincipal, Comun.MainFormInstance.FRMActivo._Parametros.PaletaPrincipal) Then
                 Dim LongitudAnterior As Integer = Comun.MainFormInstance.FRMActivo._Parametros.PaletaPrincipal.Longitud
                 Comun.MainFormInstance.FRMActivo._Parametros.PaletaPrincipal = PaletaPrincipal
@@ -1709,7 +1720,7 @@ Partial Friend Class FRMPaletas
         ElseIf Me.CHKProbarComoPaletaDeTrampa.Checked Then
             ' The trap number is the text of the selected item.
             Dim Desplazamiento As Integer = Comun.MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(CInt(Me.CBNumerosDeTrampaPROBAR.SelectedItem)).Paleta.Desplazamiento
-            Dim PaletaTrampa As New PaletaColor.Paleta(Comun.Recursos.GetString("General_PaletaEditor", Comun.CIRecursos), Me.ColoresMuestra, Desplazamiento, Mezclador, CInt(Me.CBNumerosDeTrampaPROBAR.SelectedItem))
+            Dim PaletaTrampa As New PaletaColor.Paleta(Comun.Recursos.GetString("General_PaletaEditor", Comun.CIGuardar), Me.ColoresMuestra, Desplazamiento, Mezclador, CInt(Me.CBNumerosDeTrampaPROBAR.SelectedItem))
             If Not PaletaColor.Equals(PaletaTrampa, Comun.MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(CInt(Me.CBNumerosDeTrampaPROBAR.SelectedItem)).Paleta) Then
                 Dim LongitudAnterior As Integer = Comun.MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(CInt(Me.CBNumerosDeTrampaPROBAR.SelectedItem)).Paleta.Longitud
                 Comun.MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(CInt(Me.CBNumerosDeTrampaPROBAR.SelectedItem)).Paleta = PaletaTrampa
