@@ -234,8 +234,8 @@ Partial Class FRMParametros
                                     Comun.MainFormInstance.FRMActivo._Parametros.FYmax = auxFYmax
                                 Else
                                     LimiteZoom = True
-                                    Dim tt As New ToolTip
-                                    ' A new ToolTip is created for each refusal. It appears at the
+                                    Static tt As New ToolTip
+                                    ' One ToolTip is kept and reused for every refusal. It appears at the
                                     ' right edge of the zoom box for 2000 ms.
                                     tt.Show(Comun.Recursos.GetString("FRMLienzo_LimiteDeZoom", Comun.CIRecursos), TXTZoom, TXTZoom.Width, 0, 2000)
                                     ' The refused value is replaced by the zoom that the current
