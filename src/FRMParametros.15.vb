@@ -277,7 +277,7 @@ Partial Friend Class FRMParametros
     ''' </summary>
     Private Sub HabilitarTransformacion(NumeroTransformaciones As Integer, PAcumulado As Double, IndicesPValorCero() As Integer)
         Dim HabilitaTransformacion As Boolean = False
-        If IndicesPValorCero.Length = 0 And PAcumulado < 100.0 Then
+        If IndicesPValorCero.Length = 0 And PAcumulado < 100.0 And NumeroTransformaciones < 8 Then
             ' ReDim to index N makes the length N + 1, so the new slot's index is N.
             ReDim Preserve MainFormInstance.FRMActivo._Parametros.Transformaciones(NumeroTransformaciones)
             ' This only replaces the local reference. The caller's list is not affected.
