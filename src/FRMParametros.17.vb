@@ -57,6 +57,8 @@ Partial Friend Class FRMParametros
 
     Private Sub TemporizadorParametrosPendientes_Tick(sender As Object, e As EventArgs) Handles TemporizadorParametrosPendientes.Tick
 
+        TemporizadorParametrosPendientes.Stop()
+
         ' Iterations and P_TRANSFORMACION values are integers, so they go to the integer handler.
         ' Every other parameter goes to the general handler.
         If auxParametro = Parametros.ITERACIONES OrElse auxComponentes = ComponentesParametro.P_TRANSFORMACION Then
@@ -521,7 +523,9 @@ Partial Friend Class FRMParametros
         e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
         ' The line sits at the horizontal centre. CInt rounds halves to even, so a width of 10
         ' gives x = 4 and a width of 12 gives x = 6.
-        e.Graphics.DrawLine(New Pen(Brushes.Gray, 2), New Point(CInt((PLineaVMandelbox2D.ClientSize.Width - 1) / 2), 0), New Point(CInt((PLineaVMandelbox2D.ClientSize.Width - 1) / 2), PLineaVMandelbox2D.ClientSize.Height - 1))
+        Using auxPen As New Pen(Brushes.Gray, 2)
+            e.Graphics.DrawLine(auxPen, New Point(CInt((PLineaVMandelbox2D.ClientSize.Width - 1) / 2), 0), New Point(CInt((PLineaVMandelbox2D.ClientSize.Width - 1) / 2), PLineaVMandelbox2D.ClientSize.Height - 1))
+        End Using
 
     End Sub
 
@@ -529,7 +533,9 @@ Partial Friend Class FRMParametros
 
         e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
         ' The line sits at the vertical centre, with CInt rounding Height / 2 halves to even.
-        e.Graphics.DrawLine(New Pen(Brushes.Gray, 2), New Point(0, CInt((PLineaHMandelbox2D.ClientSize.Height / 2))), New Point(PLineaHMandelbox2D.ClientSize.Width - 1, CInt((PLineaHMandelbox2D.ClientSize.Height / 2))))
+        Using auxPen As New Pen(Brushes.Gray, 2)
+            e.Graphics.DrawLine(auxPen, New Point(0, CInt((PLineaHMandelbox2D.ClientSize.Height / 2))), New Point(PLineaHMandelbox2D.ClientSize.Width - 1, CInt((PLineaHMandelbox2D.ClientSize.Height / 2))))
+        End Using
 
     End Sub
 
