@@ -102,8 +102,12 @@ Partial Friend Class FRMParametros
                 Lienzo.SmoothingMode = SmoothingMode.HighQuality
                 Lienzo.Clear(Color.Transparent)
                 Dim ColorMiniatura As Color = MyAlphaColors(e.Index)
-                Lienzo.FillRectangle(New SolidBrush(MyAlphaColors(e.Index)), New RectangleF(New PointF(0, 0), New SizeF(Miniatura.Width - 1, Miniatura.Height - 1)))
-                Lienzo.DrawRectangles(New Pen(Brushes.Black, 1), {New RectangleF(New PointF(1, 1), New SizeF(Miniatura.Width - 2, Miniatura.Height - 2))})
+                Using RellenoMiniatura As New SolidBrush(MyAlphaColors(e.Index))
+                    Lienzo.FillRectangle(RellenoMiniatura, New RectangleF(New PointF(0, 0), New SizeF(Miniatura.Width - 1, Miniatura.Height - 1)))
+                End Using
+                Using BordeMiniatura As New Pen(Brushes.Black, 1)
+                    Lienzo.DrawRectangles(BordeMiniatura, {New RectangleF(New PointF(1, 1), New SizeF(Miniatura.Width - 2, Miniatura.Height - 2))})
+                End Using
 
                 Dim TextoItem As String = DameTextoItemLBFormulas(LBFormulas.Items(e.Index).ToString)
                 Dim TamañoStr As SizeF = TextRenderer.MeasureText(TextoItem, e.Font)
@@ -111,6 +115,8 @@ Partial Friend Class FRMParametros
                 ' swatch only shows where there is no thumbnail or where the thumbnail is
                 ' transparent.
                 e.Graphics.DrawImage(Miniatura, New PointF(e.Bounds.Left, e.Bounds.Top))
+                Lienzo.Dispose()
+                Miniatura.Dispose()
 
                 If e.Index < FRMArchivo.ILMiniaturasFormulas.Images.Count Then
                     ' The image key is the item text with the leading "General_Formula" resource
@@ -119,10 +125,13 @@ Partial Friend Class FRMParametros
                     If IndiceIconoFormula > -1 Then
                         Dim ImgFormula As Image = New Bitmap(FRMArchivo.ILMiniaturasFormulas.Images(IndiceIconoFormula), New Size(TamañoIcono, TamañoIcono))
                         e.Graphics.DrawImage(ImgFormula, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImgFormula.Dispose()
                     End If
                 End If
 
-                e.Graphics.DrawString(TextoItem, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + TamañoIcono + Separacion, e.Bounds.Top)
+                Using PincelTexto As New SolidBrush(e.ForeColor)
+                    e.Graphics.DrawString(TextoItem, e.Font, PincelTexto, e.Bounds.Left + TamañoIcono + Separacion, e.Bounds.Top)
+                End Using
                 ' The recorded width is 12 for the icon, plus 2 for the gap, plus the text width.
                 ' MouseMove compares it with the client width.
                 AnchoItemsLBFormulas(e.Index) = TamañoIcono + Separacion + TamañoStr.Width
@@ -167,7 +176,7 @@ Partial Friend Class FRMParametros
                 ' These two checks stop the tooltip being shown again for the row it already
                 ' covers. Showing it again would restart its 1500 ms timeout on every mouse move.
                 If TTLBFormulas.GetToolTip(LBFormulas) = TextoItem Then Return
-                If CInt(LBFormulas.Tag) = Index Then Return
+                If Not IsNothing(LBFormulas.Tag) AndAlso CInt(LBFormulas.Tag) = Index Then Return
                 LBFormulas.Tag = Index
                 ' The Y offset is the row's position inside the visible area. With ItemHeight 16,
                 ' Index 12 and TopIndex 10, the tooltip appears at Y = 32.
