@@ -55,11 +55,13 @@ Partial Friend Class FRMParametros
         Dim newWidth As Integer = CBSistemaFunciones.Width
 
         ' Itera entre los elementos que contiene y calcula el ancho
+        Using g As Graphics = CBSistemaFunciones.CreateGraphics()
         For Each s As String In CBSistemaFunciones.Items
             ' The width never drops below the control's own width. Each item is cast to String, so
             ' the list must hold only strings.
-            newWidth = Math.Max(CInt(CBSistemaFunciones.CreateGraphics().MeasureString(s, CBSistemaFunciones.Font).Width) + scrollbarWidth, newWidth)
+            newWidth = Math.Max(CInt(g.MeasureString(s, CBSistemaFunciones.Font).Width) + scrollbarWidth, newWidth)
         Next
+        End Using
 
         ' Establece el nuevo ancho
         CBSistemaFunciones.DropDownWidth = newWidth
