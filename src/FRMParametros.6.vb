@@ -173,9 +173,9 @@ Partial Friend Class FRMParametros
                 ' Integer.MaxValue so it cannot overflow.
                 Me.HSBJuliterActivo.Maximum = CInt(Math.Min(Math.Max((CLng(MainFormInstance.FRMActivo._Parametros.Iteraciones)), 1L) + (Me.HSBJuliterActivo.LargeChange - 1), Integer.MaxValue))
                 If c.Checked Then
-                    ' On the first check there is no saved value yet, so the current IteracionJ is
-                    ' stored first, which makes the restore below a no-op.
-                    If IsNothing(c.Tag) Then
+                    ' On the first check, or when the saved value belongs to another canvas, the
+                    ' current IteracionJ is stored first, which makes the restore below a no-op.
+                    If IsNothing(c.Tag) OrElse Not Object.Equals(DirectCast(c.Tag, Object())(1), MainFormInstance.FRMActivo.IdentificadorFRM) Then
                         c.Tag = New Object() {MainFormInstance.FRMActivo._Parametros.IteracionJ, MainFormInstance.FRMActivo.IdentificadorFRM}
                     End If
                     MainFormInstance.FRMActivo._Parametros.IteracionJ = CInt(DirectCast(c.Tag, Object())(0))
