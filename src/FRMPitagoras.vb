@@ -153,6 +153,8 @@ Friend Class FRMPitagoras
     Private Sub TemporizadorPitagoras_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TemporizadorPitagoras.Tick
         'Reservamos memoria para la imagen y obtenemos el graphics asociado.
         Dim ControlActivo As Control = ActiveControl
+        If GRPitagoras IsNot Nothing Then GRPitagoras.Dispose()
+        If MBPitagoras IsNot Nothing Then MBPitagoras.Dispose()
         If DLGAcercaDe.EstadoFirma = Enumeraciones.EstadoFirma.INDETERMINADO Then
             ' SelectedIndex indexes this array directly, so the list must be filled from the same
             ' array (same EstadoFirma branch) and hold a selection.
@@ -209,7 +211,9 @@ Friend Class FRMPitagoras
         LBTamaños.Enabled = True
 
         'Realizamos la vista previa de la imagen.
+        Dim VistaAnterior As Image = PBVistaPrevia.Image
         PBVistaPrevia.Image = Nothing
+        If VistaAnterior IsNot Nothing Then VistaAnterior.Dispose()
         PBVistaPrevia.Image = DameVistaPreviaPitagoras(MBPitagoras)
         PBVistaPrevia.Refresh()
         ' Passing the check box itself as sender takes the branch that redraws the main window
@@ -236,8 +240,9 @@ Friend Class FRMPitagoras
         Dim ColorDesvanecido As Color = Color.FromArgb(ColorInterior.R * Iteracion / HSBIteraciones.Value,
                                                    ColorInterior.G * Iteracion / HSBIteraciones.Value,
                                                    ColorInterior.B * Iteracion / HSBIteraciones.Value)
-        GRPitagoras.FillPolygon(New SolidBrush(ColorDesvanecido), Triangulo)
-        GRPitagoras.DrawPolygon(New Pen(ColorDesvanecido, 1.0F), Triangulo)
+        Dim Pincel As New SolidBrush(ColorDesvanecido), Lapiz As New Pen(ColorDesvanecido, 1.0F)
+        GRPitagoras.FillPolygon(Pincel, Triangulo)
+        GRPitagoras.DrawPolygon(Lapiz, Triangulo)
 
         ' Leg 0-1 has length CatetoA and leg 1-2 has length CatetoB. So with M >= N, the square
         ' and subtree of leg 0-1 come first. Without zigzag every child keeps this orientation, so
@@ -252,8 +257,8 @@ Friend Class FRMPitagoras
             ' L is that leg's length in pixels, and it is the child's hypotenuse.
             L = Math.Sqrt(Math.Pow(Lista(1).X - Lista(0).X, 2) + Math.Pow(Lista(1).Y - Lista(0).Y, 2))
 
-            GRPitagoras.FillPolygon(New SolidBrush(ColorDesvanecido), Lista)
-            GRPitagoras.DrawPolygon(New Pen(ColorDesvanecido, 1.0F), Lista)
+            GRPitagoras.FillPolygon(Pincel, Lista)
+            GRPitagoras.DrawPolygon(Lapiz, Lista)
             H = L
             ' A is the child's leg matching CatetoA, because CatetoA / Hipotenusa =
             ' Sin(AnguloOpuestoA), so each child is the root triangle scaled to L. P lies at
@@ -284,8 +289,8 @@ Friend Class FRMPitagoras
 
             L = Math.Sqrt(Math.Pow(Lista(1).X - Lista(0).X, 2) + Math.Pow(Lista(1).Y - Lista(0).Y, 2))
 
-            GRPitagoras.FillPolygon(New SolidBrush(ColorDesvanecido), Lista)
-            GRPitagoras.DrawPolygon(New Pen(ColorDesvanecido, 1.0F), Lista)
+            GRPitagoras.FillPolygon(Pincel, Lista)
+            GRPitagoras.DrawPolygon(Lapiz, Lista)
             H = L
             If (Not CHKZigZag.Checked) Or Iteracion Mod 2 <> 0 Then
                 A = Math.Sin(AnguloOpuestoA) * H
@@ -311,8 +316,8 @@ Friend Class FRMPitagoras
 
             L = Math.Sqrt(Math.Pow(Lista(1).X - Lista(0).X, 2) + Math.Pow(Lista(1).Y - Lista(0).Y, 2))
 
-            GRPitagoras.FillPolygon(New SolidBrush(ColorDesvanecido), Lista)
-            GRPitagoras.DrawPolygon(New Pen(ColorDesvanecido, 1.0F), Lista)
+            GRPitagoras.FillPolygon(Pincel, Lista)
+            GRPitagoras.DrawPolygon(Lapiz, Lista)
             H = L
             If (Not CHKZigZag.Checked) Or Iteracion Mod 2 <> 0 Then 'M esta abajo se usa angulo A
                 A = Math.Sin(AnguloOpuestoA) * H
@@ -336,8 +341,8 @@ Friend Class FRMPitagoras
 
             L = Math.Sqrt(Math.Pow(Lista(1).X - Lista(0).X, 2) + Math.Pow(Lista(1).Y - Lista(0).Y, 2))
 
-            GRPitagoras.FillPolygon(New SolidBrush(ColorDesvanecido), Lista)
-            GRPitagoras.DrawPolygon(New Pen(ColorDesvanecido, 1.0F), Lista)
+            GRPitagoras.FillPolygon(Pincel, Lista)
+            GRPitagoras.DrawPolygon(Lapiz, Lista)
             H = L
             If (Not CHKZigZag.Checked) Or Iteracion Mod 2 <> 0 Then
                 A = Math.Sin(AnguloOpuestoA) * H
@@ -357,6 +362,8 @@ Friend Class FRMPitagoras
         End If
 
 
+        Pincel.Dispose()
+        Lapiz.Dispose()
         ' Iteracion is ByVal, so the increment only reaches the two child calls.
         Iteracion += 1
         If M >= N Then
@@ -504,6 +511,8 @@ Friend Class FRMPitagoras
         ' the box background rather than the translucent white.
         grfTemp.Clear(Color.Transparent)
         grfTemp.DrawImage(Imagen, Rect)
+        grfTemp.Dispose()
+        RG1.Dispose()
         Return BMTemporal
 
     End Function
