@@ -173,7 +173,8 @@ Partial Friend Class FRMRenderizador
                                     ConfiguraFormulario(ModoConfiguracionFormularios.DESHABILITADO)
                                     Exit Sub
                                 Else
-                                    Me.Icon = Icon.FromHandle(My.Resources.ValidadoVerde.GetHicon)
+                                    Static IconoVerde As Icon = Icon.FromHandle(My.Resources.ValidadoVerde.GetHicon)
+                                    Me.Icon = IconoVerde
                                     Dim RelacionAspectoAnterior As Double = RelacionAspecto
                                     RelacionAspecto = Comun.MainFormInstance.FRMActivo.MBLienzo.Width / Comun.MainFormInstance.FRMActivo.MBLienzo.Height
                                     If Not IsNothing(_Parametros) Then _Parametros.Dispose()
@@ -210,10 +211,12 @@ Partial Friend Class FRMRenderizador
                                     ' The logo is drawn as a centred square of the shorter side.
                                     ' An 800x600 canvas gets a 600 square at (100, 0).
                                     Dim Mayor As Integer = Min(VentanaHeight, VentanaWidth)
+                                    If Not IsNothing(ImagenRefrescoMultihilo) Then ImagenRefrescoMultihilo.Dispose()
                                     ImagenRefrescoMultihilo = New Bitmap(VentanaWidth, VentanaHeight)
                                     Dim Gra As Graphics = Graphics.FromImage(ImagenRefrescoMultihilo)
                                     Gra.Clear(Color.White)
                                     Gra.DrawImage(My.Resources.MandelbrotByN, New RectangleF(New PointF(((VentanaWidth - Mayor) / 2), ((VentanaHeight - Mayor) / 2)), New SizeF(Mayor, Mayor)))
+                                    Gra.Dispose()
                                     FXmin = _Parametros.FXmin : FXmax = _Parametros.FXmax : FYmin = _Parametros.FYmin : FYmax = _Parametros.FYmax
                                     GBImagen.Enabled = True
                                     BTNIniciar.Enabled = True
@@ -327,14 +330,18 @@ Partial Friend Class FRMRenderizador
             If TamañoImagen.Width > PBVistaPreviaAltaResolucion.ClientSize.Width Then : TamañoImagen.Width = Max(PBVistaPreviaAltaResolucion.ClientSize.Width, 1) : TamañoImagen.Height = Max(TamañoImagen.Width / RelacionAspecto, 1) : End If
             If IsNothing(Imagen) Then
                 Imagen = New Bitmap(TamañoImagen.Width, TamañoImagen.Height)
-                Graphics.FromImage(Imagen).Clear(Color.White)
+                Using GraImagen As Graphics = Graphics.FromImage(Imagen)
+                    GraImagen.Clear(Color.White)
+                End Using
             End If
             Dim RectanguloImagen As New Rectangle(New Point((BMPVistaPrevia.Width / 2) - (TamañoImagen.Width / 2), (BMPVistaPrevia.Height / 2) - (TamañoImagen.Height / 2)), TamañoImagen)
             Dim Zona As Region = New Region(RectanguloImagen)
             GraVistaPrevia.SetClip(Zona, CombineMode.Replace)
             GraVistaPrevia.Clear(Color.Transparent)
             GraVistaPrevia.DrawImage(Imagen, RectanguloImagen)
+            Zona.Dispose()
         End If
+        GraVistaPrevia.Dispose()
         DameVistaPreviaRenderizador = BMPVistaPrevia
     End Function
     Private Sub BTNIniciar_Click(sender As Object, e As EventArgs) Handles BTNIniciar.Click
@@ -923,11 +930,12 @@ Partial Friend Class FRMRenderizador
             If Not IsNothing(MBRenderizador) Then
                 ' BackupRealizado is cleared for the discard call so it does not offer to delete
                 ' the backup being resumed. It is set again right after.
+                Dim BackupPrevio As Boolean = BackupRealizado
                 BackupRealizado = False
                 Dim Cancelado As Boolean = False
                 BTNDescartar_Click(Nothing, Nothing, Cancelado)
                 BackupRealizado = True
-                If Cancelado Then Exit Sub
+                If Cancelado Then BackupRealizado = BackupPrevio : Exit Sub
             Else
                 RestauraControlesBackup()
             End If
@@ -1016,14 +1024,17 @@ Partial Friend Class FRMRenderizador
             e.Graphics.FillRectangle(Brushes.White, New Rectangle(New Point(e.Bounds.Left - 1, e.Bounds.Top - 1), New Size(TamañoImagen + MargenImagen + 1, CBRejillas.ItemHeight + 1)))
             Dim ImageItem As Image = Nothing
             Select Case e.Index
-                Case 3 : Dim Imagen4x4 As Bitmap = Comun.MainFormInstance.SubmenuActivarFiltroAntiAlias4x4.Image.Clone : ImageItem = New Bitmap(RecortaBordesImagen(Imagen4x4), New Size(TamañoImagen, TamañoImagen))
-                Case 2 : Dim Imagen3x3 As Bitmap = Comun.MainFormInstance.SubmenuActivarFiltroAntiAlias3x3.Image.Clone : ImageItem = New Bitmap(RecortaBordesImagen(Imagen3x3), New Size(TamañoImagen, TamañoImagen))
-                Case 1 : Dim Imagen2x2 As Bitmap = Comun.MainFormInstance.SubmenuActivarFiltroAntiAlias2x2.Image.Clone : ImageItem = New Bitmap(RecortaBordesImagen(Imagen2x2), New Size(TamañoImagen, TamañoImagen))
-                Case 0 : Dim Imagen1x1 As Bitmap = Comun.MainFormInstance.SubmenuActivarFiltroAntiAlias1x1.Image.Clone : ImageItem = New Bitmap(RecortaBordesImagen(Imagen1x1), New Size(TamañoImagen, TamañoImagen))
+                Case 3 : Using Imagen4x4 As Bitmap = Comun.MainFormInstance.SubmenuActivarFiltroAntiAlias4x4.Image.Clone, Recorte As Bitmap = RecortaBordesImagen(Imagen4x4) : ImageItem = New Bitmap(Recorte, New Size(TamañoImagen, TamañoImagen)) : End Using
+                Case 2 : Using Imagen3x3 As Bitmap = Comun.MainFormInstance.SubmenuActivarFiltroAntiAlias3x3.Image.Clone, Recorte As Bitmap = RecortaBordesImagen(Imagen3x3) : ImageItem = New Bitmap(Recorte, New Size(TamañoImagen, TamañoImagen)) : End Using
+                Case 1 : Using Imagen2x2 As Bitmap = Comun.MainFormInstance.SubmenuActivarFiltroAntiAlias2x2.Image.Clone, Recorte As Bitmap = RecortaBordesImagen(Imagen2x2) : ImageItem = New Bitmap(Recorte, New Size(TamañoImagen, TamañoImagen)) : End Using
+                Case 0 : Using Imagen1x1 As Bitmap = Comun.MainFormInstance.SubmenuActivarFiltroAntiAlias1x1.Image.Clone, Recorte As Bitmap = RecortaBordesImagen(Imagen1x1) : ImageItem = New Bitmap(Recorte, New Size(TamañoImagen, TamañoImagen)) : End Using
                 Case Else : ImageItem = New Bitmap(TamañoImagen, TamañoImagen)
             End Select
             e.Graphics.DrawImage(ImageItem, New PointF(e.Bounds.Left, e.Bounds.Top))
-            e.Graphics.DrawString(CBRejillas.Items(e.Index).ToString(), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + TamañoImagen + MargenImagen, e.Bounds.Top)
+            ImageItem.Dispose()
+            Using PincelTexto As New SolidBrush(e.ForeColor)
+                e.Graphics.DrawString(CBRejillas.Items(e.Index).ToString(), e.Font, PincelTexto, e.Bounds.Left + TamañoImagen + MargenImagen, e.Bounds.Top)
+            End Using
             ' The drop-down is widened to the widest item plus the 12 px icon, the 2 px margin and
             ' a scrollbar when items exceed MaxDropDownItems.
             Dim VerticalScroll As Integer = If(CBRejillas.Items.Count > CBRejillas.MaxDropDownItems, System.Windows.Forms.SystemInformation.VerticalScrollBarWidth, 0)
@@ -1109,11 +1120,15 @@ L01:
                 Gr.Clear(Color.White)
                 ' Only columns 0 to Progreso are copied. The rest stays white, so columns still
                 ' being written by the workers are not shown.
-                Gr.DrawImage(ImagenRapida.ToBitmap, New Rectangle(New Point(0, 0), New Size(Progreso + 1, ImagenAuxiliar.Height)), New Rectangle(New Point(0, 0), New Size(Progreso + 1, ImagenAuxiliar.Height)), GraphicsUnit.Pixel)
+                Using ImagenConvertida As Bitmap = ImagenRapida.ToBitmap
+                    Gr.DrawImage(ImagenConvertida, New Rectangle(New Point(0, 0), New Size(Progreso + 1, ImagenAuxiliar.Height)), New Rectangle(New Point(0, 0), New Size(Progreso + 1, ImagenAuxiliar.Height)), GraphicsUnit.Pixel)
+                End Using
             End Using
             ' From here on MBRenderizador holds a gamma-corrected copy. Later displays and saves
             ' therefore use gamma 1 when MultiprocesoUsado is set.
+            Dim MBAnterior As Bitmap = MBRenderizador
             MBRenderizador = AjustarGamma(ImagenAuxiliar.Clone, _Parametros.CorreccionGamma)
+            If Not IsNothing(MBAnterior) Then MBAnterior.Dispose()
             PBVistaPreviaAltaResolucion.Image = DameVistaPreviaRenderizador(MBRenderizador, False, Progreso)
             If Comun.MainFormInstance.WindowState <> FormWindowState.Minimized AndAlso
             CHKPrevisualizarResolucion.Checked Then CHKPrevisualizarResolucion_CheckStateChanged(CHKPrevisualizarResolucion, Nothing)
@@ -1170,11 +1185,11 @@ L01:
                                                         ' returned.
                                                         po.CancellationToken.ThrowIfCancellationRequested()
                                                     Catch ex As OperationCanceledException
-                                                        ExcepcionCount += 1
-                                                        If Not IsNothing(Mensaje03) Then Mensaje03.LBLMensaje.Text = Replace(ExcepcionTexto, "#n#", ExcepcionCount.ToString, 1, 1)
+                                                        Dim CuentaActual As Integer = Interlocked.Increment(ExcepcionCount)
+                                                        Me.BeginInvoke(New MethodInvoker(Sub()
+                                                                                             If Not IsNothing(Mensaje03) AndAlso Not Mensaje03.IsDisposed Then Mensaje03.LBLMensaje.Text = Replace(ExcepcionTexto, "#n#", CuentaActual.ToString, 1, 1)
+                                                                                         End Sub))
                                                         Err.Clear()
-                                                    Finally
-                                                        ControlProcesos.Dispose()
                                                     End Try
                                                 End Sub
             Next
@@ -1184,6 +1199,7 @@ L01:
                 Cronometro.Stop()
                 Err.Clear()
             End Try
+            ControlProcesos.Dispose()
             ' A value of 0 means every thread reached its last column and the whole image is
             ' returned. Any other value is the lowest column still unfinished.
             PosicionInterrupcion = 0
