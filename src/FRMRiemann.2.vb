@@ -181,6 +181,7 @@ Partial Friend Class FRMRiemann
         LBLPorcentaje.Text = "..." : LBLPorcentaje.Left = PFondoGeneral.Left + PFondoGeneral.Width - LBLPorcentaje.Width
         LBLDetener.Visible = True
 
+        If MBEsfera IsNot Nothing AndAlso Array.IndexOf(MBCarasEsfera, MBEsfera) < 0 Then MBEsfera.Dispose()
         MBEsfera = New Bitmap(PBVisorCentral.ClientSize.Width, PBVisorCentral.ClientSize.Height)
 
         If RBVistaDelantera.Checked Then
@@ -191,7 +192,7 @@ Partial Friend Class FRMRiemann
                 ' The image is cloned right after this call, so each face relies on MBEsfera being
                 ' complete when the call returns.
                 Call IniciarCalculoAsincrono()
-                PBVisorCentral.Image = MBEsfera.Clone
+                ReemplazaImagen(PBVisorCentral, CType(MBEsfera.Clone, Image))
                 PBVisorCentral.Refresh()
             End If
 
@@ -199,7 +200,7 @@ Partial Friend Class FRMRiemann
                 Tipo = Enumeraciones.TipoEsfera.VISTAPREVIASUPERIOR
                 PosicionEsfera = New _3D.Rotacion3D(0, 0, 0, Enumeraciones.Eje.X)
                 Call IniciarCalculoAsincrono()
-                PBVisorSuperior.Image = MBEsfera.Clone
+                ReemplazaImagen(PBVisorSuperior, CType(MBEsfera.Clone, Image))
                 PBVisorSuperior.Refresh()
             End If
 
@@ -207,7 +208,7 @@ Partial Friend Class FRMRiemann
                 Tipo = Enumeraciones.TipoEsfera.VISTAPREVIADERECHA
                 PosicionEsfera = New _3D.Rotacion3D(90, 90, 0, Enumeraciones.Eje.Y)
                 Call IniciarCalculoAsincrono()
-                PBVisorDerecha.Image = MBEsfera.Clone
+                ReemplazaImagen(PBVisorDerecha, CType(MBEsfera.Clone, Image))
                 PBVisorDerecha.Refresh()
             End If
 
@@ -215,7 +216,7 @@ Partial Friend Class FRMRiemann
                 Tipo = Enumeraciones.TipoEsfera.VISTAPREVIAINFERIOR
                 PosicionEsfera = New _3D.Rotacion3D(180, 0, 0, Enumeraciones.Eje.X)
                 Call IniciarCalculoAsincrono()
-                PBVisorInferior.Image = MBEsfera.Clone
+                ReemplazaImagen(PBVisorInferior, CType(MBEsfera.Clone, Image))
                 PBVisorInferior.Refresh()
             End If
 
@@ -223,7 +224,7 @@ Partial Friend Class FRMRiemann
                 Tipo = Enumeraciones.TipoEsfera.VISTAPREVIAIZQUIERDA
                 PosicionEsfera = New _3D.Rotacion3D(90, -90, 0, Enumeraciones.Eje.Y)
                 Call IniciarCalculoAsincrono()
-                PBVisorIzquierda.Image = MBEsfera.Clone
+                ReemplazaImagen(PBVisorIzquierda, CType(MBEsfera.Clone, Image))
                 PBVisorIzquierda.Refresh()
             End If
         Else
@@ -234,7 +235,7 @@ Partial Friend Class FRMRiemann
                 ' faces, and swaps the right and left Y rotations (-90 and 90).
                 PosicionEsfera = New _3D.Rotacion3D(90, 0, 180, Enumeraciones.Eje.X)
                 Call IniciarCalculoAsincrono()
-                PBVisorCentral.Image = MBEsfera.Clone
+                ReemplazaImagen(PBVisorCentral, CType(MBEsfera.Clone, Image))
                 PBVisorCentral.Refresh()
             End If
 
@@ -242,7 +243,7 @@ Partial Friend Class FRMRiemann
                 Tipo = Enumeraciones.TipoEsfera.VISTAPREVIASUPERIOR
                 PosicionEsfera = New _3D.Rotacion3D(0, 0, 180, Enumeraciones.Eje.X)
                 Call IniciarCalculoAsincrono()
-                PBVisorSuperior.Image = MBEsfera.Clone
+                ReemplazaImagen(PBVisorSuperior, CType(MBEsfera.Clone, Image))
                 PBVisorSuperior.Refresh()
             End If
 
@@ -250,7 +251,7 @@ Partial Friend Class FRMRiemann
                 Tipo = Enumeraciones.TipoEsfera.VISTAPREVIADERECHA
                 PosicionEsfera = New _3D.Rotacion3D(90, -90, 0, Enumeraciones.Eje.Y)
                 Call IniciarCalculoAsincrono()
-                PBVisorDerecha.Image = MBEsfera.Clone
+                ReemplazaImagen(PBVisorDerecha, CType(MBEsfera.Clone, Image))
                 PBVisorDerecha.Refresh()
             End If
 
@@ -258,7 +259,7 @@ Partial Friend Class FRMRiemann
                 Tipo = Enumeraciones.TipoEsfera.VISTAPREVIAINFERIOR
                 PosicionEsfera = New _3D.Rotacion3D(180, 0, 180, Enumeraciones.Eje.X)
                 Call IniciarCalculoAsincrono()
-                PBVisorInferior.Image = MBEsfera.Clone
+                ReemplazaImagen(PBVisorInferior, CType(MBEsfera.Clone, Image))
                 PBVisorInferior.Refresh()
             End If
 
@@ -266,7 +267,7 @@ Partial Friend Class FRMRiemann
                 Tipo = Enumeraciones.TipoEsfera.VISTAPREVIAIZQUIERDA
                 PosicionEsfera = New _3D.Rotacion3D(90, 90, 0, Enumeraciones.Eje.Y)
                 Call IniciarCalculoAsincrono()
-                PBVisorIzquierda.Image = MBEsfera.Clone
+                ReemplazaImagen(PBVisorIzquierda, CType(MBEsfera.Clone, Image))
                 PBVisorIzquierda.Refresh()
             End If
         End If
@@ -313,6 +314,12 @@ Partial Friend Class FRMRiemann
         Calculando = False
 
         Me.Cursor = Cursors.Default
+    End Sub
+
+    Private Sub ReemplazaImagen(ByVal Visor As PictureBox, ByVal Imagen As Image)
+        Dim Anterior As Image = Visor.Image
+        Visor.Image = Imagen
+        If Anterior IsNot Nothing Then Anterior.Dispose()
     End Sub
 
 #End Region
