@@ -146,10 +146,12 @@ Partial Friend Class FRMRiemann
                         ' suffix.
                         FRMArchivo.GuardaImagenEnArchivo(auxMBHolograma, CarpetaSecuencia.FullName & "\FFE-" & NombrePropuestoSecuencia & "-" & Format(ContadorFotogramas, "0000000") & "_H.png", Parametros)
                         'Para la previsualización, clonado directamente en el espacio de trabajo:
+                        If Not IsNothing(auxMBVistaPrevia) Then auxMBVistaPrevia.Dispose()
                         auxMBVistaPrevia = auxMBHolograma.Clone
                     Else
                         FRMArchivo.GuardaImagenEnArchivo(MBEsfera, CarpetaSecuencia.FullName & "\FFE-" & NombrePropuestoSecuencia & "-" & Format(ContadorFotogramas, "0000000") & ".png", Parametros)
                         'Para la previsualización, clonado directamente en el espacio de trabajo:
+                        If Not IsNothing(auxMBVistaPrevia) Then auxMBVistaPrevia.Dispose()
                         auxMBVistaPrevia = MBEsfera.Clone
                     End If
                     'Incrementos en las vueltas de la esfera y el foco:
@@ -166,7 +168,9 @@ Partial Friend Class FRMRiemann
                     LBLFotogramasTotales.Text = ContadorFotogramas & " / " & FotogramasTotales
                     LBLFotogramasTotales.Left = BTNIniciarGeneracionDeSecuencia.Location.X - LBLFotogramasTotales.Width - 3
                     'Cargando la vista previa:
+                    Dim auxFondoAnterior As Image = PVistaPreviaSecuencia.BackgroundImage
                     PVistaPreviaSecuencia.BackgroundImage = Imagenes.DameVistaPrevia(MBEsfera, PVistaPreviaSecuencia.ClientSize)
+                    If Not IsNothing(auxFondoAnterior) Then auxFondoAnterior.Dispose()
                     'Carga de la previsualización:
                     PBProgresoGeneral.Style = ProgressBarStyle.Blocks
                     If MainFormInstance.WindowState <> FormWindowState.Minimized Then Call CHKPrevisualizarEsfera_CheckStateChanged(CHKPrevisualizarEsfera, Nothing)
