@@ -46,7 +46,9 @@ Partial Friend Class FRMRiemann
         PBProgresoGeneral.Style = ProgressBarStyle.Blocks
         ' The worker gets its own copy, so it never draws on the bitmap the UI thread reads while
         ' polling.
-        BGW.RunWorkerAsync(MBEsfera.Clone)
+        Dim Original As Bitmap = MBEsfera
+        Dim Copia As Bitmap = MBEsfera.Clone
+        BGW.RunWorkerAsync(Copia)
 
         ProgresoBGW = 0
 
@@ -90,9 +92,12 @@ Partial Friend Class FRMRiemann
             Application.DoEvents()
         End While
 
+        Copia.Dispose()
+        If Not Original Is MBEsfera Then Original.Dispose()
+
         ' Carries this run's progress into the next preview's starting point. A frame is left out
         ' because its progress is never polled.
-        If Tipo <> TipoEsfera.FOTOGRAMA Then ContadorPorcentajeGeneral += ProgresoBGW
+        If Tipo <> TipoEsfera.FOTOGRAMA Then ContadorPorcentajeGeneral += DameProgresoBGW()
 
         If Not Interrumpir Then
             Select Case Tipo
@@ -104,16 +109,24 @@ Partial Friend Class FRMRiemann
                     PBVisorCentral.Refresh()
 
                     If Not IsNothing(PBVisorCentral.Image) Then
-                        Dim Imagen = Graphics.FromImage(New Bitmap(PVistaPreviaSecuencia.ClientSize.Width, PVistaPreviaSecuencia.ClientSize.Height))
+                        Dim Secuencia As New Bitmap(PVistaPreviaSecuencia.ClientSize.Width, PVistaPreviaSecuencia.ClientSize.Height)
+                        Dim Imagen = Graphics.FromImage(Secuencia)
 
                         If CHKFondo.Checked Then
                             Imagen.Clear(CDColorExterior.Color)
                         Else
-                            Imagen.FillRectangle(New TextureBrush(My.Resources.Transparencia), New Rectangle(New Point(0, 0), PVistaPreviaSecuencia.ClientSize))
+                            Using Pincel As New TextureBrush(My.Resources.Transparencia)
+                                Imagen.FillRectangle(Pincel, New Rectangle(New Point(0, 0), PVistaPreviaSecuencia.ClientSize))
+                            End Using
                         End If
 
                         Imagen.SmoothingMode = SmoothingMode.HighQuality
                         Imagen.DrawImage(PBVisorCentral.Image, New Rectangle(New Point(3, 3), New Size(PVistaPreviaSecuencia.ClientSize.Width - 6, PVistaPreviaSecuencia.ClientSize.Height - 6)))
+                        Imagen.Dispose()
+
+                        Dim Anterior = PVistaPreviaSecuencia.BackgroundImage
+                        PVistaPreviaSecuencia.BackgroundImage = Secuencia
+                        If Not IsNothing(Anterior) Then Anterior.Dispose()
                     End If
                 Case TipoEsfera.VISTAPREVIAINFERIOR
                     PBVisorInferior.Image = MBEsfera
@@ -199,10 +212,11 @@ Partial Friend Class FRMRiemann
 
                     ' After sorting, a complete run matches the ascending final positions exactly,
                     ' so PosicionInterrupcion stays 0.
-                    Array.Sort(ProgresoSubprocesos)
-                    For i As Integer = 0 To ProgresoSubprocesos.Length - 1
-                        If ProgresoSubprocesos(i) <> FastImageOrigen.Width - (NumeroHilos - i) Then
-                            PosicionInterrupcion = ProgresoSubprocesos(i)
+                    Dim Posiciones() As Integer = ProgresoSubprocesos.Clone
+                    Array.Sort(Posiciones)
+                    For i As Integer = 0 To Posiciones.Length - 1
+                        If Posiciones(i) <> FastImageOrigen.Width - (NumeroHilos - i) Then
+                            PosicionInterrupcion = Posiciones(i)
                             Exit For
                         End If
                     Next
