@@ -18,6 +18,7 @@ Friend Class FRMRuido
     Private CerradoArriba As Boolean = False
     Private CerradoAbajo As Boolean = False
     Private DistanciaMaxima As Double = 0
+    Private BloqueoDistancia As New Object
     Private Celulas() As Point = New Point(-1) {}
     Private ProgresoSubprocesos(NumeroHilos - 1) As Integer
     Private ProgresoImagenRapida As Integer = 0
@@ -148,6 +149,7 @@ Friend Class FRMRuido
             Imagen = New Bitmap(VistaPrevia.Width, VistaPrevia.Height)
             Dim g As Graphics = Graphics.FromImage(Imagen)
             g.Clear(Color.White)
+            g.Dispose()
         End If
         Dim VistaPreviaFinal As New Bitmap(PBVistaPreviaRuido.ClientSize.Width, PBVistaPreviaRuido.ClientSize.Height)
         Dim g2 As Graphics = Graphics.FromImage(VistaPreviaFinal)
@@ -159,6 +161,9 @@ Friend Class FRMRuido
         g2.SetClip(Region1, Drawing2D.CombineMode.Replace)
         g2.Clear(Color.Transparent)
         g2.DrawImage(Imagen, Rectangulo)
+        g2.Dispose()
+        Region1.Dispose()
+        If Not IsNothing(PBVistaPreviaRuido.Image) Then PBVistaPreviaRuido.Image.Dispose()
         Return VistaPreviaFinal
     End Function
 
@@ -418,7 +423,7 @@ Friend Class FRMRuido
                             ' the only stop signal. The loop checks it after each column and
                             ' records in XGeneral where it stopped.
                             If UCase(BTNIniciar.Text) = UCase(Recursos.GetString("General_Iniciar", CIRecursos)) Then
-                                XGeneral = RecorreX
+                                XGeneral = RecorreX + 1
                                 Exit While
                             Else
                                 RecorreX += 1
@@ -479,7 +484,7 @@ Friend Class FRMRuido
                                 If MainFormInstance.WindowState <> FormWindowState.Minimized Then CHKPrevisualizarRuido_CheckStateChanged(CHKPrevisualizarRuido, Nothing)
                             End If
                             If UCase(BTNIniciar.Text) = UCase(Recursos.GetString("General_Iniciar", CIRecursos)) Then
-                                XGeneral = RecorreX
+                                XGeneral = RecorreX + 1
                                 Exit While
                             Else
                                 RecorreX += 1
@@ -857,6 +862,7 @@ Friend Class FRMRuido
 #Region "Multihilo"
     Private Sub IniciarCalculoAsincrono()
         FinBGW = False
+        DistanciaMaxima = 0
         ' The worker gets a clone, so it never uses the bitmap that the UI thread keeps drawing
         ' on. Only the clone's width and height are read.
         BGW.RunWorkerAsync(MBRuido.Clone)
@@ -927,7 +933,9 @@ Friend Class FRMRuido
                     distances(i) = Math.Sqrt((Celulas(i).X - x) ^ 2 + (Celulas(i).Y - y) ^ 2)
                 Next
                 Array.Sort(distances)
-                If distances(Margen) > DistanciaMaxima Then DistanciaMaxima = distances(Margen)
+                SyncLock BloqueoDistancia
+                    If distances(Margen) > DistanciaMaxima Then DistanciaMaxima = distances(Margen)
+                End SyncLock
             Next
         Next
     End Sub
