@@ -285,6 +285,7 @@ Calcula:
                 Dim bmpAux As Bitmap = CType(MBSuperFormula.Clone, Bitmap)
                 Dim gTMP As Graphics = Graphics.FromImage(MBInterior)
                 gTMP.DrawImage(bmpAux, New Rectangle(New Point(0, 0), MBInterior.Size))
+                gTMP.Dispose() : bmpAux.Dispose()
             End If
             If CHKMostrarLimites.Checked Then
                 MuestraLimites()
@@ -304,7 +305,7 @@ Calcula:
     ''' </summary>
     Private Sub ObtenerDatos()
         NuevosDatos = Formula.M1 & ";" & Formula.M2 &
-                      ";" & Formula.A & Formula.B &
+                      ";" & Formula.A & ";" & Formula.B &
                       ";" & Formula.N1 &
                       ";" & Formula.N2 &
                       ";" & Formula.N3 &
@@ -651,7 +652,9 @@ Calcula:
         'Dibujamos
         GRMBEscala.DrawImage(AuxSF, New Rectangle(New Point(0, 0), AuxSF.Size))
         'Fondo semitransparente
-        GRMBEscala.FillRectangle(New SolidBrush(Color.FromArgb(160, 255, 255, 255)), New Rectangle(New Point(0, 0), AuxSF.Size))
+        Using BrochaFondo As New SolidBrush(Color.FromArgb(160, 255, 255, 255))
+            GRMBEscala.FillRectangle(BrochaFondo, New Rectangle(New Point(0, 0), AuxSF.Size))
+        End Using
         'Dibujamos las referencias de los limites
         Dim Area As New Rectangle(New Point(CInt(AuxSF.Width / 2.0R - AuxSF.Width / 4.0R - 1), CInt(AuxSF.Height / 2.0R - AuxSF.Height / 4.0R - 1)), New Size(CInt((AuxSF.Width / 2.0R) + 2.0R), CInt((AuxSF.Height / 2.0R) + 2.0R)))
         GRMBEscala.DrawRectangle(LapizVerdeDiscontinuo, Area)
@@ -666,6 +669,7 @@ Calcula:
         'Dibujamos la imagen original (sin fondo blanco semitransparente)
         GRMBEscala.Clear(Color.Transparent)
         GRMBEscala.DrawImage(AuxSF, New Rectangle(New Point(0, 0), AuxSF.Size))
+        RegionCentral.Dispose() : GPCentral.Dispose()
         'Mostramos la imagen
         PBVistaPrevia.Image = MBEscala
     End Sub
