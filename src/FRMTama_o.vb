@@ -263,7 +263,9 @@ Friend Class FRMTamaño
         For Each cbItem As String In CBRelacionAspecto.Items
             ' The drop-down list is widened to the widest item text. Scroll bar width is added
             ' only when there are more items than MaxDropDownItems.
-            bDropDownWidth = Math.Max(CInt(Me.CreateGraphics().MeasureString(cbItem, CBRelacionAspecto.Font).Width) + vertScrollBarWidth, bDropDownWidth)
+            Using g As Graphics = Me.CreateGraphics()
+                bDropDownWidth = Math.Max(CInt(g.MeasureString(cbItem, CBRelacionAspecto.Font).Width) + vertScrollBarWidth, bDropDownWidth)
+            End Using
         Next
         'Se modifica el ancho de la lista desplegable del control
         CBRelacionAspecto.DropDownWidth = bDropDownWidth
@@ -520,8 +522,11 @@ Friend Class FRMTamaño
         ' The icon is a square using the smaller side, so it stays inside the white rectangle.
         Dim c As Integer = Math.Min(newHeight, newWidth)
         Dibujo.DrawImage(My.Resources.MandelbrotByN, New RectangleF(New PointF((PBVistaPrevia.ClientSize.Width - c) / 2, (previewHeight - c) / 2), New SizeF(c, c)))
+        Dibujo.Dispose()
 
+        Dim PrevioImagen As Image = PBVistaPrevia.Image
         PBVistaPrevia.Image = newRelation
+        If PrevioImagen IsNot Nothing Then PrevioImagen.Dispose()
     End Sub
 #End Region
 
