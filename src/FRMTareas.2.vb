@@ -352,7 +352,8 @@ Partial Friend Class FRMTareas
                             RBIncrementoZ.Checked = False And
                             RBIncrementoR.Checked = False And
                             RBIncrementoD.Checked = False And
-                            RBTrampa.Checked = False Then
+                            RBTrampa.Checked = False And
+                            RBJuliter.Checked = False Then
                             RBTareasComunes.Checked = True
                         End If
 
