@@ -158,6 +158,7 @@ Partial Friend Class FRMTareas
                         Comun.MainFormInstance.FRMActivo.GRMBOperaciones.DrawLine(Pens.LimeGreen, PTOLienzoCentroY1, PTOLienzoCentroY2)
                     End If
                 End If
+                LapizVerdeRect.Dispose()
                 Comun.MainFormInstance.FRMActivo.PBLienzo.Image = Comun.MainFormInstance.FRMActivo.MBOperaciones
             ElseIf ValorActual < 0 Then
                 LBLZoom.Text = "Zoom: " & "-" & If(CInt(HSBZoom.Value * 100 / Comun.MainFormInstance.FRMActivo.MBLienzo.Width) - (HSBZoom.Value * 100 / Comun.MainFormInstance.FRMActivo.MBLienzo.Width) = 0, Math.Abs(CInt(HSBZoom.Value * 100 / Comun.MainFormInstance.FRMActivo.MBLienzo.Width)).ToString, Comun.FormateaNumero(Math.Abs(HSBZoom.Value * 100 / Comun.MainFormInstance.FRMActivo.MBLienzo.Width), 2, False)) & " %"
