@@ -255,6 +255,7 @@ Partial Friend Class FRMTareas
         ' Clearing the previous instance's text before replacing it keeps two tooltips from
         ' answering for the same bar.
         TTAlpha.RemoveAll()
+        TTAlpha.Dispose()
         TTAlpha = New ToolTip With {.InitialDelay = 1000, .AutoPopDelay = 10000, .ReshowDelay = 0}
 
         ' The sign is always written out: 25 shows "Alpha: +25", -25 shows "Alpha: -25", and zero
