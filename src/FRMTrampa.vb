@@ -421,6 +421,7 @@ Friend Class FRMTrampa
         CHKVerTrampaActual.Checked = False
 
         'Deslizamos el contenido del array
+        If Not IsNothing(TrampasGestor(IndiceBorrado)) Then TrampasGestor(IndiceBorrado).Dispose()
         Array.Clear(TrampasGestor, IndiceBorrado, 1)
         If IndiceBorrado < LVTrampaMultiple.Items.Count - 1 Then
             Array.Copy(TrampasGestor, IndiceBorrado + 1, TrampasGestor, IndiceBorrado, TrampasGestor.Length - 1 - IndiceBorrado)
@@ -862,7 +863,9 @@ Friend Class FRMTrampa
                     If Trampa.ColorExterior.A = 0 Then
                         Grafico.DrawImage(My.Resources.Transparencia, 24, 5, 14, 14)
                     Else
-                        Grafico.FillRectangle(New SolidBrush(Trampa.ColorExterior), New Rectangle(24, 5, 14, 14))
+                        Using PincelExterior As New SolidBrush(Trampa.ColorExterior)
+                            Grafico.FillRectangle(PincelExterior, New Rectangle(24, 5, 14, 14))
+                        End Using
                         Grafico.DrawRectangle(Pens.Black, New Rectangle(24, 5, 14, 14))
                     End If
                     If Trampa.Tipo <> Enumeraciones.AlgoritmoTrampaOrbital.PATRON Then
@@ -874,6 +877,8 @@ Friend Class FRMTrampa
                             Grafico.DrawImage(My.Resources.ColoresSeparados, 62, 5, 14, 14)
                         End If
                     End If
+                    Grafico.Dispose()
+                    If Not IsNothing(MBPaleta) Then MBPaleta.Dispose()
 
 
                     'Parámetros rotación
@@ -1543,18 +1548,23 @@ Friend Class FRMTrampa
         Next
 
         'Configuración Dispose
-        If Not IsNothing(Trampa) Then Trampa.Dispose()
+        If Not IsNothing(G) Then G.Dispose()
+        TrampaMultiple.Dispose()
 
         'Construimos el preview
+        Dim MapaDeBitsAnterior As Bitmap = MapaDeBitsTrampaMultiple
         MapaDeBitsTrampaMultiple = New Bitmap(PBVistaPreviaTrampaMultiple.ClientSize.Width, PBVistaPreviaTrampaMultiple.ClientSize.Height)
         Dim GTrampaMultiple As Graphics = Graphics.FromImage(MapaDeBitsTrampaMultiple)
         GTrampaMultiple.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
         ' Drawing MD in order paints the deepest layer first and trap 0 last.
         For Each Mapa As Bitmap In MD
             GTrampaMultiple.DrawImage(Mapa, New Rectangle(New Point(0, 0), PBVistaPreviaTrampaMultiple.ClientSize))
+            Mapa.Dispose()
         Next
+        GTrampaMultiple.Dispose()
 
         PBVistaPreviaTrampaMultiple.Image = MapaDeBitsTrampaMultiple
+        If Not IsNothing(MapaDeBitsAnterior) Then MapaDeBitsAnterior.Dispose()
 
     End Sub
 
@@ -1778,6 +1788,8 @@ Friend Class FRMTrampa
                                            PBVistaPreviaTrampaMultiple.ClientSize.Height, Imaging.PixelFormat.Format32bppArgb)
                 ' Hover highlights are painted on a copy, so the rendered preview stays clean and
                 ' can be put back on leave.
+                If Not IsNothing(GraficosMapaDeBitsTrampaMultipleCopia) Then GraficosMapaDeBitsTrampaMultipleCopia.Dispose()
+                If Not IsNothing(MapaDeBitsTrampaMultipleCopia) Then MapaDeBitsTrampaMultipleCopia.Dispose()
                 MapaDeBitsTrampaMultipleCopia = New Bitmap(MapaDeBitsTrampaMultiple)
                 GraficosMapaDeBitsTrampaMultipleCopia = Graphics.FromImage(MapaDeBitsTrampaMultipleCopia)
                 GraficosMapaDeBitsTrampaMultipleCopia.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
@@ -1907,10 +1919,12 @@ Friend Class FRMTrampa
             Dim where As Rectangle = New Rectangle(New Point(X, Y), New Size(IW, IH))
 
             'Dibujamos el rectángulo
+            If Not IsNothing(MBMascara) Then MBMascara.Dispose()
             MBMascara = New Bitmap(MapaDeBitsTrampaMultipleCopia.Width, MapaDeBitsTrampaMultipleCopia.Height, Imaging.PixelFormat.Format32bppArgb)
             Dim GMBMascara As Graphics = Graphics.FromImage(MBMascara)
             GMBMascara.DrawRectangle(Pens.White, where)
             GMBMascara.DrawRectangle(LapizAzulDiscontinuoPersonalizado, where)
+            GMBMascara.Dispose()
 
             'Componemos el rectángulo
             GraficosMapaDeBitsTrampaMultipleCopia.Clear(ColorExterior)
@@ -2133,6 +2147,8 @@ Friend Class FRMTrampa
 
         'Liberamos las trampas
         LiberarTrampas()
+        HSBTamañoTrampa.Enabled = False
+        HSBOpacidadTrampa.Enabled = False
 
         'Limpiamos la vista
         LVTrampaMultiple.Items.Clear()
@@ -2398,6 +2414,7 @@ Friend Class FRMTrampa
 
         'Mostramos el valor del texto del slider
         TTAlpha.RemoveAll()
+        TTAlpha.Dispose()
         ' The tooltip is recreated on each entry so it shows the current alpha value.
         TTAlpha = New ToolTip With {.InitialDelay = 1000,
                                     .AutoPopDelay = 10000,
