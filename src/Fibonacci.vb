@@ -189,6 +189,11 @@ Friend Class Fibonacci
             g.DrawArc(colorFibonacci1, ArcoActual.Rectangulo, ArcoActual.AnguloInicio, 90)
         Next
 
+        g.Dispose()
+        colorFibonacci1.Dispose()
+        colorFibonacci2.Dispose()
+        colorRectasAureas.Dispose()
+
         ' Mirrors left to right so the spiral turns the other way. The size is unchanged.
         If voltear Then
             BmpOut.RotateFlip(RotateFlipType.RotateNoneFlipX)
