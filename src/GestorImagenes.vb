@@ -47,7 +47,8 @@ Friend Class GestorImagenes
             If Imagenes.ContainsKey(Nombre) Then
                 ' Swaps in a freshly loaded image but leaves the reference count unchanged, so
                 ' current holders still release it by the same name.
-                Imagenes(Nombre) = FastImage.Create(DameMB(Nombre))
+                Dim NombreArchivo As String = Nombre
+                Imagenes(Nombre) = FastImage.Create(DameMB(NombreArchivo))
                 Hashes(Nombre) = Imagenes(Nombre).GetHashCode
             End If
         End If
@@ -66,7 +67,8 @@ Friend Class GestorImagenes
     Private Sub AñadirImagen(Nombre As String)
         If Not IsNothing(Nombre) Then
             If Not Imagenes.ContainsKey(Nombre) Then
-                Imagenes.Add(Nombre, FastImage.Create(DameMB(Nombre)))
+                Dim NombreArchivo As String = Nombre
+                Imagenes.Add(Nombre, FastImage.Create(DameMB(NombreArchivo)))
                 Referencias.Add(Nombre, 1)
                 Hashes.Add(Nombre, Imagenes(Nombre).GetHashCode)
             End If
