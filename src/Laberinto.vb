@@ -155,7 +155,8 @@ Friend Class Laberinto
         End If
 
         ' Dibujar el resultado final
-        Dim lapiz As New Pen(New SolidBrush(Me._ColorLineas))
+        Dim brochaLineas As New SolidBrush(Me._ColorLineas)
+        Dim lapiz As New Pen(brochaLineas)
         For x As Integer = 0 To numeroCeldas
             For y As Integer = 0 To numeroCeldas
                 ' Dibujar celda
@@ -188,9 +189,11 @@ Friend Class Laberinto
         g.DrawRectangle(lapiz, 0, 0, Me.Dimensiones - 1, Me.Dimensiones - 1)
 
         ' Dibujar entrada y salida
-        Entrada = New Point(0, 0)
-        Salida = New Point(numeroCeldas, numeroCeldas)
         DibujarEntradaSalida(g, lapiz, Entrada, Salida)
+
+        lapiz.Dispose()
+        brochaLineas.Dispose()
+        g.Dispose()
 
     End Sub
 
