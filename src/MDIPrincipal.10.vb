@@ -208,8 +208,11 @@ Partial Friend Class MDIPrincipal
                                     ' canvas show black in the thumbnail.
                                     Gráfico.Clear(Color.Black)
                                     Gráfico.DrawImage(FRM.MBLienzo, New Rectangle(New Point(0, 0), New Size(24, 24)))
+                                    Gráfico.Dispose()
                                     ' This replaces any image the entry already had.
+                                    Dim ImagenAnterior As Image = Item.Image
                                     Item.Image = Miniatura
+                                    If ImagenAnterior IsNot Nothing Then ImagenAnterior.Dispose()
                                 End If
                             End If
                         Next
@@ -234,7 +237,9 @@ Partial Friend Class MDIPrincipal
                                     ' Forms with their icon hidden leave the entry without an
                                     ' image.
                                     If Formulario.ShowIcon Then
+                                        Dim ImagenAnterior As Image = Item.Image
                                         Item.Image = Formulario.Icon.ToBitmap()
+                                        If ImagenAnterior IsNot Nothing Then ImagenAnterior.Dispose()
                                     End If
                                 End If
                             End If
