@@ -363,6 +363,11 @@ Partial Friend Class MDIPrincipal
                     ' Image refresh and parallel calculation are kept exclusive in the menu:
                     ' enabling refresh here unmarks the parallel calculation item.
                     SubmenuActivarCalculoParaleloPorDefecto.Checked = False
+                    DLGConfiguracion.RegistrarParametro(False, "/PF")
+                    FRMRenderizador.Paralelo = False
+                    FRMDescriptorLagrangiano.Paralelo = False
+                    FRMRiemann.Paralelo = False
+                    FRMMapaJulias.Paralelo = False
 
                 Case vbCancel
             End Select
