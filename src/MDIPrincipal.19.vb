@@ -168,7 +168,7 @@ Partial Friend Class MDIPrincipal
                             Case Color.Magenta.ToArgb
                                 SubmenuLinealesColorearLineaDeMagenta.Checked = True
                             Case Color.Yellow.ToArgb
-                                SubmenuColorearUltimaIteracionDeAmarillo.Checked = True
+                                SubmenuLinealesColorearLineaDeAmarillo.Checked = True
                             Case Else
                                 SubmenuLinealesColorearLineaDePersonalizado.Checked = True
                         End Select
@@ -200,7 +200,7 @@ Partial Friend Class MDIPrincipal
                             Case Color.Magenta.ToArgb
                                 SubmenuLinealesColorearFondoDeMagenta.Checked = True
                             Case Color.Yellow.ToArgb
-                                SubmenuColorearUltimaIteracionDeAmarillo.Checked = True
+                                SubmenuLinealesColorearFondoDeAmarillo.Checked = True
                             Case Else
                                 SubmenuLinealesColorearFondoDePersonalizado.Checked = True
                         End Select
