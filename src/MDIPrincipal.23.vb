@@ -388,7 +388,7 @@ Partial Friend Class MDIPrincipal
 
         'Actualiza la cuadrícula
         If Not FRMAutomataCelular.Detenido Then
-            FRMFractalesLineales.PBLineal.Enabled = True
+            FRMAutomataCelular.PBCuadricula.Enabled = True
             SubmenuAutomatasLimpiarLimpiar_Click(Nothing, Nothing)
 
         End If
@@ -461,8 +461,8 @@ Partial Friend Class MDIPrincipal
     End Sub
 
     ''' <summary>
-    ''' With True, only the first configured size found is checked, because the loop exits on a
-    ''' match. If none matches, the current Comun.TamañoSVG is checked instead.
+    ''' With True, only the first configured size found is checked; later matches are left
+    ''' unchecked. If none matches, the current Comun.TamañoSVG is checked instead.
     ''' </summary>
     Private Sub ActualizaItemTamañoImportacionSVG(MarcarConfigurado As Boolean)
 
@@ -475,10 +475,9 @@ Partial Friend Class MDIPrincipal
 
                 If MarcarConfigurado Then
 
-                    If Not IsNothing(SubmenuTamañoImportacionSVG.DropDown.Items(i).Tag) AndAlso BuscarParametroInicio(SubmenuTamañoImportacionSVG.DropDown.Items(i).Tag.ToString) Then
+                    If Not Marcado AndAlso Not IsNothing(SubmenuTamañoImportacionSVG.DropDown.Items(i).Tag) AndAlso BuscarParametroInicio(SubmenuTamañoImportacionSVG.DropDown.Items(i).Tag.ToString) Then
                         DirectCast(SubmenuTamañoImportacionSVG.DropDown.Items(i), ToolStripMenuItem).Checked = True
                         Marcado = True
-                        Exit For
                     End If
 
                 Else
@@ -539,7 +538,7 @@ Partial Friend Class MDIPrincipal
     Private Sub BloqueaTamaño(Organizacion As MdiLayout)
 
         'Bloquear minimo y maximo
-        If FRMActivo.WindowState = FormWindowState.Maximized Then FRMActivo.WindowState = FormWindowState.Minimized
+        If FRMActivo.WindowState = FormWindowState.Maximized Then FRMActivo.WindowState = FormWindowState.Normal
 
         For Each Form As Form In MdiChildren
 
