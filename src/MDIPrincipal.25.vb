@@ -40,7 +40,7 @@ Partial Friend Class MDIPrincipal
                         Application.DoEvents()
 
                         If Not posiblehijo.Visible Then Continue For
-                        If .WindowState = FormWindowState.Maximized Then Continue For
+                        If Not posiblehijo.WindowState = FormWindowState.Normal Then Continue For
                         If posiblehijo Is frmHijo Then Continue For
 
                         'Izquierda - Derecha
