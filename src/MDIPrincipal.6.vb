@@ -243,7 +243,7 @@ Partial Friend Class MDIPrincipal
         Dim PaletaSeleccionada As ToolStripMenuItem = DirectCast(Sender, ToolStripMenuItem)
         If IsNothing(PaletaSeleccionada.Tag) Then Return
         Dim TipoSeleccionado As TipoPaleta = DirectCast(PaletaSeleccionada.Tag, TipoPaleta)
-        Dim Miniatura As Bitmap = New Bitmap(54, 54)
+        Using Miniatura As Bitmap = New Bitmap(54, 54)
         Dim G As Graphics = Graphics.FromImage(Miniatura)
         ' Worked numbers: 54 / 2 - 6 = 21, so the thumbnail is drawn at 24x24 from (21,21) to
         ' (45,45).
@@ -269,6 +269,7 @@ Partial Friend Class MDIPrincipal
         End Select
 
         G.DrawImage(SystemIcons.Question.ToBitmap, BordeAspa)
+        G.Dispose()
         ' A name whose first character is "*" is never deleted; only an information message is
         ' shown. InStr is 1-based, so 1 means the first character.
         If InStr(PaletaSeleccionada.Name, "*") = 1 Then
@@ -291,6 +292,7 @@ Partial Friend Class MDIPrincipal
             End Select
 
         End If
+        End Using
 
     End Sub
 
@@ -305,7 +307,7 @@ Partial Friend Class MDIPrincipal
         If Sender.GetType.Name <> GetType(ToolStripMenuItem).Name Then Return
 
         Dim PatronSeleccionado As ToolStripMenuItem = DirectCast(Sender, ToolStripMenuItem)
-        Dim Miniatura As Bitmap = New Bitmap(54, 54)
+        Using Miniatura As Bitmap = New Bitmap(54, 54)
         Dim G As Graphics = Graphics.FromImage(Miniatura)
         Dim Borde As Rectangle = New Rectangle(New Point(CInt(Miniatura.Width / 2 - 6),
                                                          CInt(Miniatura.Height / 2 - 6)),
@@ -315,10 +317,13 @@ Partial Friend Class MDIPrincipal
                                                    New Size(32, 32))
         G.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         ' The texture is painted behind the pattern so its transparent pixels show over it.
-        G.FillRectangle(New TextureBrush(My.Resources.TransparenciaMini), Borde)
+        Dim Textura As TextureBrush = New TextureBrush(My.Resources.TransparenciaMini)
+        G.FillRectangle(Textura, Borde)
+        Textura.Dispose()
         ' The thumbnail here is keyed by the item's Text, while deletion below uses its Name.
         G.DrawImage(FRMArchivo.ILMiniaturasPatrones.Images(PatronSeleccionado.Text), Borde)
         G.DrawImage(SystemIcons.Question.ToBitmap, BordeAspa)
+        G.Dispose()
         If InStr(PatronSeleccionado.Name, "*") = 1 Then
             MsgBox(Replace(Recursos.GetString("General_MensajeL", CIRecursos), "###", PatronSeleccionado.Name), MsgBoxStyle.Information, Recursos.GetString("General_Atencion", CIRecursos))
             Exit Sub
@@ -332,6 +337,7 @@ Partial Friend Class MDIPrincipal
             End Select
 
         End If
+        End Using
 
     End Sub
 
@@ -350,7 +356,7 @@ Partial Friend Class MDIPrincipal
         If Sender.GetType.Name <> GetType(ToolStripMenuItem).Name Then Return
 
         Dim FormulaSeleccionada As ToolStripMenuItem = DirectCast(Sender, ToolStripMenuItem)
-        Dim Miniatura As Bitmap = New Bitmap(54, 54)
+        Using Miniatura As Bitmap = New Bitmap(54, 54)
         Dim G As Graphics = Graphics.FromImage(Miniatura)
         Dim Borde As Rectangle = New Rectangle(New Point(CInt(Miniatura.Width / 2 - 6),
                                                          CInt(Miniatura.Height / 2 - 6)),
@@ -363,6 +369,7 @@ Partial Friend Class MDIPrincipal
         G.FillRectangle(Brushes.White, Borde)
         G.DrawImage(FRMArchivo.ILMiniaturasFormulas.Images(FormulaSeleccionada.Name), Borde)
         G.DrawImage(SystemIcons.Question.ToBitmap, BordeAspa)
+        G.Dispose()
         If InStr(FormulaSeleccionada.Name, "*") = 1 Then
             MsgBox(Replace(Recursos.GetString("General_MensajeZ", CIRecursos), "###", FormulaSeleccionada.Name), MsgBoxStyle.Information, Recursos.GetString("General_Atencion", CIRecursos))
             Exit Sub
@@ -375,6 +382,7 @@ Partial Friend Class MDIPrincipal
             End Select
 
         End If
+        End Using
 
     End Sub
 
