@@ -52,10 +52,14 @@ Partial Friend Class MDIPrincipal
             Dim Rectangulo As Rectangle = New Rectangle(New Point(ElPunto.Width / 2 - 26, ElPunto.Height / 2 - 26), New Size(32, 32))
             Gr.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
             Gr.DrawImage(FRMArchivo.ILMiniaturasPuntos.Images.Item(TSMIParametrosABorrar.Name), RectanguloMini)
-            Gr.DrawImage(SystemIcons.Question.ToBitmap, Rectangulo)
+            Dim Icono As Bitmap = SystemIcons.Question.ToBitmap
+            Gr.DrawImage(Icono, Rectangulo)
+            Icono.Dispose()
+            Gr.Dispose()
             ' Only Yes changes anything. Cancel and No both leave the parameters as they are.
             Select Case New DLGMensajes(TipoDialogo.SI_NO, Replace(Recursos.GetString("General_MensajeB", CIRecursos), "###", UCase(TSMIParametrosABorrar.Name)), ElPunto, "", 0, False).DialogResult
                 Case DialogResult.Cancel
+                    ElPunto.Dispose()
                     Exit Sub
                 Case DialogResult.No
                 Case DialogResult.Yes
@@ -64,6 +68,7 @@ Partial Friend Class MDIPrincipal
                     ' The select-all box is disabled once the last entry is removed.
                     FRMArchivo.CHKSeleccionarTodosLosParametrosRegistrados.Enabled = (FRMArchivo.LVParametrosRegistrados.Items.Count > 0)
             End Select
+            ElPunto.Dispose()
         End If
     End Sub
 #End Region
@@ -92,7 +97,10 @@ Partial Friend Class MDIPrincipal
             Dim Rectangulo As Rectangle = New Rectangle(New Point(ElPunto.Width / 2 - 26, ElPunto.Height / 2 - 26), New Size(32, 32))
             Gr.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
             Gr.DrawImage(FRMArchivo.ILMiniaturasHibernaciones.Images.Item(TSMIBorrarHibernacion.Name), RectanguloMini)
-            Gr.DrawImage(SystemIcons.Question.ToBitmap, Rectangulo)
+            Dim Icono As Bitmap = SystemIcons.Question.ToBitmap
+            Gr.DrawImage(Icono, Rectangulo)
+            Icono.Dispose()
+            Gr.Dispose()
             Dim Indice As Integer = SubmenuBorrarHibernacion.DropDown.Items.IndexOf(TSMIBorrarHibernacion)
             ' Row Indice of LVHibernaciones must correspond to the menu item. Columns 1 to 4
             ' become "header: value" pairs separated by commas.
@@ -102,6 +110,7 @@ Partial Friend Class MDIPrincipal
                                               FRMArchivo.LVHibernaciones.Columns(4).Text & ": " & FRMArchivo.LVHibernaciones.Items.Item(Indice).SubItems(4).Text
             Select Case New DLGMensajes(TipoDialogo.SI_NO_GRANDE, Replace(Recursos.GetString("FRMArchivo_Mensaje18", CIRecursos), "###", FRMArchivo.LVHibernaciones.Items.Item(Indice).SubItems(0).Text) & vbCrLf & vbCrLf & MensajeAdicional & ".", ElPunto, "", 0, False).DialogResult
                 Case DialogResult.Cancel
+                    ElPunto.Dispose()
                     Exit Sub
                 Case DialogResult.No
                 Case DialogResult.Yes
@@ -109,6 +118,7 @@ Partial Friend Class MDIPrincipal
                     FRMArchivo.ReorganizarImagenesHibernaciones()
                     FRMArchivo.CHKSeleccionarTodosLosCalculos.Enabled = (FRMArchivo.LVHibernaciones.Items.Count > 0)
             End Select
+            ElPunto.Dispose()
         End If
     End Sub
 #End Region
@@ -123,11 +133,16 @@ Partial Friend Class MDIPrincipal
             Gr.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
             ' The texture is tiled under the thumbnail so that transparent thumbnail pixels show
             ' it.
-            Gr.FillRectangle(New TextureBrush(My.Resources.TransparenciaMini), RectanguloMini)
+            Dim Textura As New TextureBrush(My.Resources.TransparenciaMini)
+            Gr.FillRectangle(Textura, RectanguloMini)
+            Textura.Dispose()
             ' Formula thumbnails are keyed by the item's Text, while the deletion and messages use
             ' its Name.
             Gr.DrawImage(FRMArchivo.ILMiniaturasSuperFormulas.Images.Item(TSMIBorrarHibernacion.Text), RectanguloMini)
-            Gr.DrawImage(SystemIcons.Question.ToBitmap, Rectangulo)
+            Dim Icono As Bitmap = SystemIcons.Question.ToBitmap
+            Gr.DrawImage(Icono, Rectangulo)
+            Icono.Dispose()
+            Gr.Dispose()
             ' InStr is 1-based. A name starting with "*" only gets an information message and is
             ' never deleted.
             If InStr(TSMIBorrarHibernacion.Name, "*") = 1 Then
@@ -135,6 +150,7 @@ Partial Friend Class MDIPrincipal
             Else
                 Select Case New DLGMensajes(TipoDialogo.SI_NO, Replace(Recursos.GetString("General_MensajeV", CIRecursos), "###", UCase(TSMIBorrarHibernacion.Name)), ElPunto, "", 0, False).DialogResult
                     Case DialogResult.Cancel
+                        ElPunto.Dispose()
                         Exit Sub
                     Case DialogResult.No
                     Case DialogResult.Yes
@@ -142,6 +158,7 @@ Partial Friend Class MDIPrincipal
                         FRMArchivo.ReorganizarImagenesSuperFormulas()
                 End Select
             End If
+            ElPunto.Dispose()
         End If
     End Sub
     Friend Sub EjecutaEventoAplicarTrampaSuperFormula(Sender As Object, e As EventArgs)
