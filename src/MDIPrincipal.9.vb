@@ -262,9 +262,14 @@ Partial Friend Class MDIPrincipal
             GrpAux.Clear(Color.LightGray)
             SubmenuColorearUltimaIteracionDePaleta.Enabled = False
         End If
-        GrpAux.FillRectangle(New SolidBrush(ColorPaleta), rect1)
-        GrpAux.DrawRectangle(New Pen(Brushes.Black, 1.0F), rect2)
+        Using BrochaAux As New SolidBrush(ColorPaleta), LapizAux As New Pen(Brushes.Black, 1.0F)
+            GrpAux.FillRectangle(BrochaAux, rect1)
+            GrpAux.DrawRectangle(LapizAux, rect2)
+        End Using
+        GrpAux.Dispose()
+        Dim ImagenAnterior = SubmenuColorearUltimaIteracionDePaleta.Image
         SubmenuColorearUltimaIteracionDePaleta.Image = bmpAux
+        If ImagenAnterior IsNot Nothing Then ImagenAnterior.Dispose()
     End Sub
 
 End Class
