@@ -756,6 +756,10 @@ Module PaletaColor
             ColoresPaleta(Indice) = BitMapTemporal.GetPixel(Indice, 0)
         Next
 
+        Lienzo.Dispose()
+        PincelGradiente.Dispose()
+        BitMapTemporal.Dispose()
+
         Return ColoresPaleta
     End Function
 #Region "ESTRUCTURA Y CLASE PARA EL MANEJO DE PALETAS DE COLORES EN FFP"
