@@ -257,6 +257,7 @@ Friend Class ParametrosAlgoritmo : Implements IDisposable
             ' RadioEscape of 2 to get 4. A canvas with RadioEscape 3 needs its 9 brought over
             ' here.
             auxRadioEscape2 = Lienzo._Parametros.auxRadioEscape2
+            RadioEscapeRotacion = Lienzo._Parametros.RadioEscapeRotacion
             RadioEscapeForma = Lienzo._Parametros.RadioEscapeForma
             RadioEscapeFormula = Lienzo._Parametros.RadioEscapeFormula
             Coloracion = Lienzo._Parametros.Coloracion
@@ -281,6 +282,7 @@ Friend Class ParametrosAlgoritmo : Implements IDisposable
 
             ' A new TrampaOrbital is built around ClonaTrampas, so Dispose on this object disposes
             ' this instance and not the canvas's.
+            TrampaOrbital.Dispose()
             TrampaOrbital = New TrampaOrbital(Lienzo._Parametros.TrampaOrbital.ClonaTrampas, Lienzo._Parametros.TrampaOrbital.TipoDeTrampa)
             PaletaPrincipal = Lienzo._Parametros.PaletaPrincipal
             ColoracionUltimaIteracion = Lienzo._Parametros.ColoracionUltimaIteracion
