@@ -125,10 +125,10 @@ Friend Class SistemaFuncionesIteradas
                 columna = PosicionadorX + punto.X / RepartoH
                 fila = PosicionadorY - punto.Y / RepartoV
                 ' Aumentar histograma y realizar el conteo del máximo
-                histograma(columna, fila) += 1
+                Dim aciertos As Integer = System.Threading.Interlocked.Increment(histograma(columna, fila))
                 ' The maximum is kept per thread, so threads never write the same maximum
                 ' slot.
-                maxHitsHilos(hilo) = Math.Max(histograma(columna, fila), maxHitsHilos(hilo))
+                maxHitsHilos(hilo) = Math.Max(aciertos, maxHitsHilos(hilo))
             End If
             contadorIteraciones += 1
             ' The flag is only checked after a point is plotted, and the points done so far
