@@ -63,18 +63,24 @@ Friend Module WebPDecoder
         End If
 
         ' Crear el Bitmap con Format32bppArgb
-        Dim bmp As New Bitmap(width, height, PixelFormat.Format32bppArgb)
+        Dim bmp As Bitmap = Nothing
+        Try
+            bmp = New Bitmap(width, height, PixelFormat.Format32bppArgb)
 
-        ' Copiar los datos decodificados al bitmap
-        Dim bmpData As BitmapData = bmp.LockBits(New Rectangle(0, 0, width, height),
-                                                  ImageLockMode.WriteOnly,
-                                                  bmp.PixelFormat)
-        ' BGRA byte order is the in-memory layout of Format32bppArgb, so no channel swap is
-        ' needed. Its stride is width*4, so one block copy fills every row.
-        Marshal.Copy(outputBuffer, 0, bmpData.Scan0, bufferSize)
-        bmp.UnlockBits(bmpData)
-
-        outputPinnedHandle.Free()
+            ' Copiar los datos decodificados al bitmap
+            Dim bmpData As BitmapData = bmp.LockBits(New Rectangle(0, 0, width, height),
+                                                      ImageLockMode.WriteOnly,
+                                                      bmp.PixelFormat)
+            ' BGRA byte order is the in-memory layout of Format32bppArgb, so no channel swap is
+            ' needed. Its stride is width*4, so one block copy fills every row.
+            Marshal.Copy(outputBuffer, 0, bmpData.Scan0, bufferSize)
+            bmp.UnlockBits(bmpData)
+        Catch
+            If bmp IsNot Nothing Then bmp.Dispose()
+            Throw
+        Finally
+            outputPinnedHandle.Free()
+        End Try
 
         Return bmp
     End Function
