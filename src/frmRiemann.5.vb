@@ -91,7 +91,9 @@ Partial Friend Class FRMRiemann
 
         ' The overview is built now from the current size selection and written to exactly the
         ' name the user chose.
-        FRMArchivo.GuardaImagenEnArchivo(DameVistaConjunto, SFDGuardar.FileName, If(UCase(IO.Path.GetExtension(SFDGuardar.FileName)) = ".PNG", Parametros, ""))
+        Using VistaConjunto As Bitmap = DameVistaConjunto()
+            FRMArchivo.GuardaImagenEnArchivo(VistaConjunto, SFDGuardar.FileName, If(UCase(IO.Path.GetExtension(SFDGuardar.FileName)) = ".PNG", Parametros, ""))
+        End Using
 
         ' The next save dialog opens in the folder just used.
         SFDGuardar.InitialDirectory = IO.Path.GetDirectoryName(SFDGuardar.FileName)
@@ -154,11 +156,13 @@ Partial Friend Class FRMRiemann
         ' Outlines are drawn first so each present face is painted over its own. The size is one
         ' less because a GDI+ outline covers the rectangle width plus one pixel, which keeps the 1
         ' px line inside the face square.
-        ThisGrafico.DrawEllipse(New Pen(Linea, 1), New Rectangle(New Point(CInt(VistaPreviaEsfera.Width / 2 - TamanoImagenFinal / 2), CInt(VistaPreviaEsfera.Height / 2 - TamanoImagenFinal / 2)), New Size(TamanoImagenFinal - 1, TamanoImagenFinal - 1)))
-        ThisGrafico.DrawEllipse(New Pen(Linea, 1), New Rectangle(New Point(CInt(VistaPreviaEsfera.Width / 2 - TamanoImagenFinal / 2), TamanoOriVistaPreviaEsfera), New Size(TamanoImagenFinal - 1, TamanoImagenFinal - 1)))
-        ThisGrafico.DrawEllipse(New Pen(Linea, 1), New Rectangle(New Point(VistaPreviaEsfera.Width - TamanoOriVistaPreviaEsfera - TamanoImagenFinal, CInt(VistaPreviaEsfera.Height / 2 - TamanoImagenFinal / 2)), New Size(TamanoImagenFinal - 1, TamanoImagenFinal - 1)))
-        ThisGrafico.DrawEllipse(New Pen(Linea, 1), New Rectangle(New Point(CInt(VistaPreviaEsfera.Width / 2 - TamanoImagenFinal / 2), VistaPreviaEsfera.Height - TamanoOriVistaPreviaEsfera - TamanoImagenFinal), New Size(TamanoImagenFinal - 1, TamanoImagenFinal - 1)))
-        ThisGrafico.DrawEllipse(New Pen(Linea, 1), New Rectangle(New Point(TamanoOriVistaPreviaEsfera, CInt(VistaPreviaEsfera.Height / 2 - TamanoImagenFinal / 2)), New Size(TamanoImagenFinal - 1, TamanoImagenFinal - 1)))
+        Using Lapiz As New Pen(Linea, 1)
+            ThisGrafico.DrawEllipse(Lapiz, New Rectangle(New Point(CInt(VistaPreviaEsfera.Width / 2 - TamanoImagenFinal / 2), CInt(VistaPreviaEsfera.Height / 2 - TamanoImagenFinal / 2)), New Size(TamanoImagenFinal - 1, TamanoImagenFinal - 1)))
+            ThisGrafico.DrawEllipse(Lapiz, New Rectangle(New Point(CInt(VistaPreviaEsfera.Width / 2 - TamanoImagenFinal / 2), TamanoOriVistaPreviaEsfera), New Size(TamanoImagenFinal - 1, TamanoImagenFinal - 1)))
+            ThisGrafico.DrawEllipse(Lapiz, New Rectangle(New Point(VistaPreviaEsfera.Width - TamanoOriVistaPreviaEsfera - TamanoImagenFinal, CInt(VistaPreviaEsfera.Height / 2 - TamanoImagenFinal / 2)), New Size(TamanoImagenFinal - 1, TamanoImagenFinal - 1)))
+            ThisGrafico.DrawEllipse(Lapiz, New Rectangle(New Point(CInt(VistaPreviaEsfera.Width / 2 - TamanoImagenFinal / 2), VistaPreviaEsfera.Height - TamanoOriVistaPreviaEsfera - TamanoImagenFinal), New Size(TamanoImagenFinal - 1, TamanoImagenFinal - 1)))
+            ThisGrafico.DrawEllipse(Lapiz, New Rectangle(New Point(TamanoOriVistaPreviaEsfera, CInt(VistaPreviaEsfera.Height / 2 - TamanoImagenFinal / 2)), New Size(TamanoImagenFinal - 1, TamanoImagenFinal - 1)))
+        End Using
 
         For I As Integer = 0 To MBCarasEsfera.Length - 1
             If Not IsNothing(MBCarasEsfera(I)) Then
@@ -173,6 +177,7 @@ Partial Friend Class FRMRiemann
                 End Select
             End If
         Next
+        ThisGrafico.Dispose()
         Return VistaPreviaEsfera
     End Function
 
