@@ -1795,44 +1795,46 @@ Friend Class FRMTrampa
                 GraficosMapaDeBitsTrampaMultipleCopia.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
 
                 'Verificamos la posición del cursor
+                Dim BrochaZona As New SolidBrush(Color.FromArgb(96, CInt(ColorAzulMuyOscuro.R), CInt(ColorAzulMuyOscuro.G), CInt(ColorAzulMuyOscuro.B)))
                 If RectanguloSueriorIzquierdo.Contains(PBVistaPreviaTrampaMultiple.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampaMultiple.Cursor = Cursors.PanNW
                     ' Alpha 96 makes the edge strip a translucent overlay over the preview.
-                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, CInt(ColorAzulMuyOscuro.R), CInt(ColorAzulMuyOscuro.G), CInt(ColorAzulMuyOscuro.B))), RectanguloSueriorIzquierdo)
+                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(BrochaZona, RectanguloSueriorIzquierdo)
                     PBVistaPreviaTrampaMultiple.Image = MapaDeBitsTrampaMultipleCopia
                 ElseIf RectanguloSuerior.Contains(PBVistaPreviaTrampaMultiple.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampaMultiple.Cursor = Cursors.PanNorth
-                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, CInt(ColorAzulMuyOscuro.R), CInt(ColorAzulMuyOscuro.G), CInt(ColorAzulMuyOscuro.B))), RectanguloSuerior)
+                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(BrochaZona, RectanguloSuerior)
                     PBVistaPreviaTrampaMultiple.Image = MapaDeBitsTrampaMultipleCopia
                 ElseIf RectanguloSueriorDerecho.Contains(PBVistaPreviaTrampaMultiple.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampaMultiple.Cursor = Cursors.PanNE
-                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, CInt(ColorAzulMuyOscuro.R), CInt(ColorAzulMuyOscuro.G), CInt(ColorAzulMuyOscuro.B))), RectanguloSueriorDerecho)
+                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(BrochaZona, RectanguloSueriorDerecho)
                     PBVistaPreviaTrampaMultiple.Image = MapaDeBitsTrampaMultipleCopia
                 ElseIf RectanguloDerecho.Contains(PBVistaPreviaTrampaMultiple.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampaMultiple.Cursor = Cursors.PanEast
-                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, CInt(ColorAzulMuyOscuro.R), CInt(ColorAzulMuyOscuro.G), CInt(ColorAzulMuyOscuro.B))), RectanguloDerecho)
+                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(BrochaZona, RectanguloDerecho)
                     PBVistaPreviaTrampaMultiple.Image = MapaDeBitsTrampaMultipleCopia
                 ElseIf RectanguloInferiorDerecho.Contains(PBVistaPreviaTrampaMultiple.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampaMultiple.Cursor = Cursors.PanSE
-                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, CInt(ColorAzulMuyOscuro.R), CInt(ColorAzulMuyOscuro.G), CInt(ColorAzulMuyOscuro.B))), RectanguloInferiorDerecho)
+                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(BrochaZona, RectanguloInferiorDerecho)
                     PBVistaPreviaTrampaMultiple.Image = MapaDeBitsTrampaMultipleCopia
                 ElseIf RectanguloInferior.Contains(PBVistaPreviaTrampaMultiple.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampaMultiple.Cursor = Cursors.PanSouth
-                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, CInt(ColorAzulMuyOscuro.R), CInt(ColorAzulMuyOscuro.G), CInt(ColorAzulMuyOscuro.B))), RectanguloInferior)
+                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(BrochaZona, RectanguloInferior)
                     PBVistaPreviaTrampaMultiple.Image = MapaDeBitsTrampaMultipleCopia
                 ElseIf RectanguloInferiorIzquierdo.Contains(PBVistaPreviaTrampaMultiple.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampaMultiple.Cursor = Cursors.PanSW
-                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, CInt(ColorAzulMuyOscuro.R), CInt(ColorAzulMuyOscuro.G), CInt(ColorAzulMuyOscuro.B))), RectanguloInferiorIzquierdo)
+                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(BrochaZona, RectanguloInferiorIzquierdo)
                     PBVistaPreviaTrampaMultiple.Image = MapaDeBitsTrampaMultipleCopia
                 ElseIf RectanguloIzquierdo.Contains(PBVistaPreviaTrampaMultiple.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampaMultiple.Cursor = Cursors.PanWest
-                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(New SolidBrush(Color.FromArgb(96, CInt(ColorAzulMuyOscuro.R), CInt(ColorAzulMuyOscuro.G), CInt(ColorAzulMuyOscuro.B))), RectanguloIzquierdo)
+                    GraficosMapaDeBitsTrampaMultipleCopia.FillRectangle(BrochaZona, RectanguloIzquierdo)
                     PBVistaPreviaTrampaMultiple.Image = MapaDeBitsTrampaMultipleCopia
                 Else
                     'Liberamos la copia
                     PBVistaPreviaTrampaMultiple.Cursor = Cursors.NoMove2D
                     PBVistaPreviaTrampaMultiple.Image = MapaDeBitsTrampaMultiple
                 End If
+                BrochaZona.Dispose()
 
             End If
 
