@@ -97,6 +97,19 @@ Public Class BibliotecasTests
     End Sub
 
     <Fact>
+    Public Sub UnTemaDeUnSoloColorNoSeLista()
+        ' Con un color las posiciones salen NaN y el pincel del degradado lanzaba al elegir el tema.
+        Directory.CreateDirectory(Rutas.CarpetaTemasFF)
+        Dim Uno As String = Rutas.CarpetaTemasFF & "\UNO.F2CS"
+        File.WriteAllText(Uno, "#FF,00,00")
+        Creados.Add(Uno)
+        Using Editor As New FRMPaletas
+            Editor.BuscaArchivosTema()
+            Assert.DoesNotContain("UNO", Editor.CBTemas.Items.Cast(Of String))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CaleidoscopioUsaLaImagenElegida()
         Using Caleidoscopio As New FRMCaleidoscopio
             GetType(FRMCaleidoscopio).GetField("RutaImagen", Privado).SetValue(Caleidoscopio, ImagenElegida())
