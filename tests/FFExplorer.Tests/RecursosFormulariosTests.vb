@@ -152,6 +152,14 @@ Public Class RecursosFormulariosTests
     End Sub
 
     <Fact>
+    Public Sub TrasReiniciarLaVentanaMultipleSusDeslizadoresQuedanInactivos()
+        ' Reiniciar vacía las trampas; el tamaño o la opacidad movidos después indexaban el array vacío.
+        Dim Trampa As FRMTrampa = VentanaConDosTrampas()
+        GetType(FRMTrampa).GetMethod("BTNResetearValores_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Trampa, {Trampa.BTNResetearValores, EventArgs.Empty})
+        Assert.False(Trampa.HSBTamañoTrampa.Enabled OrElse Trampa.HSBOpacidadTrampa.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub LaMiniaturaDeCadaFilaMuestraElColorExteriorDeSuTrampa()
         ' MuestraInformacionTrampas dibuja trampa, color exterior, paleta y coloración en 76 x 24 del tamaño del ImageList.
         Dim Trampa As FRMTrampa = VentanaConDosTrampas()
