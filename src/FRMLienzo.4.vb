@@ -611,13 +611,17 @@ Partial Friend Class FRMLienzo
 
       If IsNothing(MBLienzo) Then Exit Sub
 
+      Dim Anterior As Image = MBOperaciones
+      GRMBOperaciones?.Dispose()
       MBOperaciones = New Bitmap(MBLienzo)
+      GRMBOperaciones = Graphics.FromImage(MBOperaciones)
 
       If MostrarGuiasMedios OrElse MostrarGuiasTercios OrElse MostrarGuiasAureasR OrElse MostrarGuiasAureasL OrElse MostrarGuiasCirculoMaximo OrElse MostrarGuiasCirculoTercio Then
          DibujaGuiasEncuadre()
       End If
 
       PBLienzo.Image = MBOperaciones
+      If Anterior IsNot Nothing AndAlso Anterior IsNot MBLienzo Then Anterior.Dispose()
 
    End Sub
 
