@@ -291,6 +291,7 @@ Partial Friend Class FRMLienzo
         ' MBOperaciones is a fresh copy of the canvas used as the surface for drawing the
         ' selection, so MBLienzo is not drawn on.
         MBOperaciones = New Bitmap(MBLienzo)
+        If GRMBOperaciones IsNot Nothing Then GRMBOperaciones.Dispose()
         GRMBOperaciones = Graphics.FromImage(MBOperaciones)
         ControlBox = False
 
