@@ -431,8 +431,8 @@ Partial Friend Class FRMLienzo
             'ResizeEnd se producirá cuando se redimensione el formulario con el ratón (jamás mediante programación), aquí no debería estar debido a "WindowState <> FormWindowState.Maximized" pero no encuentro otra manera de que ejecutando el algoritmo con AutoMaximizar = True reduzca al tamaño original que es el que se debe salvar antes de cambiarlo con el ratón y no lance el ResizeEnd ya que ésta se produce cuando el usuario coloca el ratón sobre el borde del formulario y ha cambiado el tamaño del lienzo, al no ser sobre el borde sino automático no se lanza el ResizeEnd
             If DimensionesAreaCliente <> MBLienzo.Size AndAlso CompruebaLimiteRedimensionado(_Parametros.FYmin, _Parametros.FYmax, _Parametros.FXmin, _Parametros.FXmax) Then
                 AjustaTamañoDelLienzo(MBLienzo.Width, MBLienzo.Height)
-                Dim TTDivisorResizeEnd As New ToolTip
-                TTDivisorResizeEnd.Show(Recursos.GetString("FRMLienzo_LimiteDeZoom", CIRecursos), PBLienzo, 0, 0, 2000)
+                If IsNothing(TTDivisorResize) Then TTDivisorResize = New ToolTip
+                TTDivisorResize.Show(Recursos.GetString("FRMLienzo_LimiteDeZoom", CIRecursos), PBLienzo, 0, 0, 2000)
                 Icon = If(DesplazamientoRapido, My.Resources.FRMActivoNaranjaBlanco, My.Resources.FRMActivoNaranja)
                 PBLienzo.Image = MBLienzo
                 ActualizaTituloDescriptivo()

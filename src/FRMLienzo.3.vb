@@ -79,7 +79,8 @@ Partial Friend Class FRMLienzo
                             _Parametros.FYmin = autoYmin : _Parametros.FYmax = autoYmax
                             _Parametros.Rotacion = Comun.MainFormInstance.FRMLienzoVisorJulias._Parametros.Rotacion
                         Else
-                            Dim toolTipLBL As New ToolTip : toolTipLBL.Show(Comun.Recursos.GetString("FRMLienzo_LimiteDeZoom", Comun.CIRecursos), PBLienzo, 0, 0, 2000)
+                            If IsNothing(TTDivisorResize) Then TTDivisorResize = New ToolTip
+                            TTDivisorResize.Show(Comun.Recursos.GetString("FRMLienzo_LimiteDeZoom", Comun.CIRecursos), PBLienzo, 0, 0, 2000)
                         End If
                     End If
                 End If
@@ -103,7 +104,8 @@ Partial Friend Class FRMLienzo
                                     _Parametros.FYmin = autoYmin : _Parametros.FYmax = autoYmax
                                     _Parametros.Rotacion = Comun.MainFormInstance.FRMLienzoVisorJuliter._Parametros.Rotacion
                                 Else
-                                    Dim toolTipLBL As New ToolTip : toolTipLBL.Show(Comun.Recursos.GetString("FRMLienzo_LimiteDeZoom", Comun.CIRecursos), PBLienzo, 0, 0, 2000)
+                                    If IsNothing(TTDivisorResize) Then TTDivisorResize = New ToolTip
+                                    TTDivisorResize.Show(Comun.Recursos.GetString("FRMLienzo_LimiteDeZoom", Comun.CIRecursos), PBLienzo, 0, 0, 2000)
                                 End If
                             End If
                         End If
