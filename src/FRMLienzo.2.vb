@@ -87,7 +87,7 @@ Partial Friend Class FRMLienzo
                             End Try
                         Else
                             InterrumpirCalculo = True
-                            If MsgBox(Replace(Recursos.GetString("FRMLienzo_Mensaje02", CIRecursos), "###", IdentificadorFRM), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, Recursos.GetString("General_Atencion", CIRecursos)) = MsgBoxResult.Yes Then
+                            If MsgBox(Replace(Recursos.GetString("FRMLienzo_Mensaje02", CIRecursos), "###", IdentificadorFRM), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, Recursos.GetString("General_Atencion", CIRecursos)) = MsgBoxResult.Yes Then
                                 If Estado = EstadoFormulario.INICIANDO Then
                                     Estado = EstadoFormulario.CERRANDO_DESDE_INICIO
                                 Else
