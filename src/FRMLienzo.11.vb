@@ -198,7 +198,9 @@ REFRESCAR:
                         If Not IsNothing(MBLienzo) Then
                             ' The PictureBox receives its own copy, because the next render
                             ' replaces MBLienzo.
+                            Dim ImagenAnterior As Image = PBLienzo.Image
                             PBLienzo.Image = CType(MBLienzo.Clone, Image)
+                            If Not IsNothing(ImagenAnterior) AndAlso ImagenAnterior IsNot MBLienzo AndAlso ImagenAnterior IsNot MBOperaciones Then ImagenAnterior.Dispose()
                         End If
                     End If
 
@@ -477,6 +479,7 @@ REFRESCAR:
         If Not IsNothing(MBLienzo) Then
             ' The flag must be False before the worker starts, or the wait below would end at
             ' once.
+            Dim LienzoAnterior As Image = MBLienzo
             FinBGW_VisorJulia = False
             ' The worker draws into a new blank bitmap of the same size, and its result replaces
             ' MBLienzo.
@@ -488,6 +491,7 @@ REFRESCAR:
             Do While Not FinBGW_VisorJulia
                 Application.DoEvents()
             Loop
+            If Not IsNothing(LienzoAnterior) AndAlso LienzoAnterior IsNot MBLienzo Then LienzoAnterior.Dispose()
         End If
     End Sub
 
