@@ -76,6 +76,7 @@ Partial Friend Class FRMLienzo
                             PBLienzo.Image = Nothing
                             ' MBLienzo must already exist here, because the drawing surface is
                             ' taken from it. The two copies start as the same black image.
+                            If Not IsNothing(GRMBLienzo) Then GRMBLienzo.Dispose()
                             GRMBLienzo = Graphics.FromImage(MBLienzo)
                             GRMBLienzo.Clear(Color.Black)
                             MBCalculo = New Bitmap(MBLienzo)

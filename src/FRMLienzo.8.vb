@@ -546,6 +546,7 @@ Partial Friend Class FRMLienzo
             ' The canvas is recreated at the box's size, cleared to black, and MBCalculo starts as
             ' a copy of it.
             MBLienzo = New Bitmap(PBLienzo.ClientSize.Width, PBLienzo.ClientSize.Height, Imaging.PixelFormat.Format24bppRgb)
+            If Not IsNothing(GRMBLienzo) Then GRMBLienzo.Dispose()
             GRMBLienzo = Graphics.FromImage(MBLienzo) : GRMBLienzo.Clear(Color.Black)
             MBCalculo = MBLienzo.Clone
 
@@ -700,6 +701,7 @@ Partial Friend Class FRMLienzo
 
             ' The displayed bitmap is a gamma-adjusted copy, so MBCalculo keeps the raw values for
             ' resuming and saving.
+            If Not IsNothing(GRMBLienzo) Then GRMBLienzo.Dispose()
             MBLienzo = AjustarGamma(MBCalculo.Clone, _Parametros.CorreccionGamma, Interrupcion) : GRMBLienzo = Graphics.FromImage(MBLienzo)
             PBLienzo.Image = MBLienzo
 

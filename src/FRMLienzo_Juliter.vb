@@ -161,6 +161,7 @@ Partial Friend Class FRMLienzo
                             Me.IdentificadorFRM_Juliter = Comun.MainFormInstance.FRMActivo.UltimosParametrosAplicadosJSON + Comun.MainFormInstance.FRMActivo.IdentificadorFRM
 
                             ' --> Limpia el control
+                            If Not IsNothing(Me.GRMBLienzo) Then Me.GRMBLienzo.Dispose()
                             Me.GRMBLienzo = Graphics.FromImage(Me.MBLienzo)
                             Me.GRMBLienzo.Clear(Color.Black)
 

@@ -1237,7 +1237,9 @@ L01:
     End Sub
     Private Function CalculoMultiHilo_IFS(ByVal Imagen As Bitmap, ByVal Worker As System.ComponentModel.BackgroundWorker, ByVal e As System.ComponentModel.DoWorkEventArgs) As Bitmap
         ' The IFS image starts black because only pixels that were hit are painted afterwards.
-        Graphics.FromImage(Imagen).Clear(Color.Black)
+        Using GR As Graphics = Graphics.FromImage(Imagen)
+            GR.Clear(Color.Black)
+        End Using
         Using ImagenRapidaIF As FastImage = FastImage.Create(Imagen)
             If Worker.CancellationPending Then
                 e.Cancel = True
