@@ -235,6 +235,19 @@ Public Class HilosTests
         End Using
     End Sub
 
+    ' Al hibernar o copiar un lienzo IFS, su histograma se vuelve a pintar sobre el lienzo que se
+    ' ve (antes se borraba este y se pintaba en MBCalculo, y el lienzo quedaba en negro).
+    <Fact>
+    Public Sub HistogramaIFSSePintaSobreElLienzo()
+        Using L = NuevoLienzo(AlgoritmoFractal.IFS_BARNSLEY_FERN, 4, 4)
+            L._Parametros.ColorUltimaIteracion = Color.White
+            L.MBLienzo = New Bitmap(4, 4) : L.MBCalculo = New Bitmap(4, 4)
+            L.MatrizA = New Integer(4, 4) {} : L.MatrizA(1, 2) = 10 : L.maxValorA = 10
+            L.DibujaHistograma()
+            Assert.False(Negro(L.MBLienzo.GetPixel(1, 2)))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub DiagramaLogisticoConvergeAlPuntoFijo()
         ' C de 2,5 a 4 en 31 columnas (la 6 es C = 2,8) y x de 1 a 0 en 21 filas. Para C = 2,8 la
