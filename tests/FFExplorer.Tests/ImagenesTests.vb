@@ -193,6 +193,19 @@ Public Class ImagenesTests
         Assert.InRange(Asimetricos(Dibujos(0)), 0, Dibujos(0).Width * Dibujos(0).Height \ 1000)
     End Sub
 
+    ' Una pasada del visor de Juliter que se interrumpe (se pulsa el ratón sobre el lienzo) deja su
+    ' lienzo del mismo tamaño, que no es cuadrado: lleva debajo la barra de iteraciones.
+    <Fact>
+    Public Sub ElVisorDeJuliterInterrumpidoConservaElTamañoDelLienzo()
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerVisorJuliter.PerformClick()
+        Dim Visor As FRMLienzo = Comun.MainFormInstance.FRMLienzoVisorJuliter
+        Dim Tamaño As Size = Visor.MBLienzo.Size
+        Visor.InterrumpirCalculo = True
+        GetType(FRMLienzo).GetMethod("IniciarCalculoAsincrono_VisorJuliter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Visor, Nothing)
+        Assert.Equal(Tamaño, Visor.MBLienzo.Size)
+    End Sub
+
     <Fact>
     Public Sub PNGGuardadoConParametrosLosDevuelveAlDesesteganografiar()
         Dim Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "FFE-ImagenesTests.png")
