@@ -245,7 +245,8 @@ Partial Friend Class FRMRenderizador
                 ' While a render runs, the Stop button and options are left enabled so the render
                 ' can still be stopped.
                 If BTNIniciar.Text <> Comun.Recursos.GetString("General_Detener", CIRecursos) Then
-                    Me.Icon = Icon.FromHandle(My.Resources.ValidadoRojo.GetHicon)
+                    Static IconoRojo As Icon = Icon.FromHandle(My.Resources.ValidadoRojo.GetHicon)
+                    Me.Icon = IconoRojo
                     BTNIniciar.Enabled = False
                     GBImagen.Enabled = False
                 End If
