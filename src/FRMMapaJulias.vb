@@ -1022,9 +1022,6 @@ CancelarProceso:
                                  Catch ex As OperationCanceledException
                                      'Reinicio el error
                                      Err.Clear()
-                                 Finally
-                                     'Libero los objetos
-                                     ControlProcesos.Dispose()
                                  End Try
                              End Sub
                     ReDim Preserve Tareas(Tareas.Length)
@@ -1040,6 +1037,8 @@ CancelarProceso:
                     'Reinicio el error
                     Err.Clear()
                 End Try
+                'Libero los objetos
+                ControlProcesos.Dispose()
             End If
 
             'Valor final de retorno del subproceso: Obtengo la imagen generada y la ajusto al gamma deseado
