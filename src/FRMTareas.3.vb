@@ -173,6 +173,7 @@ Partial Friend Class FRMTareas
                     ' mark, against the "+" of zoom-in.
                     Comun.MainFormInstance.FRMActivo.GRMBOperaciones.DrawLine(Pens.Red, PTOLienzoCentroX1, PTOLienzoCentroX2)
                 End If
+                LapizRojoRect.Dispose()
                 Comun.MainFormInstance.FRMActivo.PBLienzo.Image = Comun.MainFormInstance.FRMActivo.MBOperaciones
             End If
         End If
