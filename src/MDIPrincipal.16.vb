@@ -346,7 +346,7 @@ Partial Friend Class MDIPrincipal
         If Not SubmenuActivarRefrescoDeImagenPorDefecto.Checked Then
 
             Select Case MsgBox(Recursos.GetString("General_MensajeS", CIRecursos), _
-                                    vbCritical + vbQuestion + vbYesNo, _
+                                    vbQuestion + vbYesNo, _
                                     Recursos.GetString("General_Atencion", CIRecursos))
                 Case vbYes
 
