@@ -203,4 +203,13 @@ Public Class RecursosFormulariosTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub UnPatronSinArchivoTomaLaImagenIntegradaBajoSuNombre()
+        ' Sin archivo en FF\Patterns, DameMB da FFE; la imagen queda y se libera por el nombre pedido.
+        Dim Gestor As New GestorImagenes()
+        Assert.Equal(Global.FFExplorer.My.Resources.FFE.Width, Gestor.ObtenerImagen("FALTA.PNG").Width)
+        Gestor.DejarDeUsarImagen("FALTA.PNG")
+        Assert.Throws(Of KeyNotFoundException)(Function() Gestor.RenovarImagen("FALTA.PNG"))
+    End Sub
+
 End Class
