@@ -99,6 +99,16 @@ Public Class OpcionesTests
     End Sub
 
     <Fact>
+    Public Sub LaTareaJuliterSigueElegidaAlRefrescarLasTareas()
+        InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerTareas.PerformClick()
+        Dim Tareas = Global.FFExplorer.My.MyProject.Forms.FRMTareas
+        Tareas.RBJuliter.Checked = True
+        Tareas.ConfiguraFormulario(Enumeraciones.ModoConfiguracionFormularios.ACTUALIZADO)
+        Assert.True(Tareas.RBJuliter.Checked)
+    End Sub
+
+    <Fact>
     Public Sub RenombrarUnPuntoDelMenuPreguntaSoloPorEse()
         Comun.MainFormInstance = New MDIPrincipal()
         Dim Archivo = Global.FFExplorer.My.MyProject.Forms.FRMArchivo
