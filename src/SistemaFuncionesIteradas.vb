@@ -135,7 +135,9 @@ Friend Class SistemaFuncionesIteradas
             ' are still added to the progress.
             If interrumpirCalculo Then Exit While
         End While
-        interrupcionNube += contadorIteraciones
+        SyncLock Me
+            interrupcionNube += contadorIteraciones
+        End SyncLock
     End Sub
 
     ''' <summary>
