@@ -248,6 +248,20 @@ Public Class HilosTests
         End Using
     End Sub
 
+    ' Con una sola transformación que lleva cada punto a (0, 0), los ocho hilos suman los 800000
+    ' puntos en la misma celda, sin perder ninguno, y ese es el máximo.
+    <Fact>
+    Public Sub LosHilosDelIFSNoPierdenAciertos()
+        Using L = NuevoLienzo(AlgoritmoFractal.IFS_BARNSLEY_FERN, 3, 3)
+            Comun.NumeroHilos = 8
+            L._Parametros.Iteraciones = 800000
+            L._Parametros.Transformaciones = {New SistemaFuncionesIteradas.Transformacion(0, 0, 0, 0, 0, 0, 100)}
+            Calcula(L, New Bitmap(3, 3))
+            Assert.Equal(800000, L.MatrizA.Cast(Of Integer).Sum)
+            Assert.Equal(800000, L.maxValorA)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub DiagramaLogisticoConvergeAlPuntoFijo()
         ' C de 2,5 a 4 en 31 columnas (la 6 es C = 2,8) y x de 1 a 0 en 21 filas. Para C = 2,8 la
