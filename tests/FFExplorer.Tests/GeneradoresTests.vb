@@ -118,6 +118,21 @@ Public Class GeneradoresTests
         End Using
     End Sub
 
+    ' Pasar A y B de 1 y 12 a 11 y 2 deja las mismas cifras seguidas, pero es otra forma: el editor
+    ' la vuelve a dibujar.
+    <Fact>
+    Public Sub LaSuperformulaSeRedibujaAlPasarCifrasDeAaB()
+        Using Editor As New FRMSuperFormula
+            Editor.Show()
+            Editor.Formula.A = 1 : Editor.Formula.B = 12
+            Editor.DibujaSuperFormula()
+            Dim Antes As Image = Editor.PBVistaPrevia.Image
+            Editor.Formula.A = 11 : Editor.Formula.B = 2
+            Editor.DibujaSuperFormula()
+            Assert.NotSame(Antes, Editor.PBVistaPrevia.Image)
+        End Using
+    End Sub
+
     ' Un reloj que, una vez en marcha, cierra cada 100 ms los diálogos modales abiertos.
     Private Shared Function RelojQueCierraLosModales() As Timer
         Dim Reloj As New Timer With {.Interval = 100}
