@@ -234,7 +234,7 @@ Partial Friend Class FRMEdicion
                 LBTrampas.ClientSize.Width Then
                 ' Tag holds the last index handled, so moving within the same item does not show
                 ' the tooltip again.
-                If TTLBTrampas.GetToolTip(LBTrampas) <> LBTrampas.Items(Index).ToString AndAlso CInt(LBTrampas.Tag) <> Index Then
+                If TTLBTrampas.GetToolTip(LBTrampas) <> LBTrampas.Items(Index).ToString AndAlso (IsNothing(LBTrampas.Tag) OrElse CInt(LBTrampas.Tag) <> Index) Then
                     LBTrampas.Tag = Index
                     ' The tooltip sits 16 px in, at the item's top within the visible rows. With
                     ' ItemHeight 16, Index 7 and TopIndex 3 that is 64 px. It hides after 1500 ms.
@@ -259,7 +259,7 @@ Partial Friend Class FRMEdicion
         If Index >= 0 And Index < LBFormas.Items.Count Then
             If Index < AnchoItemsLBFormas.Length AndAlso AnchoItemsLBFormas(Index) > _
                 LBFormas.ClientSize.Width Then
-                If TTLBTrampas.GetToolTip(LBFormas) <> LBFormas.Items(Index).ToString AndAlso CInt(LBFormas.Tag) <> Index Then
+                If TTLBTrampas.GetToolTip(LBFormas) <> LBFormas.Items(Index).ToString AndAlso (IsNothing(LBFormas.Tag) OrElse CInt(LBFormas.Tag) <> Index) Then
                     LBFormas.Tag = Index
                     TTLBTrampas.Show(LBFormas.Items(Index).ToString, LBFormas, 16, LBFormas.ItemHeight * Index - _
                                      LBFormas.TopIndex * LBFormas.ItemHeight, 1500)
@@ -281,7 +281,7 @@ Partial Friend Class FRMEdicion
         If Index >= 0 And Index < LBFormulas.Items.Count Then
             If Index < AnchoItemsLBFormulas.Length AndAlso AnchoItemsLBFormulas(Index) > _
                 LBFormulas.ClientSize.Width Then
-                If TTLBTrampas.GetToolTip(LBFormulas) <> LBFormulas.Items(Index).ToString AndAlso CInt(LBFormulas.Tag) <> Index Then
+                If TTLBTrampas.GetToolTip(LBFormulas) <> LBFormulas.Items(Index).ToString AndAlso (IsNothing(LBFormulas.Tag) OrElse CInt(LBFormulas.Tag) <> Index) Then
                     LBFormulas.Tag = Index
                     TTLBTrampas.Show(LBFormulas.Items(Index).ToString, LBFormulas, 16, LBFormulas.ItemHeight * Index - _
                                      LBFormulas.TopIndex * LBFormulas.ItemHeight, 1500)
@@ -303,7 +303,7 @@ Partial Friend Class FRMEdicion
         If Index >= 0 And Index < LBPaletas.Items.Count Then
             If Index < AnchoItemsLBPaletas.Length AndAlso AnchoItemsLBPaletas(Index) > _
                 LBPaletas.ClientSize.Width Then
-                If TTLBPaletas.GetToolTip(LBPaletas) <> LBPaletas.Items(Index).ToString AndAlso CInt(LBPaletas.Tag) <> Index Then
+                If TTLBPaletas.GetToolTip(LBPaletas) <> LBPaletas.Items(Index).ToString AndAlso (IsNothing(LBPaletas.Tag) OrElse CInt(LBPaletas.Tag) <> Index) Then
                     LBPaletas.Tag = Index
                     TTLBPaletas.Show(LBPaletas.Items(Index).ToString, LBPaletas, 16, LBPaletas.ItemHeight * Index - _
                                      LBPaletas.TopIndex * LBPaletas.ItemHeight, 1500)
@@ -325,7 +325,7 @@ Partial Friend Class FRMEdicion
         If Index >= 0 And Index < LBPatrones.Items.Count Then
             If Index < AnchoItemsLBPatrones.Length AndAlso AnchoItemsLBPatrones(Index) > _
                 LBPatrones.ClientSize.Width Then
-                If TTLBPatrones.GetToolTip(LBPatrones) <> LBPatrones.Items(Index).ToString AndAlso CInt(LBPatrones.Tag) <> Index Then
+                If TTLBPatrones.GetToolTip(LBPatrones) <> LBPatrones.Items(Index).ToString AndAlso (IsNothing(LBPatrones.Tag) OrElse CInt(LBPatrones.Tag) <> Index) Then
                     LBPatrones.Tag = Index
                     TTLBPatrones.Show(LBPatrones.Items(Index).ToString, LBPatrones, 16, LBPatrones.ItemHeight * Index - _
                                       LBPatrones.TopIndex * LBPatrones.ItemHeight, 1500)
@@ -347,7 +347,7 @@ Partial Friend Class FRMEdicion
         If Index >= 0 And Index < LBSuperFormulas.Items.Count Then
             If Index < AnchoItemsLBSuperFormulas.Length AndAlso AnchoItemsLBSuperFormulas(Index) > _
                 LBSuperFormulas.ClientSize.Width Then
-                If TTLBSuperFormulas.GetToolTip(LBSuperFormulas) <> LBSuperFormulas.Items(Index).ToString AndAlso CInt(LBSuperFormulas.Tag) <> Index Then
+                If TTLBSuperFormulas.GetToolTip(LBSuperFormulas) <> LBSuperFormulas.Items(Index).ToString AndAlso (IsNothing(LBSuperFormulas.Tag) OrElse CInt(LBSuperFormulas.Tag) <> Index) Then
                     LBSuperFormulas.Tag = Index
                     TTLBSuperFormulas.Show(LBSuperFormulas.Items(Index).ToString, LBSuperFormulas, 16, LBSuperFormulas.ItemHeight * Index - _
                                             LBSuperFormulas.TopIndex * LBSuperFormulas.ItemHeight, 1500)
