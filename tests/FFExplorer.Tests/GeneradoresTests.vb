@@ -104,6 +104,16 @@ Public Class GeneradoresTests
         End Using
     End Sub
 
+    ' La esfera de Riemann y el descriptor lagrangiano trabajan sobre una copia de los parámetros
+    ' del lienzo: la copia conserva el giro de la forma de escape.
+    <Fact>
+    Public Sub LaCopiaDeLosParametrosConservaElGiroDeLaFormaDeEscape()
+        Using L As New FRMLienzo
+            L._Parametros.RadioEscapeRotacion = 0.25
+            Assert.Equal(0.25, New ParametrosAlgoritmo(L).RadioEscapeRotacion)
+        End Using
+    End Sub
+
     ' Cancelar el diálogo de un color personalizado del autómata deja el color que había: las
     ' células vivas no pasan a transparentes ni la estela pierde su paleta.
     <Fact>
