@@ -205,6 +205,20 @@ Public Class FormulariosTests
         GetType(FRMParametros).GetMethod("FRMParametros_MouseLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Parametros, {Parametros, EventArgs.Empty})
     End Sub
 
+    ' Ocho transformaciones con probabilidades que suman menos de 100: al salir de una
+    ' probabilidad no se añade una novena (solo hay ocho filas).
+    <Fact>
+    Public Sub OchoTransformacionesQueNoSumanCienNoAñadenUnaNovena()
+        Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
+        Dim Parametros As FRMParametros = Global.FFExplorer.My.MyProject.Forms.FRMParametros
+        Lienzo._Parametros.Transformaciones = Enumerable.Repeat(New SistemaFuncionesIteradas.Transformacion(0.5, 0, 0, 0.5, 0, 0, 10), 8).ToArray()
+        For i = 0 To 7
+            Parametros.Controls.Find("TXT0" & i & "P", True)(0).Text = "10"
+        Next
+        GetType(FRMParametros).GetMethod("TXTParametroEnteroLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Parametros, {Parametros.TXT07P, Enumeraciones.ComponentesParametro.P_TRANSFORMACION, Enumeraciones.Parametros.TRANSFORMACION_07})
+        Assert.Equal(8, Lienzo._Parametros.Transformaciones.Length)
+    End Sub
+
     ' Una ventana de Edición nueva trae en el combo de superformas de escape sus elementos de diseño
     ' y la lista de superfórmulas vacía: dibujar un elemento del combo guarda su ancho en un array
     ' que se dimensionaba con la lista, no con el combo (IndexOutOfRangeException).
