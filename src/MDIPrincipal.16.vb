@@ -398,6 +398,7 @@ Partial Friend Class MDIPrincipal
                         ' Desmarco la opción de desactivar refresco por defecto, ya que se está generando
                         ' una imagen complementaria alternativa.
                         SubmenuActivarRefrescoDeImagenPorDefecto.Checked = False
+                        DLGConfiguracion.RegistrarParametro(False, "/R")
                         SubmenuActivarCalculoParaleloPorDefecto.Checked = True
                         If Not BuscarParametroInicio("/PF") Then DLGConfiguracion.RegistrarParametro(True, "/PF")
 
