@@ -50,6 +50,22 @@ Public Class ConfiguracionTests
         Assert.Equal("/RA133/N ~julia", Comun.MainFormInstance.ComandoInicio)
     End Sub
 
+    ' Refresco y cálculo paralelo por defecto se excluyen también en la línea guardada: marcar uno
+    ' (con Sí) quita el otro de la línea de inicio.
+    <Fact>
+    Public Sub RefrescoYParaleloPorDefectoSeExcluyenEnLaLinea()
+        NuevaVentanaPrincipal("/PF")
+        Comun.MainFormInstance.SubmenuActivarCalculoParaleloPorDefecto.Checked = True
+        Try
+            BibliotecasTests.ConDialogos(AddressOf Comun.MainFormInstance.SubmenuActivarRefrescoDeImagenPorDefecto.PerformClick)
+            Assert.Equal("/R", Comun.MainFormInstance.ComandoInicio)
+            BibliotecasTests.ConDialogos(AddressOf Comun.MainFormInstance.SubmenuActivarCalculoParaleloPorDefecto.PerformClick)
+            Assert.Equal("/PF", Comun.MainFormInstance.ComandoInicio)
+        Finally
+            IO.File.Delete(Rutas.ArchivoConfiguracionInicialFF)
+        End Try
+    End Sub
+
     ' La relación de aspecto 4:3 por defecto queda marcada y el Guardar de los ajustes de inicio,
     ' que rehace la línea a partir de las marcas, la conserva.
     <Fact>
