@@ -125,6 +125,15 @@ Public Class FormulariosTests
         Assert.Same(Primero, Comun.MainFormInstance.FRMActivo)
     End Sub
 
+    ' Ventana > Cascada con el lienzo maximizado lo restaura y lo coloca: no lo minimiza.
+    <Fact>
+    Public Sub LaCascadaConElLienzoMaximizadoLoRestaura()
+        Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
+        Lienzo.WindowState = FormWindowState.Maximized
+        Comun.MainFormInstance.SubmenuCascada.PerformClick()
+        Assert.Equal(FormWindowState.Normal, Lienzo.WindowState)
+    End Sub
+
     ' Un clic en Cálculo durante el primer cálculo de cada lienzo que abre Ruta, que corre en su Load
     ' (Mono lanza MdiChildActivate a su vuelta), ofrece Pausa para ese lienzo, y Pausa lo para.
     Private Shared Sub PausaElPrimerCalculoDeLosLienzosNuevos(Ruta As Action)
