@@ -31,6 +31,7 @@ Partial Friend Class FRMRiemann
             ' Previews start every thread at -1, which DameProgresoBGW reads as 0. After an
             ' interruption, file runs keep the per-thread positions as they stand.
             InicializaProgresoSubprocesos(-1)
+            If MBEsfera IsNot Nothing Then MBEsfera.Dispose()
             MBEsfera = New Bitmap(PBVisorCentral.ClientSize.Width, PBVisorCentral.ClientSize.Height)
         Else
             If Not Interrumpir Then InicializaProgresoSubprocesos(0)
@@ -102,10 +103,10 @@ Partial Friend Class FRMRiemann
         If Not Interrumpir Then
             Select Case Tipo
                 Case TipoEsfera.VISTAPREVIASUPERIOR
-                    PBVisorSuperior.Image = MBEsfera
+                    ReemplazaImagen(PBVisorSuperior, MBEsfera)
                     PBVisorSuperior.Refresh()
                 Case TipoEsfera.VISTAPREVIACENTRAL
-                    PBVisorCentral.Image = MBEsfera
+                    ReemplazaImagen(PBVisorCentral, MBEsfera)
                     PBVisorCentral.Refresh()
 
                     If Not IsNothing(PBVisorCentral.Image) Then
@@ -129,13 +130,13 @@ Partial Friend Class FRMRiemann
                         If Not IsNothing(Anterior) Then Anterior.Dispose()
                     End If
                 Case TipoEsfera.VISTAPREVIAINFERIOR
-                    PBVisorInferior.Image = MBEsfera
+                    ReemplazaImagen(PBVisorInferior, MBEsfera)
                     PBVisorInferior.Refresh()
                 Case TipoEsfera.VISTAPREVIAIZQUIERDA
-                    PBVisorIzquierda.Image = MBEsfera
+                    ReemplazaImagen(PBVisorIzquierda, MBEsfera)
                     PBVisorIzquierda.Refresh()
                 Case TipoEsfera.VISTAPREVIADERECHA
-                    PBVisorDerecha.Image = MBEsfera
+                    ReemplazaImagen(PBVisorDerecha, MBEsfera)
                     PBVisorDerecha.Refresh()
             End Select
         End If
