@@ -143,6 +143,23 @@ Public Class GeneradoresTests
         End Using
     End Sub
 
+    ' El ruido de una sola célula en (0, 0) tiene su máxima distancia en la esquina opuesta. Una
+    ' segunda pasada sobre 10 x 10 da la de su esquina (9, 9), no la mayor de la de 40 x 40.
+    <Fact>
+    Public Sub RuidoMasPequenoRecalculaSuDistanciaMaxima()
+        Comun.NumeroHilos = 2
+        Using Ruido As New FRMRuido
+            GetType(FRMRuido).GetMethod("InicializaBGW", Privado).Invoke(Ruido, Nothing)
+            GetType(FRMRuido).GetField("Celulas", Privado).SetValue(Ruido, New Point() {New Point(0, 0)})
+            GetType(FRMRuido).GetField("NumeroDeCelulas", Privado).SetValue(Ruido, 1)
+            For Each Lado In {40, 10}
+                GetType(FRMRuido).GetField("MBRuido", Privado).SetValue(Ruido, New Bitmap(Lado, Lado))
+                GetType(FRMRuido).GetMethod("IniciarCalculoAsincrono", Privado).Invoke(Ruido, Nothing)
+            Next
+            Assert.Equal(Math.Sqrt(162), CDbl(GetType(FRMRuido).GetField("DistanciaMaxima", Privado).GetValue(Ruido)), 9)
+        End Using
+    End Sub
+
     ' Un reloj que, una vez en marcha, cierra cada 100 ms los diálogos modales abiertos.
     Private Shared Function RelojQueCierraLosModales() As Timer
         Dim Reloj As New Timer With {.Interval = 100}
