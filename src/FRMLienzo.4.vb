@@ -611,18 +611,25 @@ Partial Friend Class FRMLienzo
 
       If IsNothing(MBLienzo) Then Exit Sub
 
-      Dim Anterior As Image = MBOperaciones
-      GRMBOperaciones?.Dispose()
-      MBOperaciones = New Bitmap(MBLienzo)
-      GRMBOperaciones = Graphics.FromImage(MBOperaciones)
+      MuestraCopiaLienzo()
 
       If MostrarGuiasMedios OrElse MostrarGuiasTercios OrElse MostrarGuiasAureasR OrElse MostrarGuiasAureasL OrElse MostrarGuiasCirculoMaximo OrElse MostrarGuiasCirculoTercio Then
          DibujaGuiasEncuadre()
       End If
 
+   End Sub
+
+   ''' <summary>
+   ''' Shows a fresh copy of MBLienzo in MBOperaciones, with GRMBOperaciones bound to it, and
+   ''' releases the copy and Graphics it replaces.
+   ''' </summary>
+   Private Sub MuestraCopiaLienzo()
+      Dim Anterior As Image = MBOperaciones
+      GRMBOperaciones?.Dispose()
+      MBOperaciones = New Bitmap(MBLienzo)
+      GRMBOperaciones = Graphics.FromImage(MBOperaciones)
       PBLienzo.Image = MBOperaciones
       If Anterior IsNot Nothing AndAlso Anterior IsNot MBLienzo Then Anterior.Dispose()
-
    End Sub
 
 #End Region

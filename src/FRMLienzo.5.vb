@@ -327,14 +327,7 @@ Partial Friend Class FRMLienzo
         CoordenadasRaton = Nothing
         If PBLienzo.Enabled AndAlso Not IsNothing(MBLienzo) Then
             ' This makes a separate copy, so drawing on MBOperaciones leaves MBLienzo as it is.
-            Dim Anterior As Image = MBOperaciones
-            GRMBOperaciones?.Dispose()
-            MBOperaciones = New Bitmap(MBLienzo)
-            GRMBOperaciones = Graphics.FromImage(MBOperaciones)
-            PBLienzo.Image = MBOperaciones
-            If Anterior IsNot Nothing AndAlso Anterior IsNot MBLienzo Then
-                Anterior.Dispose()
-            End If
+            MuestraCopiaLienzo()
             If Modo = ModoLienzo.NORMAL Then
                 ComunicaEstado(True)
             End If
