@@ -364,10 +364,7 @@ Partial Friend Class MDIPrincipal
                     ' enabling refresh here unmarks the parallel calculation item.
                     SubmenuActivarCalculoParaleloPorDefecto.Checked = False
                     DLGConfiguracion.RegistrarParametro(False, "/PF")
-                    FRMRenderizador.Paralelo = False
-                    FRMDescriptorLagrangiano.Paralelo = False
-                    FRMRiemann.Paralelo = False
-                    FRMMapaJulias.Paralelo = False
+                    TransfiereCalculoParalelo()
 
                 Case vbCancel
             End Select
@@ -417,12 +414,16 @@ Partial Friend Class MDIPrincipal
             DLGConfiguracion.RegistrarParametro(False, "/PF")
         End If
 
+        TransfiereCalculoParalelo()
+
+    End Sub
+
+    Private Sub TransfiereCalculoParalelo()
         ' Transferir el valor a las 4 ventanas renderizadoras
         FRMRenderizador.Paralelo = SubmenuActivarCalculoParaleloPorDefecto.Checked
         FRMDescriptorLagrangiano.Paralelo = SubmenuActivarCalculoParaleloPorDefecto.Checked
         FRMRiemann.Paralelo = SubmenuActivarCalculoParaleloPorDefecto.Checked
         FRMMapaJulias.Paralelo = SubmenuActivarCalculoParaleloPorDefecto.Checked
-
     End Sub
 
 #End Region
