@@ -209,6 +209,15 @@ Partial Friend Class FRMLienzo
         GC.Collect()
     End Sub
 
+    ''' <summary>
+    ''' Shows the zoom-limit notice over the canvas for 2000 ms. The canvas has a single ToolTip
+    ''' for it, created on first use and released at FormClosed.
+    ''' </summary>
+    Private Sub MuestraLimiteDeZoom()
+        If IsNothing(TTDivisorResize) Then TTDivisorResize = New ToolTip
+        TTDivisorResize.Show(Recursos.GetString("FRMLienzo_LimiteDeZoom", CIRecursos), PBLienzo, 0, 0, 2000)
+    End Sub
+
     Private Sub FRMLienzo_ResizeBegin(sender As Object, e As EventArgs) Handles Me.ResizeBegin
         ' Saved at drag start. ResizeEnd compares against it to skip a redraw when the drag ends
         ' at the same size.
@@ -292,9 +301,7 @@ Partial Friend Class FRMLienzo
         If Interrupcion <> MBLienzo.Width AndAlso CompruebaLimiteRedimensionado(_Parametros.FYmin, _Parametros.FYmax, _Parametros.FXmin, _Parametros.FXmax) Then
             If WindowState = FormWindowState.Maximized Then
                 WindowState = FormWindowState.Normal
-                ' A single ToolTip is created on first use and shown for 2000 ms.
-                If IsNothing(TTDivisorResize) Then TTDivisorResize = New ToolTip
-                TTDivisorResize.Show(Recursos.GetString("FRMLienzo_LimiteDeZoom", CIRecursos), PBLienzo, 0, 0, 2000)
+                MuestraLimiteDeZoom()
             Else
                 Text = Recursos.GetString("FRMLienzo_LimiteDeZoom", CIRecursos) & " " & TamañoImagen
             End If
@@ -431,8 +438,7 @@ Partial Friend Class FRMLienzo
             'ResizeEnd se producirá cuando se redimensione el formulario con el ratón (jamás mediante programación), aquí no debería estar debido a "WindowState <> FormWindowState.Maximized" pero no encuentro otra manera de que ejecutando el algoritmo con AutoMaximizar = True reduzca al tamaño original que es el que se debe salvar antes de cambiarlo con el ratón y no lance el ResizeEnd ya que ésta se produce cuando el usuario coloca el ratón sobre el borde del formulario y ha cambiado el tamaño del lienzo, al no ser sobre el borde sino automático no se lanza el ResizeEnd
             If DimensionesAreaCliente <> MBLienzo.Size AndAlso CompruebaLimiteRedimensionado(_Parametros.FYmin, _Parametros.FYmax, _Parametros.FXmin, _Parametros.FXmax) Then
                 AjustaTamañoDelLienzo(MBLienzo.Width, MBLienzo.Height)
-                If IsNothing(TTDivisorResize) Then TTDivisorResize = New ToolTip
-                TTDivisorResize.Show(Recursos.GetString("FRMLienzo_LimiteDeZoom", CIRecursos), PBLienzo, 0, 0, 2000)
+                MuestraLimiteDeZoom()
                 Icon = If(DesplazamientoRapido, My.Resources.FRMActivoNaranjaBlanco, My.Resources.FRMActivoNaranja)
                 PBLienzo.Image = MBLienzo
                 ActualizaTituloDescriptivo()

@@ -79,8 +79,7 @@ Partial Friend Class FRMLienzo
                             _Parametros.FYmin = autoYmin : _Parametros.FYmax = autoYmax
                             _Parametros.Rotacion = Comun.MainFormInstance.FRMLienzoVisorJulias._Parametros.Rotacion
                         Else
-                            If IsNothing(TTDivisorResize) Then TTDivisorResize = New ToolTip
-                            TTDivisorResize.Show(Comun.Recursos.GetString("FRMLienzo_LimiteDeZoom", Comun.CIRecursos), PBLienzo, 0, 0, 2000)
+                            MuestraLimiteDeZoom()
                         End If
                     End If
                 End If
@@ -104,8 +103,7 @@ Partial Friend Class FRMLienzo
                                     _Parametros.FYmin = autoYmin : _Parametros.FYmax = autoYmax
                                     _Parametros.Rotacion = Comun.MainFormInstance.FRMLienzoVisorJuliter._Parametros.Rotacion
                                 Else
-                                    If IsNothing(TTDivisorResize) Then TTDivisorResize = New ToolTip
-                                    TTDivisorResize.Show(Comun.Recursos.GetString("FRMLienzo_LimiteDeZoom", Comun.CIRecursos), PBLienzo, 0, 0, 2000)
+                                    MuestraLimiteDeZoom()
                                 End If
                             End If
                         End If

@@ -300,8 +300,7 @@ Partial Friend Class FRMLienzo
                         If Modo = ModoLienzo.NORMAL Then
                             Icon = If(DesplazamientoRapido, My.Resources.FRMActivoNaranjaBlanco, My.Resources.FRMActivoNaranja)
                         End If
-                        Static Aviso As New ToolTip()
-                        Aviso.Show(Comun.Recursos.GetString("FRMLienzo_LimiteDeZoom", Comun.CIRecursos), PBLienzo, 0, 0, 2000)
+                        MuestraLimiteDeZoom()
                     End If
                 End If
             Else
