@@ -33,13 +33,13 @@ Partial Friend Class AlgoritmoDibujo
         Dim tipoTrampa As TipoTrampa = Parametros.TrampaOrbital.TipoDeTrampa
         Dim auxC As Complex = Parametros.ConstanteR
 
-        Dim Iteraciones As Integer = CInt(0)
+        Dim Iteraciones As Integer = 0
         ' Distance shading can only lower this value, so it never exceeds the last palette
         ' index. A 256-colour palette starts it at 255.
         Dim Distancia As Double = Paleta.Longitud - 1
         ' Rotation is applied before the plane mapping. Swapping the two changes the image for
         ' any nonzero rotation.
-        Dim C As Complex = ComplexPlugin.Rotar(Punto, CDbl(Rotación))
+        Dim C As Complex = ComplexPlugin.Rotar(Punto, Rotación)
 
         Dim K As Complex
         Dim X1 As Complex
@@ -61,8 +61,8 @@ Partial Friend Class AlgoritmoDibujo
             ' Adding a Double to a Complex moves only the real part, so Cx is the neighbour
             ' one SaltoX to the right and Cy the one SaltoY up. Both go through the same
             ' rotation and plane mapping as C, so the lighting compares like with like.
-            Dim Cx As Complex = ComplexPlugin.Rotar(Punto + SaltoX, CDbl(Rotación))
-            Dim Cy As Complex = ComplexPlugin.Rotar(Punto + New Complex(0, SaltoY), CDbl(Rotación))
+            Dim Cx As Complex = ComplexPlugin.Rotar(Punto + SaltoX, Rotación)
+            Dim Cy As Complex = ComplexPlugin.Rotar(Punto + New Complex(0, SaltoY), Rotación)
 
             If (Plano = TipoPlano.INVERSO) Then
                 Cx = Complex.Reciprocal(Cx)
@@ -148,7 +148,7 @@ Partial Friend Class AlgoritmoDibujo
                 ' colour is returned if nothing was captured, and always when the position is
                 ' SOBRE_TRAMPA.
                 If (Iteraciones = IteracionesPredeterminadas AndAlso auxOrigenColorUltimaIteracion <> 0) Then
-                    If (capturas.NumeroCapturas = CInt(0) OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA) Then
+                    If (capturas.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA) Then
                         Return ColorUltimaIteracion
                     End If
                 End If
@@ -312,7 +312,7 @@ Partial Friend Class AlgoritmoDibujo
             End While
 
             If (Iteraciones = IteracionesPredeterminadas AndAlso auxOrigenColorUltimaIteracion <> 0) Then
-                If (capturas.NumeroCapturas = CInt(0) OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA) Then
+                If (capturas.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA) Then
                     Return ColorUltimaIteracion
                 End If
             End If
