@@ -39,7 +39,7 @@ Partial Friend Class AlgoritmoDibujo
                ' Escala is used only by the superformula case.
                Escala = .EscalasEfectivasSF(0)
                'Establece valor por defecto.
-               Resultado.X = CInt(Trampa.Paleta.Longitud - 1)
+               Resultado.X = Trampa.Paleta.Longitud - 1
                Resultado.Y = 0
 
             End With
@@ -350,7 +350,7 @@ Partial Friend Class AlgoritmoDibujo
             If Distancia <= Boundary_Ext AndAlso Distancia >= Boundary_Int Then
 
                'Usando boundary interno y externo, se obtiene el equivalente un reparto Mandel en la forma.
-               Dim Grado_Final = CDbl(Distancia - Boundary_Int) / (Boundary_Ext - Boundary_Int)
+               Dim Grado_Final = (Distancia - Boundary_Int) / (Boundary_Ext - Boundary_Int)
 
                'Se establece la coloración.
                Resultado.X = Grado_Final * (Trampa.Paleta.Longitud - 1)
@@ -892,7 +892,7 @@ Partial Friend Class AlgoritmoDibujo
                   ' last palette entry at its own edge, while the long axis above uses
                   ' RepartosColor. Example: Radio 1, Medida 0.75, Longitud 256, ancho 0.375 gives
                   ' X = 127.5.
-                  Resultado.X = ancho * (CInt(Trampa.Paleta.Longitud - 1) / Medida)
+                  Resultado.X = ancho * ((Trampa.Paleta.Longitud - 1) / Medida)
                End If
             End If
 
@@ -908,7 +908,7 @@ Partial Friend Class AlgoritmoDibujo
                If alto / ancho >= Trampa.Radio / Medida Then
                   Resultado.X = alto * RepartosColor
                Else
-                  Resultado.X = ancho * (CInt(Trampa.Paleta.Longitud - 1) / Medida)
+                  Resultado.X = ancho * ((Trampa.Paleta.Longitud - 1) / Medida)
                End If
             End If
 
@@ -924,7 +924,7 @@ Partial Friend Class AlgoritmoDibujo
                If alto / ancho >= Trampa.Radio / Medida Then
                   Resultado.X = alto * RepartosColor
                Else
-                  Resultado.X = ancho * (CInt(Trampa.Paleta.Longitud - 1) / Medida)
+                  Resultado.X = ancho * ((Trampa.Paleta.Longitud - 1) / Medida)
                End If
             End If
 
@@ -940,7 +940,7 @@ Partial Friend Class AlgoritmoDibujo
                If alto / ancho >= Trampa.Radio / Medida Then
                   Resultado.X = alto * RepartosColor
                Else
-                  Resultado.X = ancho * (CInt(Trampa.Paleta.Longitud - 1) / Medida)
+                  Resultado.X = ancho * ((Trampa.Paleta.Longitud - 1) / Medida)
                End If
             End If
 
@@ -963,7 +963,7 @@ Partial Friend Class AlgoritmoDibujo
                   ' The short-axis side goes from 0 at Medida / 2 to Longitud - 1 at Medida.
                   ' Example: Medida 0.75, Longitud 256, ancho 0.5625 gives 0.1875 * 255 / 0.375 =
                   ' 127.5.
-                  Resultado.X = (ancho - (Medida * 0.5)) * (CInt(Trampa.Paleta.Longitud - 1) / (Medida * 0.5))
+                  Resultado.X = (ancho - (Medida * 0.5)) * ((Trampa.Paleta.Longitud - 1) / (Medida * 0.5))
                End If
             End If
 
@@ -978,7 +978,7 @@ Partial Friend Class AlgoritmoDibujo
                If alto / ancho >= Trampa.Radio / Medida AndAlso alto >= Trampa.Radio * 0.5 Then
                   Resultado.X = (alto - Segmentos) * (RepartosColor)
                ElseIf ancho >= Medida * 0.5 Then
-                  Resultado.X = (ancho - (Medida * 0.5)) * (CInt(Trampa.Paleta.Longitud - 1) / (Medida * 0.5))
+                  Resultado.X = (ancho - (Medida * 0.5)) * ((Trampa.Paleta.Longitud - 1) / (Medida * 0.5))
                End If
             End If
 
@@ -993,7 +993,7 @@ Partial Friend Class AlgoritmoDibujo
                If alto / ancho >= Trampa.Radio / Medida AndAlso alto >= Trampa.Radio * 0.5 Then
                   Resultado.X = (alto - Segmentos) * (RepartosColor)
                ElseIf ancho >= Medida * 0.5 Then
-                  Resultado.X = (ancho - (Medida * 0.5)) * (CInt(Trampa.Paleta.Longitud - 1) / (Medida * 0.5))
+                  Resultado.X = (ancho - (Medida * 0.5)) * ((Trampa.Paleta.Longitud - 1) / (Medida * 0.5))
                End If
             End If
 
@@ -1008,7 +1008,7 @@ Partial Friend Class AlgoritmoDibujo
                If alto / ancho >= Trampa.Radio / Medida AndAlso alto >= Trampa.Radio * 0.5 Then
                   Resultado.X = (alto - Segmentos) * (RepartosColor)
                ElseIf ancho >= Medida * 0.5 Then
-                  Resultado.X = (ancho - (Medida * 0.5)) * (CInt(Trampa.Paleta.Longitud - 1) / (Medida * 0.5))
+                  Resultado.X = (ancho - (Medida * 0.5)) * ((Trampa.Paleta.Longitud - 1) / (Medida * 0.5))
                End If
             End If
 
