@@ -32,7 +32,7 @@ Partial Friend Class AlgoritmoDibujo
 				End If
 			Else
 				'Funcion Modulo va de 0 a n-1
-				ColorRes = PaletaPrincipal.DameColor(CInt(Iteracion Mod PaletaPrincipal.Longitud))
+				ColorRes = PaletaPrincipal.DameColor(Iteracion Mod PaletaPrincipal.Longitud)
 			End If
 
 		ElseIf UsarFormaDistancia Then
