@@ -42,7 +42,7 @@ Partial Friend Class AlgoritmoDibujo
             Dim PuntoRotado As Complex = ComplexPlugin.Rotar(Punto, Rotacion)
             Dim FUNCION_R1 As Complex = New Complex(1, 0)
 
-            Dim Einstein As Complex = New Complex(1, 0) 'Esta variable cambiara segun iluminacion por diferenciacion
+            Dim FUNCION_R1Anterior As Complex = New Complex(1, 0) 'Esta variable cambiara segun iluminacion por diferenciacion
 
             ' INVERSO maps the point to 1/z and MIRROR maps it to 1/z + z. Both are applied after
             ' rotation. The neighbour points further down must receive the same mapping.
@@ -70,8 +70,8 @@ Partial Friend Class AlgoritmoDibujo
 
                 Dim FUNCION_R2 As Complex = New Complex(1, 0)
                 Dim FUNCION_R3 As Complex = New Complex(1, 0)
-                Dim EinsteinPxX As Complex = New Complex(1, 0)
-                Dim EinsteinPxY As Complex = New Complex(1, 0)
+                Dim FUNCION_R2Anterior As Complex = New Complex(1, 0)
+                Dim FUNCION_R3Anterior As Complex = New Complex(1, 0)
 
                 Dim DistanciaMinPx As Double = DistanciaMin
                 Dim DistanciaMinPy As Double = DistanciaMin
@@ -91,13 +91,13 @@ Partial Friend Class AlgoritmoDibujo
                             DistanciaMinPy = Min(DistanciaMinPy, CDbl(CompruebaTrampaMonocapa(PuntoRotadoPxY, UsoTrampa.DISTANCIA).X))
                         End If
 
-                        ' Einstein holds the step from the previous pass, saved before the new one
+                        ' FUNCION_R1Anterior holds the step from the previous pass, saved before the new one
                         ' is computed. On exit it is the second-to-last step, or 1 if the loop ran
                         ' once or not at all. It is passed to the colouring together with
                         ' FUNCION_R1.
-                        Einstein = FUNCION_R1
-                        EinsteinPxX = FUNCION_R2
-                        EinsteinPxY = FUNCION_R3
+                        FUNCION_R1Anterior = FUNCION_R1
+                        FUNCION_R2Anterior = FUNCION_R2
+                        FUNCION_R3Anterior = FUNCION_R3
 
                         ' The step is f/f' * (1 + f*D3 / (2*f'^2)) * R, where f = z^n - 1, f' =
                         ' n*z^(n-1), D3 = n*(n - 1)*z^(n-2) and n is Exponente_z. R scales the
@@ -162,7 +162,7 @@ Partial Friend Class AlgoritmoDibujo
                     Else
                         ' The relief light is computed from the final points and the last two
                         ' steps of all three orbits, plus their trap distances.
-                        Return DameColorTrampaMulticapa(Traza, i, DistanciaMin, FUNCION_R1, Einstein, DameLuzToleranciaDif(i, DistanciaMin, DistanciaMinPx, DistanciaMinPy, PuntoRotado, PuntoRotadoPxX, PuntoRotadoPxY, Einstein, EinsteinPxX, EinsteinPxY, Iteraciones), Iteraciones, AlgColoracion, ColorUltimaIteracion)
+                        Return DameColorTrampaMulticapa(Traza, i, DistanciaMin, FUNCION_R1, FUNCION_R1Anterior, DameLuzToleranciaDif(i, DistanciaMin, DistanciaMinPx, DistanciaMinPy, PuntoRotado, PuntoRotadoPxX, PuntoRotadoPxY, FUNCION_R1Anterior, FUNCION_R2Anterior, FUNCION_R3Anterior, Iteraciones), Iteraciones, AlgColoracion, ColorUltimaIteracion)
                     End If
                 ElseIf (TipoTrampaOrbital = TipoTrampa.SIMPLE) Then
                     Dim Traza As New PointF(-1, 0)
@@ -175,9 +175,9 @@ Partial Friend Class AlgoritmoDibujo
                             DistanciaMinPy = Min(DistanciaMinPy, CDbl(CompruebaTrampaMonocapa(PuntoRotadoPxY, UsoTrampa.DISTANCIA).X))
                         End If
 
-                        Einstein = FUNCION_R1
-                        EinsteinPxX = FUNCION_R2
-                        EinsteinPxY = FUNCION_R3
+                        FUNCION_R1Anterior = FUNCION_R1
+                        FUNCION_R2Anterior = FUNCION_R2
+                        FUNCION_R3Anterior = FUNCION_R3
 
                         Dim FUNCION_Z_Halley_Derivada1 As Complex = Complex.Pow(PuntoRotado, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_Derivada2 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 1) * Exponente_z
@@ -230,7 +230,7 @@ Partial Friend Class AlgoritmoDibujo
                     If (i = Iteraciones AndAlso auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA) Then
                         Return PaletaEnUso.DameColor(i Mod PaletaEnUso.Longitud)
                     Else
-                        Return DameColorTrampaMonocapa(Traza, i, DistanciaMin, FUNCION_R1, Einstein, DameLuzToleranciaDif(i, DistanciaMin, DistanciaMinPx, DistanciaMinPy, PuntoRotado, PuntoRotadoPxX, PuntoRotadoPxY, Einstein, EinsteinPxX, EinsteinPxY, Iteraciones), PuntoTrazaOrbitalNormalizado, Iteraciones, AlgColoracion, ColorUltimaIteracion)
+                        Return DameColorTrampaMonocapa(Traza, i, DistanciaMin, FUNCION_R1, FUNCION_R1Anterior, DameLuzToleranciaDif(i, DistanciaMin, DistanciaMinPx, DistanciaMinPy, PuntoRotado, PuntoRotadoPxX, PuntoRotadoPxY, FUNCION_R1Anterior, FUNCION_R2Anterior, FUNCION_R3Anterior, Iteraciones), PuntoTrazaOrbitalNormalizado, Iteraciones, AlgColoracion, ColorUltimaIteracion)
                     End If
                 Else
                     Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse AlgebraColoracion))
@@ -241,9 +241,9 @@ Partial Friend Class AlgoritmoDibujo
                             DistanciaMinPy = Min(DistanciaMinPy, CDbl(CompruebaTrampaMonocapa(PuntoRotadoPxY, UsoTrampa.DISTANCIA).X))
                         End If
 
-                        Einstein = FUNCION_R1
-                        EinsteinPxX = FUNCION_R2
-                        EinsteinPxY = FUNCION_R3
+                        FUNCION_R1Anterior = FUNCION_R1
+                        FUNCION_R2Anterior = FUNCION_R2
+                        FUNCION_R3Anterior = FUNCION_R3
 
                         Dim FUNCION_Z_Halley_Derivada1 As Complex = Complex.Pow(PuntoRotado, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_Derivada2 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 1) * Exponente_z
@@ -284,7 +284,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     ' Without a trap, the base colour comes from the pass count, the trap distance
                     ' and the last two steps. The relief light is then applied to it.
-                    Return IluminaColor(DameColorBase(i, Iteraciones, AlgColoracion, DistanciaMin, FUNCION_R1, Einstein), DameLuzToleranciaDif(i, DistanciaMin, DistanciaMinPx, DistanciaMinPy, PuntoRotado, PuntoRotadoPxX, PuntoRotadoPxY, Einstein, EinsteinPxX, EinsteinPxY, Iteraciones))
+                    Return IluminaColor(DameColorBase(i, Iteraciones, AlgColoracion, DistanciaMin, FUNCION_R1, FUNCION_R1Anterior), DameLuzToleranciaDif(i, DistanciaMin, DistanciaMinPx, DistanciaMinPy, PuntoRotado, PuntoRotadoPxX, PuntoRotadoPxY, FUNCION_R1Anterior, FUNCION_R2Anterior, FUNCION_R3Anterior, Iteraciones))
                 End If
             Else
                 If (TipoTrampaOrbital = TipoTrampa.MULTIPLE) Then
@@ -295,7 +295,7 @@ Partial Friend Class AlgoritmoDibujo
                             DistanciaMin = Min(DistanciaMin, CDbl(CompruebaTrampaMonocapa(PuntoRotado, UsoTrampa.DISTANCIA).X))
                         End If
 
-                        Einstein = FUNCION_R1
+                        FUNCION_R1Anterior = FUNCION_R1
 
 
                         Dim FUNCION_Z_Halley_Derivada1 As Complex = Complex.Pow(PuntoRotado, Exponente_z) - Complex.One
@@ -328,7 +328,7 @@ Partial Friend Class AlgoritmoDibujo
                     Else
                         ' Without DIFERENCIACION no neighbour orbits exist, so the light value
                         ' passed to the trap colouring is 0.
-                        Return DameColorTrampaMulticapa(Traza, i, DistanciaMin, FUNCION_R1, Einstein, 0, Iteraciones, AlgColoracion, ColorUltimaIteracion)
+                        Return DameColorTrampaMulticapa(Traza, i, DistanciaMin, FUNCION_R1, FUNCION_R1Anterior, 0, Iteraciones, AlgColoracion, ColorUltimaIteracion)
                     End If
                 ElseIf (TipoTrampaOrbital = TipoTrampa.SIMPLE) Then
                     Dim Traza As New PointF(-1, 0)
@@ -340,7 +340,7 @@ Partial Friend Class AlgoritmoDibujo
                             DistanciaMin = Min(DistanciaMin, CDbl(CompruebaTrampaMonocapa(PuntoRotado, UsoTrampa.DISTANCIA).X))
                         End If
 
-                        Einstein = FUNCION_R1
+                        FUNCION_R1Anterior = FUNCION_R1
 
                         Dim FUNCION_Z_Halley_Derivada1 As Complex = Complex.Pow(PuntoRotado, Exponente_z) - Complex.One
                         Dim FUNCION_Z_Halley_Derivada2 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 1) * Exponente_z
@@ -373,7 +373,7 @@ Partial Friend Class AlgoritmoDibujo
                     If (i = Iteraciones AndAlso auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA) Then
                         Return PaletaEnUso.DameColor(i Mod PaletaEnUso.Longitud)
                     Else
-                        Return DameColorTrampaMonocapa(Traza, i, DistanciaMin, FUNCION_R1, Einstein, 0, PuntoTrazaOrbitalNormalizado, Iteraciones, AlgColoracion, ColorUltimaIteracion)
+                        Return DameColorTrampaMonocapa(Traza, i, DistanciaMin, FUNCION_R1, FUNCION_R1Anterior, 0, PuntoTrazaOrbitalNormalizado, Iteraciones, AlgColoracion, ColorUltimaIteracion)
                     End If
                 End If
 
@@ -388,7 +388,7 @@ Partial Friend Class AlgoritmoDibujo
                     DistanciaMin = Min(DistanciaMin, CDbl(CompruebaTrampaMonocapa(PuntoRotado, UsoTrampa.DISTANCIA).X))
                 End If
 
-                Einstein = FUNCION_R1
+                FUNCION_R1Anterior = FUNCION_R1
 
                 Dim FUNCION_Z_Halley_Derivada1 As Complex = Complex.Pow(PuntoRotado, Exponente_z) - Complex.One
                 Dim FUNCION_Z_Halley_Derivada2 As Complex = Complex.Pow(PuntoRotado, Exponente_z - 1) * Exponente_z
@@ -413,7 +413,7 @@ Partial Friend Class AlgoritmoDibujo
                 End If
             End If
 
-            Return DameColorBase(i, Iteraciones, AlgColoracion, DistanciaMin, FUNCION_R1, Einstein)
+            Return DameColorBase(i, Iteraciones, AlgColoracion, DistanciaMin, FUNCION_R1, FUNCION_R1Anterior)
         End With
     End Function
 End Class
