@@ -55,7 +55,7 @@ Partial Friend Class AlgoritmoDibujo
 
         Dim MinXDX As Double = MinX
         Dim MinXDY As Double = MinX
-        Dim MierdaSimple As Drawing.PointF
+        Dim CapturaUnica As Drawing.PointF
         Dim VieneDeSimple As Complex
 
         Dim VectorVariablesSalida As New Dictionary(Of String, Object)
@@ -232,7 +232,7 @@ Partial Friend Class AlgoritmoDibujo
 
             ElseIf FormaTrampa = TipoTrampa.SIMPLE Then
                 'MIERDA DE TRAMPAS SIMPLES
-                MierdaSimple = New Drawing.PointF(-1, 0)
+                CapturaUnica = New Drawing.PointF(-1, 0)
 
                 While IteracionActual < (aux_Iteraciones) AndAlso (DLLMetodo_ESCAPE.Invoke(DLLAlgoritmos, New Object() {IDFormula, VectorVariablesSalida}) OrElse ColoracionFase)
 
@@ -267,8 +267,8 @@ Partial Friend Class AlgoritmoDibujo
                     ' X = -1 means no capture yet. The first check that returns anything else
                     ' is kept, together with the Z that produced it in VieneDeSimple, and
                     ' later iterations do not replace it.
-                    If MierdaSimple.X = -1 Then
-                        MierdaSimple = CompruebaTrampaMonocapa(Z, UsoTrampa.NORMAL)
+                    If CapturaUnica.X = -1 Then
+                        CapturaUnica = CompruebaTrampaMonocapa(Z, UsoTrampa.NORMAL)
                         VieneDeSimple = Z
                     End If
 
@@ -278,7 +278,7 @@ Partial Friend Class AlgoritmoDibujo
 
                 If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
                     ' X still -1 after the loop means the orbit never hit the trap.
-                    If MierdaSimple.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
+                    If CapturaUnica.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
                     End If
                 End If
@@ -298,7 +298,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     ZZ = VectorVariablesSalida(NombreVariableT)
 
-                    ColorSalida = DameColorTrampaMonocapa(MierdaSimple, IteracionActual, MinX, ZZ, AntiguoZZ, DameLuzToleranciaDif(IteracionActual, MinX, MinXDX, MinXDY, Z, ZDX, ZDY, AntiguoZZ, AntiguoZZDX, AntiguoZZDY, aux_Iteraciones), VieneDeSimple, aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
+                    ColorSalida = DameColorTrampaMonocapa(CapturaUnica, IteracionActual, MinX, ZZ, AntiguoZZ, DameLuzToleranciaDif(IteracionActual, MinX, MinXDX, MinXDY, Z, ZDX, ZDY, AntiguoZZ, AntiguoZZDX, AntiguoZZDY, aux_Iteraciones), VieneDeSimple, aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
                     Return ColorSalida
                 End If
 
@@ -412,7 +412,7 @@ Partial Friend Class AlgoritmoDibujo
 
             ElseIf FormaTrampa = TipoTrampa.SIMPLE Then
                 'MIERDA DE TRAMPAS SIMPLES
-                MierdaSimple = New Drawing.PointF(-1, 0)
+                CapturaUnica = New Drawing.PointF(-1, 0)
 
                 While IteracionActual < (aux_Iteraciones) AndAlso (DLLMetodo_ESCAPE.Invoke(DLLAlgoritmos, New Object() {IDFormula, VectorVariablesSalida}) OrElse ColoracionFase)
 
@@ -432,8 +432,8 @@ Partial Friend Class AlgoritmoDibujo
                         Exit While
                     End If
 
-                    If MierdaSimple.X = -1 Then
-                        MierdaSimple = CompruebaTrampaMonocapa(Z, UsoTrampa.NORMAL)
+                    If CapturaUnica.X = -1 Then
+                        CapturaUnica = CompruebaTrampaMonocapa(Z, UsoTrampa.NORMAL)
                         VieneDeSimple = Z
                     End If
                     IteracionActual += 1
@@ -441,7 +441,7 @@ Partial Friend Class AlgoritmoDibujo
 
 
                 If IteracionActual = aux_Iteraciones AndAlso auxOrigenColorUltimaIteracion <> OrigenColorUltimaIteracion.POR_DEFECTO Then
-                    If MierdaSimple.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
+                    If CapturaUnica.X = -1 OrElse auxPosicionUltimaIteracion = PosicionUltimaIteracion.SOBRE_TRAMPA Then
                         Return ColorUltimaIteracion
                     End If
                 End If
@@ -452,7 +452,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     DLLMetodo_POST.Invoke(DLLAlgoritmos, New Object() {IDFormula, VectorVariablesSalida})
                     ZZ = VectorVariablesSalida(NombreVariableT)
-                    ColorSalida = DameColorTrampaMonocapa(MierdaSimple, IteracionActual, MinX, ZZ, AntiguoZZ, 0, VieneDeSimple, aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
+                    ColorSalida = DameColorTrampaMonocapa(CapturaUnica, IteracionActual, MinX, ZZ, AntiguoZZ, 0, VieneDeSimple, aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
 
                     Return ColorSalida
                 End If
