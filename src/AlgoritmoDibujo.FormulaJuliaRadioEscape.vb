@@ -23,7 +23,7 @@ Partial Friend Class AlgoritmoDibujo
             Dim Coloracion As Enumeraciones.AlgoritmoColoracion = .Coloracion
             ' With phase-portrait colouring this flag makes the continuation test always true. The
             ' loop then ends only at the iteration cap or on an invalid value.
-            Dim coSvSalidaFaseArmonica = Coloracion = Enumeraciones.AlgoritmoColoracion.RETRATO_FASE
+            Dim EsRetratoFase = Coloracion = Enumeraciones.AlgoritmoColoracion.RETRATO_FASE
             Dim Iteraciones As Integer = .Iteraciones
             Dim PaletaPrincipal As PaletaColor.Paleta = .PaletaPrincipal
             Dim Rotacion As Double = .Rotacion
@@ -146,7 +146,7 @@ Partial Friend Class AlgoritmoDibujo
                     ' Only the central orbit decides when to stop. The neighbour orbits always run
                     ' the same number of steps as the central one.
                     While auxIteracion < Iteraciones AndAlso ((auxUsarFormaEscape = False AndAlso DLLMetodo_ESCAPE.Invoke(DLLAlgoritmos, New Object() {ID_Formula, Argumentos})) OrElse _
-                                                              (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(z, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse coSvSalidaFaseArmonica))
+                                                              (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(z, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse EsRetratoFase))
                         ' Keeps the value before this step for the escape-shape measure after the
                         ' loop. z starts at Complex.Zero, so the first escape-shape test runs on
                         ' zero.
@@ -239,7 +239,7 @@ Partial Friend Class AlgoritmoDibujo
                     Dim zCaptura As Complex
 
                     While auxIteracion < Iteraciones AndAlso ((auxUsarFormaEscape = False AndAlso DLLMetodo_ESCAPE.Invoke(DLLAlgoritmos, New Object() {ID_Formula, Argumentos})) OrElse _
-                                                              (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(z, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse coSvSalidaFaseArmonica))
+                                                              (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(z, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse EsRetratoFase))
                         zPrev = z
 
                         z = DLLMetodo_ITER.Invoke(DLLAlgoritmos, New Object() {ID_Formula, Argumentos})
@@ -317,7 +317,7 @@ Partial Friend Class AlgoritmoDibujo
                 Else ' en el resto de casos
 
                     While auxIteracion < Iteraciones AndAlso ((auxUsarFormaEscape = False AndAlso DLLMetodo_ESCAPE.Invoke(DLLAlgoritmos, New Object() {ID_Formula, Argumentos})) OrElse _
-                                                              (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(z, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse coSvSalidaFaseArmonica))
+                                                              (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(z, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse EsRetratoFase))
                         zPrev = z
 
                         z = DLLMetodo_ITER.Invoke(DLLAlgoritmos, New Object() {ID_Formula, Argumentos})
@@ -386,7 +386,7 @@ Partial Friend Class AlgoritmoDibujo
                 Dim Capturas As New TrampaOrbital.Capturas(-1)
 
                 While auxIteracion < Iteraciones AndAlso ((auxUsarFormaEscape = False AndAlso DLLMetodo_ESCAPE.Invoke(DLLAlgoritmos, New Object() {ID_Formula, Argumentos})) OrElse _
-                                                          (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(zPrev, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse coSvSalidaFaseArmonica))
+                                                          (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(zPrev, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse EsRetratoFase))
 
                     ' In these branches zPrev holds the latest iterate, not the previous one. The
                     ' escape-shape test and the trap tests all read it.
@@ -437,7 +437,7 @@ Partial Friend Class AlgoritmoDibujo
                 Dim zPrevCaptura As Complex
 
                 While auxIteracion < Iteraciones AndAlso ((auxUsarFormaEscape = False AndAlso DLLMetodo_ESCAPE.Invoke(DLLAlgoritmos, New Object() {ID_Formula, Argumentos})) OrElse _
-                                                          (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(zPrev, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse coSvSalidaFaseArmonica))
+                                                          (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(zPrev, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse EsRetratoFase))
 
                     zPrev = DLLMetodo_ITER.Invoke(DLLAlgoritmos, New Object() {ID_Formula, Argumentos})
 
@@ -483,7 +483,7 @@ Partial Friend Class AlgoritmoDibujo
             Else ' en el resto de casos
 
                 While auxIteracion < Iteraciones AndAlso ((auxUsarFormaEscape = False AndAlso DLLMetodo_ESCAPE.Invoke(DLLAlgoritmos, New Object() {ID_Formula, Argumentos})) OrElse _
-                                                          (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(zPrev, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse coSvSalidaFaseArmonica))
+                                                          (auxUsarFormaEscape AndAlso CompruebaTrampaMonocapa(zPrev, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F OrElse EsRetratoFase))
 
                     zPrev = DLLMetodo_ITER.Invoke(DLLAlgoritmos, New Object() {ID_Formula, Argumentos})
 
