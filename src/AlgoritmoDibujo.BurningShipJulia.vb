@@ -34,7 +34,7 @@ Partial Friend Class AlgoritmoDibujo
         Dim iluminacion As Double = 0.0!
         ' Upper bound for the trap-distance minimum and its fallback when no distance is taken;
         ' with a 256-colour palette it starts at 255.
-        Dim saliredondef As Double = paletaPrinc.Longitud - 1
+        Dim Distancia As Double = paletaPrinc.Longitud - 1
         ' Rotation is applied before the plane mapping, so the inverse and mirror planes are taken
         ' from the rotated point.
         Dim Z As Numerics.Complex = ComplexPlugin.Rotar(Punto, rot)
@@ -65,8 +65,8 @@ Partial Friend Class AlgoritmoDibujo
 
             ' The neighbours start from the same bound as Z, otherwise the differences fed to the
             ' lighting would be skewed.
-            Dim danopu As Double = saliredondef
-            Dim danopl As Double = saliredondef
+            Dim Distancia_pu As Double = Distancia
+            Dim Distancia_pl As Double = Distancia
 
             If tipoTrampa = Enumeraciones.TipoTrampa.MULTIPLE Then
                 Dim Capturas As New TrampaOrbital.Capturas(-1)
@@ -116,9 +116,9 @@ Partial Friend Class AlgoritmoDibujo
                     ' Keeps the smallest trap distance seen along each orbit, bounded by the
                     ' starting value.
                     If Formulas_usarForDistan Then
-                        saliredondef = Math.Min(saliredondef, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                        danopu = Math.Min(danopu, CompruebaTrampaMonocapa(Zpu, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                        danopl = Math.Min(danopl, CompruebaTrampaMonocapa(Zpl, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        Distancia_pu = Math.Min(Distancia_pu, CompruebaTrampaMonocapa(Zpu, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        Distancia_pl = Math.Min(Distancia_pl, CompruebaTrampaMonocapa(Zpl, Enumeraciones.UsoTrampa.DISTANCIA).X)
                     End If
 
                     i += 1
@@ -139,15 +139,15 @@ Partial Friend Class AlgoritmoDibujo
                 ' Escape-shape colouring replaces the distance minimum with the measure of the
                 ' last inside values, after the early returns above.
                 If (Formulas_usarFormaEscape) Then
-                    saliredondef = CompruebaTrampaMonocapa(Zant, Enumeraciones.UsoTrampa.ESCAPE).X
-                    danopu = CompruebaTrampaMonocapa(Zant_pu, Enumeraciones.UsoTrampa.ESCAPE).X
-                    danopl = CompruebaTrampaMonocapa(Zant_pl, Enumeraciones.UsoTrampa.ESCAPE).X
+                    Distancia = CompruebaTrampaMonocapa(Zant, Enumeraciones.UsoTrampa.ESCAPE).X
+                    Distancia_pu = CompruebaTrampaMonocapa(Zant_pu, Enumeraciones.UsoTrampa.ESCAPE).X
+                    Distancia_pl = CompruebaTrampaMonocapa(Zant_pl, Enumeraciones.UsoTrampa.ESCAPE).X
                 End If
 
                 ' The lighting is derived from Z and its two neighbours, both from their final
                 ' values and from their trap distances.
-                Return DameColorTrampaMulticapa(Capturas, i, saliredondef, Z, Numerics.Complex.Zero,
-                                             DameLuzRadioEscapeDif(i, saliredondef, danopu, danopl, Z, Zpu, Zpl, numIteraciones),
+                Return DameColorTrampaMulticapa(Capturas, i, Distancia, Z, Numerics.Complex.Zero,
+                                             DameLuzRadioEscapeDif(i, Distancia, Distancia_pu, Distancia_pl, Z, Zpu, Zpl, numIteraciones),
                                              numIteraciones, AlgColoracion, coloUltIt)
 
             ElseIf tipoTrampa = Enumeraciones.TipoTrampa.SIMPLE Then
@@ -190,9 +190,9 @@ Partial Friend Class AlgoritmoDibujo
                     End If
 
                     If Formulas_usarForDistan Then
-                        saliredondef = Math.Min(saliredondef, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                        danopu = Math.Min(danopu, CompruebaTrampaMonocapa(Zpu, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                        danopl = Math.Min(danopl, CompruebaTrampaMonocapa(Zpl, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        Distancia_pu = Math.Min(Distancia_pu, CompruebaTrampaMonocapa(Zpu, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        Distancia_pl = Math.Min(Distancia_pl, CompruebaTrampaMonocapa(Zpl, Enumeraciones.UsoTrampa.DISTANCIA).X)
                     End If
 
                     i += 1
@@ -206,13 +206,13 @@ Partial Friend Class AlgoritmoDibujo
                 End If
 
                 If (Formulas_usarFormaEscape) Then
-                    saliredondef = CompruebaTrampaMonocapa(Zant, Enumeraciones.UsoTrampa.ESCAPE).X
-                    danopu = CompruebaTrampaMonocapa(Zant_pu, Enumeraciones.UsoTrampa.ESCAPE).X
-                    danopl = CompruebaTrampaMonocapa(Zant_pl, Enumeraciones.UsoTrampa.ESCAPE).X
+                    Distancia = CompruebaTrampaMonocapa(Zant, Enumeraciones.UsoTrampa.ESCAPE).X
+                    Distancia_pu = CompruebaTrampaMonocapa(Zant_pu, Enumeraciones.UsoTrampa.ESCAPE).X
+                    Distancia_pl = CompruebaTrampaMonocapa(Zant_pl, Enumeraciones.UsoTrampa.ESCAPE).X
                 End If
 
-                Return DameColorTrampaMonocapa(cap, i, saliredondef, Z, Numerics.Complex.Zero,
-                                             DameLuzRadioEscapeDif(i, saliredondef, danopu, danopl, Z, Zpu, Zpl, numIteraciones),
+                Return DameColorTrampaMonocapa(cap, i, Distancia, Z, Numerics.Complex.Zero,
+                                             DameLuzRadioEscapeDif(i, Distancia, Distancia_pu, Distancia_pl, Z, Zpu, Zpl, numIteraciones),
                                              posiCap, numIteraciones, AlgColoracion, coloUltIt)
             End If
 
@@ -245,9 +245,9 @@ Partial Friend Class AlgoritmoDibujo
                 Zpl = Numerics.Complex.Pow(Zpl, exponenteDeZ) - cons_C
 
                 If Formulas_usarForDistan Then
-                    saliredondef = Math.Min(saliredondef, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                    danopu = Math.Min(danopu, CompruebaTrampaMonocapa(Zpu, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                    danopl = Math.Min(danopl, CompruebaTrampaMonocapa(Zpl, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                    Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                    Distancia_pu = Math.Min(Distancia_pu, CompruebaTrampaMonocapa(Zpu, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                    Distancia_pl = Math.Min(Distancia_pl, CompruebaTrampaMonocapa(Zpl, Enumeraciones.UsoTrampa.DISTANCIA).X)
                 End If
 
                 i += 1
@@ -260,13 +260,13 @@ Partial Friend Class AlgoritmoDibujo
                 Return coloUltIt
 
             ElseIf (Formulas_usarFormaEscape) Then
-                saliredondef = CompruebaTrampaMonocapa(Zant, Enumeraciones.UsoTrampa.ESCAPE).X
-                danopu = CompruebaTrampaMonocapa(Zant_pu, Enumeraciones.UsoTrampa.ESCAPE).X
-                danopl = CompruebaTrampaMonocapa(Zant_pl, Enumeraciones.UsoTrampa.ESCAPE).X
+                Distancia = CompruebaTrampaMonocapa(Zant, Enumeraciones.UsoTrampa.ESCAPE).X
+                Distancia_pu = CompruebaTrampaMonocapa(Zant_pu, Enumeraciones.UsoTrampa.ESCAPE).X
+                Distancia_pl = CompruebaTrampaMonocapa(Zant_pl, Enumeraciones.UsoTrampa.ESCAPE).X
             End If
 
-            Return IluminaColor(DameColorBase(i, numIteraciones, AlgColoracion, saliredondef, Z, Numerics.Complex.Zero),
-                              DameLuzRadioEscapeDif(i, saliredondef, danopu, danopl, Z, Zpu, Zpl, numIteraciones))
+            Return IluminaColor(DameColorBase(i, numIteraciones, AlgColoracion, Distancia, Z, Numerics.Complex.Zero),
+                              DameLuzRadioEscapeDif(i, Distancia, Distancia_pu, Distancia_pl, Z, Zpu, Zpl, numIteraciones))
         End If
 
         ' Without relief lighting no previous value or neighbour orbit is tracked, and a light of
@@ -293,7 +293,7 @@ Partial Friend Class AlgoritmoDibujo
                 CompruebaTrampaMulticapa(Z, i, Capturas)
 
                 If Formulas_usarForDistan Then
-                    saliredondef = Math.Min(saliredondef, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                    Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
                 End If
 
                 i += 1
@@ -306,7 +306,7 @@ Partial Friend Class AlgoritmoDibujo
                 Return paletaPrinc.DameColor(i Mod paletaPrinc.Longitud)
             End If
 
-            Return DameColorTrampaMulticapa(Capturas, i, saliredondef, Z, Numerics.Complex.Zero, 0, numIteraciones,
+            Return DameColorTrampaMulticapa(Capturas, i, Distancia, Z, Numerics.Complex.Zero, 0, numIteraciones,
                                             AlgColoracion, coloUltIt)
 
         ElseIf tipoTrampa = Enumeraciones.TipoTrampa.SIMPLE Then
@@ -334,7 +334,7 @@ Partial Friend Class AlgoritmoDibujo
                 End If
 
                 If Formulas_usarForDistan Then
-                    saliredondef = Math.Min(saliredondef, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                    Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
                 End If
 
                 i += 1
@@ -347,7 +347,7 @@ Partial Friend Class AlgoritmoDibujo
                 Return paletaPrinc.DameColor(i Mod paletaPrinc.Longitud)
             End If
 
-            Return DameColorTrampaMonocapa(Capturas, i, saliredondef, Z, Numerics.Complex.Zero,
+            Return DameColorTrampaMonocapa(Capturas, i, Distancia, Z, Numerics.Complex.Zero,
                                            0, Posicion_ColisionTrampa, numIteraciones, AlgColoracion, coloUltIt)
         End If
 
@@ -367,7 +367,7 @@ Partial Friend Class AlgoritmoDibujo
             Z = Numerics.Complex.Pow(Z, exponenteDeZ) - cons_C
 
             If Formulas_usarForDistan Then
-                saliredondef = Math.Min(saliredondef, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(Z, Enumeraciones.UsoTrampa.DISTANCIA).X)
             End If
 
             i += 1
@@ -377,7 +377,7 @@ Partial Friend Class AlgoritmoDibujo
             Return coloUltIt
         End If
 
-        Return DameColorBase(i, numIteraciones, AlgColoracion, saliredondef, Z, Numerics.Complex.Zero)
+        Return DameColorBase(i, numIteraciones, AlgColoracion, Distancia, Z, Numerics.Complex.Zero)
     End Function
 
 #End Region
