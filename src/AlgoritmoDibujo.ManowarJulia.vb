@@ -27,10 +27,10 @@ Partial Friend Class AlgoritmoDibujo
             Dim ConstanteC As Complex = .ConstanteC
 
             Dim iActual As Integer = 0
-            ' Raya starts at the last palette index and acts as the ceiling for the running
+            ' Distancia starts at the last palette index and acts as the ceiling for the running
             ' minimum trap distance. With a 256-colour palette it starts at 255, so a distance is
             ' only kept if it falls below that.
-            Dim Raya As Double = Paleta.Longitud - 1
+            Dim Distancia As Double = Paleta.Longitud - 1
 
             Dim z0 As Complex = Complex.Zero, z1, ppz, pppz As Complex
             z1 = ComplexPlugin.Rotar(Punto, Rotacion)
@@ -65,11 +65,11 @@ Partial Friend Class AlgoritmoDibujo
                 Dim ppzdx As Complex = zdx1, ppzdy As Complex = zdy1
                 Dim pppzdx As Complex = zdx1, pppzdy As Complex = zdy1
 
-                ' The neighbour distances start at the same ceiling as Raya, so all three minimums
+                ' The neighbour distances start at the same ceiling as Distancia, so all three minimums
                 ' are on one scale for the lighting.
                 Dim Dist2X, Dist2Y As Double
-                Dist2X = Raya
-                Dist2Y = Raya
+                Dist2X = Distancia
+                Dist2Y = Distancia
                 If TipoDeTrampa = Enumeraciones.TipoTrampa.MULTIPLE Then
                     Dim CapturaTrampa As New TrampaOrbital.Capturas(-1)
                     ' The test runs on the current value before each step, including the starting
@@ -117,7 +117,7 @@ Partial Friend Class AlgoritmoDibujo
                             'eficiencia.
                             'Desde el CompruebaTrampaMonocapa está bien, porque así se puede usar también en el radio
                             'de escape. Aunque en el radio de escape no tiene sentido.
-                            Raya = Math.Min(Raya, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                            Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                             Dist2X = Math.Min(Dist2X, CompruebaTrampaMonocapa(zdx1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                             Dist2Y = Math.Min(Dist2Y, CompruebaTrampaMonocapa(zdy1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                         End If
@@ -135,11 +135,11 @@ Partial Friend Class AlgoritmoDibujo
                         ' Under imaginary escape, the running minimum distances are replaced by
                         ' the escape-trap value of the values from before the final step.
                         If EscapePorNumeroImaginario Then
-                            Raya = CompruebaTrampaMonocapa(z0, Enumeraciones.UsoTrampa.ESCAPE).X
+                            Distancia = CompruebaTrampaMonocapa(z0, Enumeraciones.UsoTrampa.ESCAPE).X
                             Dist2X = CompruebaTrampaMonocapa(zdx0, Enumeraciones.UsoTrampa.ESCAPE).X
                             Dist2Y = CompruebaTrampaMonocapa(zdy0, Enumeraciones.UsoTrampa.ESCAPE).X
                         End If
-                        Return DameColorTrampaMulticapa(CapturaTrampa, iActual, Raya, z1, Nothing, DameLuzRadioEscapeDif(iActual, Raya, Dist2X, Dist2Y, z1, zdx1, zdy1, Iteraciones), Iteraciones, AlgoritmoDeColoracion, ColorUltimaIteracion)
+                        Return DameColorTrampaMulticapa(CapturaTrampa, iActual, Distancia, z1, Nothing, DameLuzRadioEscapeDif(iActual, Distancia, Dist2X, Dist2Y, z1, zdx1, zdy1, Iteraciones), Iteraciones, AlgoritmoDeColoracion, ColorUltimaIteracion)
                     End If
                 ElseIf TipoDeTrampa = Enumeraciones.TipoTrampa.SIMPLE Then
                     ' X = -1 marks that nothing has been captured yet, and only the first capture
@@ -164,7 +164,7 @@ Partial Friend Class AlgoritmoDibujo
                         If PuntoCapturado.X = -1 Then PuntoCapturado = CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.NORMAL) : PuntoCapturado2 = z1
                         If UsarFormaDistancia Then
                             'Distancia trampa simple
-                            Raya = Math.Min(Raya, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                            Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                             Dist2X = Math.Min(Dist2X, CompruebaTrampaMonocapa(zdx1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                             Dist2Y = Math.Min(Dist2Y, CompruebaTrampaMonocapa(zdy1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                         End If
@@ -181,11 +181,11 @@ Partial Friend Class AlgoritmoDibujo
                         Return Paleta.DameColor(iActual Mod Paleta.Longitud)
                     Else
                         If EscapePorNumeroImaginario Then
-                            Raya = CompruebaTrampaMonocapa(z0, Enumeraciones.UsoTrampa.ESCAPE).X
+                            Distancia = CompruebaTrampaMonocapa(z0, Enumeraciones.UsoTrampa.ESCAPE).X
                             Dist2X = CompruebaTrampaMonocapa(zdx0, Enumeraciones.UsoTrampa.ESCAPE).X
                             Dist2Y = CompruebaTrampaMonocapa(zdy0, Enumeraciones.UsoTrampa.ESCAPE).X
                         End If
-                        Return DameColorTrampaMonocapa(PuntoCapturado, iActual, Raya, z1, Nothing, DameLuzRadioEscapeDif(iActual, Raya, Dist2X, Dist2Y, z1, zdx1, zdy1, Iteraciones), PuntoCapturado2, Iteraciones, AlgoritmoDeColoracion, ColorUltimaIteracion)
+                        Return DameColorTrampaMonocapa(PuntoCapturado, iActual, Distancia, z1, Nothing, DameLuzRadioEscapeDif(iActual, Distancia, Dist2X, Dist2Y, z1, zdx1, zdy1, Iteraciones), PuntoCapturado2, Iteraciones, AlgoritmoDeColoracion, ColorUltimaIteracion)
                     End If
                 Else
                     Do While iActual < Iteraciones AndAlso ((Not EscapePorNumeroImaginario AndAlso ComplexPlugin.Norma(z1) <= RadioEscape2) OrElse
@@ -204,7 +204,7 @@ Partial Friend Class AlgoritmoDibujo
                         ppzdx = zdx1
                         ppzdy = zdy1
                         If UsarFormaDistancia Then
-                            Raya = Math.Min(Raya, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                            Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                             Dist2X = Math.Min(Dist2X, CompruebaTrampaMonocapa(zdx1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                             Dist2Y = Math.Min(Dist2Y, CompruebaTrampaMonocapa(zdy1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                         End If
@@ -214,11 +214,11 @@ Partial Friend Class AlgoritmoDibujo
                         Return ColorUltimaIteracion
                     Else
                         If EscapePorNumeroImaginario Then
-                            Raya = CompruebaTrampaMonocapa(z0, Enumeraciones.UsoTrampa.ESCAPE).X
+                            Distancia = CompruebaTrampaMonocapa(z0, Enumeraciones.UsoTrampa.ESCAPE).X
                             Dist2X = CompruebaTrampaMonocapa(zdx0, Enumeraciones.UsoTrampa.ESCAPE).X
                             Dist2Y = CompruebaTrampaMonocapa(zdy0, Enumeraciones.UsoTrampa.ESCAPE).X
                         End If
-                        Return IluminaColor(DameColorBase(iActual, Iteraciones, AlgoritmoDeColoracion, Raya, z1, Nothing), DameLuzRadioEscapeDif(iActual, Raya, Dist2X, Dist2Y, z1, zdx1, zdy1, Iteraciones))
+                        Return IluminaColor(DameColorBase(iActual, Iteraciones, AlgoritmoDeColoracion, Distancia, z1, Nothing), DameLuzRadioEscapeDif(iActual, Distancia, Dist2X, Dist2Y, z1, zdx1, zdy1, Iteraciones))
                     End If
                 End If
             ElseIf TipoDeTrampa = Enumeraciones.TipoTrampa.MULTIPLE Then
@@ -241,7 +241,7 @@ Partial Friend Class AlgoritmoDibujo
                         'eficiencia.
                         'Desde el CompruebaTrampaMonocapa está bien, porque así se puede usar también en el radio
                         'de escape. Aunque en el radio de escape no tiene sentido.
-                        Raya = Math.Min(Raya, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                     End If
                     iActual += 1
                 Loop
@@ -251,7 +251,7 @@ Partial Friend Class AlgoritmoDibujo
                 ElseIf iActual = Iteraciones AndAlso auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
                     Return Paleta.DameColor(iActual Mod Paleta.Longitud)
                 Else
-                    Return DameColorTrampaMulticapa(CapturaTrampa, iActual, Raya, z1, Nothing, Nothing, Iteraciones, AlgoritmoDeColoracion, ColorUltimaIteracion)
+                    Return DameColorTrampaMulticapa(CapturaTrampa, iActual, Distancia, z1, Nothing, Nothing, Iteraciones, AlgoritmoDeColoracion, ColorUltimaIteracion)
                 End If
             ElseIf TipoDeTrampa = Enumeraciones.TipoTrampa.SIMPLE Then
                 Dim PuntoCapturado As PointF = New PointF(-1, 0), PuntoCapturado2 As Complex
@@ -268,7 +268,7 @@ Partial Friend Class AlgoritmoDibujo
                         PuntoCapturado = CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.NORMAL)
                         PuntoCapturado2 = z1
                     End If
-                    If UsarFormaDistancia Then Raya = Math.Min(Raya, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                    If UsarFormaDistancia Then Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                     iActual += 1
                 Loop
                 If iActual = Iteraciones AndAlso auxOrigenColorUltimaIteracion > 0 Then
@@ -279,7 +279,7 @@ Partial Friend Class AlgoritmoDibujo
                 If iActual = Iteraciones AndAlso auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
                     Return Paleta.DameColor(iActual Mod Paleta.Longitud)
                 Else
-                    Return DameColorTrampaMonocapa(PuntoCapturado, iActual, Raya, z1, Nothing, Nothing, PuntoCapturado2, Iteraciones, AlgoritmoDeColoracion, ColorUltimaIteracion)
+                    Return DameColorTrampaMonocapa(PuntoCapturado, iActual, Distancia, z1, Nothing, Nothing, PuntoCapturado2, Iteraciones, AlgoritmoDeColoracion, ColorUltimaIteracion)
                 End If
             Else
                 Do While iActual < Iteraciones AndAlso ((Not EscapePorNumeroImaginario AndAlso ComplexPlugin.Norma(z1) <= RadioEscape2) OrElse
@@ -292,14 +292,14 @@ Partial Friend Class AlgoritmoDibujo
                     pppz = ppz
                     ppz = z1
                     If UsarFormaDistancia Then
-                        Raya = Math.Min(Raya, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        Distancia = Math.Min(Distancia, CompruebaTrampaMonocapa(z1, Enumeraciones.UsoTrampa.DISTANCIA).X)
                     End If
                     iActual += 1
                 Loop
                 If iActual = Iteraciones AndAlso auxOrigenColorUltimaIteracion > 0 Then
                     Return ColorUltimaIteracion
                 Else
-                    Return DameColorBase(iActual, Iteraciones, AlgoritmoDeColoracion, Raya, z1, Nothing)
+                    Return DameColorBase(iActual, Iteraciones, AlgoritmoDeColoracion, Distancia, z1, Nothing)
                 End If
             End If
         End With
