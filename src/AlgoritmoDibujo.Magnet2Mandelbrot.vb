@@ -186,7 +186,7 @@ Partial Friend Class AlgoritmoDibujo
 				' The trap starts in the not-hit state. The final test treats a point that never
 				' hit the trap like one with no captures.
 				Dim trampa_Simple As New PointF(-1.0F, 0.0F)
-				Dim estrella As Complex = Complex.Zero
+				Dim PuntoCapturado As Complex = Complex.Zero
 
 				Do While (Itera < Iteraciones) AndAlso ((Not usarBooleanaDeEscape AndAlso ComplexPlugin.Norma(z) <= auxiliar_RadioEscape2) OrElse ((usarBooleanaDeEscape AndAlso CompruebaTrampaMonocapa(z, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F) OrElse coloracionDeRetrato)) AndAlso (ComplexPlugin.Norma(z - Complex.One) >= Tolerancia)
 					CInterno = z
@@ -204,10 +204,10 @@ Partial Friend Class AlgoritmoDibujo
 					ZepPuntoX = Complex.Pow((Complex.Pow(ZepPuntoX, 3) + 3 * (cY - 1) * ZepPuntoX + ((cY - 1) * (cY - 2))) / (3 * Complex.Pow(ZepPuntoX, 2) + 3 * (cY - 2) * ZepPuntoX + ((cY - 1) * (cY - 2)) + 1), ExponenteDeZ)
 
 					' An X of -1 marks that no trap has been hit yet. Only the first capture and
-					' its point (estrella) are kept, and no later iteration re-tests the trap.
+					' its point (PuntoCapturado) are kept, and no later iteration re-tests the trap.
 					If trampa_Simple.X = -1.0F Then
-						estrella = z - Complex.One
-						trampa_Simple = CompruebaTrampaMonocapa(estrella, Enumeraciones.UsoTrampa.NORMAL)
+						PuntoCapturado = z - Complex.One
+						trampa_Simple = CompruebaTrampaMonocapa(PuntoCapturado, Enumeraciones.UsoTrampa.NORMAL)
 					End If
 
 					If usarFormaDeDistancia Then
@@ -238,7 +238,7 @@ Partial Friend Class AlgoritmoDibujo
 					ZepPuntoX = ZepPuntoX - Complex.One
 					If usarBooleanaDeEscape Then Norma_Inicial = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : Norma_Interna = CDbl(CompruebaTrampaMonocapa(auxPunto, Enumeraciones.UsoTrampa.ESCAPE).X) : Distancia_Normal = CDbl(CompruebaTrampaMonocapa(auxPuntoX, Enumeraciones.UsoTrampa.ESCAPE).X)
 
-					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZepPunto, ZepPuntoX, Iteraciones), estrella, Iteraciones, Coloracion, Colorem)
+					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZepPunto, ZepPuntoX, Iteraciones), PuntoCapturado, Iteraciones, Coloracion, Colorem)
 				End If
 
 			Else
@@ -337,7 +337,7 @@ Partial Friend Class AlgoritmoDibujo
 
 			ElseIf Tipo_Trampa = Enumeraciones.TipoTrampa.SIMPLE Then
 				Dim trampa_Simple As New PointF(-1.0F, 0.0F)
-				Dim estrella As Complex = Complex.Zero
+				Dim PuntoCapturado As Complex = Complex.Zero
 				Do While (Itera < Iteraciones) AndAlso ((Not usarBooleanaDeEscape AndAlso ComplexPlugin.Norma(z) <= auxiliar_RadioEscape2) OrElse ((usarBooleanaDeEscape AndAlso CompruebaTrampaMonocapa(z, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F) OrElse coloracionDeRetrato)) AndAlso (ComplexPlugin.Norma(z - Complex.One) >= Tolerancia)
 					z = Complex.Pow((Complex.Pow(z, 3) + 3 * (C - 1) * z + ((C - 1) * (C - 2))) / (3 * Complex.Pow(z, 2) + 3 * (C - 2) * z + ((C - 1) * (C - 2)) + 1), ExponenteDeZ)
 					If ComplexPlugin.IsNotValid(z) Then
@@ -345,8 +345,8 @@ Partial Friend Class AlgoritmoDibujo
 						Exit Do
 					End If
 					If trampa_Simple.X = -1.0F Then
-						estrella = z - Complex.One
-						trampa_Simple = CompruebaTrampaMonocapa(estrella, Enumeraciones.UsoTrampa.NORMAL)
+						PuntoCapturado = z - Complex.One
+						trampa_Simple = CompruebaTrampaMonocapa(PuntoCapturado, Enumeraciones.UsoTrampa.NORMAL)
 					End If
 					If usarFormaDeDistancia Then
 						Norma_Inicial = Math.Min(Norma_Inicial, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
@@ -368,7 +368,7 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 					' Nothing in place of the light value means no differential lighting. z is
 					' shifted to measure from 1, as in the lit branch.
-					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z - Complex.One, Complex.Zero, Nothing, estrella, Iteraciones, Coloracion, Colorem)
+					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z - Complex.One, Complex.Zero, Nothing, PuntoCapturado, Iteraciones, Coloracion, Colorem)
 				End If
 
 			Else
