@@ -228,7 +228,7 @@ Partial Friend Class AlgoritmoDibujo
 
                 ' X = -1 marks that nothing has been captured yet. The code tests it both to keep
                 ' only the first capture and, after the loop, to mean no capture.
-                Dim Treal As New PointF(-1, 0)
+                Dim CapturaUnica As New PointF(-1, 0)
                 Dim Punto_Rotado2 As Complex
 
                 Do While Iteración < Iteraciones AndAlso (ComplexPlugin.Norma(deltaz_anterior) >= Tolerancia OrElse RetratoFase)
@@ -272,9 +272,9 @@ Partial Friend Class AlgoritmoDibujo
                     ' The trap keeps being tested until a capture, and Punto_Rotado2 keeps the
                     ' orbit value from that capture. If nothing is captured, it holds the last
                     ' value tested.
-                    If Treal.X = -1 Then
+                    If CapturaUnica.X = -1 Then
 
-                        Treal = CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.NORMAL)
+                        CapturaUnica = CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.NORMAL)
 
                         Punto_Rotado2 = ZInicial
 
@@ -300,7 +300,7 @@ Partial Friend Class AlgoritmoDibujo
 
                 Loop
 
-                If Iteración = Iteraciones AndAlso auxOrigenColorUltimaIteracion > 0 AndAlso (Treal.X = -1 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA) Then
+                If Iteración = Iteraciones AndAlso auxOrigenColorUltimaIteracion > 0 AndAlso (CapturaUnica.X = -1 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA) Then
 
                     Return ColorUltimaIteracion
 
@@ -317,7 +317,7 @@ Partial Friend Class AlgoritmoDibujo
                     End If
 
                     Return DameColorTrampaMonocapa(
-                                           Treal,
+                                           CapturaUnica,
                                            Iteración,
                                            DistanciaMinima,
                                            deltaz_anterior,
@@ -497,7 +497,7 @@ Partial Friend Class AlgoritmoDibujo
 
             ElseIf Trampa = Enumeraciones.TipoTrampa.SIMPLE Then
 
-                Dim Treal As New PointF(-1, 0)
+                Dim CapturaUnica As New PointF(-1, 0)
                 Dim Punto_Rotado2 As Complex
 
                 Do While Iteración < Iteraciones AndAlso (ComplexPlugin.Norma(deltaz_anterior) >= Tolerancia OrElse RetratoFase)
@@ -520,9 +520,9 @@ Partial Friend Class AlgoritmoDibujo
 
                     ZInicial = ZInicial - deltaz_anterior
 
-                    If Treal.X = -1 Then
+                    If CapturaUnica.X = -1 Then
 
-                        Treal = CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.NORMAL)
+                        CapturaUnica = CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.NORMAL)
 
                         Punto_Rotado2 = ZInicial
 
@@ -544,7 +544,7 @@ Partial Friend Class AlgoritmoDibujo
 
                 Loop
 
-                If Iteración = Iteraciones AndAlso auxOrigenColorUltimaIteracion > 0 AndAlso (Treal.X = -1 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA) Then
+                If Iteración = Iteraciones AndAlso auxOrigenColorUltimaIteracion > 0 AndAlso (CapturaUnica.X = -1 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA) Then
 
                     Return ColorUltimaIteracion
 
@@ -561,7 +561,7 @@ Partial Friend Class AlgoritmoDibujo
                     End If
 
                     Return DameColorTrampaMonocapa(
-                                          Treal,
+                                          CapturaUnica,
                                           Iteración,
                                           DistanciaMinima,
                                           deltaz_anterior,
