@@ -19,7 +19,7 @@ Partial Friend Class AlgoritmoDibujo
         Dim Exponente As Double = Me.Parametros.ExponenteDeZ
         Dim RadioEscape2 As Double = Me.Parametros.auxRadioEscape2
         Dim CalcularDistancia As Boolean = Me.Parametros.auxUsarFormaDistancia
-        Dim DirigirCaosEscape As Boolean = Me.Parametros.auxUsarFormaEscape
+        Dim UsarFormaEscape As Boolean = Me.Parametros.auxUsarFormaEscape
         Dim Coloracion As Enumeraciones.AlgoritmoColoracion = Me.Parametros.Coloracion
         Dim RetratoFase As Boolean = (Coloracion = Enumeraciones.AlgoritmoColoracion.RETRATO_FASE)
         Dim Iteraciones As Integer = Me.Parametros.Iteraciones
@@ -75,7 +75,7 @@ Partial Friend Class AlgoritmoDibujo
                 ' runs to Iteraciones whatever the escape test says. Without escape shaping, a
                 ' point stops once Norma exceeds RadioEscape2. With escape shaping, it stops once
                 ' the escape trap returns X of -1.
-                While Iteracion < Iteraciones AndAlso ((Not DirigirCaosEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (DirigirCaosEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
+                While Iteracion < Iteraciones AndAlso ((Not UsarFormaEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (UsarFormaEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
                     PosicionUltimaIteracion2 = Punto0
                     Punto0 = Complex.Pow(Punto0, Exponente) + C
                     ' A result rejected by IsNotValid ends the orbit at zero without counting the
@@ -125,7 +125,7 @@ Partial Friend Class AlgoritmoDibujo
                 If Iteracion = Iteraciones AndAlso Me.auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then Return Paleta.DameColor(Iteracion Mod Paleta.Longitud)
                 ' Escape shaping replaces the accumulated minimum distances with the escape trap
                 ' value at the position before the final step.
-                If DirigirCaosEscape Then
+                If UsarFormaEscape Then
                     DistanciaTrampa = CompruebaTrampaMonocapa(PosicionUltimaIteracion2, Enumeraciones.UsoTrampa.ESCAPE).X
                     DistanciaTrampaExtra = CompruebaTrampaMonocapa(PuntoMasAux, Enumeraciones.UsoTrampa.ESCAPE).X
                     DistanciaTrampa0 = CompruebaTrampaMonocapa(PuntoMas0Aux, Enumeraciones.UsoTrampa.ESCAPE).X
@@ -135,7 +135,7 @@ Partial Friend Class AlgoritmoDibujo
                 ' X = -1 marks that nothing has been captured yet. Once a check returns another X,
                 ' later steps stop checking and the first capture is kept.
                 Dim PrimeraCaptura As New PointF(-1, 0) 'PosicionPrimeraCaptura
-                While Iteracion < Iteraciones AndAlso ((Not DirigirCaosEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (DirigirCaosEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
+                While Iteracion < Iteraciones AndAlso ((Not UsarFormaEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (UsarFormaEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
                     PosicionUltimaIteracion2 = Punto0
                     Punto0 = Complex.Pow(Punto0, Exponente) + C
                     If ComplexPlugin.IsNotValid(Punto0) Then
@@ -171,7 +171,7 @@ Partial Friend Class AlgoritmoDibujo
                 End If
                 If Iteracion = Iteraciones AndAlso Me.auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then Return Paleta.DameColor(Iteracion Mod Paleta.Longitud)
                 'Comprobamos las distancias extremas y pico
-                If DirigirCaosEscape Then
+                If UsarFormaEscape Then
                     DistanciaTrampa = CompruebaTrampaMonocapa(PosicionUltimaIteracion2, Enumeraciones.UsoTrampa.ESCAPE).X
                     DistanciaTrampaExtra = CompruebaTrampaMonocapa(PuntoMasAux, Enumeraciones.UsoTrampa.ESCAPE).X
                     DistanciaTrampa0 = CompruebaTrampaMonocapa(PuntoMas0Aux, Enumeraciones.UsoTrampa.ESCAPE).X
@@ -180,7 +180,7 @@ Partial Friend Class AlgoritmoDibujo
             End If
             ' This is reached only when the trap type is neither MULTIPLE nor SIMPLE, so no
             ' captures are tracked.
-            While Iteracion < Iteraciones AndAlso ((Not DirigirCaosEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (DirigirCaosEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
+            While Iteracion < Iteraciones AndAlso ((Not UsarFormaEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (UsarFormaEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
                 PosicionUltimaIteracion2 = Punto0
                 Punto0 = Complex.Pow(Punto0, Exponente) + C
                 If ComplexPlugin.IsNotValid(Punto0) Then
@@ -209,7 +209,7 @@ Partial Friend Class AlgoritmoDibujo
             ' Without traps, a point that never escapes takes ColorTrayectoria whenever a colour
             ' source is set. Otherwise it is coloured and lit like an escaped point.
             If Iteracion = Iteraciones AndAlso auxOrigenColorUltimaIteracion > Enumeraciones.OrigenColorUltimaIteracion.POR_DEFECTO Then Return ColorTrayectoria
-            If DirigirCaosEscape Then
+            If UsarFormaEscape Then
                 DistanciaTrampa = CompruebaTrampaMonocapa(PosicionUltimaIteracion2, Enumeraciones.UsoTrampa.ESCAPE).X
                 DistanciaTrampaExtra = CompruebaTrampaMonocapa(PuntoMasAux, Enumeraciones.UsoTrampa.ESCAPE).X
                 DistanciaTrampa0 = CompruebaTrampaMonocapa(PuntoMas0Aux, Enumeraciones.UsoTrampa.ESCAPE).X
@@ -218,7 +218,7 @@ Partial Friend Class AlgoritmoDibujo
         Else
             If TipoTrampa = Enumeraciones.TipoTrampa.MULTIPLE Then
                 Dim Capturas As New TrampaOrbital.Capturas(-1)
-                While Iteracion < Iteraciones AndAlso ((Not DirigirCaosEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (DirigirCaosEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
+                While Iteracion < Iteraciones AndAlso ((Not UsarFormaEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (UsarFormaEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
                     Punto0 = Complex.Pow(Punto0, Exponente) + C
                     If ComplexPlugin.IsNotValid(Punto0) Then
                         Punto0 = Complex.Zero
@@ -240,7 +240,7 @@ Partial Friend Class AlgoritmoDibujo
                 Return DameColorTrampaMulticapa(Capturas, Iteracion, DistanciaTrampa, Punto0, B, 0.0#, Iteraciones, Coloracion, ColorTrayectoria)
             ElseIf TipoTrampa = Enumeraciones.TipoTrampa.SIMPLE Then
                 Dim PrimeraCaptura As New PointF(-1, 0) 'PosicionPrimeraCaptura
-                While Iteracion < Iteraciones AndAlso ((Not DirigirCaosEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (DirigirCaosEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
+                While Iteracion < Iteraciones AndAlso ((Not UsarFormaEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (UsarFormaEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
                     Punto0 = Complex.Pow(Punto0, Exponente) + C
                     If ComplexPlugin.IsNotValid(Punto0) Then
                         Punto0 = Complex.Zero
@@ -263,7 +263,7 @@ Partial Friend Class AlgoritmoDibujo
                 If Iteracion = Iteraciones AndAlso Me.auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then Return Paleta.DameColor(Iteracion Mod Paleta.Longitud)
                 Return DameColorTrampaMonocapa(PrimeraCaptura, Iteracion, DistanciaTrampa, Punto0, B, 0.0#, PosicionPrimeraCapturaBase, Iteraciones, Coloracion, ColorTrayectoria)
             End If
-            While Iteracion < Iteraciones AndAlso ((Not DirigirCaosEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (DirigirCaosEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
+            While Iteracion < Iteraciones AndAlso ((Not UsarFormaEscape AndAlso ComplexPlugin.Norma(Punto0) <= RadioEscape2) OrElse (UsarFormaEscape AndAlso (CompruebaTrampaMonocapa(Punto0, Enumeraciones.UsoTrampa.ESCAPE).X > -1) OrElse RetratoFase))
                 Punto0 = Complex.Pow(Punto0, Exponente) + C
                 If ComplexPlugin.IsNotValid(Punto0) Then
                     Punto0 = Complex.Zero
