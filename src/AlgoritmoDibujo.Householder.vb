@@ -23,7 +23,7 @@ Partial Friend Class AlgoritmoDibujo
             Dim Exponente_z As Double = .ExponenteDeZ
 
             Dim AlgColoracion As AlgoritmoColoracion = .Coloracion
-            Dim AlgebraColoracion As Boolean = AlgColoracion = AlgoritmoColoracion.RETRATO_FASE
+            Dim EsRetratoFase As Boolean = AlgColoracion = AlgoritmoColoracion.RETRATO_FASE
             Dim Iteraciones As Integer = .Iteraciones
 
             Dim PaletaEnUso As Paleta = .PaletaPrincipal
@@ -81,7 +81,7 @@ Partial Friend Class AlgoritmoDibujo
                     ' FUNCION_R1 starts at 1, so the first test compares the norm of 1 with
                     ' Tolerancia. With RETRATO_FASE the tolerance is ignored, and every pixel runs
                     ' all Iteraciones passes unless a step turns invalid.
-                    Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse AlgebraColoracion))
+                    Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse EsRetratoFase))
 
                         ' The trap distance is taken before the step. It covers the starting point
                         ' and every iterate except the final one.
@@ -167,7 +167,7 @@ Partial Friend Class AlgoritmoDibujo
                 ElseIf (TipoTrampaOrbital = TipoTrampa.SIMPLE) Then
                     Dim Traza As New PointF(-1, 0)
                     Dim PuntoTrazaOrbitalNormalizado As Complex = Nothing
-                    Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse AlgebraColoracion))
+                    Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse EsRetratoFase))
 
                         If (auxUsarFormaDistancia) Then
                             DistanciaMin = Min(DistanciaMin, CDbl(CompruebaTrampaMonocapa(PuntoRotado, UsoTrampa.DISTANCIA).X))
@@ -233,7 +233,7 @@ Partial Friend Class AlgoritmoDibujo
                         Return DameColorTrampaMonocapa(Traza, i, DistanciaMin, FUNCION_R1, FUNCION_R1Anterior, DameLuzToleranciaDif(i, DistanciaMin, DistanciaMinPx, DistanciaMinPy, PuntoRotado, PuntoRotadoPxX, PuntoRotadoPxY, FUNCION_R1Anterior, FUNCION_R2Anterior, FUNCION_R3Anterior, Iteraciones), PuntoTrazaOrbitalNormalizado, Iteraciones, AlgColoracion, ColorUltimaIteracion)
                     End If
                 Else
-                    Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse AlgebraColoracion))
+                    Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse EsRetratoFase))
 
                         If (auxUsarFormaDistancia) Then
                             DistanciaMin = Min(DistanciaMin, CDbl(CompruebaTrampaMonocapa(PuntoRotado, UsoTrampa.DISTANCIA).X))
@@ -289,7 +289,7 @@ Partial Friend Class AlgoritmoDibujo
             Else
                 If (TipoTrampaOrbital = TipoTrampa.MULTIPLE) Then
                     Dim Traza As New TrampaOrbital.Capturas(-1)
-                    Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse AlgebraColoracion))
+                    Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse EsRetratoFase))
 
                         If (auxUsarFormaDistancia) Then
                             DistanciaMin = Min(DistanciaMin, CDbl(CompruebaTrampaMonocapa(PuntoRotado, UsoTrampa.DISTANCIA).X))
@@ -334,7 +334,7 @@ Partial Friend Class AlgoritmoDibujo
                     Dim Traza As New PointF(-1, 0)
                     Dim PuntoTrazaOrbitalNormalizado As Complex = Nothing
 
-                    Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse AlgebraColoracion))
+                    Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse EsRetratoFase))
 
                         If (auxUsarFormaDistancia) Then
                             DistanciaMin = Min(DistanciaMin, CDbl(CompruebaTrampaMonocapa(PuntoRotado, UsoTrampa.DISTANCIA).X))
@@ -382,7 +382,7 @@ Partial Friend Class AlgoritmoDibujo
             ' Reached only when the lighting mode is not DIFERENCIACION and the trap type is
             ' neither MULTIPLE nor SIMPLE, because every other branch above returns. This is the
             ' plain path, with no trap and no relief light.
-            Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse AlgebraColoracion))
+            Do While ((i < Iteraciones) AndAlso (ComplexPlugin.Norma(FUNCION_R1) >= Tolerancia OrElse EsRetratoFase))
 
                 If (auxUsarFormaDistancia) Then
                     DistanciaMin = Min(DistanciaMin, CDbl(CompruebaTrampaMonocapa(PuntoRotado, UsoTrampa.DISTANCIA).X))
