@@ -20,7 +20,7 @@ Partial Friend Class AlgoritmoDibujo
 		Dim tipoPlano As Enumeraciones.TipoPlano = Parametros.Plano
 
 		'Parámetros algoritmo
-		Dim Colorem As Color = Parametros.ColorUltimaIteracion
+		Dim ColorUltimaIteracion As Color = Parametros.ColorUltimaIteracion
 
 		'Parámetros Julia
 		Dim IteracionJ As Integer = Parametros.IteracionJ
@@ -153,7 +153,7 @@ Partial Friend Class AlgoritmoDibujo
 				' colour source is set. It also needs either no trap captures or the ON_TRAP
 				' position.
 				If (Itera = Iteraciones AndAlso CByte(auxOrigenColorUltimaIteracion) > 0) AndAlso (capturas.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA) Then
-					resultado_Final = Colorem
+					resultado_Final = ColorUltimaIteracion
 					''si se ha definido un color especial, lo devolvemos.
 				ElseIf Itera = Iteraciones AndAlso auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
 					' This branch is reached only when the colour source is 0 and the position is
@@ -179,7 +179,7 @@ Partial Friend Class AlgoritmoDibujo
 
 
 					'El color de la última iteración dentro de la trampa afecta a la coloración de las capas intermedias.
-					resultado_Final = DameColorTrampaMulticapa(capturas, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZepPunto, ZepPuntoX, Iteraciones), Iteraciones, Coloracion, Colorem)
+					resultado_Final = DameColorTrampaMulticapa(capturas, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZepPunto, ZepPuntoX, Iteraciones), Iteraciones, Coloracion, ColorUltimaIteracion)
 				End If
 
 			ElseIf Tipo_Trampa = Enumeraciones.TipoTrampa.SIMPLE Then
@@ -223,7 +223,7 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 				Loop
 				If (Itera = Iteraciones AndAlso CByte(auxOrigenColorUltimaIteracion) > 0) AndAlso (trampa_Simple.X = -1.0F OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA) Then
-					resultado_Final = Colorem
+					resultado_Final = ColorUltimaIteracion
 					''si se ha definido un color especial, lo devolvemos.
 				ElseIf Itera = Iteraciones AndAlso auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
 					resultado_Final = miPaleta.DameColor(Itera Mod miPaleta.Longitud)
@@ -238,7 +238,7 @@ Partial Friend Class AlgoritmoDibujo
 					ZepPuntoX = ZepPuntoX - Complex.One
 					If usarBooleanaDeEscape Then Norma_Inicial = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : Norma_Interna = CDbl(CompruebaTrampaMonocapa(auxPunto, Enumeraciones.UsoTrampa.ESCAPE).X) : Distancia_Normal = CDbl(CompruebaTrampaMonocapa(auxPuntoX, Enumeraciones.UsoTrampa.ESCAPE).X)
 
-					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZepPunto, ZepPuntoX, Iteraciones), PuntoCapturado, Iteraciones, Coloracion, Colorem)
+					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZepPunto, ZepPuntoX, Iteraciones), PuntoCapturado, Iteraciones, Coloracion, ColorUltimaIteracion)
 				End If
 
 			Else
@@ -276,9 +276,9 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 				Loop
 				' Without traps, reaching the limit with a colour source set always yields
-				' Colorem, with no ON_TRAP alternative.
+				' ColorUltimaIteracion, with no ON_TRAP alternative.
 				If Itera = Iteraciones AndAlso CByte(auxOrigenColorUltimaIteracion) > 0 Then
-					resultado_Final = Colorem
+					resultado_Final = ColorUltimaIteracion
 				Else
 					If ColoracionJ = Enumeraciones.EstadosColoracionJ.ACTIVADO AndAlso Itera > IteracionJ Then
 						Itera = Itera - IteracionJ
@@ -321,7 +321,7 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 				Loop
 				If (Itera = Iteraciones AndAlso CByte(auxOrigenColorUltimaIteracion) > 0) AndAlso (capturas.NumeroCapturas = 0 OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA) Then
-					resultado_Final = Colorem
+					resultado_Final = ColorUltimaIteracion
 					''si se ha definido un color especial, lo devolvemos.
 				ElseIf Itera = Iteraciones AndAlso auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
 					resultado_Final = miPaleta.DameColor(Itera Mod miPaleta.Longitud)
@@ -332,7 +332,7 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 
 					''El color de la última iteración dentro de la trampa afecta a la coloración de las capas intermedias.
-					resultado_Final = DameColorTrampaMulticapa(capturas, Itera, Norma_Inicial, z - Complex.One, Complex.Zero, Nothing, Iteraciones, Coloracion, Colorem)
+					resultado_Final = DameColorTrampaMulticapa(capturas, Itera, Norma_Inicial, z - Complex.One, Complex.Zero, Nothing, Iteraciones, Coloracion, ColorUltimaIteracion)
 				End If
 
 			ElseIf Tipo_Trampa = Enumeraciones.TipoTrampa.SIMPLE Then
@@ -357,7 +357,7 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 				Loop
 				If (Itera = Iteraciones AndAlso CByte(auxOrigenColorUltimaIteracion) > 0) AndAlso (trampa_Simple.X = -1.0F OrElse auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA) Then
-					resultado_Final = Colorem
+					resultado_Final = ColorUltimaIteracion
 					''si se ha definido un color especial, lo devolvemos.
 				ElseIf Itera = Iteraciones AndAlso auxPosicionUltimaIteracion = Enumeraciones.PosicionUltimaIteracion.SOBRE_TRAMPA Then
 					resultado_Final = miPaleta.DameColor(Itera Mod miPaleta.Longitud)
@@ -368,7 +368,7 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 					' Nothing in place of the light value means no differential lighting. z is
 					' shifted to measure from 1, as in the lit branch.
-					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z - Complex.One, Complex.Zero, Nothing, PuntoCapturado, Iteraciones, Coloracion, Colorem)
+					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z - Complex.One, Complex.Zero, Nothing, PuntoCapturado, Iteraciones, Coloracion, ColorUltimaIteracion)
 				End If
 
 			Else
@@ -388,7 +388,7 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 				Loop
 				If Itera = Iteraciones AndAlso CByte(auxOrigenColorUltimaIteracion) > 0 Then
-					resultado_Final = Colorem
+					resultado_Final = ColorUltimaIteracion
 				Else
 					If ColoracionJ = Enumeraciones.EstadosColoracionJ.ACTIVADO AndAlso Itera > IteracionJ Then
 						Itera = Itera - IteracionJ
