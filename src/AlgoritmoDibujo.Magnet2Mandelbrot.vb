@@ -80,10 +80,10 @@ Partial Friend Class AlgoritmoDibujo
 			' Differential lighting runs two more orbits, one for the point shifted by SaltoX on
 			' the real axis and one shifted by SaltoY on the imaginary axis. Both start from the
 			' same initial z.
-			Dim ZepPunto As Complex = z
-			Dim ZepPuntoX As Complex = z
-			Dim auxPunto As Complex = Complex.Zero
-			Dim auxPuntoX As Complex = Complex.Zero
+			Dim ZX As Complex = z
+			Dim ZY As Complex = z
+			Dim ZXAnterior As Complex = Complex.Zero
+			Dim ZYAnterior As Complex = Complex.Zero
 
 			''Aplicamos giro y distorsión si procede.
 			Dim cX As Complex = ComplexPlugin.Rotar(Punto + SaltoX, giroFinal)
@@ -121,23 +121,23 @@ Partial Friend Class AlgoritmoDibujo
 					' last-iteration colour is not used.
 					If ComplexPlugin.IsNotValid(z) Then
 						z = Complex.Zero
-						ZepPunto = Complex.Zero
-						ZepPuntoX = Complex.Zero
+						ZX = Complex.Zero
+						ZY = Complex.Zero
 						CInterno = Complex.Zero
 						Exit Do
 					End If
 					' These keep the neighbour values from before this step. Like CInterno, they
 					' feed the final escape-shape measure, which is taken at the last point still
 					' inside the shape.
-					auxPunto = ZepPunto
-					auxPuntoX = ZepPuntoX
-					ZepPunto = Complex.Pow((Complex.Pow(ZepPunto, 3) + 3 * (cX - 1) * ZepPunto + ((cX - 1) * (cX - 2))) / (3 * Complex.Pow(ZepPunto, 2) + 3 * (cX - 2) * ZepPunto + ((cX - 1) * (cX - 2)) + 1), ExponenteDeZ)
-					ZepPuntoX = Complex.Pow((Complex.Pow(ZepPuntoX, 3) + 3 * (cY - 1) * ZepPuntoX + ((cY - 1) * (cY - 2))) / (3 * Complex.Pow(ZepPuntoX, 2) + 3 * (cY - 2) * ZepPuntoX + ((cY - 1) * (cY - 2)) + 1), ExponenteDeZ)
+					ZXAnterior = ZX
+					ZYAnterior = ZY
+					ZX = Complex.Pow((Complex.Pow(ZX, 3) + 3 * (cX - 1) * ZX + ((cX - 1) * (cX - 2))) / (3 * Complex.Pow(ZX, 2) + 3 * (cX - 2) * ZX + ((cX - 1) * (cX - 2)) + 1), ExponenteDeZ)
+					ZY = Complex.Pow((Complex.Pow(ZY, 3) + 3 * (cY - 1) * ZY + ((cY - 1) * (cY - 2))) / (3 * Complex.Pow(ZY, 2) + 3 * (cY - 2) * ZY + ((cY - 1) * (cY - 2)) + 1), ExponenteDeZ)
 					CompruebaTrampaMulticapa(z - Complex.One, Itera, capturas)
 					If usarFormaDeDistancia Then
 						Norma_Inicial = Math.Min(Norma_Inicial, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Norma_Interna = Math.Min(Norma_Interna, CDbl(CompruebaTrampaMonocapa(ZepPunto - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Distancia_Normal = Math.Min(Distancia_Normal, CDbl(CompruebaTrampaMonocapa(ZepPuntoX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Norma_Interna = Math.Min(Norma_Interna, CDbl(CompruebaTrampaMonocapa(ZX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Distancia_Normal = Math.Min(Distancia_Normal, CDbl(CompruebaTrampaMonocapa(ZY - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
 					End If
 					Itera += 1
 					' Itera is incremented before this check, so an IteracionJ of 0 or above
@@ -170,16 +170,16 @@ Partial Friend Class AlgoritmoDibujo
 					z = z - Complex.One
 					' All orbits are shifted by the same amount before lighting, so the three
 					' values stay comparable. The trap tests also measure from z - 1.
-					ZepPunto = ZepPunto - Complex.One
-					ZepPuntoX = ZepPuntoX - Complex.One
+					ZX = ZX - Complex.One
+					ZY = ZY - Complex.One
 					' With the escape shape active, the distance values are replaced by the ESCAPE
 					' measure of the last inside points. The values gathered by Math.Min are then
 					' discarded.
-					If usarBooleanaDeEscape Then Norma_Inicial = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : Norma_Interna = CDbl(CompruebaTrampaMonocapa(auxPunto, Enumeraciones.UsoTrampa.ESCAPE).X) : Distancia_Normal = CDbl(CompruebaTrampaMonocapa(auxPuntoX, Enumeraciones.UsoTrampa.ESCAPE).X)
+					If usarBooleanaDeEscape Then Norma_Inicial = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : Norma_Interna = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : Distancia_Normal = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
 
 
 					'El color de la última iteración dentro de la trampa afecta a la coloración de las capas intermedias.
-					resultado_Final = DameColorTrampaMulticapa(capturas, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZepPunto, ZepPuntoX, Iteraciones), Iteraciones, Coloracion, ColorUltimaIteracion)
+					resultado_Final = DameColorTrampaMulticapa(capturas, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZX, ZY, Iteraciones), Iteraciones, Coloracion, ColorUltimaIteracion)
 				End If
 
 			ElseIf Tipo_Trampa = Enumeraciones.TipoTrampa.SIMPLE Then
@@ -193,15 +193,15 @@ Partial Friend Class AlgoritmoDibujo
 					z = Complex.Pow((Complex.Pow(z, 3) + 3 * (C - 1) * z + ((C - 1) * (C - 2))) / (3 * Complex.Pow(z, 2) + 3 * (C - 2) * z + ((C - 1) * (C - 2)) + 1), ExponenteDeZ)
 					If ComplexPlugin.IsNotValid(z) Then
 						z = Complex.Zero
-						ZepPunto = Complex.Zero
-						ZepPuntoX = Complex.Zero
+						ZX = Complex.Zero
+						ZY = Complex.Zero
 						CInterno = Complex.Zero
 						Exit Do
 					End If
-					auxPunto = ZepPunto
-					auxPuntoX = ZepPuntoX
-					ZepPunto = Complex.Pow((Complex.Pow(ZepPunto, 3) + 3 * (cX - 1) * ZepPunto + ((cX - 1) * (cX - 2))) / (3 * Complex.Pow(ZepPunto, 2) + 3 * (cX - 2) * ZepPunto + ((cX - 1) * (cX - 2)) + 1), ExponenteDeZ)
-					ZepPuntoX = Complex.Pow((Complex.Pow(ZepPuntoX, 3) + 3 * (cY - 1) * ZepPuntoX + ((cY - 1) * (cY - 2))) / (3 * Complex.Pow(ZepPuntoX, 2) + 3 * (cY - 2) * ZepPuntoX + ((cY - 1) * (cY - 2)) + 1), ExponenteDeZ)
+					ZXAnterior = ZX
+					ZYAnterior = ZY
+					ZX = Complex.Pow((Complex.Pow(ZX, 3) + 3 * (cX - 1) * ZX + ((cX - 1) * (cX - 2))) / (3 * Complex.Pow(ZX, 2) + 3 * (cX - 2) * ZX + ((cX - 1) * (cX - 2)) + 1), ExponenteDeZ)
+					ZY = Complex.Pow((Complex.Pow(ZY, 3) + 3 * (cY - 1) * ZY + ((cY - 1) * (cY - 2))) / (3 * Complex.Pow(ZY, 2) + 3 * (cY - 2) * ZY + ((cY - 1) * (cY - 2)) + 1), ExponenteDeZ)
 
 					' An X of -1 marks that no trap has been hit yet. Only the first capture and
 					' its point (PuntoCapturado) are kept, and no later iteration re-tests the trap.
@@ -212,8 +212,8 @@ Partial Friend Class AlgoritmoDibujo
 
 					If usarFormaDeDistancia Then
 						Norma_Inicial = Math.Min(Norma_Inicial, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Norma_Interna = Math.Min(Norma_Interna, CDbl(CompruebaTrampaMonocapa(ZepPunto - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Distancia_Normal = Math.Min(Distancia_Normal, CDbl(CompruebaTrampaMonocapa(ZepPuntoX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Norma_Interna = Math.Min(Norma_Interna, CDbl(CompruebaTrampaMonocapa(ZX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Distancia_Normal = Math.Min(Distancia_Normal, CDbl(CompruebaTrampaMonocapa(ZY - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
 					End If
 					Itera += 1
 					If Itera = IteracionJ Then
@@ -234,11 +234,11 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 					''Importante
 					z = z - Complex.One
-					ZepPunto = ZepPunto - Complex.One
-					ZepPuntoX = ZepPuntoX - Complex.One
-					If usarBooleanaDeEscape Then Norma_Inicial = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : Norma_Interna = CDbl(CompruebaTrampaMonocapa(auxPunto, Enumeraciones.UsoTrampa.ESCAPE).X) : Distancia_Normal = CDbl(CompruebaTrampaMonocapa(auxPuntoX, Enumeraciones.UsoTrampa.ESCAPE).X)
+					ZX = ZX - Complex.One
+					ZY = ZY - Complex.One
+					If usarBooleanaDeEscape Then Norma_Inicial = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : Norma_Interna = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : Distancia_Normal = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
 
-					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZepPunto, ZepPuntoX, Iteraciones), PuntoCapturado, Iteraciones, Coloracion, ColorUltimaIteracion)
+					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZX, ZY, Iteraciones), PuntoCapturado, Iteraciones, Coloracion, ColorUltimaIteracion)
 				End If
 
 			Else
@@ -249,23 +249,23 @@ Partial Friend Class AlgoritmoDibujo
 
 					If ComplexPlugin.IsNotValid(z) Then
 						z = Complex.Zero
-						ZepPunto = Complex.Zero
-						ZepPuntoX = Complex.Zero
+						ZX = Complex.Zero
+						ZY = Complex.Zero
 						CInterno = Complex.Zero
 						Exit Do
 					End If
 
 					'' = = = = = = = = = = =
-					auxPunto = ZepPunto
-					auxPuntoX = ZepPuntoX
+					ZXAnterior = ZX
+					ZYAnterior = ZY
 
-					ZepPunto = Complex.Pow((Complex.Pow(ZepPunto, 3) + 3 * (cX - 1) * ZepPunto + ((cX - 1) * (cX - 2))) / (3 * Complex.Pow(ZepPunto, 2) + 3 * (cX - 2) * ZepPunto + ((cX - 1) * (cX - 2)) + 1), ExponenteDeZ)
-					ZepPuntoX = Complex.Pow((Complex.Pow(ZepPuntoX, 3) + 3 * (cY - 1) * ZepPuntoX + ((cY - 1) * (cY - 2))) / (3 * Complex.Pow(ZepPuntoX, 2) + 3 * (cY - 2) * ZepPuntoX + ((cY - 1) * (cY - 2)) + 1), ExponenteDeZ)
+					ZX = Complex.Pow((Complex.Pow(ZX, 3) + 3 * (cX - 1) * ZX + ((cX - 1) * (cX - 2))) / (3 * Complex.Pow(ZX, 2) + 3 * (cX - 2) * ZX + ((cX - 1) * (cX - 2)) + 1), ExponenteDeZ)
+					ZY = Complex.Pow((Complex.Pow(ZY, 3) + 3 * (cY - 1) * ZY + ((cY - 1) * (cY - 2))) / (3 * Complex.Pow(ZY, 2) + 3 * (cY - 2) * ZY + ((cY - 1) * (cY - 2)) + 1), ExponenteDeZ)
 
 					If usarFormaDeDistancia Then
 						Norma_Inicial = Math.Min(Norma_Inicial, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Norma_Interna = Math.Min(Norma_Interna, CDbl(CompruebaTrampaMonocapa(ZepPunto - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Distancia_Normal = Math.Min(Distancia_Normal, CDbl(CompruebaTrampaMonocapa(ZepPuntoX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Norma_Interna = Math.Min(Norma_Interna, CDbl(CompruebaTrampaMonocapa(ZX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Distancia_Normal = Math.Min(Distancia_Normal, CDbl(CompruebaTrampaMonocapa(ZY - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
 					End If
 
 					Itera += 1
@@ -285,12 +285,12 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 					''Importante
 					z = z - Complex.One
-					ZepPunto = ZepPunto - Complex.One
-					ZepPuntoX = ZepPuntoX - Complex.One
-					If usarBooleanaDeEscape Then Norma_Inicial = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : Norma_Interna = CDbl(CompruebaTrampaMonocapa(auxPunto, Enumeraciones.UsoTrampa.ESCAPE).X) : Distancia_Normal = CDbl(CompruebaTrampaMonocapa(auxPuntoX, Enumeraciones.UsoTrampa.ESCAPE).X)
+					ZX = ZX - Complex.One
+					ZY = ZY - Complex.One
+					If usarBooleanaDeEscape Then Norma_Inicial = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : Norma_Interna = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : Distancia_Normal = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
 					' The base colour is computed first and then lit with the light from the three
 					' orbits.
-					resultado_Final = IluminaColor(DameColorBase(Itera, Iteraciones, Coloracion, Norma_Inicial, z, Complex.Zero), DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZepPunto, ZepPuntoX, Iteraciones))
+					resultado_Final = IluminaColor(DameColorBase(Itera, Iteraciones, Coloracion, Norma_Inicial, z, Complex.Zero), DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZX, ZY, Iteraciones))
 
 				End If
 			End If
