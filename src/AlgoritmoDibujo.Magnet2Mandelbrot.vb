@@ -58,7 +58,7 @@ Partial Friend Class AlgoritmoDibujo
 		Dim Itera As Integer = 0
 		' This is the largest palette index. It also serves as the initial value for the distance
 		' minimum.
-		Dim Norma_Inicial As Double = CDbl(miPaleta.Longitud - 1)
+		Dim Distancia As Double = CDbl(miPaleta.Longitud - 1)
 		Dim C As Complex = ComplexPlugin.Rotar(Punto, giroFinal)
 
 		'si plano mirror
@@ -103,8 +103,8 @@ Partial Friend Class AlgoritmoDibujo
 
 			' The three running minima start at the palette top. With a palette of 256 entries
 			' they start at 255, so any trap distance below that replaces them.
-			Dim Norma_Interna As Double = Norma_Inicial
-			Dim Distancia_Normal As Double = Norma_Inicial
+			Dim DistanciaX As Double = Distancia
+			Dim DistanciaY As Double = Distancia
 
 			If Tipo_Trampa = Enumeraciones.TipoTrampa.MULTIPLE Then
 
@@ -135,9 +135,9 @@ Partial Friend Class AlgoritmoDibujo
 					ZY = Complex.Pow((Complex.Pow(ZY, 3) + 3 * (cY - 1) * ZY + ((cY - 1) * (cY - 2))) / (3 * Complex.Pow(ZY, 2) + 3 * (cY - 2) * ZY + ((cY - 1) * (cY - 2)) + 1), ExponenteDeZ)
 					CompruebaTrampaMulticapa(z - Complex.One, Itera, capturas)
 					If usarFormaDeDistancia Then
-						Norma_Inicial = Math.Min(Norma_Inicial, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Norma_Interna = Math.Min(Norma_Interna, CDbl(CompruebaTrampaMonocapa(ZX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Distancia_Normal = Math.Min(Distancia_Normal, CDbl(CompruebaTrampaMonocapa(ZY - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Distancia = Math.Min(Distancia, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						DistanciaX = Math.Min(DistanciaX, CDbl(CompruebaTrampaMonocapa(ZX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						DistanciaY = Math.Min(DistanciaY, CDbl(CompruebaTrampaMonocapa(ZY - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
 					End If
 					Itera += 1
 					' Itera is incremented before this check, so an IteracionJ of 0 or above
@@ -175,11 +175,11 @@ Partial Friend Class AlgoritmoDibujo
 					' With the escape shape active, the distance values are replaced by the ESCAPE
 					' measure of the last inside points. The values gathered by Math.Min are then
 					' discarded.
-					If usarBooleanaDeEscape Then Norma_Inicial = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : Norma_Interna = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : Distancia_Normal = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
+					If usarBooleanaDeEscape Then Distancia = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaX = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaY = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
 
 
 					'El color de la última iteración dentro de la trampa afecta a la coloración de las capas intermedias.
-					resultado_Final = DameColorTrampaMulticapa(capturas, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZX, ZY, Iteraciones), Iteraciones, Coloracion, ColorUltimaIteracion)
+					resultado_Final = DameColorTrampaMulticapa(capturas, Itera, Distancia, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Distancia, DistanciaX, DistanciaY, z, ZX, ZY, Iteraciones), Iteraciones, Coloracion, ColorUltimaIteracion)
 				End If
 
 			ElseIf Tipo_Trampa = Enumeraciones.TipoTrampa.SIMPLE Then
@@ -211,9 +211,9 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 
 					If usarFormaDeDistancia Then
-						Norma_Inicial = Math.Min(Norma_Inicial, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Norma_Interna = Math.Min(Norma_Interna, CDbl(CompruebaTrampaMonocapa(ZX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Distancia_Normal = Math.Min(Distancia_Normal, CDbl(CompruebaTrampaMonocapa(ZY - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Distancia = Math.Min(Distancia, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						DistanciaX = Math.Min(DistanciaX, CDbl(CompruebaTrampaMonocapa(ZX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						DistanciaY = Math.Min(DistanciaY, CDbl(CompruebaTrampaMonocapa(ZY - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
 					End If
 					Itera += 1
 					If Itera = IteracionJ Then
@@ -236,9 +236,9 @@ Partial Friend Class AlgoritmoDibujo
 					z = z - Complex.One
 					ZX = ZX - Complex.One
 					ZY = ZY - Complex.One
-					If usarBooleanaDeEscape Then Norma_Inicial = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : Norma_Interna = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : Distancia_Normal = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
+					If usarBooleanaDeEscape Then Distancia = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaX = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaY = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
 
-					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZX, ZY, Iteraciones), PuntoCapturado, Iteraciones, Coloracion, ColorUltimaIteracion)
+					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Distancia, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Distancia, DistanciaX, DistanciaY, z, ZX, ZY, Iteraciones), PuntoCapturado, Iteraciones, Coloracion, ColorUltimaIteracion)
 				End If
 
 			Else
@@ -263,9 +263,9 @@ Partial Friend Class AlgoritmoDibujo
 					ZY = Complex.Pow((Complex.Pow(ZY, 3) + 3 * (cY - 1) * ZY + ((cY - 1) * (cY - 2))) / (3 * Complex.Pow(ZY, 2) + 3 * (cY - 2) * ZY + ((cY - 1) * (cY - 2)) + 1), ExponenteDeZ)
 
 					If usarFormaDeDistancia Then
-						Norma_Inicial = Math.Min(Norma_Inicial, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Norma_Interna = Math.Min(Norma_Interna, CDbl(CompruebaTrampaMonocapa(ZX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
-						Distancia_Normal = Math.Min(Distancia_Normal, CDbl(CompruebaTrampaMonocapa(ZY - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Distancia = Math.Min(Distancia, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						DistanciaX = Math.Min(DistanciaX, CDbl(CompruebaTrampaMonocapa(ZX - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						DistanciaY = Math.Min(DistanciaY, CDbl(CompruebaTrampaMonocapa(ZY - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
 					End If
 
 					Itera += 1
@@ -287,10 +287,10 @@ Partial Friend Class AlgoritmoDibujo
 					z = z - Complex.One
 					ZX = ZX - Complex.One
 					ZY = ZY - Complex.One
-					If usarBooleanaDeEscape Then Norma_Inicial = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : Norma_Interna = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : Distancia_Normal = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
+					If usarBooleanaDeEscape Then Distancia = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaX = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaY = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
 					' The base colour is computed first and then lit with the light from the three
 					' orbits.
-					resultado_Final = IluminaColor(DameColorBase(Itera, Iteraciones, Coloracion, Norma_Inicial, z, Complex.Zero), DameLuzRadioEscapeDif(Itera, Norma_Inicial, Norma_Interna, Distancia_Normal, z, ZX, ZY, Iteraciones))
+					resultado_Final = IluminaColor(DameColorBase(Itera, Iteraciones, Coloracion, Distancia, z, Complex.Zero), DameLuzRadioEscapeDif(Itera, Distancia, DistanciaX, DistanciaY, z, ZX, ZY, Iteraciones))
 
 				End If
 			End If
@@ -313,7 +313,7 @@ Partial Friend Class AlgoritmoDibujo
 					CompruebaTrampaMulticapa(z - Complex.One, Itera, capturas)
 
 					If usarFormaDeDistancia Then
-						Norma_Inicial = Math.Min(Norma_Inicial, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Distancia = Math.Min(Distancia, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
 					End If
 					Itera += 1
 					If Itera = IteracionJ Then
@@ -332,7 +332,7 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 
 					''El color de la última iteración dentro de la trampa afecta a la coloración de las capas intermedias.
-					resultado_Final = DameColorTrampaMulticapa(capturas, Itera, Norma_Inicial, z - Complex.One, Complex.Zero, Nothing, Iteraciones, Coloracion, ColorUltimaIteracion)
+					resultado_Final = DameColorTrampaMulticapa(capturas, Itera, Distancia, z - Complex.One, Complex.Zero, Nothing, Iteraciones, Coloracion, ColorUltimaIteracion)
 				End If
 
 			ElseIf Tipo_Trampa = Enumeraciones.TipoTrampa.SIMPLE Then
@@ -349,7 +349,7 @@ Partial Friend Class AlgoritmoDibujo
 						trampa_Simple = CompruebaTrampaMonocapa(PuntoCapturado, Enumeraciones.UsoTrampa.NORMAL)
 					End If
 					If usarFormaDeDistancia Then
-						Norma_Inicial = Math.Min(Norma_Inicial, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Distancia = Math.Min(Distancia, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
 					End If
 					Itera += 1
 					If Itera = IteracionJ Then
@@ -368,7 +368,7 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 					' Nothing in place of the light value means no differential lighting. z is
 					' shifted to measure from 1, as in the lit branch.
-					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Norma_Inicial, z - Complex.One, Complex.Zero, Nothing, PuntoCapturado, Iteraciones, Coloracion, ColorUltimaIteracion)
+					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Distancia, z - Complex.One, Complex.Zero, Nothing, PuntoCapturado, Iteraciones, Coloracion, ColorUltimaIteracion)
 				End If
 
 			Else
@@ -380,7 +380,7 @@ Partial Friend Class AlgoritmoDibujo
 						Exit Do
 					End If
 					If usarFormaDeDistancia Then
-						Norma_Inicial = Math.Min(Norma_Inicial, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
+						Distancia = Math.Min(Distancia, CDbl(CompruebaTrampaMonocapa(z - Complex.One, Enumeraciones.UsoTrampa.DISTANCIA).X))
 					End If
 					Itera += 1
 					If Itera = IteracionJ Then
@@ -395,7 +395,7 @@ Partial Friend Class AlgoritmoDibujo
 					End If
 					' The shift by one is passed inline here. z itself is no longer used after
 					' this call.
-					resultado_Final = DameColorBase(Itera, Iteraciones, Coloracion, Norma_Inicial, z - Complex.One, Complex.Zero)
+					resultado_Final = DameColorBase(Itera, Iteraciones, Coloracion, Distancia, z - Complex.One, Complex.Zero)
 
 				End If
 			End If
