@@ -59,7 +59,6 @@ Partial Friend Class AlgoritmoDibujo
         Dim VieneDeSimple As Complex
 
         Dim VectorVariablesSalida As New Dictionary(Of String, Object)
-        Dim ColorSalida As Color
 
         ' Pixel variables get the rotated point. INVERSO maps it to 1/z and MIRROR to 1/z + z;
         ' for example 2 becomes 0.5 and 2.5 respectively. Other variables keep their value, as
@@ -226,8 +225,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     ' The lighting term combines the trap distances and the last and previous
                     ' values of all three orbits.
-                    ColorSalida = DameColorTrampaMulticapa(TodasCapturas, IteracionActual, MinX, ZZ, AntiguoZZ, DameLuzToleranciaDif(IteracionActual, MinX, MinXDX, MinXDY, Z, ZDX, ZDY, AntiguoZZ, AntiguoZZDX, AntiguoZZDY, aux_Iteraciones), aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
-                    Return ColorSalida
+                    Return DameColorTrampaMulticapa(TodasCapturas, IteracionActual, MinX, ZZ, AntiguoZZ, DameLuzToleranciaDif(IteracionActual, MinX, MinXDX, MinXDY, Z, ZDX, ZDY, AntiguoZZ, AntiguoZZDX, AntiguoZZDY, aux_Iteraciones), aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
                 End If
 
             ElseIf FormaTrampa = TipoTrampa.SIMPLE Then
@@ -298,8 +296,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     ZZ = VectorVariablesSalida(NombreVariableT)
 
-                    ColorSalida = DameColorTrampaMonocapa(CapturaUnica, IteracionActual, MinX, ZZ, AntiguoZZ, DameLuzToleranciaDif(IteracionActual, MinX, MinXDX, MinXDY, Z, ZDX, ZDY, AntiguoZZ, AntiguoZZDX, AntiguoZZDY, aux_Iteraciones), VieneDeSimple, aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
-                    Return ColorSalida
+                    Return DameColorTrampaMonocapa(CapturaUnica, IteracionActual, MinX, ZZ, AntiguoZZ, DameLuzToleranciaDif(IteracionActual, MinX, MinXDX, MinXDY, Z, ZDX, ZDY, AntiguoZZ, AntiguoZZDX, AntiguoZZDY, aux_Iteraciones), VieneDeSimple, aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
                 End If
 
             Else
@@ -357,8 +354,7 @@ Partial Friend Class AlgoritmoDibujo
                     ZZ = VectorVariablesSalida(NombreVariableT)
 
                     ' The base colour is lit with the term derived from the three orbits.
-                    ColorSalida = IluminaColor(DameColorBase(IteracionActual, aux_Iteraciones, AuxColoracion, MinX, ZZ, AntiguoZZ), DameLuzToleranciaDif(IteracionActual, MinX, MinXDX, MinXDY, Z, ZDX, ZDY, AntiguoZZ, AntiguoZZDX, AntiguoZZDY, aux_Iteraciones))
-                    Return ColorSalida
+                    Return IluminaColor(DameColorBase(IteracionActual, aux_Iteraciones, AuxColoracion, MinX, ZZ, AntiguoZZ), DameLuzToleranciaDif(IteracionActual, MinX, MinXDX, MinXDY, Z, ZDX, ZDY, AntiguoZZ, AntiguoZZDX, AntiguoZZDY, aux_Iteraciones))
                 End If
 
 
@@ -405,9 +401,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     DLLMetodo_POST.Invoke(DLLAlgoritmos, New Object() {IDFormula, VectorVariablesSalida})
                     ZZ = VectorVariablesSalida(NombreVariableT)
-                    ColorSalida = DameColorTrampaMulticapa(TodasCapturas, IteracionActual, MinX, ZZ, AntiguoZZ, 0, aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
-
-                    Return ColorSalida
+                    Return DameColorTrampaMulticapa(TodasCapturas, IteracionActual, MinX, ZZ, AntiguoZZ, 0, aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
                 End If
 
             ElseIf FormaTrampa = TipoTrampa.SIMPLE Then
@@ -452,9 +446,7 @@ Partial Friend Class AlgoritmoDibujo
 
                     DLLMetodo_POST.Invoke(DLLAlgoritmos, New Object() {IDFormula, VectorVariablesSalida})
                     ZZ = VectorVariablesSalida(NombreVariableT)
-                    ColorSalida = DameColorTrampaMonocapa(CapturaUnica, IteracionActual, MinX, ZZ, AntiguoZZ, 0, VieneDeSimple, aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
-
-                    Return ColorSalida
+                    Return DameColorTrampaMonocapa(CapturaUnica, IteracionActual, MinX, ZZ, AntiguoZZ, 0, VieneDeSimple, aux_Iteraciones, AuxColoracion, ColorUltimaIteracion)
                 End If
             Else
                 While IteracionActual < aux_Iteraciones AndAlso (DLLMetodo_ESCAPE.Invoke(DLLAlgoritmos, New Object() {IDFormula, VectorVariablesSalida}) OrElse ColoracionFase)
