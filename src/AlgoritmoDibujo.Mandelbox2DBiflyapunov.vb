@@ -190,17 +190,17 @@ Partial Friend Class AlgoritmoDibujo
 			If K = Itera Then
 				If Not Double.IsNaN(R) Then
 					' Clamped so CInt below cannot overflow. Escaped or NaN results keep -1.
-					Sqrt = Math.Min(2147483647, R)
+					Sqrt = Math.Min(Integer.MaxValue, R)
 				Else
 					Sqrt = -1
 				End If
 				If Not Double.IsNaN(RA) Then
-					DifLuzX = Math.Min(2147483647, RA)
+					DifLuzX = Math.Min(Integer.MaxValue, RA)
 				Else
 					DifLuzX = -1
 				End If
 				If Not Double.IsNaN(RB) Then
-					DifLuzY = Math.Min(2147483647, RB)
+					DifLuzY = Math.Min(Integer.MaxValue, RB)
 				Else
 					DifLuzY = -1
 				End If
@@ -300,7 +300,7 @@ Partial Friend Class AlgoritmoDibujo
 
 		If K = Itera Then
 			If Not Double.IsNaN(R) Then
-				Sqrt = Math.Min(2147483647, R)
+				Sqrt = Math.Min(Integer.MaxValue, R)
 			Else
 				Sqrt = -1
 			End If
@@ -539,17 +539,17 @@ Partial Friend Class AlgoritmoDibujo
 
 			If k = kIterMax Then
 				If Not Double.IsNaN(R) Then
-					TMPMB1 = Math.Min(2147483647, R)
+					TMPMB1 = Math.Min(Integer.MaxValue, R)
 				Else
 					TMPMB1 = -1
 				End If
 				If Not Double.IsNaN(RA) Then
-					DifLuzX = Math.Min(2147483647, RA)
+					DifLuzX = Math.Min(Integer.MaxValue, RA)
 				Else
 					DifLuzX = -1
 				End If
 				If Not Double.IsNaN(RB) Then
-					DifLuzY = Math.Min(2147483647, RB)
+					DifLuzY = Math.Min(Integer.MaxValue, RB)
 				Else
 					DifLuzY = -1
 				End If
@@ -649,7 +649,7 @@ Partial Friend Class AlgoritmoDibujo
 
 		If k = kIterMax Then
 			If Not Double.IsNaN(R) Then
-				TMPMB1 = Math.Min(2147483647, R)
+				TMPMB1 = Math.Min(Integer.MaxValue, R)
 			Else
 				TMPMB1 = -1
 			End If
