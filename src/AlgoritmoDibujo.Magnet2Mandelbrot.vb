@@ -71,7 +71,7 @@ Partial Friend Class AlgoritmoDibujo
 		End If
 
 
-		Dim CInterno As Complex = Complex.Zero
+		Dim ZAnterior As Complex = Complex.Zero
 		Dim resultado_Final As Color
 
 		''Iluminación por diferenciación
@@ -114,7 +114,7 @@ Partial Friend Class AlgoritmoDibujo
 				' stops once z comes within Tolerancia of 1. Portrait-phase colouring skips the
 				' escape test, but the iteration limit and the Tolerancia check still apply.
 				Do While (Itera < Iteraciones) AndAlso ((Not usarBooleanaDeEscape AndAlso ComplexPlugin.Norma(z) <= auxiliar_RadioEscape2) OrElse ((usarBooleanaDeEscape AndAlso CompruebaTrampaMonocapa(z, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F) OrElse coloracionDeRetrato)) AndAlso (ComplexPlugin.Norma(z - Complex.One) >= Tolerancia)
-					CInterno = z
+					ZAnterior = z
 					z = Complex.Pow((Complex.Pow(z, 3) + 3 * (C - 1) * z + ((C - 1) * (C - 2))) / (3 * Complex.Pow(z, 2) + 3 * (C - 2) * z + ((C - 1) * (C - 2)) + 1), ExponenteDeZ)
 					' An invalid result resets every orbit to zero and ends the loop without
 					' counting the iteration, so Itera stays below Iteraciones and the
@@ -123,10 +123,10 @@ Partial Friend Class AlgoritmoDibujo
 						z = Complex.Zero
 						ZX = Complex.Zero
 						ZY = Complex.Zero
-						CInterno = Complex.Zero
+						ZAnterior = Complex.Zero
 						Exit Do
 					End If
-					' These keep the neighbour values from before this step. Like CInterno, they
+					' These keep the neighbour values from before this step. Like ZAnterior, they
 					' feed the final escape-shape measure, which is taken at the last point still
 					' inside the shape.
 					ZXAnterior = ZX
@@ -175,7 +175,7 @@ Partial Friend Class AlgoritmoDibujo
 					' With the escape shape active, the distance values are replaced by the ESCAPE
 					' measure of the last inside points. The values gathered by Math.Min are then
 					' discarded.
-					If usarBooleanaDeEscape Then Distancia = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaX = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaY = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
+					If usarBooleanaDeEscape Then Distancia = CDbl(CompruebaTrampaMonocapa(ZAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaX = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaY = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
 
 
 					'El color de la última iteración dentro de la trampa afecta a la coloración de las capas intermedias.
@@ -189,13 +189,13 @@ Partial Friend Class AlgoritmoDibujo
 				Dim PuntoCapturado As Complex = Complex.Zero
 
 				Do While (Itera < Iteraciones) AndAlso ((Not usarBooleanaDeEscape AndAlso ComplexPlugin.Norma(z) <= auxiliar_RadioEscape2) OrElse ((usarBooleanaDeEscape AndAlso CompruebaTrampaMonocapa(z, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F) OrElse coloracionDeRetrato)) AndAlso (ComplexPlugin.Norma(z - Complex.One) >= Tolerancia)
-					CInterno = z
+					ZAnterior = z
 					z = Complex.Pow((Complex.Pow(z, 3) + 3 * (C - 1) * z + ((C - 1) * (C - 2))) / (3 * Complex.Pow(z, 2) + 3 * (C - 2) * z + ((C - 1) * (C - 2)) + 1), ExponenteDeZ)
 					If ComplexPlugin.IsNotValid(z) Then
 						z = Complex.Zero
 						ZX = Complex.Zero
 						ZY = Complex.Zero
-						CInterno = Complex.Zero
+						ZAnterior = Complex.Zero
 						Exit Do
 					End If
 					ZXAnterior = ZX
@@ -236,7 +236,7 @@ Partial Friend Class AlgoritmoDibujo
 					z = z - Complex.One
 					ZX = ZX - Complex.One
 					ZY = ZY - Complex.One
-					If usarBooleanaDeEscape Then Distancia = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaX = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaY = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
+					If usarBooleanaDeEscape Then Distancia = CDbl(CompruebaTrampaMonocapa(ZAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaX = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaY = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
 
 					resultado_Final = DameColorTrampaMonocapa(trampa_Simple, Itera, Distancia, z, Complex.Zero, DameLuzRadioEscapeDif(Itera, Distancia, DistanciaX, DistanciaY, z, ZX, ZY, Iteraciones), PuntoCapturado, Iteraciones, Coloracion, ColorUltimaIteracion)
 				End If
@@ -244,14 +244,14 @@ Partial Friend Class AlgoritmoDibujo
 			Else
 				''Sin trampas
 				Do While (Itera < Iteraciones) AndAlso ((Not usarBooleanaDeEscape AndAlso ComplexPlugin.Norma(z) <= auxiliar_RadioEscape2) OrElse ((usarBooleanaDeEscape AndAlso CompruebaTrampaMonocapa(z, Enumeraciones.UsoTrampa.ESCAPE).X > -1.0F) OrElse coloracionDeRetrato)) AndAlso (ComplexPlugin.Norma(z - Complex.One) >= Tolerancia)
-					CInterno = z
+					ZAnterior = z
 					z = Complex.Pow((Complex.Pow(z, 3) + 3 * (C - 1) * z + ((C - 1) * (C - 2))) / (3 * Complex.Pow(z, 2) + 3 * (C - 2) * z + ((C - 1) * (C - 2)) + 1), ExponenteDeZ)
 
 					If ComplexPlugin.IsNotValid(z) Then
 						z = Complex.Zero
 						ZX = Complex.Zero
 						ZY = Complex.Zero
-						CInterno = Complex.Zero
+						ZAnterior = Complex.Zero
 						Exit Do
 					End If
 
@@ -287,7 +287,7 @@ Partial Friend Class AlgoritmoDibujo
 					z = z - Complex.One
 					ZX = ZX - Complex.One
 					ZY = ZY - Complex.One
-					If usarBooleanaDeEscape Then Distancia = CDbl(CompruebaTrampaMonocapa(CInterno, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaX = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaY = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
+					If usarBooleanaDeEscape Then Distancia = CDbl(CompruebaTrampaMonocapa(ZAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaX = CDbl(CompruebaTrampaMonocapa(ZXAnterior, Enumeraciones.UsoTrampa.ESCAPE).X) : DistanciaY = CDbl(CompruebaTrampaMonocapa(ZYAnterior, Enumeraciones.UsoTrampa.ESCAPE).X)
 					' The base colour is computed first and then lit with the light from the three
 					' orbits.
 					resultado_Final = IluminaColor(DameColorBase(Itera, Iteraciones, Coloracion, Distancia, z, Complex.Zero), DameLuzRadioEscapeDif(Itera, Distancia, DistanciaX, DistanciaY, z, ZX, ZY, Iteraciones))
