@@ -61,16 +61,16 @@ Partial Friend Class AlgoritmoDibujo
             ZX = ZInicial
             ZY = ZInicial
             ' The neighbours are offset before rotating, so the offsets are in screen directions.
-            ' NY is the point moved along the real axis by SaltoX and drives ZX; NX is moved along
+            ' NX is the point moved along the real axis by SaltoX and drives ZX; NY is moved along
             ' the imaginary axis by SaltoY and drives ZY.
-            Dim NY As Numerics.Complex = ComplexPlugin.Rotar(Punto + SaltoX, Rotacion)
-            Dim NX As Numerics.Complex = ComplexPlugin.Rotar(Punto + New Numerics.Complex(0, SaltoY), Rotacion)
+            Dim NX As Numerics.Complex = ComplexPlugin.Rotar(Punto + SaltoX, Rotacion)
+            Dim NY As Numerics.Complex = ComplexPlugin.Rotar(Punto + New Numerics.Complex(0, SaltoY), Rotacion)
             If Plano = Enumeraciones.TipoPlano.INVERSO Then
-                NY = Numerics.Complex.Reciprocal(NY)
                 NX = Numerics.Complex.Reciprocal(NX)
+                NY = Numerics.Complex.Reciprocal(NY)
             ElseIf Plano = Enumeraciones.TipoPlano.MIRROR Then
-                NY = Numerics.Complex.Reciprocal(NY) + NY
                 NX = Numerics.Complex.Reciprocal(NX) + NX
+                NY = Numerics.Complex.Reciprocal(NY) + NY
             End If
             'Para el cálculo de diferenciacion (Variables auxiliares):
             Dim moduloX As New Numerics.Complex(1, 0)
@@ -120,13 +120,13 @@ Partial Friend Class AlgoritmoDibujo
                     z3X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 1) * ExponenteDeZ
                     z4X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloX = z2X * z3X * 2 / (Numerics.Complex.Pow(z3X, 2) * 2 - z2X * z4X)
-                    moduloX = moduloX * constante + NY
+                    moduloX = moduloX * constante + NX
                     ZX = ZX - moduloX
                     z2Y = Numerics.Complex.Pow(ZY, ExponenteDeZ) - Numerics.Complex.One
                     z3Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 1) * ExponenteDeZ
                     z4Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloY = z2Y * z3Y * 2 / (Numerics.Complex.Pow(z3Y, 2) * 2 - z2Y * z4Y)
-                    moduloY = moduloY * constante + NX
+                    moduloY = moduloY * constante + NY
                     ZY = ZY - moduloY
                     ' Traps see the orbit after the step, and here itCountX is still the
                     ' zero-based index of this step.
@@ -144,8 +144,8 @@ Partial Friend Class AlgoritmoDibujo
                     ' or below never switches, and one at or above Iteraciones has no effect.
                     If itCountX = IteracionJ Then
                         NuevoPunto = ConstanteJ
-                        NY = ConstanteJ
                         NX = ConstanteJ
+                        NY = ConstanteJ
                     End If
                 Loop
                 ' itCountX = Iteraciones means the orbit ran out of iterations. When
@@ -200,13 +200,13 @@ Partial Friend Class AlgoritmoDibujo
                     z3X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 1) * ExponenteDeZ
                     z4X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloX = z2X * z3X * 2 / (Numerics.Complex.Pow(z3X, 2) * 2 - z2X * z4X)
-                    moduloX = moduloX * constante + NY
+                    moduloX = moduloX * constante + NX
                     ZX = ZX - moduloX
                     z2Y = Numerics.Complex.Pow(ZY, ExponenteDeZ) - Numerics.Complex.One
                     z3Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 1) * ExponenteDeZ
                     z4Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloY = z2Y * z3Y * 2 / (Numerics.Complex.Pow(z3Y, 2) * 2 - z2Y * z4Y)
-                    moduloY = moduloY * constante + NX
+                    moduloY = moduloY * constante + NY
                     ZY = ZY - moduloY
                     ' X = -1 marks that nothing has been captured yet. Only the first capture and
                     ' the orbit point that made it are kept, and later steps are not tested.
@@ -222,8 +222,8 @@ Partial Friend Class AlgoritmoDibujo
                     itCountX += 1
                     If itCountX = IteracionJ Then
                         NuevoPunto = ConstanteJ
-                        NY = ConstanteJ
                         NX = ConstanteJ
+                        NY = ConstanteJ
                     End If
                 Loop
                 ' Same rules as the multiple-trap branch, with X = -1 standing for no capture.
@@ -264,13 +264,13 @@ Partial Friend Class AlgoritmoDibujo
                     z3X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 1) * ExponenteDeZ
                     z4X = Numerics.Complex.Pow(ZX, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloX = z2X * z3X * 2 / (Numerics.Complex.Pow(z3X, 2) * 2 - z2X * z4X)
-                    moduloX = moduloX * constante + NY
+                    moduloX = moduloX * constante + NX
                     ZX = ZX - moduloX
                     z2Y = Numerics.Complex.Pow(ZY, ExponenteDeZ) - Numerics.Complex.One
                     z3Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 1) * ExponenteDeZ
                     z4Y = Numerics.Complex.Pow(ZY, ExponenteDeZ - 2) * (ExponenteDeZ * (ExponenteDeZ - 1))
                     moduloY = z2Y * z3Y * 2 / (Numerics.Complex.Pow(z3Y, 2) * 2 - z2Y * z4Y)
-                    moduloY = moduloY * constante + NX
+                    moduloY = moduloY * constante + NY
                     ZY = ZY - moduloY
                     If auxUsarFormaDistancia Then
                         distanciaTrampaX = Math.Min(distanciaTrampaX, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
@@ -280,8 +280,8 @@ Partial Friend Class AlgoritmoDibujo
                     itCountX += 1
                     If itCountX = IteracionJ Then
                         NuevoPunto = ConstanteJ
-                        NY = ConstanteJ
                         NX = ConstanteJ
+                        NY = ConstanteJ
                     End If
                 Loop
                 ' Without traps, running out of iterations always gives the flat colour when
