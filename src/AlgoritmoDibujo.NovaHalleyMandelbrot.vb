@@ -40,7 +40,7 @@ Partial Friend Class AlgoritmoDibujo
         Dim itCountX As Integer = 0
         ' Upper bound for the running minimum of trap distance. If no smaller distance is found it
         ' stays at the last palette index, for example 255 for a 256-entry palette.
-        Dim distanciaTrampaX As Double = PaletaPrincipal.Longitud - 1
+        Dim distanciaTrampa As Double = PaletaPrincipal.Longitud - 1
         ' Rotation comes before the plane transform, and the neighbour points below follow the
         ' same order so they stay consistent with this point.
         Dim NuevoPunto As Numerics.Complex = ComplexPlugin.Rotar(Punto, Rotacion)
@@ -78,9 +78,9 @@ Partial Friend Class AlgoritmoDibujo
             Dim z2X, z2Y, z3X, z3Y, z4X, z4Y As Numerics.Complex
             Dim moduloAnteriorX As New Numerics.Complex(1, 0)
             Dim moduloAnteriorY As New Numerics.Complex(1, 0)
-            ' distanciaTrampaY follows the ZX orbit and distanciaTrampaXX follows the ZY orbit;
+            ' distanciaTrampaX follows the ZX orbit and distanciaTrampaY follows the ZY orbit;
             ' all three start from the same bound.
-            Dim distanciaTrampaY As Double = distanciaTrampaX, distanciaTrampaXX As Double = distanciaTrampaX
+            Dim distanciaTrampaX As Double = distanciaTrampa, distanciaTrampaY As Double = distanciaTrampa
 
             If TipoTrampa = Enumeraciones.TipoTrampa.MULTIPLE Then
                 '****************************************************************************
@@ -134,9 +134,9 @@ Partial Friend Class AlgoritmoDibujo
                     If auxUsarFormaDistancia Then
                         ' Each of the three orbits keeps its own minimum distance over the whole
                         ' run.
-                        distanciaTrampaX = Math.Min(distanciaTrampaX, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                        distanciaTrampaY = Math.Min(distanciaTrampaY, CompruebaTrampaMonocapa(ZX, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                        distanciaTrampaXX = Math.Min(distanciaTrampaXX, CompruebaTrampaMonocapa(ZY, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        distanciaTrampa = Math.Min(distanciaTrampa, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        distanciaTrampaX = Math.Min(distanciaTrampaX, CompruebaTrampaMonocapa(ZX, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        distanciaTrampaY = Math.Min(distanciaTrampaY, CompruebaTrampaMonocapa(ZY, Enumeraciones.UsoTrampa.DISTANCIA).X)
                     End If
                     itCountX += 1
                     ' The switch follows the increment. With IteracionJ = 3 the first three steps
@@ -170,7 +170,7 @@ Partial Friend Class AlgoritmoDibujo
                     End If
                     ' The light comes from the three orbits and their previous steps; the branches
                     ' without differentiation pass 0 in its place.
-                    Return DameColorTrampaMulticapa(caps, itCountX, distanciaTrampaX, modulo, moduloAnterior, DameLuzToleranciaDif(itCountX, distanciaTrampaX, distanciaTrampaY, distanciaTrampaXX, ZInicial, ZX, ZY, moduloAnterior, moduloAnteriorX, moduloAnteriorY, Iteraciones), Iteraciones, Coloracion, ColorUltimaIteracion)
+                    Return DameColorTrampaMulticapa(caps, itCountX, distanciaTrampa, modulo, moduloAnterior, DameLuzToleranciaDif(itCountX, distanciaTrampa, distanciaTrampaX, distanciaTrampaY, ZInicial, ZX, ZY, moduloAnterior, moduloAnteriorX, moduloAnteriorY, Iteraciones), Iteraciones, Coloracion, ColorUltimaIteracion)
                 End If
             ElseIf TipoTrampa = Enumeraciones.TipoTrampa.SIMPLE Then  '******PARA El MODO TRAMPA SIMPLE ó SIN TRAMPA: POR DIFERENCIACIÓN ILUM.POR DIF.MODO (Añadido en la 12)*******
                 '**********************************************
@@ -215,9 +215,9 @@ Partial Friend Class AlgoritmoDibujo
                         resultadoTrampaSimpleX = ZInicial
                     End If
                     If auxUsarFormaDistancia Then
-                        distanciaTrampaX = Math.Min(distanciaTrampaX, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                        distanciaTrampaY = Math.Min(distanciaTrampaY, CompruebaTrampaMonocapa(ZX, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                        distanciaTrampaXX = Math.Min(distanciaTrampaXX, CompruebaTrampaMonocapa(ZY, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        distanciaTrampa = Math.Min(distanciaTrampa, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        distanciaTrampaX = Math.Min(distanciaTrampaX, CompruebaTrampaMonocapa(ZX, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        distanciaTrampaY = Math.Min(distanciaTrampaY, CompruebaTrampaMonocapa(ZY, Enumeraciones.UsoTrampa.DISTANCIA).X)
                     End If
                     itCountX += 1
                     If itCountX = IteracionJ Then
@@ -238,7 +238,7 @@ Partial Friend Class AlgoritmoDibujo
                     If ColoracionJ = Enumeraciones.EstadosColoracionJ.ACTIVADO AndAlso itCountX > IteracionJ Then
                         itCountX = itCountX - IteracionJ
                     End If
-                    Return DameColorTrampaMonocapa(resultadoTrampaSimple, itCountX, distanciaTrampaX, modulo, moduloAnterior, DameLuzToleranciaDif(itCountX, distanciaTrampaX, distanciaTrampaY, distanciaTrampaXX, ZInicial, ZX, ZY, moduloAnterior, moduloAnteriorX, moduloAnteriorY, Iteraciones), resultadoTrampaSimpleX, Iteraciones, Coloracion, ColorUltimaIteracion)
+                    Return DameColorTrampaMonocapa(resultadoTrampaSimple, itCountX, distanciaTrampa, modulo, moduloAnterior, DameLuzToleranciaDif(itCountX, distanciaTrampa, distanciaTrampaX, distanciaTrampaY, ZInicial, ZX, ZY, moduloAnterior, moduloAnteriorX, moduloAnteriorY, Iteraciones), resultadoTrampaSimpleX, Iteraciones, Coloracion, ColorUltimaIteracion)
                 End If
             Else '******PARA EL MODO TRAMPA SIN TRAMPA POR DIFERENCIACION ILUM.POR DIF.********
                 Do While itCountX < Iteraciones AndAlso (ComplexPlugin.Norma(modulo) >= Tolerancia OrElse Alfa)
@@ -273,9 +273,9 @@ Partial Friend Class AlgoritmoDibujo
                     moduloY = moduloY * constante + NY
                     ZY = ZY - moduloY
                     If auxUsarFormaDistancia Then
-                        distanciaTrampaX = Math.Min(distanciaTrampaX, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                        distanciaTrampaY = Math.Min(distanciaTrampaY, CompruebaTrampaMonocapa(ZX, Enumeraciones.UsoTrampa.DISTANCIA).X)
-                        distanciaTrampaXX = Math.Min(distanciaTrampaXX, CompruebaTrampaMonocapa(ZY, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        distanciaTrampa = Math.Min(distanciaTrampa, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        distanciaTrampaX = Math.Min(distanciaTrampaX, CompruebaTrampaMonocapa(ZX, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        distanciaTrampaY = Math.Min(distanciaTrampaY, CompruebaTrampaMonocapa(ZY, Enumeraciones.UsoTrampa.DISTANCIA).X)
                     End If
                     itCountX += 1
                     If itCountX = IteracionJ Then
@@ -294,7 +294,7 @@ Partial Friend Class AlgoritmoDibujo
                     End If
                     ' The base colour is worked out first and the differentiation light is then
                     ' applied to it.
-                    Return IluminaColor(DameColorBase(itCountX, Iteraciones, Coloracion, distanciaTrampaX, modulo, moduloAnterior), DameLuzToleranciaDif(itCountX, distanciaTrampaX, distanciaTrampaY, distanciaTrampaXX, ZInicial, ZX, ZY, moduloAnterior, moduloAnteriorX, moduloAnteriorY, Iteraciones))
+                    Return IluminaColor(DameColorBase(itCountX, Iteraciones, Coloracion, distanciaTrampa, modulo, moduloAnterior), DameLuzToleranciaDif(itCountX, distanciaTrampa, distanciaTrampaX, distanciaTrampaY, ZInicial, ZX, ZY, moduloAnterior, moduloAnteriorX, moduloAnteriorY, Iteraciones))
                 End If
             End If
         Else '*******PARA EL RESTO DE MODOS ILUMINACIÓN EXCEPTO EL POR DIFERENCIACION*******
@@ -317,7 +317,7 @@ Partial Friend Class AlgoritmoDibujo
                     modulo = modulo * constante + NuevoPunto
                     ZInicial = ZInicial - modulo
                     CompruebaTrampaMulticapa(ZInicial, itCountX, caps)
-                    If auxUsarFormaDistancia Then distanciaTrampaX = Math.Min(distanciaTrampaX, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                    If auxUsarFormaDistancia Then distanciaTrampa = Math.Min(distanciaTrampa, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
                     itCountX += 1
                     If itCountX = IteracionJ Then
                         NuevoPunto = ConstanteJ
@@ -334,7 +334,7 @@ Partial Friend Class AlgoritmoDibujo
                     If ColoracionJ = Enumeraciones.EstadosColoracionJ.ACTIVADO AndAlso itCountX > IteracionJ Then
                         itCountX = itCountX - IteracionJ
                     End If
-                    Return DameColorTrampaMulticapa(caps, itCountX, distanciaTrampaX, modulo, moduloAnterior, 0, Iteraciones, Coloracion, ColorUltimaIteracion)
+                    Return DameColorTrampaMulticapa(caps, itCountX, distanciaTrampa, modulo, moduloAnterior, 0, Iteraciones, Coloracion, ColorUltimaIteracion)
                 End If
             Else '******PARA EL MODO TRAMPA SIMPLE O SIN TRAMPA SIN DIFERENCIACION********
                 If TipoTrampa = Enumeraciones.TipoTrampa.SIMPLE Then
@@ -355,7 +355,7 @@ Partial Friend Class AlgoritmoDibujo
                             resultadoTrampaSimple = CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.NORMAL)
                             resultadoTrampaSimpleX = ZInicial
                         End If
-                        If auxUsarFormaDistancia Then distanciaTrampaX = Math.Min(distanciaTrampaX, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        If auxUsarFormaDistancia Then distanciaTrampa = Math.Min(distanciaTrampa, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
                         itCountX += 1
                         If itCountX = IteracionJ Then
                             NuevoPunto = ConstanteJ
@@ -372,7 +372,7 @@ Partial Friend Class AlgoritmoDibujo
                         If ColoracionJ = Enumeraciones.EstadosColoracionJ.ACTIVADO AndAlso itCountX > IteracionJ Then
                             itCountX = itCountX - IteracionJ
                         End If
-                        Return DameColorTrampaMonocapa(resultadoTrampaSimple, itCountX, distanciaTrampaX, modulo, moduloAnterior, 0, resultadoTrampaSimpleX, Iteraciones, Coloracion, ColorUltimaIteracion)
+                        Return DameColorTrampaMonocapa(resultadoTrampaSimple, itCountX, distanciaTrampa, modulo, moduloAnterior, 0, resultadoTrampaSimpleX, Iteraciones, Coloracion, ColorUltimaIteracion)
                     End If
                 Else '******PARA EL MODO SIN TRAMPA SIN DIFERENCIACION*****************
                     Do While itCountX < Iteraciones AndAlso (ComplexPlugin.Norma(modulo) >= Tolerancia OrElse Alfa)
@@ -387,7 +387,7 @@ Partial Friend Class AlgoritmoDibujo
                         End If
                         modulo = modulo * constante + NuevoPunto
                         ZInicial = ZInicial - modulo
-                        If auxUsarFormaDistancia Then distanciaTrampaX = Math.Min(distanciaTrampaX, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
+                        If auxUsarFormaDistancia Then distanciaTrampa = Math.Min(distanciaTrampa, CompruebaTrampaMonocapa(ZInicial, Enumeraciones.UsoTrampa.DISTANCIA).X)
                         itCountX += 1
                         If itCountX = IteracionJ Then NuevoPunto = ConstanteJ
                     Loop
@@ -397,7 +397,7 @@ Partial Friend Class AlgoritmoDibujo
                         If ColoracionJ = Enumeraciones.EstadosColoracionJ.ACTIVADO AndAlso itCountX > IteracionJ Then
                             itCountX = itCountX - IteracionJ
                         End If
-                        Return DameColorBase(itCountX, Iteraciones, Coloracion, distanciaTrampaX, modulo, moduloAnterior)
+                        Return DameColorBase(itCountX, Iteraciones, Coloracion, distanciaTrampa, modulo, moduloAnterior)
                     End If
                 End If
             End If
