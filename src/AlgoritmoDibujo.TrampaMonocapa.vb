@@ -1144,7 +1144,7 @@ Partial Friend Class AlgoritmoDibujo
          Case Enumeraciones.AlgoritmoTrampaOrbital.PATRON   'Patrón.
 
             'Trabaja con la imagen.
-            Dim alto, ancho, escalado_alto, escalado_ancho As Double, Pixels_X, Pixels_Y As Integer
+            Dim alto, ancho, escalado_ancho, escalado_alto As Double, Pixels_X, Pixels_Y As Integer
             Dim Col As Color
 
             'Obtiene las medidas finales de la imagen.
@@ -1164,21 +1164,21 @@ Partial Friend Class AlgoritmoDibujo
             'Establece la coloración condicional.
             If d < ancho AndAlso Boundary < alto Then
 
-               ' escalado_alto holds the horizontal scale, from Width, and escalado_ancho the
-               ' vertical one, from Height, despite their names. A span of 2 * ancho maps onto
+               ' escalado_ancho holds the horizontal scale, from Width, and escalado_alto the
+               ' vertical one, from Height. A span of 2 * ancho maps onto
                ' Width - 1 pixels.
-               escalado_alto = (Trampa.PatronMB.Width - 1) / (ancho * 2) 'Escala de ancho de la imagen.
-               escalado_ancho = (Trampa.PatronMB.Height - 1) / (alto * 2) 'Escala de alto de la imagen.
+               escalado_ancho = (Trampa.PatronMB.Width - 1) / (ancho * 2) 'Escala de ancho de la imagen.
+               escalado_alto = (Trampa.PatronMB.Height - 1) / (alto * 2) 'Escala de alto de la imagen.
 
-               Pixels_X = CInt((ancho + Coordenadas.Real) * escalado_alto) 'Relación Mandel entre longitud-píxel en el eje X. Es negativo.
+               Pixels_X = CInt((ancho + Coordenadas.Real) * escalado_ancho) 'Relación Mandel entre longitud-píxel en el eje X. Es negativo.
                ' The vertical axis is flipped, so image row 0 sits at +alto above the centre.
-               Pixels_Y = CInt((alto - Coordenadas.Imaginary) * escalado_ancho) 'Relación Mandel entre longitud-píxel en el eje Y.
+               Pixels_Y = CInt((alto - Coordenadas.Imaginary) * escalado_alto) 'Relación Mandel entre longitud-píxel en el eje Y.
 
                ' The centre offset is scaled and rounded separately and then removed from the
                ' rounded position, which gives the same pixel as relative coordinates only up to
                ' rounding.
-               Pixels_X -= CInt(Trampa.Desplazamiento.Real * escalado_alto) 'Relación Mandel entre longitud-píxel en el eje X + compensación de desplazamiento. Es negativo.
-               Pixels_Y += CInt(Trampa.Desplazamiento.Imaginary * escalado_ancho) 'Relación Mandel entre longitud-píxel en el eje Y + compensación de desplazamiento.
+               Pixels_X -= CInt(Trampa.Desplazamiento.Real * escalado_ancho) 'Relación Mandel entre longitud-píxel en el eje X + compensación de desplazamiento. Es negativo.
+               Pixels_Y += CInt(Trampa.Desplazamiento.Imaginary * escalado_alto) 'Relación Mandel entre longitud-píxel en el eje Y + compensación de desplazamiento.
 
                'Condición para comprobar si el pixel en alpha es no transparente.
                Col = Trampa.PatronMB.GetPixel(Pixels_X, Pixels_Y)
