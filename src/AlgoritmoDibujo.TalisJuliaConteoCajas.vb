@@ -494,7 +494,7 @@ SalirRegion:
 
         ' Variables para el cálculo de la regresión lineal
         Dim logaritmoInversoN(Tamanyo - 1) As Double
-        Dim logaritmoInversoR(Tamanyo - 1) As Double
+        Dim logaritmoDirectoR(Tamanyo - 1) As Double
 
         Dim sumaLogsInversos, sumaLogsDirectos, sumaLogsInversosCuadrados, sumaProdLogsInversosDirectos As Double
         For i As Integer = 0 To Tamanyo - 1
@@ -504,12 +504,12 @@ SalirRegion:
             ' For example, one box at side 256 gives (−5.545, 0) and 40000 boxes at side 1 give
             ' (0, 10.597), for a slope of about 1.91.
             logaritmoInversoN(i) = Math.Log(1 / NubeDispersion(i).X)
-            logaritmoInversoR(i) = Math.Log(NubeDispersion(i).Y)
+            logaritmoDirectoR(i) = Math.Log(NubeDispersion(i).Y)
 
             sumaLogsInversos += logaritmoInversoN(i)
-            sumaLogsDirectos += logaritmoInversoR(i)
+            sumaLogsDirectos += logaritmoDirectoR(i)
             sumaLogsInversosCuadrados += Math.Pow(logaritmoInversoN(i), 2)
-            sumaProdLogsInversosDirectos += logaritmoInversoN(i) * logaritmoInversoR(i)
+            sumaProdLogsInversosDirectos += logaritmoInversoN(i) * logaritmoDirectoR(i)
         Next
 
         ' Cálculo de M por regresión lineal
