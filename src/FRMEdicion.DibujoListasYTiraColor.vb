@@ -213,7 +213,7 @@ Partial Friend Class FRMEdicion
         If e.KeyCode = Keys.Enter And BTNAplicarTrampa.Enabled Then BTNAplicarTrampa_Click(sender, e)
     End Sub
 
-    Private Sub HSBAnguloTrampa_KeyDown(sender As Object, e As KeyEventArgs) Handles HSBDivisorTrampa.KeyDown
+    Private Sub HSBDivisorTrampa_KeyDown(sender As Object, e As KeyEventArgs) Handles HSBDivisorTrampa.KeyDown
         If e.KeyCode = Keys.Enter And BTNAplicarTrampa.Enabled Then BTNAplicarTrampa_Click(sender, e)
     End Sub
 
