@@ -11,7 +11,7 @@ Partial Friend Class FRMEdicion
         Dim Nombre As String = DameNombreTrampaConfigurada()
         If Nombre <> TipoTrampaNombre(AlgoritmoTrampaOrbital.NINGUNA) Then
             ' The slider holds millionths: a value of 1500000 gives a radius of 1.5.
-            RadioTrampa = HSBTamañoTrampa.Value / 1000000
+            RadioTrampa = HSBTamañoTrampa.Value / PosicionadorRadio
             ' The last radius is kept per trap family, and changing the slider overwrites only the
             ' family of the configured trap.
             Select Case DameClaveTipoTrampaNombre(Nombre)
@@ -107,7 +107,7 @@ Partial Friend Class FRMEdicion
             If CInt(RadioTrampa) - RadioTrampa = 0 Then
                 LBLValorTamañoTrampa.Text = CInt(RadioTrampa).ToString
             Else
-                LBLValorTamañoTrampa.Text = FormateaNumero(RadioTrampa, (1000000.ToString.Length - 1S), False)
+                LBLValorTamañoTrampa.Text = FormateaNumero(RadioTrampa, (PosicionadorRadio.ToString.Length - 1S), False)
             End If
             ' Ends the label where the scrollbar starts, recomputed because the width follows the
             ' text.

@@ -158,7 +158,7 @@ Partial Class FRMEdicion
                 Me.LBLValorTamañoTrampa.Text = CInt(Me.RadioTrampa).ToString
             Else
                 ' "1000000" has 7 characters, so non-integer sizes are shown with 6 decimals.
-                Me.LBLValorTamañoTrampa.Text = Comun.FormateaNumero(Me.RadioTrampa, (1000000.ToString).Length - 1, False)
+                Me.LBLValorTamañoTrampa.Text = Comun.FormateaNumero(Me.RadioTrampa, (PosicionadorRadio.ToString).Length - 1, False)
             End If
             ' Left is set after Text, so the label's right edge sits at the scrollbar's left edge.
             Me.LBLValorTamañoTrampa.Left = Me.HSBTamañoTrampa.Left - Me.LBLValorTamañoTrampa.Width

@@ -275,7 +275,7 @@ Partial Friend Class FRMEdicion
 			Case TPTrampa.Name
 				TCEdicion.ClientSize = New Size(TCEdicion.ClientSize.Width, BTNAplicarTrampa.Location.Y + BTNAplicarTrampa.Height + 12 + (TCEdicion.Height - TPTrampa.Height))
 				TBDecimal.Minimum = 0
-				TBDecimal.Maximum = 1000000.ToString.Length - 1
+				TBDecimal.Maximum = PosicionadorRadio.ToString.Length - 1
 				If TBDecimal.Value = DecimalTrampa Then TBDecimal_ValueChanged(Nothing, Nothing) Else TBDecimal.Value = DecimalTrampa
 				If CHKMultiple.Checked Then MuestraGestorMulticapa()
 			Case TPRotacion.Name

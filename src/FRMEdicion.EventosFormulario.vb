@@ -437,7 +437,7 @@ Partial Friend Class FRMEdicion
                     ' The scroll bar stores the radius times 1,000,000. A radius of 0.3 becomes
                     ' 300000, and RadioNinguna (0.000001) becomes 1, the same value set when no
                     ' trap is configured. CInt throws OverflowException above Int32.MaxValue.
-                    HSBTamañoTrampa.Value = CInt(DameRadio(Diccionarios.DameClaveTipoTrampaNombre(trTipo)) * 1000000)
+                    HSBTamañoTrampa.Value = CInt(DameRadio(Diccionarios.DameClaveTipoTrampaNombre(trTipo)) * PosicionadorRadio)
 
                     HSBOpacidadTrampa.Value = 204
                     HSBRotacionTrampa.Value = 0

@@ -193,8 +193,8 @@ Partial Friend Class FRMEdicion
 
         If HSBTamañoTrampa.Enabled Then
             ' Same scaling as the distance slider: a radius of 0.05 becomes 50000.
-            If HSBTamañoTrampa.Value <> CInt(DameRadio(TipoTrampa) * 1000000) Then
-                HSBTamañoTrampa.Value = CInt(DameRadio(TipoTrampa) * 1000000)
+            If HSBTamañoTrampa.Value <> CInt(DameRadio(TipoTrampa) * PosicionadorRadio) Then
+                HSBTamañoTrampa.Value = CInt(DameRadio(TipoTrampa) * PosicionadorRadio)
                 Procesar = Not TraspasandoEstado And Not Reseteando
             Else
                 Dim auxTraspasandoEstado As Boolean = TraspasandoEstado
