@@ -123,16 +123,16 @@ Partial Friend Class FRMEdicion
 
         AlgoritmoSeleccionado = DameColoracionConfigurada()
         ' The bar holds millionths, so 2500000 gives 2.5.
-        DistanciaInicial = HSBDistanciaInicial.Value / 1000000
+        DistanciaInicial = HSBDistanciaInicial.Value / PosicionadorColoracion
 
         ' The value label is shown only when the algorithm's numeric value is above zero.
         If AlgoritmoSeleccionado > 0 Then
             ' An exact multiple of 1,000,000 shows as an integer, e.g. 3000000 shows "3". Any
             ' other value is formatted with as many decimals as TBDecimal.Maximum.
-            If (CInt(HSBDistanciaInicial.Value / 1000000) - (HSBDistanciaInicial.Value / 1000000) = 0) Then
-                LBLValorDistanciaInicial.Text = CInt(HSBDistanciaInicial.Value / 1000000).ToString
+            If (CInt(HSBDistanciaInicial.Value / PosicionadorColoracion) - (HSBDistanciaInicial.Value / PosicionadorColoracion) = 0) Then
+                LBLValorDistanciaInicial.Text = CInt(HSBDistanciaInicial.Value / PosicionadorColoracion).ToString
             Else
-                LBLValorDistanciaInicial.Text = FormateaNumero(HSBDistanciaInicial.Value / 1000000, CByte(TBDecimal.Maximum), False)
+                LBLValorDistanciaInicial.Text = FormateaNumero(HSBDistanciaInicial.Value / PosicionadorColoracion, CByte(TBDecimal.Maximum), False)
             End If
             ' The label is positioned after its text is set, so its right edge sits at the bar's
             ' left edge.

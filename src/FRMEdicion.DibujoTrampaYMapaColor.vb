@@ -534,8 +534,8 @@ Partial Class FRMEdicion
 
         If Me.HSBDistanciaInicial.Enabled Then
             ' The scrollbar holds DistanciaInicial times 1,000,000, so 0.25 becomes 250000.
-            If Me.HSBDistanciaInicial.Value <> CInt(Me.DistanciaInicial * 1000000) Then
-                Me.HSBDistanciaInicial.Value = CInt(Me.DistanciaInicial * 1000000)
+            If Me.HSBDistanciaInicial.Value <> CInt(Me.DistanciaInicial * PosicionadorColoracion) Then
+                Me.HSBDistanciaInicial.Value = CInt(Me.DistanciaInicial * PosicionadorColoracion)
                 ' A reset is flagged only when this call moved the scrollbar outside a state
                 ' transfer or reset.
                 pvReseteo = Not TraspasandoEstado And Not Reseteando

@@ -262,7 +262,7 @@ Partial Friend Class FRMEdicion
 				If RBDistancia.Checked = True Then
 					TBDecimal.Minimum = 0
 					' "1000000" has 7 characters, so the maximum is 6 decimals.
-					TBDecimal.Maximum = 1000000.ToString.Length - 1
+					TBDecimal.Maximum = PosicionadorColoracion.ToString.Length - 1
 					' Setting Value to the number it already holds raises no ValueChanged, so the
 					' handler is called directly to refresh the label and the scroll bar steps for
 					' this tab.

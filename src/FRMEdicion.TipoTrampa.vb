@@ -27,8 +27,8 @@ Partial Friend Class FRMEdicion
 
         If HSBDistanciaInicial.Enabled Then
             ' The slider holds the distance times 1,000,000, rounded by CInt; 0.25 becomes 250000.
-            If HSBDistanciaInicial.Value <> CInt(DistanciaInicial * 1000000) Then
-                HSBDistanciaInicial.Value = CInt(DistanciaInicial * 1000000)
+            If HSBDistanciaInicial.Value <> CInt(DistanciaInicial * PosicionadorColoracion) Then
+                HSBDistanciaInicial.Value = CInt(DistanciaInicial * PosicionadorColoracion)
                 ' Assigning a new Value raises ValueChanged, so the delayed refresh below is
                 ' skipped. During a state transfer or reset Procesar is overwritten with False,
                 ' even if an earlier slider set it.
