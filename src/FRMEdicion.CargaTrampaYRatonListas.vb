@@ -101,7 +101,7 @@ Partial Friend Class FRMEdicion
         TraspasandoEstado = EstadoAnterior
         ' The slider stores the rotation negated and scaled by 100, so a rotation of 0.25 becomes
         ' -25. CInt rounds half to even, and a result outside the slider range throws.
-        HSBRotacionTrampa.Value = CInt(-Trampa.Rotacion * 100)
+        HSBRotacionTrampa.Value = CInt(-Trampa.Rotacion * PosicionadorRotacionTrampa)
         CDColorExterior.Color = Trampa.ColorExterior
         ' Only a fully opaque colour counts as an active outside colour. Any lower alpha shows the
         ' transparency pattern and unchecks the box, while the dialog keeps the colour.

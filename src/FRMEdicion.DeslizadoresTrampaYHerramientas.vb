@@ -155,13 +155,13 @@ Partial Friend Class FRMEdicion
         If Nombre <> TipoTrampaNombre(AlgoritmoTrampaOrbital.NINGUNA) Then
             ' The slider counts hundredths of a degree, stored with the opposite sign: a value of
             ' 4500 is labelled "+45 º" and stored as -45.
-            auxRotacionTrampaOrbital = -HSBRotacionTrampa.Value / 100
+            auxRotacionTrampaOrbital = -HSBRotacionTrampa.Value / PosicionadorRotacionTrampa
 
             'Diferencia entre el método de cálculo con respecto a la manivela o brazo de la trampa orbital.
             If HSBRotacionTrampa.Value > 0 And HSBRotacionTrampa.Value < HSBRotacionTrampa.Maximum - (HSBRotacionTrampa.LargeChange - 1S) Then
-                LBLValorRotacionTrampa.Text = "+" & FormateaNumero(-auxRotacionTrampaOrbital, (100.ToString.Length - 1S), False) & " º"
+                LBLValorRotacionTrampa.Text = "+" & FormateaNumero(-auxRotacionTrampaOrbital, (PosicionadorRotacionTrampa.ToString.Length - 1S), False) & " º"
             ElseIf HSBRotacionTrampa.Value < 0 And HSBRotacionTrampa.Value > HSBRotacionTrampa.Minimum Then
-                LBLValorRotacionTrampa.Text = "-" & FormateaNumero(Math.Abs(auxRotacionTrampaOrbital), (100.ToString.Length - 1S), False) & " º"
+                LBLValorRotacionTrampa.Text = "-" & FormateaNumero(Math.Abs(auxRotacionTrampaOrbital), (PosicionadorRotacionTrampa.ToString.Length - 1S), False) & " º"
             ElseIf HSBRotacionTrampa.Value = HSBRotacionTrampa.Maximum - (HSBRotacionTrampa.LargeChange - 1S) Then
                 ' A ScrollBar can only be moved up to Maximum - LargeChange + 1, so that value is
                 ' the real top end and is labelled +360, matching the minimum labelled -360.

@@ -519,7 +519,7 @@ Partial Friend Class FRMEdicion
 			} Else Return New Trampa(ClaveTrampaSeleccionada, HSBOpacidadTrampa.Value, New Complex(DesplazamientoXTrampa, -DesplazamientoYTrampa), RadioTrampa, CDColorExterior.Color, If(
 				 ClaveTrampaSeleccionada = Enumeraciones.AlgoritmoTrampaOrbital.PATRON AndAlso LBPatrones.SelectedIndex > -1, Comun.TraduceCadena(LBPatrones.SelectedItem.ToString), Comun.Recursos.GetString(NameOf(Textos.General_STRPorDefecto), CIGuardar)),
 					 PaletaTrampa, If(CHKSepararColores.Checked, Enumeraciones.ModoColoracionTrampa.SEPARARCOLORES, If(CHKSuavizadoTrampa.Checked, Enumeraciones.ModoColoracionTrampa.PALETASUAVE, Enumeraciones.ModoColoracionTrampa.PALETACOMPLETA)),
-						 (0 - HSBRotacionTrampa.Value) / 100, If(ClaveTrampaSeleccionada = Enumeraciones.AlgoritmoTrampaOrbital.SUPERFORMULA AndAlso LBSuperFormulas.SelectedIndex > -1, Comun.TraduceCadena(LBSuperFormulas.SelectedItem.ToString), Comun.Recursos.GetString(NameOf(Textos.General_STRPorDefecto), CIGuardar)),
+						 (0 - HSBRotacionTrampa.Value) / PosicionadorRotacionTrampa, If(ClaveTrampaSeleccionada = Enumeraciones.AlgoritmoTrampaOrbital.SUPERFORMULA AndAlso LBSuperFormulas.SelectedIndex > -1, Comun.TraduceCadena(LBSuperFormulas.SelectedItem.ToString), Comun.Recursos.GetString(NameOf(Textos.General_STRPorDefecto), CIGuardar)),
 							 If(HSBDivisorTrampa.Value = -1, 0, Divisores360(HSBDivisorTrampa.Value)))
 	End Function
 End Class

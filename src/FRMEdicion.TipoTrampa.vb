@@ -206,9 +206,9 @@ Partial Friend Class FRMEdicion
             LBLValorTamañoTrampa.Text = ""
         End If
         If HSBRotacionTrampa.Enabled Then
-            If HSBRotacionTrampa.Value <> CInt(-auxRotacionTrampaOrbital * 100) Then
+            If HSBRotacionTrampa.Value <> CInt(-auxRotacionTrampaOrbital * PosicionadorRotacionTrampa) Then
                 ' Rotation is negated and times 100: 45 becomes -4500.
-                HSBRotacionTrampa.Value = CInt(-auxRotacionTrampaOrbital * 100)
+                HSBRotacionTrampa.Value = CInt(-auxRotacionTrampaOrbital * PosicionadorRotacionTrampa)
                 Procesar = Not TraspasandoEstado And Not Reseteando
             Else
                 Dim auxTraspasandoEstado As Boolean = TraspasandoEstado
