@@ -507,7 +507,7 @@ Partial Friend Class FRMEdicion
             ' which shows "360 º". Values in between show Value / 100 with 2 decimals, so 4550
             ' shows 45.50 º.
             If HSBAnguloLuz.Value > 0 And HSBAnguloLuz.Value < HSBAnguloLuz.Maximum - (HSBAnguloLuz.LargeChange - 1) Then
-                LBLValorAnguloLuz.Text = FormateaNumero(HSBAnguloLuz.Value / 100, 100.ToString.Length - 1, False) + " º"
+                LBLValorAnguloLuz.Text = FormateaNumero(HSBAnguloLuz.Value / PosicionadorAnguloLuz, PosicionadorAnguloLuz.ToString.Length - 1, False) + " º"
             ElseIf HSBAnguloLuz.Value = HSBAnguloLuz.Maximum - (HSBAnguloLuz.LargeChange - 1) Then
                 LBLValorAnguloLuz.Text = "360 º"
             Else
@@ -527,7 +527,7 @@ Partial Friend Class FRMEdicion
             ' Height is Value / 10 with one decimal, so 35 shows 3.5. Values at or below
             ' PosicionadorAlturaLuz show "1", and the reachable maximum shows "8".
             If HSBAlturaLuz.Value > PosicionadorAlturaLuz And HSBAlturaLuz.Value < HSBAlturaLuz.Maximum - (HSBAlturaLuz.LargeChange - 1) Then
-                LBLValorAlturaLuz.Text = FormateaNumero(HSBAlturaLuz.Value / 10, PosicionadorAlturaLuz.ToString.Length - 1, False)
+                LBLValorAlturaLuz.Text = FormateaNumero(HSBAlturaLuz.Value / PosicionadorAlturaLuz, PosicionadorAlturaLuz.ToString.Length - 1, False)
             ElseIf HSBAlturaLuz.Value = HSBAlturaLuz.Maximum - (HSBAlturaLuz.LargeChange - 1) Then
                 LBLValorAlturaLuz.Text = "8"
             Else
