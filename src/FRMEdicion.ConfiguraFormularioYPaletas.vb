@@ -118,7 +118,7 @@ Partial Friend Class FRMEdicion
                     ' Gamma is shown on the scroll bar scaled by 100, for example 1.25 becomes
                     ' 125. A value outside the bar's Minimum..Maximum makes the Value setter
                     ' throw.
-                    HSBGamma.Value = CInt(MainFormInstance.FRMActivo._Parametros.CorreccionGamma * 100)
+                    HSBGamma.Value = CInt(MainFormInstance.FRMActivo._Parametros.CorreccionGamma * PosicionadorGamma)
 
                     If Not LienzoProcesandose Then
                         CHKColorearUltimaIteracion.Enabled = True

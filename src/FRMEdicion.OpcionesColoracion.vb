@@ -150,7 +150,7 @@ Partial Friend Class FRMEdicion
     Private Sub HSBGamma_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HSBGamma.ValueChanged
         ' 100.ToString.Length - 1 gives 2 decimals. The label is right-aligned against the
         ' scrollbar's left edge.
-        LBLValorGamma.Text = FormateaNumero(HSBGamma.Value / 100, 100.ToString.Length - 1, False)
+        LBLValorGamma.Text = FormateaNumero(HSBGamma.Value / PosicionadorGamma, PosicionadorGamma.ToString.Length - 1, False)
         LBLValorGamma.Left = HSBGamma.Left - LBLValorGamma.Width
 
         If Not TraspasandoEstado Then
@@ -167,7 +167,7 @@ Partial Friend Class FRMEdicion
         ' With no calculated bitmap nothing is applied, but the timer is still stopped below.
         If Not IsNothing(MainFormInstance.FRMActivo.MBCalculo) Then
             ' The scrollbar stores gamma times 100, so a value of 150 applies 1.5.
-            Dim ValorGamma As Single = HSBGamma.Value / 100
+            Dim ValorGamma As Single = HSBGamma.Value / PosicionadorGamma
 
             MainFormInstance.FRMActivo._Parametros.CorreccionGamma = ValorGamma
 
