@@ -164,7 +164,7 @@ Partial Class FRMEdicion
             Me.LBLValorTamañoTrampa.Left = Me.HSBTamañoTrampa.Left - Me.LBLValorTamañoTrampa.Width
 
             ' The scrollbar runs from 0 to 255. For example, 128 shows as 50.20 %.
-            Me.LBLValorOpacidadTrampa.Text = Comun.FormateaNumero(CDbl(Me.HSBOpacidadTrampa.Value * 100 / 255), 2, True) & " %"
+            Me.LBLValorOpacidadTrampa.Text = Comun.FormateaNumero(Me.HSBOpacidadTrampa.Value * 100 / 255, 2, True) & " %"
             Me.LBLValorOpacidadTrampa.Left = Me.HSBOpacidadTrampa.Left - Me.LBLValorOpacidadTrampa.Width
 
             ' A value of -1 means no divisor is selected, and the label then reads as radial.

@@ -674,7 +674,7 @@ Partial Class FRMEdicion
 
             ' This is the number of palette entries per pixel column. For example, with Longitud
             ' 512 and width 256, column 10 shows entry 20.
-            Dim TmpInterpolacion As Double = CDbl(PaletaColoracion.Longitud / MBColoracion.Width)
+            Dim TmpInterpolacion As Double = PaletaColoracion.Longitud / MBColoracion.Width
             For xCoord = 0 To MBColoracion.Width - 1
 
                 If CHKSuavizadoColoracion.Checked Then
