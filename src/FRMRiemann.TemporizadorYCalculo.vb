@@ -519,7 +519,7 @@ AcabadoDefinitivo:
             EsferaXDeCoordenada As Double = FilaX,
             EsferaYDeCoordenada As Double = FilaY,
             EsferaZDeCoordenada As Double,
-            ColorRGB As Color = CType(Nothing, Color),
+            ColorRGB As Color = Nothing,
             TotalOpacidadFoto As Integer = 0,
             TotalRojo As Integer = 0,
             TotalVerde As Integer = 0,
