@@ -279,7 +279,7 @@ Partial Friend Class FRMEdicion
 
                                     If RBFormaEscape.Checked Then
 
-                                        RBFormaEscape_CheckStateChanged(Nothing, Nothing)
+                                        RBFormaEscape_CheckedChanged(Nothing, Nothing)
 
                                     Else
 
@@ -291,7 +291,7 @@ Partial Friend Class FRMEdicion
 
                                     If RBSuperFormaEscape.Checked Then
 
-                                        RBSuperFormaEscape_CheckStateChanged(Nothing, Nothing)
+                                        RBSuperFormaEscape_CheckedChanged(Nothing, Nothing)
 
                                     Else
 

@@ -39,7 +39,7 @@ Partial Friend Class FRMEdicion
         End If
     End Sub
 
-    Private Sub RBFormaEscape_CheckStateChanged(sender As Object, e As EventArgs) Handles RBFormaEscape.CheckedChanged
+    Private Sub RBFormaEscape_CheckedChanged(sender As Object, e As EventArgs) Handles RBFormaEscape.CheckedChanged
         ' Changes made while TraspasandoEstado is set leave the toggle flag and the indicator
         ' alone. Only user changes turn a checked indicator indeterminate.
         If Not TraspasandoEstado Then RBFormaEscapeChecked = RBFormaEscape.Checked
@@ -84,7 +84,7 @@ Partial Friend Class FRMEdicion
         End If
     End Sub
 
-    Private Sub RBSuperFormaEscape_CheckStateChanged(sender As Object, e As EventArgs) Handles RBSuperFormaEscape.CheckedChanged
+    Private Sub RBSuperFormaEscape_CheckedChanged(sender As Object, e As EventArgs) Handles RBSuperFormaEscape.CheckedChanged
         If Not TraspasandoEstado Then RBSuperFormaEscapeChecked = RBSuperFormaEscape.Checked
         If Not TraspasandoEstado AndAlso Me.CHKVerColoracionActual.Checked Then Me.CHKVerColoracionActual.CheckState = CheckState.Indeterminate
         If RBSuperFormaEscape.Checked Then
