@@ -502,7 +502,7 @@ Partial Friend Class FRMEdicion
 			Return Diccionarios.TipoTrampaNombre(Enumeraciones.AlgoritmoTrampaOrbital.PATRON)
 		Else
 			'Reconocemos sin asignación como no existente dado que ya no existirá la asignación automática de trampas.
-			Return Diccionarios.TipoTrampaNombre(CType(Nothing, Enumeraciones.AlgoritmoTrampaOrbital))
+			Return Diccionarios.TipoTrampaNombre(Enumeraciones.AlgoritmoTrampaOrbital.NINGUNA)
 		End If
 	End Function
 	''' <summary>
