@@ -121,7 +121,7 @@ Partial Friend Class FRMEdicion
         Dim Diferente As Boolean = False
         If MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa = TipoTrampa.MULTIPLE AndAlso Not CHKMultiple.Checked Then
             Diferente = True
-        ElseIf MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa = TipoTrampa.SIMPLE OrElse CByte(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa) = 0 Then
+        ElseIf MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa = TipoTrampa.SIMPLE OrElse MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa = TipoTrampa.SIN_TRAMPA Then
             If CHKMultiple.Checked Then
                 Diferente = True
             End If
@@ -167,10 +167,10 @@ Partial Friend Class FRMEdicion
             If CHKVerTrampaActual.CheckState = CheckState.Checked Then
 
                 ' "..." stands for no trap (type 0).
-                LBLValorDesplazamientoTrampa.Text = If(CByte(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo) <> 0, "x:" & FormateaNumero(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Desplazamiento.Real, 6, False) & ", y:" & FormateaNumero(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Desplazamiento.Imaginary, 6, False), "...")
+                LBLValorDesplazamientoTrampa.Text = If(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo <> AlgoritmoTrampaOrbital.NINGUNA, "x:" & FormateaNumero(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Desplazamiento.Real, 6, False) & ", y:" & FormateaNumero(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Desplazamiento.Imaginary, 6, False), "...")
 
                 ' Palettes don't apply with no trap or to pattern traps.
-                CBPaletas.Enabled = (CByte(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo) <> 0) And (MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo <> AlgoritmoTrampaOrbital.PATRON)
+                CBPaletas.Enabled = (MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo <> AlgoritmoTrampaOrbital.NINGUNA) And (MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo <> AlgoritmoTrampaOrbital.PATRON)
                 PBVistaPreviaTiraColor.Enabled = CBPaletas.Enabled
 
                 ' Keeps the label right-aligned with the preview's right edge.
@@ -289,7 +289,7 @@ Partial Friend Class FRMEdicion
                 DesplazamientoYTrampa = -MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Desplazamiento.Imaginary
                 ' With no trap (type 0) opacity, rotation and reference angle keep their last
                 ' values.
-                If CByte(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo) <> 0 Then
+                If MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo <> AlgoritmoTrampaOrbital.NINGUNA Then
                     auxOpacidadTrampaOrbital = MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Opacidad
                     auxRotacionTrampaOrbital = MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).Rotacion
                     auxAnguloReferenciaTrampaOrbital = MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas(0).AnguloReferencia
@@ -362,7 +362,7 @@ Partial Friend Class FRMEdicion
                     LBTrampas_SelectedIndexChanged(Nothing, Nothing)
                 Else
                     If MainFormInstance.FRMActivo.IsHandleCreated Then
-                        If CByte(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa) = 0 Then
+                        If MainFormInstance.FRMActivo._Parametros.TrampaOrbital.TipoDeTrampa = TipoTrampa.SIN_TRAMPA Then
                             ' An already checked radio raises no CheckedChanged, so its handler is
                             ' called directly. The same pattern is used for each type below.
                             If Not RBNinguna.Checked Then
