@@ -9,7 +9,7 @@ Partial Friend Class FRMEdicion
 
         ' Hover only: with no button pressed, this block updates the cursor and edge highlight,
         ' then exits so a plain move never changes the offset.
-        If PBVistaPreviaPaleta.Cursor <> Cursors.Default AndAlso e.Button = 0 Then
+        If PBVistaPreviaPaleta.Cursor <> Cursors.Default AndAlso e.Button = MouseButtons.None Then
 
             ' A blank bitmap sized to the client area lets hovering work before any palette has
             ' been drawn.
