@@ -35,7 +35,7 @@ Partial Class FRMEdicion
 
         ' A key of 0 means no trap is chosen. The bitmap is left fully transparent and the labels
         ' below are blanked.
-        If Diccionarios.DameClaveTipoTrampaNombre(Me.DameNombreTrampaConfigurada) = 0 Then
+        If Diccionarios.DameClaveTipoTrampaNombre(Me.DameNombreTrampaConfigurada) = AlgoritmoTrampaOrbital.NINGUNA Then
             'Como que aquí no se hace nada.
         Else
             'Preparamos los parámetros necesarios para la llamada a su ejecución
@@ -143,7 +143,7 @@ Partial Class FRMEdicion
         End If
 
         Me.PBVistaPreviaTrampa.Image = Me.MBTrampa
-        If Diccionarios.DameClaveTipoTrampaNombre(Me.DameNombreTrampaConfigurada) = 0 Then
+        If Diccionarios.DameClaveTipoTrampaNombre(Me.DameNombreTrampaConfigurada) = AlgoritmoTrampaOrbital.NINGUNA Then
             Me.LBLValorDesplazamientoTrampa.Text = "..."
 
             Me.LBLValorTamañoTrampa.Text = ""

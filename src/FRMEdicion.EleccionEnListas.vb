@@ -514,7 +514,7 @@ Partial Friend Class FRMEdicion
 		'Devuelve: Objeto tipo TRAMPA.
 		'Si no se ha podido configurar adecuadamente la trampa, se coloca la trampa por defecto (NULL).
 		Dim ClaveTrampaSeleccionada = Diccionarios.DameClaveTipoTrampaNombre(DameNombreTrampaConfigurada)
-		If ClaveTrampaSeleccionada = 0 Then Return New Trampa With {
+		If ClaveTrampaSeleccionada = Enumeraciones.AlgoritmoTrampaOrbital.NINGUNA Then Return New Trampa With {
 				.Paleta = PaletaColor.DamePaleta(Comun.Recursos.GetString(NameOf(Textos.General_STRPorDefecto), CIGuardar), Enumeraciones.AlgoritmoFractal.MANDELBROT, False, 0, Nothing)
 			} Else Return New Trampa(ClaveTrampaSeleccionada, HSBOpacidadTrampa.Value, New Complex(DesplazamientoXTrampa, -DesplazamientoYTrampa), RadioTrampa, CDColorExterior.Color, If(
 				 ClaveTrampaSeleccionada = Enumeraciones.AlgoritmoTrampaOrbital.PATRON AndAlso LBPatrones.SelectedIndex > -1, Comun.TraduceCadena(LBPatrones.SelectedItem.ToString), Comun.Recursos.GetString(NameOf(Textos.General_STRPorDefecto), CIGuardar)),

@@ -172,7 +172,7 @@ Partial Friend Class FRMEdicion
 
         Dim TrampaSolicitada As Trampa = DameTrampaConfigurada()
 
-        If Not TrampaSolicitada.Tipo = 0 Then
+        If Not TrampaSolicitada.Tipo = AlgoritmoTrampaOrbital.NINGUNA Then
             ' Regeneration is needed when any of these holds: there is no bitmap yet; with the box
             ' unchecked, the requested trap differs from the last previewed one; with the box
             ' checked and a canvas available, either the requested or the previewed trap differs
