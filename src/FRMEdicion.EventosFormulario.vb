@@ -18,29 +18,29 @@ Partial Friend Class FRMEdicion
         ' The palette preview is split into a grid with 16-pixel borders, and the -1 keeps the
         ' last pixel column outside every zone. With a client width of 200, the inner width is 200
         ' - 1 - 32 = 167 and the right column starts at x 183.
-        RectanguloSueriorIzquierdo = New Rectangle(New Point(0, 0), New Size(16, 16))
-        RectanguloSuerior = New Rectangle(New Point(16, 0), New Size(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * 16), 16))
-        RectanguloSueriorDerecho = New Rectangle(New Point(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - 16, 0), New Size(16, 16))
-        RectanguloDerecho = New Rectangle(New Point(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - 16, 16), New Size(16, PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * 16)))
+        RectanguloSueriorIzquierdo = New Rectangle(New Point(0, 0), New Size(MargenVisor, MargenVisor))
+        RectanguloSuerior = New Rectangle(New Point(MargenVisor, 0), New Size(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * MargenVisor), MargenVisor))
+        RectanguloSueriorDerecho = New Rectangle(New Point(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - MargenVisor, 0), New Size(MargenVisor, MargenVisor))
+        RectanguloDerecho = New Rectangle(New Point(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - MargenVisor, MargenVisor), New Size(MargenVisor, PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * MargenVisor)))
         ' The Extended variants start at y 0 instead of 16, so they also cover the corner cells of
         ' their column.
-        RectanguloDerechoExtendido = New Rectangle(New Point(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - 16, 0), New Size(16, PBVistaPreviaPaleta.ClientRectangle.Width - 1))
-        RectanguloInferiorDerecho = New Rectangle(New Point(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - 16, PBVistaPreviaPaleta.ClientRectangle.Height - 1 - 16), New Size(16, 16))
-        RectanguloInferior = New Rectangle(New Point(16, PBVistaPreviaPaleta.ClientRectangle.Height - 1 - 16), New Size(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * 16), 16))
-        RectanguloInferiorIzquierdo = New Rectangle(New Point(0, PBVistaPreviaPaleta.ClientRectangle.Height - 1 - 16), New Size(16, 16))
-        RectanguloIzquierdo = New Rectangle(New Point(0, 16), New Size(16, PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * 16)))
-        RectanguloIzquierdoExtendido = New Rectangle(New Point(0, 0), New Size(16, PBVistaPreviaPaleta.ClientRectangle.Width - 1))
-        RectanguloInterior = New Rectangle(New Point(16, 16), New Size(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * 16), PBVistaPreviaPaleta.ClientRectangle.Height - 1 - (2 * 16)))
-        RectanguloInteriorExtendido = New Rectangle(New Point(16, 0), New Size(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * 16), PBVistaPreviaPaleta.ClientRectangle.Height - 1))
+        RectanguloDerechoExtendido = New Rectangle(New Point(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - MargenVisor, 0), New Size(MargenVisor, PBVistaPreviaPaleta.ClientRectangle.Width - 1))
+        RectanguloInferiorDerecho = New Rectangle(New Point(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - MargenVisor, PBVistaPreviaPaleta.ClientRectangle.Height - 1 - MargenVisor), New Size(MargenVisor, MargenVisor))
+        RectanguloInferior = New Rectangle(New Point(MargenVisor, PBVistaPreviaPaleta.ClientRectangle.Height - 1 - MargenVisor), New Size(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * MargenVisor), MargenVisor))
+        RectanguloInferiorIzquierdo = New Rectangle(New Point(0, PBVistaPreviaPaleta.ClientRectangle.Height - 1 - MargenVisor), New Size(MargenVisor, MargenVisor))
+        RectanguloIzquierdo = New Rectangle(New Point(0, MargenVisor), New Size(MargenVisor, PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * MargenVisor)))
+        RectanguloIzquierdoExtendido = New Rectangle(New Point(0, 0), New Size(MargenVisor, PBVistaPreviaPaleta.ClientRectangle.Width - 1))
+        RectanguloInterior = New Rectangle(New Point(MargenVisor, MargenVisor), New Size(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * MargenVisor), PBVistaPreviaPaleta.ClientRectangle.Height - 1 - (2 * MargenVisor)))
+        RectanguloInteriorExtendido = New Rectangle(New Point(MargenVisor, 0), New Size(PBVistaPreviaPaleta.ClientRectangle.Width - 1 - (2 * MargenVisor), PBVistaPreviaPaleta.ClientRectangle.Height - 1))
 
         '----------------------------------------------------------------------------------------------------------------------------------------
 
-        RectanguloIzquierdoTira = New Rectangle(New Point(0, 0), New Size(16, PBVistaPreviaTiraColor.ClientRectangle.Height - 1))
+        RectanguloIzquierdoTira = New Rectangle(New Point(0, 0), New Size(MargenVisor, PBVistaPreviaTiraColor.ClientRectangle.Height - 1))
         ' The colour strip has only three zones: a 16-pixel column at each end and the inner part
         ' between them. With a width of 120, the inner zone is 87 wide and the right column starts
         ' at x 103.
-        RectanguloDerechoTira = New Rectangle(New Point(PBVistaPreviaTiraColor.ClientRectangle.Width - 1 - 16, 0), New Size(16, PBVistaPreviaTiraColor.ClientRectangle.Height - 1))
-        RectanguloInteriorTira = New Rectangle(New Point(16, 0), New Size(PBVistaPreviaTiraColor.ClientRectangle.Width - 1 - (2 * 16), PBVistaPreviaTiraColor.ClientRectangle.Height - 1))
+        RectanguloDerechoTira = New Rectangle(New Point(PBVistaPreviaTiraColor.ClientRectangle.Width - 1 - MargenVisor, 0), New Size(MargenVisor, PBVistaPreviaTiraColor.ClientRectangle.Height - 1))
+        RectanguloInteriorTira = New Rectangle(New Point(MargenVisor, 0), New Size(PBVistaPreviaTiraColor.ClientRectangle.Width - 1 - (2 * MargenVisor), PBVistaPreviaTiraColor.ClientRectangle.Height - 1))
 
         '----------------------------------------------------------------------------------------------------------------------------------------
 
