@@ -161,8 +161,8 @@ Friend Class ParametrosPortables
                     .Algoritmo = Enumeraciones.AlgoritmoColoracion.TIEMPOESCAPE,
                     .Modo = Enumeraciones.ModoColoracionBase.NORMAL,
                     .Luz = Enumeraciones.TipoIluminacionBase.SIN_LUZ,
-                    .AnguloLuz = 45,
-                    .AlturaLuz = 1.5,
+                    .AnguloLuz = ParametrosAlgoritmo.AnguloLuzDef,
+                    .AlturaLuz = ParametrosAlgoritmo.AlturaLuzDef,
                     .ColorSombra = Color.Black,
                     .Paleta = New Paleta_SER With {.Desplazamiento = 0, .Nombre = Comun.Recursos.GetString("General_STRPorDefecto", Comun.CIGuardar), .Posicion = -1},
                     .ColoracionJ = Enumeraciones.EstadosColoracionJ.NO_DEFINIDO
@@ -292,9 +292,9 @@ Friend Class ColoracionBase_SER
     <OptionalField(VersionAdded:=7)>
     Friend Formula As String = Comun.Recursos.GetString("General_STRPorDefecto", Comun.CIGuardar)
     <OptionalField(VersionAdded:=12)>
-    Friend AnguloLuz As Double = 45
+    Friend AnguloLuz As Double = ParametrosAlgoritmo.AnguloLuzDef
     <OptionalField(VersionAdded:=12)>
-    Friend AlturaLuz As Double = 1.5
+    Friend AlturaLuz As Double = ParametrosAlgoritmo.AlturaLuzDef
     <OptionalField(VersionAdded:=12)>
     Friend ColorSombra As Color = Color.Black
     <OptionalField(VersionAdded:=13)>
@@ -309,8 +309,8 @@ Friend Class ColoracionBase_SER
     <OnDeserializing>
     Private Sub OnDeserializingMethod(context As StreamingContext)
         Luz = Enumeraciones.TipoIluminacionBase.SIN_LUZ
-        AnguloLuz = 45
-        AlturaLuz = 1.5
+        AnguloLuz = ParametrosAlgoritmo.AnguloLuzDef
+        AlturaLuz = ParametrosAlgoritmo.AlturaLuzDef
         ColorSombra = Color.Black
         Rotacion = 0
         Forma = Enumeraciones.AlgoritmoTrampaOrbital.CIRCULO
