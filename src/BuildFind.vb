@@ -36,7 +36,7 @@ Class BuildFind
                 If TypeOf a Is DebuggableAttribute Then
                     ' The first DebuggableAttribute decides: JIT optimization disabled means
                     ' DEBUG, otherwise RELEASE.
-                    If DirectCast(DirectCast(a, DebuggableAttribute), DebuggableAttribute).IsJITOptimizerDisabled Then
+                    If DirectCast(a, DebuggableAttribute).IsJITOptimizerDisabled Then
                         Return ModosCompilacion.DEBUG
                     Else
                         Return ModosCompilacion.RELEASE
