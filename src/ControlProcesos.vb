@@ -12,10 +12,10 @@ Friend Class ControlProcesos
         Procesos(Procesos.Length - 1) = Identificador
 
         If Procesos.Length > 1 Then
-            For Each FormuAño As Form In MainFormInstance.MdiChildren
-                If MainFormInstance.FRMEsLienzo(FormuAño) Then
-                    If DirectCast(FormuAño, FRMLienzo).IdentificadorFRM = Procesos(Procesos.Length - 2) Then
-                        DirectCast(FormuAño, FRMLienzo).Cronometro.Stop()
+            For Each Formulario As Form In MainFormInstance.MdiChildren
+                If MainFormInstance.FRMEsLienzo(Formulario) Then
+                    If DirectCast(Formulario, FRMLienzo).IdentificadorFRM = Procesos(Procesos.Length - 2) Then
+                        DirectCast(Formulario, FRMLienzo).Cronometro.Stop()
                         Exit For
                     End If
                 End If
@@ -38,10 +38,10 @@ Friend Class ControlProcesos
             ReDim Preserve Procesos(Procesos.Length - 2)
 
             If Procesos.Length > 0 Then
-                For Each FormuAño As Form In MainFormInstance.MdiChildren
-                    If MainFormInstance.FRMEsLienzo(FormuAño) Then
-                        If DirectCast(FormuAño, FRMLienzo).IdentificadorFRM = Procesos(Procesos.Length - 1) Then
-                            DirectCast(FormuAño, FRMLienzo).Cronometro.Start()
+                For Each Formulario As Form In MainFormInstance.MdiChildren
+                    If MainFormInstance.FRMEsLienzo(Formulario) Then
+                        If DirectCast(Formulario, FRMLienzo).IdentificadorFRM = Procesos(Procesos.Length - 1) Then
+                            DirectCast(Formulario, FRMLienzo).Cronometro.Start()
                             Exit For
                         End If
                     End If
