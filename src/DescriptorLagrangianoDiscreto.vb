@@ -444,7 +444,7 @@ Friend Class DescriptorLagrangianoDiscreto
                     Dim e As Double = parametros.ExponenteDeZ
 
                     Dim disc As New Complex(1.0, 0.0)
-                    Dim f0, fx1As As Complex
+                    Dim f0, fx1 As Complex
                     Dim rcte = parametros.ConstanteR
                     Dim p0 = parametros.Tolerancia
 
@@ -457,8 +457,8 @@ Friend Class DescriptorLagrangianoDiscreto
                         If Not usarMagnitudEscape AndAlso ComplexPlugin.Norma(disc) < p0 Then Exit For
 
                         f0 = Complex.Pow(z, e) - Complex.One
-                        fx1As = Complex.Pow(x1, e) - Complex.One
-                        disc = ((z - x1) / (f0 - fx1As)) * f0 * rcte
+                        fx1 = Complex.Pow(x1, e) - Complex.One
+                        disc = ((z - x1) / (f0 - fx1)) * f0 * rcte
                         ' The history is updated after disc is computed, because disc needs the
                         ' old x1.
                         x1 = z
