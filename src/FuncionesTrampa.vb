@@ -14,7 +14,7 @@ Friend Module FuncionesTrampa
                              ByVal Tamaño As Double,
                              ByVal Tipo As Enumeraciones.AlgoritmoTrampaOrbital) As Double 'always return positive or negative
 
-        Dim Radio, Posicionador, Numero_de_Lados, Tamaño_Interno_de_Lado, Angulo_de_Lado, Angulo_de_Esquina As Double
+        Dim Radio, Posicionador, Numero_de_Lados, Tamaño_Interno_de_Lado, Angulo_de_Lado, Mitad_de_Lado As Double
         Dim SentidoEsquina As Numerics.Complex
         Select Case Tipo
             Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO03,
@@ -46,9 +46,9 @@ Friend Module FuncionesTrampa
         Punto = New Numerics.Complex(Punto.Real, Punto.Imaginary + Posicionador_Aplicable)
 
         Angulo_de_Lado = 2 * Math.PI / Numero_de_Lados
-        ' Angulo_de_Esquina holds a length: half of one side. Hexagon example: 1.74 * tan(30°) ≈
+        ' Mitad_de_Lado is half of one side. Hexagon example: 1.74 * tan(30°) ≈
         ' 1.005.
-        Angulo_de_Esquina = Tamaño_Interno_de_Lado * Math.Tan(0.5 * Angulo_de_Lado)
+        Mitad_de_Lado = Tamaño_Interno_de_Lado * Math.Tan(0.5 * Angulo_de_Lado)
 
         ' swap x and y to get the orientation of vector Punto
         Punto = New Numerics.Complex(-Punto.Imaginary, -Punto.Real)
@@ -66,7 +66,7 @@ Friend Module FuncionesTrampa
                                      -SentidoEsquina.Imaginary * Punto.Real + SentidoEsquina.Real * Punto.Imaginary)
 
         ' this could be done in just one cordinate, but would not be efficient
-        Dim CurrentVector As Numerics.Complex = New Numerics.Complex(Punto.Real, Punto.Imaginary) - New Numerics.Complex(Tamaño_Interno_de_Lado, Clamp(Punto.Imaginary, -Angulo_de_Esquina, Angulo_de_Esquina))
+        Dim CurrentVector As Numerics.Complex = New Numerics.Complex(Punto.Real, Punto.Imaginary) - New Numerics.Complex(Tamaño_Interno_de_Lado, Clamp(Punto.Imaginary, -Mitad_de_Lado, Mitad_de_Lado))
         ' Clamping y to plus or minus half a side gives the nearest point of that segment. The
         ' length takes the sign of x minus the apothem: negative inside, positive outside. At x =
         ' apothem the folded point lies on the side, so the length is already 0.
