@@ -171,7 +171,7 @@ Friend Class SistemaFuncionesIteradas
     ''' through ByRef.
     ''' </summary>
     Friend Shared Sub EstableceMarcasProbabilidadSistema(ByRef SistemaFunciones As Transformacion())
-        Dim SistemasFunciones_Eliminables As Transformacion() = {}
+        Dim SistemasFunciones_Conservadas As Transformacion() = {}
         Array.Sort(SistemaFunciones, AddressOf ComparadorSistemaFunciones)
         For indice As Integer = 0 To SistemaFunciones.Length - 1 Step 1
             ' Each mark is its own P plus the previous mark.
@@ -180,11 +180,11 @@ Friend Class SistemaFuncionesIteradas
             ' by the sort, so those are the ones dropped.
             If Not SistemaFunciones(indice).MarcadorP = 0 Then
                 ' The result grows by one slot for each entry that is kept.
-                ReDim Preserve SistemasFunciones_Eliminables(SistemasFunciones_Eliminables.Length)
-                SistemasFunciones_Eliminables(SistemasFunciones_Eliminables.Length - 1) = SistemaFunciones(indice)
+                ReDim Preserve SistemasFunciones_Conservadas(SistemasFunciones_Conservadas.Length)
+                SistemasFunciones_Conservadas(SistemasFunciones_Conservadas.Length - 1) = SistemaFunciones(indice)
             End If
         Next
-        SistemaFunciones = SistemasFunciones_Eliminables
+        SistemaFunciones = SistemasFunciones_Conservadas
     End Sub
 
     ''' <summary>
