@@ -10,14 +10,14 @@ Partial Class Serializador
     ''' </summary>
     Friend Shared Function SerializaSuperFormula(ByVal ParametrosSF As SuperFormulaPortable) As String
         'Cargamos los datos iniciales de la clase
-        Dim DCPatronCopo As New System.Runtime.Serialization.Json.DataContractJsonSerializer(GetType(SuperFormulaPortable))
-        Dim StreamPatronCopo As New System.IO.MemoryStream
+        Dim DCSuperFormula As New System.Runtime.Serialization.Json.DataContractJsonSerializer(GetType(SuperFormulaPortable))
+        Dim StreamSuperFormula As New System.IO.MemoryStream
         'Serializamos
-        DCPatronCopo.WriteObject(StreamPatronCopo, ParametrosSF)
-        Dim ArrayPatronCopo As Byte() = StreamPatronCopo.ToArray
-        StreamPatronCopo.Close()
+        DCSuperFormula.WriteObject(StreamSuperFormula, ParametrosSF)
+        Dim ArraySuperFormula As Byte() = StreamSuperFormula.ToArray
+        StreamSuperFormula.Close()
         'Devolvemos el código JSON como string
-        Return System.Text.Encoding.UTF8.GetString(ArrayPatronCopo)
+        Return System.Text.Encoding.UTF8.GetString(ArraySuperFormula)
     End Function
 
     ''' <summary>
