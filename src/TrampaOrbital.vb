@@ -204,62 +204,62 @@ Friend Class TrampaOrbital
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO03, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO03H
 
-                    ' The factor 0 makes the centre's imaginary part zero for any Radio, so every
+                    ' Every PosicionadorPoligono is 0, so the centre's imaginary part is zero for any Radio and every
                     ' polygon is measured from the origin. The capsules below instead use a centre
                     ' at (0, -Radio / 2).
-                    MargenMinimo = Poligono(New Complex(0, -(.Radio * 1.16 / 2 * 0 / 1.16)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO03)
+                    MargenMinimo = Poligono(New Complex(0, -(.Radio * ConstantesTrampa.DimensionadorPoligono03 / 2 * ConstantesTrampa.PosicionadorPoligono03 / ConstantesTrampa.DimensionadorPoligono03)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO03)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO05, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO05H
 
-                    MargenMinimo = Poligono(New Complex(0, -(.Radio * 1.71 / 2 * 0 / 1.71)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO05)
+                    MargenMinimo = Poligono(New Complex(0, -(.Radio * ConstantesTrampa.DimensionadorPoligono05 / 2 * ConstantesTrampa.PosicionadorPoligono05 / ConstantesTrampa.DimensionadorPoligono05)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO05)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO06, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO06H
 
-                    MargenMinimo = Poligono(New Complex(0, -(.Radio * 1.74 / 2 * 0 / 1.74)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO06)
+                    MargenMinimo = Poligono(New Complex(0, -(.Radio * ConstantesTrampa.DimensionadorPoligono06 / 2 * ConstantesTrampa.PosicionadorPoligono06 / ConstantesTrampa.DimensionadorPoligono06)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO06)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO07, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO07H
 
-                    MargenMinimo = Poligono(New Complex(0, -(.Radio * 1.85 / 2 * 0 / 1.85)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO07)
+                    MargenMinimo = Poligono(New Complex(0, -(.Radio * ConstantesTrampa.DimensionadorPoligono07 / 2 * ConstantesTrampa.PosicionadorPoligono07 / ConstantesTrampa.DimensionadorPoligono07)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO07)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO08, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO08H
 
-                    MargenMinimo = Poligono(New Complex(0, -(.Radio * 2.0 / 2 * 0 / 2.0)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO08)
+                    MargenMinimo = Poligono(New Complex(0, -(.Radio * ConstantesTrampa.DimensionadorPoligono08 / 2 * ConstantesTrampa.PosicionadorPoligono08 / ConstantesTrampa.DimensionadorPoligono08)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO08)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO09, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO09H
 
-                    MargenMinimo = Poligono(New Complex(0, -(.Radio * 1.91 / 2 * 0 / 1.91)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO09)
+                    MargenMinimo = Poligono(New Complex(0, -(.Radio * ConstantesTrampa.DimensionadorPoligono09 / 2 * ConstantesTrampa.PosicionadorPoligono09 / ConstantesTrampa.DimensionadorPoligono09)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO09)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO10, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO10H
 
-                    MargenMinimo = Poligono(New Complex(0, -(.Radio * 1.91 / 2 * 0 / 1.91)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO10)
+                    MargenMinimo = Poligono(New Complex(0, -(.Radio * ConstantesTrampa.DimensionadorPoligono10 / 2 * ConstantesTrampa.PosicionadorPoligono10 / ConstantesTrampa.DimensionadorPoligono10)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO10)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO11, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO11H
 
-                    MargenMinimo = Poligono(New Complex(0, -(.Radio * 1.95 / 2 * 0 / 1.95)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO11)
+                    MargenMinimo = Poligono(New Complex(0, -(.Radio * ConstantesTrampa.DimensionadorPoligono11 / 2 * ConstantesTrampa.PosicionadorPoligono11 / ConstantesTrampa.DimensionadorPoligono11)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO11)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO12, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO12H
 
-                    MargenMinimo = Poligono(New Complex(0, -(.Radio * 2.0 / 2 * 0 / 2.0)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO12)
+                    MargenMinimo = Poligono(New Complex(0, -(.Radio * ConstantesTrampa.DimensionadorPoligono12 / 2 * ConstantesTrampa.PosicionadorPoligono12 / ConstantesTrampa.DimensionadorPoligono12)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO12)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA100, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA100H
 
-                    MargenMinimo = Capsula(New Complex(0, -.Radio * 1.0 / 2), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA100)
+                    MargenMinimo = Capsula(New Complex(0, -.Radio * ConstantesTrampa.PosicionadorCapsula_General / 2), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA100)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA075, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA075H
 
-                    MargenMinimo = Capsula(New Complex(0, -.Radio * 1.0 / 2), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA075)
+                    MargenMinimo = Capsula(New Complex(0, -.Radio * ConstantesTrampa.PosicionadorCapsula_General / 2), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA075)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA050, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA050H
 
-                    MargenMinimo = Capsula(New Complex(0, -.Radio * 1.0 / 2), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA050)
+                    MargenMinimo = Capsula(New Complex(0, -.Radio * ConstantesTrampa.PosicionadorCapsula_General / 2), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA050)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA025, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA025H
 
-                    MargenMinimo = Capsula(New Complex(0, -.Radio * 1.0 / 2), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA025)
+                    MargenMinimo = Capsula(New Complex(0, -.Radio * ConstantesTrampa.PosicionadorCapsula_General / 2), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA025)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA000, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA000H
 
-                    MargenMinimo = Capsula(New Complex(0, -.Radio * 1.0 / 2), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA000)
+                    MargenMinimo = Capsula(New Complex(0, -.Radio * ConstantesTrampa.PosicionadorCapsula_General / 2), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.CAPSULA000)
 
                 Case Else
 
