@@ -30,7 +30,7 @@ Friend Module Internet
     ''' Resources for a culture starting with "ES" get the Spanish page; every other culture gets
     ''' the English one.
     ''' </summary>
-    Private ReadOnly DocSintaxisFormulas As String = If(CIRecursos.Name.ToUpper.StartsWith("ES"), "https://docs.microsoft.com/es-es/dotnet/api/system.numerics.complex?view=netframework-4.7.2", "https://docs.microsoft.com/en-us/dotnet/api/system.numerics.complex?view=netframework-4.7.2")
+    Private ReadOnly DocSintaxisFormulas As String = If(CIRecursos.Name.ToUpper.StartsWith("ES"), Compatibilidad.Compilador.RefSintaxisES, Compatibilidad.Compilador.RefSintaxisEN)
     Private ReadOnly DocPlanoMirror As String = Recursos.GetString("Internet_DocPlanoMirror", CIRecursos)
     Private ReadOnly DocCompilador As String = Recursos.GetString("Internet_DocCompilador", CIRecursos)
     Private ReadOnly DocOrbitas As String = Recursos.GetString("Internet_DocOrbitas", CIRecursos)
