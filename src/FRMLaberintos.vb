@@ -79,19 +79,19 @@ Class FRMLaberintos
 
     End Sub
 
-    Private Sub FRMFRMLaberintos_Activated(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub FRMLaberintos_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         MainFormInstance.SubmenuVerDiseñadorLaberintos.CheckState = CheckState.Checked
         MainFormInstance.MenuDiseñadorLaberintos.Visible = True
     End Sub
 
-    Private Sub FRMFRMLaberintos_Deactivate(sender As Object, e As EventArgs) Handles Me.Deactivate
+    Private Sub FRMLaberintos_Deactivate(sender As Object, e As EventArgs) Handles Me.Deactivate
         ' Checked becomes Indeterminate while the window is open but not active. An unchecked item
         ' is left alone.
         If MainFormInstance.SubmenuVerDiseñadorLaberintos.Checked Then MainFormInstance.SubmenuVerDiseñadorLaberintos.CheckState = CheckState.Indeterminate
         MainFormInstance.MenuDiseñadorLaberintos.Visible = False
     End Sub
 
-    Private Sub FRMFRMLaberintos_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRMLaberintos_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         WindowState = FormWindowState.Normal
         MainFormInstance.SubmenuVerDiseñadorLaberintos.Checked = False
         ' The timers stop here so no tick redraws a form that is closing.
