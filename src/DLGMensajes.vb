@@ -165,7 +165,7 @@ Friend Class DLGMensajes
         If e.KeyCode = Keys.Escape Then Close()
     End Sub
 
-    Private Sub DLGPreguntas_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub DLGMensajes_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         If Tipo = Enumeraciones.TipoDialogo.INFORMACION Or Tipo = Enumeraciones.TipoDialogo.INFORMACION_SI_NO Or Tipo = Enumeraciones.TipoDialogo.ACTIVIDAD Then
 
             Me.Focus()
