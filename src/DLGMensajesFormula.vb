@@ -39,7 +39,7 @@ Friend Class DLGMensajesFormula
         ShowDialog()
     End Sub
 
-    Private Sub DLGMensajes_KeyDown(
+    Private Sub DLGMensajesFormula_KeyDown(
         sender As Object,
         e As KeyEventArgs) _
         Handles Me.KeyDown
