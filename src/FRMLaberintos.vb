@@ -22,7 +22,7 @@ Class FRMLaberintos
 #End Region
 
 #Region "Métodos generales"
-    Private Sub FRMFractalesLineales_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FRMLaberintos_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'Cargamos el icono de la ventana
         Icon = My.Resources.CuadradoSi
 
