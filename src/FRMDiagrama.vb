@@ -246,13 +246,13 @@ Friend Class FRMDiagrama
     ''' The menu item shows Indeterminate while the dialog is open but not the active window, and
     ''' Checked again on activation.
     ''' </summary>
-    Private Sub FRMRiemann_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
+    Private Sub FRMDiagrama_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         If MainFormInstance.SubmenuVerDiseñadorDiagramas.Checked = True Then
             MainFormInstance.SubmenuVerDiseñadorDiagramas.CheckState = CheckState.Indeterminate
         End If
     End Sub
 
-    Private Sub FRMRiemann_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub FRMDiagrama_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         MainFormInstance.SubmenuVerDiseñadorDiagramas.CheckState = CheckState.Checked
     End Sub
 
