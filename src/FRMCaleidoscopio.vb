@@ -986,7 +986,7 @@ RESTAURA:
     ''' User closing hides the window and keeps the instance and its state. Other close reasons
     ''' proceed.
     ''' </summary>
-    Private Sub FRMAgregacion_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRMCaleidoscopio_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If e.CloseReason = CloseReason.UserClosing Then
             MainFormInstance.SubmenuVerDiseñadorCaleidoscopios.Checked = False
             Me.Hide()
