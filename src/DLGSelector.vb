@@ -16,7 +16,7 @@ Public Class DLGSelector
     ''' </summary>
     Private TraspasandoEstado As Boolean = False
 
-    Private Sub DLGSelectorTrampa_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub DLGSelector_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Icon = My.Resources.FFExplorer
 
         ' The size is 60% of the primary screen's working area; Double converts to Integer here,
@@ -414,7 +414,7 @@ Public Class DLGSelector
     ''' KeyPreview is on, so Escape closes the dialog even when the list or the text box has focus.
     ''' Nothing is applied in that case.
     ''' </summary>
-    Private Sub DLGSelectorPaleta_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub DLGSelector_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
         If e.KeyChar = ChrW(Keys.Escape) Then
             Close()
         End If
