@@ -53,7 +53,7 @@ Friend Class DLGAsistenteImportacion
 
 #Region "Eventos del formulario"
 
-    Private Sub DLGImportarArchivos_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub DLGAsistenteImportacion_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If ImportacionCompletada Then
             ' After an import the completion message is shown. Any other close shows
             ' General_MensajeE.
@@ -1063,7 +1063,7 @@ NOIMPORTAMASPALETASEH:
         LBLNumeroDeArchivos.Text = Replace(Replace(Recursos.GetString("DLGImportarArchivos_TextoArchivosSeleccionados", Comun.CIRecursos), "###", LVDatosAplicacion.SelectedItems.Count.ToString, 1, 1), "###", LVDatosAplicacion.Items.Count.ToString, 1, 1)
     End Sub
 
-    Private Sub DLGImportarArchivos_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub DLGAsistenteImportacion_Load(sender As Object, e As EventArgs) Handles Me.Load
         TXTRuta.SelectionStart = TXTRuta.Text.Length
         '->Tooltips
         TTSeleccionaTodo.InitialDelay = 1000
@@ -1073,7 +1073,7 @@ NOIMPORTAMASPALETASEH:
         TTSeleccionaTodo.BackColor = ColorAzulClaro
     End Sub
 
-    Private Sub DLGImportarArchivos_HandleCreated(sender As Object, e As EventArgs) Handles Me.HandleCreated
+    Private Sub DLGAsistenteImportacion_HandleCreated(sender As Object, e As EventArgs) Handles Me.HandleCreated
         ' Starts collapsed by the panel and button height. The grow and shrink steps in
         ' BTNExaminar_Click keep the size in step with their visibility.
         SetClientSizeCore(Me.ClientSize.Width, Me.ClientSize.Height - Me.PDatos.Height - Me.BTNImportar.Height)
