@@ -589,7 +589,7 @@ Friend Class FRMDiagrama
     ''' Runs on both checking and unchecking. Palette controls are only usable in palette mode, and
     ''' the palette list only when it has items.
     ''' </summary>
-    Private Sub RBColorLinea_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RBColorLinea.CheckedChanged
+    Private Sub RBColorLinea_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RBColorLinea.CheckedChanged
         If RBColorLinea.Checked Then
             CDColor.Color = ColorLinea
             PColorLinea.BackColor = CDColor.Color
