@@ -407,7 +407,7 @@ Public Class FRMCopos
         ' The wedge's ellipse box is 4W by 2H shifted left by W, so its centre is the bitmap's
         ' bottom-right corner. It sweeps 30 degrees from straight up toward the left. That is the
         ' half-sector one branch fills: mirrored it makes 60, and six rotations make 360.
-        GRPatron.FillPie(Brushes.LightGray, New Rectangle(New Point(CInt(0 - MBPatron.Size.Width), 0), New Size(CInt(MBPatron.Size.Width * 4), CInt(MBPatron.Size.Height * 2))), CSng(90 * -1), CSng(30 * -1))
+        GRPatron.FillPie(Brushes.LightGray, New Rectangle(New Point(0 - MBPatron.Size.Width, 0), New Size(MBPatron.Size.Width * 4, MBPatron.Size.Height * 2)), CSng(90 * -1), CSng(30 * -1))
 
         If MostrarCuadricula Then DibujaCuadricula()
 
