@@ -205,7 +205,7 @@ Public Class FRMDescriptorLagrangiano
         cronometro.Restart()
 
         ' Limpia variables de control del progreso de subprocesos
-        ReDim ProgresoSubprocesosEtapa(CInt(NumeroHilos - 1))
+        ReDim ProgresoSubprocesosEtapa(NumeroHilos - 1)
 
         ' The worker paints into its own blank bitmap of the same size. mbDLD is only read for its
         ' size until the worker's result replaces it.
@@ -374,7 +374,7 @@ Public Class FRMDescriptorLagrangiano
                 Next
 
                 ' Inicializa la barrera antes de ejecutar cada subproceso
-                Dim barrera As New Barrier(CInt(NumeroHilos))
+                Dim barrera As New Barrier(NumeroHilos)
 
                 ' Implementa la lista de cada una de las acciones a ejecutar
                 Dim accionesHilo() As Action = New Action(-1) {}
@@ -483,7 +483,7 @@ Public Class FRMDescriptorLagrangiano
 
             If vImagenRapida IsNot Nothing Then
 
-                CType(vImagenRapida, IDisposable).Dispose()
+                vImagenRapida.Dispose()
 
             End If
 
