@@ -1056,7 +1056,7 @@ RestaurarCursor:
             HSBTamaño.Maximum = Max(ancho, alto) + HSBTamaño.LargeChange - 1
 
             ' Keeps the previous size when it still fits the new limits.
-            HSBTamaño.Value = CInt(Clamp(valorAnterior, HSBTamaño.Minimum, HSBTamaño.Maximum - (HSBTamaño.LargeChange - 1)))
+            HSBTamaño.Value = Clamp(valorAnterior, HSBTamaño.Minimum, HSBTamaño.Maximum - (HSBTamaño.LargeChange - 1))
 
             HSBTamaño_ValueChanged(Nothing, Nothing)
 
