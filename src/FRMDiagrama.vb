@@ -469,7 +469,7 @@ Friend Class FRMDiagrama
                 If CHKOperaciones.Checked Then
                     ' Each frame adds the scroll bar step (−5..+5) and holds the count within
                     ' 0..800.
-                    NumeroDeOperaciones = CInt(Clamp(NumeroDeOperaciones + HSBOperaciones.Value, 0, MaximoNumeroDeOperaciones))
+                    NumeroDeOperaciones = Clamp(NumeroDeOperaciones + HSBOperaciones.Value, 0, MaximoNumeroDeOperaciones)
                     TXTOperaciones.Text = NumeroDeOperaciones.ToString
                 End If
 
