@@ -630,13 +630,11 @@ Invalido:       If LVDatosAplicacion.Visible Then
                                                 Dim Matrices As DatosBuddhabrot_SER = Nothing
                                                 If ContenidoF2PHDescifradoSL(4) <> "" Then
                                                     Dim DatosMat() As String = Split(ContenidoF2PHDescifradoSL(4), vbTab)
-                                                    Dim HashMatr As String = DatosMat(0)
-                                                    Matrices = New DatosBuddhabrot_SER With {.HashMatrices = HashMatr, .ValorR = CInt(DatosMat(1)), .ValorG = CInt(DatosMat(2)), .ValorB = CInt(DatosMat(3))}
+                                                    Matrices = New DatosBuddhabrot_SER With {.HashMatrices = DatosMat(0), .ValorR = CInt(DatosMat(1)), .ValorG = CInt(DatosMat(2)), .ValorB = CInt(DatosMat(3))}
                                                 End If
                                                 Dim Paleta As DatosPaletas_SER = Nothing
                                                 If ContenidoF2PHDescifradoSL(5) <> "" Then
-                                                    Dim HashPal As String = ContenidoF2PHDescifradoSL(5)
-                                                    Paleta = New DatosPaletas_SER With {.HashPaletas = HashPal}
+                                                    Paleta = New DatosPaletas_SER With {.HashPaletas = ContenidoF2PHDescifradoSL(5)}
                                                 End If
                                                 Dim Personalidad As New HibernacionPortable With {
                                                                                                 .Identificador = ContenidoF2PHDescifradoSL(0), .Evento = Enumeraciones.TipoExportacion.HIBERNAR_CIERRE_FFE,
