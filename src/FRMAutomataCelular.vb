@@ -482,7 +482,7 @@ Friend Class FRMAutomataCelular
                     NuevoEstado(iX)(0) = EstadoActual(iX)(0)
                     If NuevoEstado(iX)(0) = 1 Then
                         If CelulaRedonda Then
-                            GRCuadricula.FillEllipse(New SolidBrush(ColorCelula), New RectangleF(New PointF((iX * TamañoCelula) + 1.4, 1.4), New SizeF(TamañoCelula - 2.8, TamañoCelula - 2.8)))
+                            GRCuadricula.FillEllipse(New SolidBrush(ColorCelula), New RectangleF(New PointF((iX * TamañoCelula) + ReductorCirculo, ReductorCirculo), New SizeF(TamañoCelula - 2.8, TamañoCelula - 2.8)))
                         Else
                             GRCuadricula.FillRectangle(New SolidBrush(ColorCelula), New Rectangle(New Point((iX * TamañoCelula) + GrosorLinea, GrosorLinea), New Size(CByte(TamañoCelula - GrosorLinea), CByte(TamañoCelula - GrosorLinea))))
                         End If
