@@ -105,7 +105,7 @@ Friend Class DLGMensajesFormula
         Close()
     End Sub
 
-    Private Sub DLGMensajesInfo_Load(
+    Private Sub DLGMensajesFormula_Load(
         sender As Object,
         e As EventArgs) _
         Handles MyBase.Load
