@@ -110,10 +110,10 @@ Friend Class FRMDiagrama
         Dim Abajo As Double = -2
         Dim Arriba As Double = 2
         Dim Centro As New PointF(0, 0)
-        ' Despite the name this is used as the diameter. 4 × 0.98 = 3.92 logical units, so on an
+        ' 4 × 0.98 = 3.92 logical units, so on an
         ' 800-pixel-wide bitmap (200 px per unit) the circle spans 784 px and leaves 8 px on each
         ' side.
-        Dim RadioExteriorLogico As Double = (Derecha - Izquierda) * 0.98
+        Dim DiametroExteriorLogico As Double = (Derecha - Izquierda) * 0.98
         Dim FactorConversionX As Double = MBDiagrama.Width / (Derecha - Izquierda)
         Dim FactorConversionY As Double = MBDiagrama.Height / (Arriba - Abajo)
         Dim CentroBitmap As New Point(CInt((Centro.X - Izquierda) * FactorConversionX), CInt((Centro.Y + Arriba) * FactorConversionY))
@@ -123,7 +123,7 @@ Friend Class FRMDiagrama
         Dim Conjunto(Decimales - 1) As System.Numerics.Complex
         ' First point, on the circle's right edge at radius 1.96. The other points are taken from
         ' it by turning.
-        Dim ApertCaleidoscolo As Complex = New Complex(RadioExteriorLogico / 2 - Centro.X, CDbl(Centro.Y))
+        Dim ApertCaleidoscolo As Complex = New Complex(DiametroExteriorLogico / 2 - Centro.X, CDbl(Centro.Y))
         ' Degrees between neighbouring points; 800 points give 0.45°. With zero points this is
         ' infinite, but none of the loops run, so only the background and circle are drawn.
         Dim IncAngular As Double = 360 / NumeroDeOperaciones
@@ -133,7 +133,7 @@ Friend Class FRMDiagrama
             '----------- Pintado de fondo
             .Clear(ColorExterior)
 
-            RectanguloExterior = New RectangleF(New PointF(CentroBitmap.X - RadioExteriorLogico / 2 * FactorConversionX, CentroBitmap.Y - RadioExteriorLogico / 2 * FactorConversionY), New SizeF(CSng(RadioExteriorLogico * FactorConversionX), CSng(RadioExteriorLogico * FactorConversionY)))
+            RectanguloExterior = New RectangleF(New PointF(CentroBitmap.X - DiametroExteriorLogico / 2 * FactorConversionX, CentroBitmap.Y - DiametroExteriorLogico / 2 * FactorConversionY), New SizeF(CSng(DiametroExteriorLogico * FactorConversionX), CSng(DiametroExteriorLogico * FactorConversionY)))
 
             ' A transparent fill would blend into nothing and leave the exterior colour inside the
             ' disk. So the disk is clipped and cleared instead, which punches a transparent hole
@@ -186,7 +186,7 @@ Friend Class FRMDiagrama
                 Next
 
                 ' Chord length between both ends of the line. The longest chord equals
-                ' RadioExteriorLogico, which keeps the first palette method's index within the
+                ' DiametroExteriorLogico, which keeps the first palette method's index within the
                 ' palette while the points stay on the circle.
                 Dim Visible As Double = (Origenes(I) - Conjunto(IndiceLineaProyectado)).Magnitude    'Valor absoluto ya que el módulo de un complejo es absoluto
 
@@ -198,7 +198,7 @@ Friend Class FRMDiagrama
                         ' The index scales chord length to the palette. A chord of half the
                         ' diameter with 256 colours picks entry 128, because CInt rounds 127.5 to
                         ' the even 128.
-                        ColorLineaIteracion = ColoresPaleta(CInt(Visible * (ColoresPaleta.Length - 1) / RadioExteriorLogico))
+                        ColorLineaIteracion = ColoresPaleta(CInt(Visible * (ColoresPaleta.Length - 1) / DiametroExteriorLogico))
                     Else
                         ' Every line gets the same colour, picked by Multiplicador over the point
                         ' count. The text box and the animation clamps keep Multiplicador ≤
