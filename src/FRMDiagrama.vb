@@ -123,7 +123,7 @@ Friend Class FRMDiagrama
         Dim Conjunto(Decimales - 1) As System.Numerics.Complex
         ' First point, on the circle's right edge at radius 1.96. The other points are taken from
         ' it by turning.
-        Dim ApertCaleidoscolo As Complex = New Complex(DiametroExteriorLogico / 2 - Centro.X, CDbl(Centro.Y))
+        Dim PrimerOrigen As Complex = New Complex(DiametroExteriorLogico / 2 - Centro.X, CDbl(Centro.Y))
         ' Degrees between neighbouring points; 800 points give 0.45°. With zero points this is
         ' infinite, but none of the loops run, so only the background and circle are drawn.
         Dim IncAngular As Double = 360 / NumeroDeOperaciones
@@ -158,9 +158,9 @@ Friend Class FRMDiagrama
 
 
             '----------- Pintado de operaciones
-            Origenes(0) = ApertCaleidoscolo
+            Origenes(0) = PrimerOrigen
             For I% = 1 To NumeroDeOperaciones
-                Origenes(I) = Rotar(ApertCaleidoscolo, I * IncAngular * (Math.PI / 180))
+                Origenes(I) = Rotar(PrimerOrigen, I * IncAngular * (Math.PI / 180))
             Next
             For I% = 0 To NumeroDeOperaciones - 1
                 Dim Modulador As Double = I * Multiplicador
