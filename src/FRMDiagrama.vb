@@ -775,15 +775,15 @@ Friend Class FRMDiagrama
         If CBPaletas.SelectedIndex < 0 Then
             Exit Sub
         End If
-        Dim SSeleccioneUnaPaleta As String = TraduceCadena(CBPaletas.SelectedItem.ToString)
+        Dim NombrePaleta As String = TraduceCadena(CBPaletas.SelectedItem.ToString)
         ' The two generated palettes give 256 colours (default or continuous) or 16 (banded).
         ' Other names are looked up through DamePaleta.
-        If SSeleccioneUnaPaleta = Recursos.GetString("General_STRPorDefecto", CIGuardar) OrElse SSeleccioneUnaPaleta = Recursos.GetString("General_PaletaContinua", CIGuardar) Then
+        If NombrePaleta = Recursos.GetString("General_STRPorDefecto", CIGuardar) OrElse NombrePaleta = Recursos.GetString("General_PaletaContinua", CIGuardar) Then
             ColoresPaleta = DameColoresPaleta(256, Nothing)
-        ElseIf SSeleccioneUnaPaleta = Recursos.GetString("General_PaletaBandeada", CIGuardar) Then
+        ElseIf NombrePaleta = Recursos.GetString("General_PaletaBandeada", CIGuardar) Then
             ColoresPaleta = DameColoresPaleta(16, Nothing)
         Else
-            ColoresPaleta = DamePaleta(SSeleccioneUnaPaleta, AlgoritmoFractal.NINGUNO, True, -1, Nothing).Colores
+            ColoresPaleta = DamePaleta(NombrePaleta, AlgoritmoFractal.NINGUNO, True, -1, Nothing).Colores
         End If
 
         If IsHandleCreated And Not AnimacionEnCurso Then
