@@ -270,7 +270,7 @@ Friend Class FRMDiagrama
     ''' the multiplier text again against the new count.
     ''' </summary>
     Private Sub TXTMultipicador_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TXTMultipicador.KeyPress
-        Dim hh% = Len(TXTMultipicador.Text & e.KeyChar)
+        Dim LongitudConTecla% = Len(TXTMultipicador.Text & e.KeyChar)
         Dim Decimales% = 2
 
         If e.KeyChar = ChrW(Keys.Enter) Then
@@ -294,7 +294,7 @@ Friend Class FRMDiagrama
         ' or more than two digits before the end. In "12345" with the caret at 1 it would leave
         ' four decimals and is refused; with the caret at 3 it gives two decimals.
         If e.KeyChar = SeparadorDecimal Then
-            If (hh = 1 And e.KeyChar = (SeparadorDecimal)) Then e.Handled = True : Exit Sub
+            If (LongitudConTecla = 1 And e.KeyChar = (SeparadorDecimal)) Then e.Handled = True : Exit Sub
             If TXTMultipicador.SelectedText <> "" Then
                 If e.KeyChar = SeparadorDecimal Then e.Handled = True : Exit Sub
             Else
