@@ -656,7 +656,7 @@ Public Class FRMBoids
     ''' Distancia de la zona donde no entrarán las aves ni los peces.
     ''' </summary>
     ''' <remarks></remarks>
-    Private ReadOnly MargenAireAgea As Integer = 60
+    Private ReadOnly MargenAireAgua As Integer = 60
     ''' <summary>
     ''' Distancia adicional de evitación para las hormigas: Debajo de la tierra.
     ''' </summary>
@@ -895,7 +895,7 @@ Public Class FRMBoids
         ' beyond the canvas.
         Select Case TipoBoid
             Case Boid.TipoBoid.AVE, Boid.TipoBoid.PEZ
-                MargenArea = MargenAireAgea
+                MargenArea = MargenAireAgua
             Case Boid.TipoBoid.HORMIGA
                 MargenArea = MargenTierra
             Case Else
@@ -2418,7 +2418,7 @@ Public Class FRMBoids
             AlcanceVisionAnclaje = AlcanceVisionAnclajeOriginal * RelacionTamaño + PosOjos
             AlcanceVisionAnclajeDepredador = AlcanceVisionAnclajeOriginal * RelacionTamaño + PosOjosDepredador
 
-            MargenArea = MargenAireAgea
+            MargenArea = MargenAireAgua
 
             PrimerColorBoid = ColorAve
             SegundoColorBoid = ColorAveCuerpo
@@ -2502,7 +2502,7 @@ Public Class FRMBoids
             AlcanceVisionDepredador = HSBAlcanceVisionDepredador.Value
             AlcanceVisionDepredador += PosOjosDepredador
 
-            MargenArea = MargenAireAgea
+            MargenArea = MargenAireAgua
 
             PrimerColorBoid = ColorPez
             SegundoColorBoid = ColorPezOjo
