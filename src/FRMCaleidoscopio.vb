@@ -53,8 +53,8 @@ Friend Class FRMCaleidoscopio
     ''' mode.
     ''' </summary>
     Private Datos As String = "" 'Establecer propiedades
-    Private MaximoRecore As New Size(300, 260)
-    Private RelacionAspectoRecorte As Double = MaximoRecore.Width / MaximoRecore.Height
+    Private MaximoRecorte As New Size(300, 260)
+    Private RelacionAspectoRecorte As Double = MaximoRecorte.Width / MaximoRecorte.Height
     Private Mensaje01 As New DLGInformacionEnlace
 
     Private NombrePropuesto As String = Nothing
@@ -90,11 +90,11 @@ Friend Class FRMCaleidoscopio
                         ' ratio 1.778, which is at least 1.154, so it becomes 462x260.
                         If RelacionAspectoImagenOriginal >= RelacionAspectoRecorte Then
                             'ancho indica el tamaño mínimo
-                            AltoNuevo = MaximoRecore.Height
+                            AltoNuevo = MaximoRecorte.Height
                             AnchoNuevo = AltoNuevo * RelacionAspectoImagenOriginal
                         ElseIf RelacionAspectoImagenOriginal < RelacionAspectoRecorte Then
                             'alto indica el tamaño mínimo
-                            AnchoNuevo = MaximoRecore.Width
+                            AnchoNuevo = MaximoRecorte.Width
                             AltoNuevo = AnchoNuevo / RelacionAspectoImagenOriginal
                         End If
                         MBImagenOriginal = AdaptaMB(MBImagenOriginal, New Size(AnchoNuevo, AltoNuevo))
@@ -195,10 +195,10 @@ TAMAÑO:
             Dim Alto As Integer = 0
             Dim Ancho As Integer = 0
             If RelacionAspectoSeleccion >= RelacionAspectoRecorte Then
-                Alto = MaximoRecore.Height
+                Alto = MaximoRecorte.Height
                 Ancho = Alto * RelacionAspectoSeleccion
             ElseIf RelacionAspectoSeleccion < RelacionAspectoRecorte Then
-                Ancho = MaximoRecore.Width
+                Ancho = MaximoRecorte.Width
                 Alto = Ancho / RelacionAspectoSeleccion
             End If
             MBImagenOriginal = AdaptaMB(MBImagenOriginal, New Size(Ancho, Alto))
