@@ -156,11 +156,11 @@ Class FRMLaberintos
                 End Using
                 ' indiceActual + 1 stays in range because of the condition above, and this larger
                 ' marker shows the head of the path.
-                Dim centroCeldaSigusiente = miLaberinto.DameCentroCelda(miLaberinto.CaminoRecorrido(indiceActual + 1))
+                Dim centroCeldaSiguiente = miLaberinto.DameCentroCelda(miLaberinto.CaminoRecorrido(indiceActual + 1))
                 ' With a corridor of 16, the radius is 8 * 0.8 = 6.4, which gives 6, so the circle
                 ' is 12 x 12 pixels.
                 Dim radioSiguiente As Integer = CInt((miLaberinto.AnchuraPasillo / 2) * 0.8) ' 80% del radio de la celda
-                Dim rectCeldaSiguiente As New Rectangle(centroCeldaSigusiente.X - radioSiguiente, centroCeldaSigusiente.Y - radioSiguiente, radioSiguiente * 2, radioSiguiente * 2)
+                Dim rectCeldaSiguiente As New Rectangle(centroCeldaSiguiente.X - radioSiguiente, centroCeldaSiguiente.Y - radioSiguiente, radioSiguiente * 2, radioSiguiente * 2)
                 Using brush As SolidBrush = New SolidBrush(Color.Black)
                     graphics.FillEllipse(brush, rectCeldaSiguiente)
                 End Using
