@@ -301,11 +301,11 @@ Friend Class FRMExportarParametros
                     ' both its palette and its formula file.
                     If DatosTrampa.Tipo = AlgoritmoTrampaOrbital.SUPERFORMULA Then
                         If DatosTrampa.Formula.Contains("*") = False Then
-                            Dim DirectorioSuperFromula As New FileInfo(CarpetaSuperFormulasFF & "\" & DatosTrampa.Formula & ".F2S")
-                            If Array.IndexOf(ColeccionArchivos, DirectorioSuperFromula.FullName) = -1 Then
-                                If DirectorioSuperFromula.Exists = True Then
+                            Dim DirectorioSuperFormula As New FileInfo(CarpetaSuperFormulasFF & "\" & DatosTrampa.Formula & ".F2S")
+                            If Array.IndexOf(ColeccionArchivos, DirectorioSuperFormula.FullName) = -1 Then
+                                If DirectorioSuperFormula.Exists = True Then
                                     ReDim Preserve ColeccionArchivos(ColeccionArchivos.Length)
-                                    ColeccionArchivos(ColeccionArchivos.Length - 1) = DirectorioSuperFromula.FullName
+                                    ColeccionArchivos(ColeccionArchivos.Length - 1) = DirectorioSuperFormula.FullName
                                 End If
                             End If
                         End If
