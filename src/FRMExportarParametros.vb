@@ -565,10 +565,10 @@ Friend Class FRMExportarParametros
                     ' Scaled to exactly 60x60 pixels, so the aspect ratio is not kept. It is saved
                     ' as JPEG at quality 100.
                     Dim ImagenMiniatura As Bitmap = New Bitmap(Lienzo.MBLienzo, New Size(60, 60))
-                    Dim JGPEG_Codec As System.Drawing.Imaging.ImageCodecInfo = FRMArchivo.DameCodec(Imaging.ImageFormat.Jpeg)
+                    Dim JPEG_Codec As System.Drawing.Imaging.ImageCodecInfo = FRMArchivo.DameCodec(Imaging.ImageFormat.Jpeg)
                     Dim Parametros As New System.Drawing.Imaging.EncoderParameters(1)
                     Parametros.Param(0) = New System.Drawing.Imaging.EncoderParameter(System.Drawing.Imaging.Encoder.Quality, 100L)
-                    ImagenMiniatura.Save(Path.Combine(DirectorioWork.FullName, Identificador & ".JPG"), JGPEG_Codec, Parametros)
+                    ImagenMiniatura.Save(Path.Combine(DirectorioWork.FullName, Identificador & ".JPG"), JPEG_Codec, Parametros)
                     ReDim Preserve ColeccionFinal(ColeccionFinal.Length)
                     ColeccionFinal(ColeccionFinal.Length - 1) = DirectorioWork.FullName & "\" & Identificador & ".JPG"
 
