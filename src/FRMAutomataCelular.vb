@@ -175,19 +175,19 @@ Friend Class FRMAutomataCelular
                         End If
                     Case ModoAutomata.MULTIESTADO_1, ModoAutomata.MULTIESTADO_2
                         Select Case EstadoActual(iX)(iY)
-                            Case 0
+                            Case ElementosAutomata.PIEDRA
                                 TempColor = ColorPiedra
                                 NumeroPiedra += 1
-                            Case 1
+                            Case ElementosAutomata.PAPEL
                                 TempColor = ColorPapel
                                 NumeroPapel += 1
-                            Case 2
+                            Case ElementosAutomata.TIJERA
                                 TempColor = ColorTijera
                                 NumeroTijera += 1
-                            Case 3
+                            Case ElementosAutomata.LAGARTO
                                 TempColor = ColorLagarto
                                 NumeroLagarto += 1
-                            Case 4
+                            Case ElementosAutomata.SPOCK
                                 TempColor = ColorSpock
                                 NumeroSpock += 1
                         End Select
@@ -552,65 +552,65 @@ Friend Class FRMAutomataCelular
                         ' Papel. In MULTIESTADO_1 no cell is 3 or 4, so only the first test of
                         ' each state can fire.
                         Select Case EstadoActual(iX)(iY)
-                            Case 0
+                            Case ElementosAutomata.PIEDRA
                                 If NumVecinosPapel >= 3 Then
-                                    NuevoEstado(iX)(iY) = 1
+                                    NuevoEstado(iX)(iY) = ElementosAutomata.PAPEL
                                     CeldaColor = ColorPapel
                                     NumeroPapel += 1
                                 ElseIf NumVecinosSpock >= 3 Then
-                                    NuevoEstado(iX)(iY) = 4
+                                    NuevoEstado(iX)(iY) = ElementosAutomata.SPOCK
                                     CeldaColor = ColorSpock
                                     NumeroSpock += 1
                                 Else
                                     CeldaColor = ColorPiedra
                                     NumeroPiedra += 1
                                 End If
-                            Case 1
+                            Case ElementosAutomata.PAPEL
                                 If NumVecinosTijera >= 3 Then
-                                    NuevoEstado(iX)(iY) = 2
+                                    NuevoEstado(iX)(iY) = ElementosAutomata.TIJERA
                                     CeldaColor = ColorTijera
                                     NumeroTijera += 1
                                 ElseIf NumVecinosLagarto >= 3 Then
-                                    NuevoEstado(iX)(iY) = 3
+                                    NuevoEstado(iX)(iY) = ElementosAutomata.LAGARTO
                                     CeldaColor = ColorLagarto
                                     NumeroLagarto += 1
                                 Else
                                     CeldaColor = ColorPapel
                                     NumeroPapel += 1
                                 End If
-                            Case 2
+                            Case ElementosAutomata.TIJERA
                                 If NumVecinosPiedra >= 3 Then
-                                    NuevoEstado(iX)(iY) = 0
+                                    NuevoEstado(iX)(iY) = ElementosAutomata.PIEDRA
                                     CeldaColor = ColorPiedra
                                     NumeroPiedra += 1
                                 ElseIf NumVecinosSpock >= 3 Then
-                                    NuevoEstado(iX)(iY) = 4
+                                    NuevoEstado(iX)(iY) = ElementosAutomata.SPOCK
                                     CeldaColor = ColorSpock
                                     NumeroSpock += 1
                                 Else
                                     CeldaColor = ColorTijera
                                     NumeroTijera += 1
                                 End If
-                            Case 3
+                            Case ElementosAutomata.LAGARTO
                                 If NumVecinosPiedra >= 3 Then
-                                    NuevoEstado(iX)(iY) = 0
+                                    NuevoEstado(iX)(iY) = ElementosAutomata.PIEDRA
                                     CeldaColor = ColorPiedra
                                     NumeroPiedra += 1
                                 ElseIf NumVecinosTijera >= 3 Then
-                                    NuevoEstado(iX)(iY) = 2
+                                    NuevoEstado(iX)(iY) = ElementosAutomata.TIJERA
                                     CeldaColor = ColorTijera
                                     NumeroTijera += 1
                                 Else
                                     CeldaColor = ColorLagarto
                                     NumeroLagarto += 1
                                 End If
-                            Case 4
+                            Case ElementosAutomata.SPOCK
                                 If NumVecinosLagarto >= 3 Then
-                                    NuevoEstado(iX)(iY) = 3
+                                    NuevoEstado(iX)(iY) = ElementosAutomata.LAGARTO
                                     CeldaColor = ColorLagarto
                                     NumeroLagarto += 1
                                 ElseIf NumVecinosPapel >= 3 Then
-                                    NuevoEstado(iX)(iY) = 1
+                                    NuevoEstado(iX)(iY) = ElementosAutomata.PAPEL
                                     CeldaColor = ColorPapel
                                     NumeroPapel += 1
                                 Else
@@ -709,15 +709,15 @@ Friend Class FRMAutomataCelular
             For VY As Integer = -1 To 1
                 If VX <> 0 Or VY <> 0 Then
                     Select Case EstadoActual(ClampCircular(X + VX, 0, NumCeldasH - 1))(ClampCircular(Y + VY, 0, NumCeldasV - 1))
-                        Case 0
+                        Case ElementosAutomata.PIEDRA
                             Piedra += 1
-                        Case 1
+                        Case ElementosAutomata.PAPEL
                             Papel += 1
-                        Case 2
+                        Case ElementosAutomata.TIJERA
                             Tijera += 1
-                        Case 3
+                        Case ElementosAutomata.LAGARTO
                             Lagarto += 1
-                        Case 4
+                        Case ElementosAutomata.SPOCK
                             Spock += 1
                     End Select
                 End If
