@@ -1234,21 +1234,21 @@ RestaurarCursor:
 
     End Sub
 
-    Private Sub LBLTamañoTrampaDec_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles LBLPNormaDec.MouseEnter
+    Private Sub LBLPNormaDec_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles LBLPNormaDec.MouseEnter
 
         Me.LBLDecimal.Font = New Font(Me.LBLDecimal.Font, FontStyle.Bold)
         Me.TBDecimal.BackColor = ColorAzulOscuro
 
     End Sub
 
-    Private Sub LBLTamañoTrampaDec_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles LBLPNormaDec.MouseLeave
+    Private Sub LBLPNormaDec_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles LBLPNormaDec.MouseLeave
 
         Me.LBLDecimal.Font = New Font(Me.LBLDecimal.Font, FontStyle.Regular)
         Me.TBDecimal.BackColor = SystemColors.Control
 
     End Sub
 
-    Private Sub LBLTamañoTrampaDec_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LBLPNormaDec.Click
+    Private Sub LBLPNormaDec_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LBLPNormaDec.Click
 
         EnviaFocoAControlDecimal()
 
