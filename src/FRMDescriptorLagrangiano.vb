@@ -305,10 +305,10 @@ Public Class FRMDescriptorLagrangiano
     ''' </summary>
     Private Sub BGW_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
 
-        Dim help As BackgroundWorker = TryCast(sender, BackgroundWorker)
+        Dim Worker As BackgroundWorker = TryCast(sender, BackgroundWorker)
 
         'COMENTAR LÍNEAS SEGUIDAS PARA INTERRUMPIR EL PROCESO
-        e.Result = CalculoMultiHilo(DirectCast(e.Argument, Bitmap), help, e)
+        e.Result = CalculoMultiHilo(DirectCast(e.Argument, Bitmap), Worker, e)
 
     End Sub
 
