@@ -825,14 +825,14 @@ Friend Class FRMDiagrama
     ''' left on.
     ''' </summary>
     Friend Sub CHKPrevisualizarDiagrama_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CHKPrevisualizarDiagrama.CheckStateChanged
-        Dim AntiguoFormularioHabilitanteMedia As CheckBox = Nothing
+        Dim CheckBoxSender As CheckBox = Nothing
         If Not IsNothing(sender) Then
-            AntiguoFormularioHabilitanteMedia = CType(sender, CheckBox)
+            CheckBoxSender = CType(sender, CheckBox)
         End If
 
         ' Each other dialog's handler receives this checkbox as sender, which is the case the
         ' second branch below handles in this dialog.
-        If CHKPrevisualizarDiagrama.Checked AndAlso Not IsNothing(AntiguoFormularioHabilitanteMedia) AndAlso AntiguoFormularioHabilitanteMedia.Name = CHKPrevisualizarDiagrama.Name Then
+        If CHKPrevisualizarDiagrama.Checked AndAlso Not IsNothing(CheckBoxSender) AndAlso CheckBoxSender.Name = CHKPrevisualizarDiagrama.Name Then
             'Llamamos a las previsualizaciones de la Clase FRMAgregado
             FRMAgregado.CHKPrevisualizarAgregado_CheckStateChanged(CHKPrevisualizarDiagrama, Nothing)
             'Llamamos a las previsualizaciones de la Clase FRMCaleidoscopio
@@ -864,7 +864,7 @@ Friend Class FRMDiagrama
                 MainFormInstance.BTNCerrarVistaPrevia.Visible = Not (MainFormInstance.FRMActivo.WindowState = FormWindowState.Maximized OrElse (FRMFractalesLineales.Visible AndAlso FRMFractalesLineales.WindowState = FormWindowState.Maximized) OrElse (FRMAutomataCelular.Visible AndAlso FRMAutomataCelular.WindowState = FormWindowState.Maximized) OrElse (FRMLaberintos.Visible AndAlso FRMLaberintos.WindowState = FormWindowState.Maximized))
                 Exit Sub
             End If
-        ElseIf CHKPrevisualizarDiagrama.Checked AndAlso Not IsNothing(AntiguoFormularioHabilitanteMedia) AndAlso AntiguoFormularioHabilitanteMedia.Name <> CHKPrevisualizarDiagrama.Name Then
+        ElseIf CHKPrevisualizarDiagrama.Checked AndAlso Not IsNothing(CheckBoxSender) AndAlso CheckBoxSender.Name <> CHKPrevisualizarDiagrama.Name Then
             CHKPrevisualizarDiagrama.Checked = False
             Exit Sub
         ElseIf Not FRMAgregado.CHKPrevisualizarAgregado.Checked And Not FRMCaleidoscopio.CHKPrevisualizarCaleidoscopio.Checked And Not FRMRenderizador.CHKPrevisualizarResolucion.Checked And Not FRMSierpinski.CHKPrevisualizarSierpinski.Checked And Not FRMPitagoras.CHKPrevisualizarPitagoras.Checked And Not FRMCopos.CHKPrevisualizarCopos.Checked And Not FRMRuido.CHKPrevisualizarRuido.Checked And Not CHKPrevisualizarDiagrama.Checked And Not FRMMapaJulias.CHKPrevisualizarMapa.Checked And Not FRMRiemann.CHKPrevisualizarEsfera.Checked And Not FRMDescriptorLagrangiano.CHKPrevisualizarDLD.Checked And MainFormInstance.BTNCerrarVistaPrevia.Visible Then
