@@ -9,7 +9,7 @@ Public Class RutasTests
         Global.FFExplorer.My.SplashScreenProperties.SplashClosing = True
     End Sub
 
-    ' Las imágenes de una tarea se guardan en User\Images\FFE-<id>, con la ruta que une FRMLienzo.8.
+    ' Las imágenes de una tarea se guardan en User\Images\FFE-<id>, con la ruta que une FRMLienzo.CalculoImagen.
     <Fact>
     Public Sub LaImagenDeUnaTareaSeGuardaEnSuCarpeta()
         Dim Carpeta As New IO.DirectoryInfo(Rutas.CarpetaImagenesUsuario & "\FFE-RutasTests")
