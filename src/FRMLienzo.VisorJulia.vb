@@ -273,10 +273,10 @@ REFRESCAR:
                                                 Dim SumaBCanal As Double = 0
 
                                                 '// Loops for each cell vertical subpixel.
-                                                For SubNY As Integer = 0 To CType(CByte(Rejilla), Integer) - 1
+                                                For SubNY As Integer = 0 To CInt(Rejilla) - 1
 
                                                     '// Loops for each cell horizontal subpixel.
-                                                    For SubNX As Integer = 0 To CType(CByte(Rejilla), Integer) - 1
+                                                    For SubNX As Integer = 0 To CInt(Rejilla) - 1
 
                                                         '// Gets the subpixel color.
                                                         CompColor = DameColorVisorJulia(_Dibujo,
@@ -372,10 +372,10 @@ REFRESCAR:
 
 
                 '// Loops for each cell vertical subpixel.
-                For SubNY As Integer = 0 To CType(CByte(Rejilla), Integer) - 1
+                For SubNY As Integer = 0 To CInt(Rejilla) - 1
 
                     '// Loops for each cell horizontal subpixel.
-                    For SubNX As Integer = 0 To CType(CByte(Rejilla), Integer) - 1
+                    For SubNX As Integer = 0 To CInt(Rejilla) - 1
 
                         '// Gets the subpixel color.
                         CompColor = DameColorVisorJulia(_Dibujo,
