@@ -135,7 +135,7 @@ Partial Friend Class FRMLienzo
         Dim NuevaAltura, NuevaAnchura, CentroZoomSeleccionado As Double
 
         RatioSeleccion = (_Parametros.FYmax - _Parametros.FYmin) / (_Parametros.FXmax - _Parametros.FXmin)
-        RatioCalculo = MBLienzo.Height / CType(MBLienzo.Width, Double)
+        RatioCalculo = MBLienzo.Height / MBLienzo.Width
 
         ' The bounds are only ever expanded around their centre, never cropped, so the whole
         ' selection stays visible. Example: an 800x600 canvas has ratio 0.75, while X from -2 to 2
@@ -197,7 +197,7 @@ Partial Friend Class FRMLienzo
         NuevaAnchura = 0
 
         RatioSeleccion = (ValorFYmax - ValorFYmin) / (ValorFXmax - ValorFXmin)
-        RatioCalculo = PBLienzo.Height / CType(PBLienzo.Width, Double)
+        RatioCalculo = PBLienzo.Height / PBLienzo.Width
 
         If RatioSeleccion > RatioCalculo Then
             NuevaAnchura = (ValorFYmax - ValorFYmin) / RatioCalculo
