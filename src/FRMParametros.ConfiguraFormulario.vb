@@ -523,7 +523,7 @@ Partial Friend Class FRMParametros
                                 ' The track bar holds the sequence length minus one. Example: a
                                 ' 4-element SecuenciaLyapunov sets 3. The sequence must have at
                                 ' least one element.
-                                TBLongitudSecuenciaLyapunov.Value = CType(MainFormInstance.FRMActivo._Parametros.SecuenciaLyapunov.Length - 1, Integer)
+                                TBLongitudSecuenciaLyapunov.Value = MainFormInstance.FRMActivo._Parametros.SecuenciaLyapunov.Length - 1
                                 ' The track bar value is set before ActualizaSecuenciaLyapunovCHK
                                 ' is called.
                                 ActualizaSecuenciaLyapunovCHK(False)
