@@ -21,7 +21,7 @@ Partial Friend Class FRMParametros
         TXTParametroKeyPress(sender, e, Enumeraciones.ComponentesParametro.R_COMPLEJO, Enumeraciones.Parametros.C_JULIA)
     End Sub
 
-    Private Sub TXTCRealBFormula_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TXTCRealFormula.KeyPress
+    Private Sub TXTCRealFormula_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TXTCRealFormula.KeyPress
         TXTParametroKeyPress(sender, e, Enumeraciones.ComponentesParametro.R_COMPLEJO, Enumeraciones.Parametros.C_JULIA)
     End Sub
 
