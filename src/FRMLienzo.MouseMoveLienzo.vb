@@ -327,15 +327,15 @@ Partial Friend Class FRMLienzo
                   ' Pixels of horizontal drag per degree: 4 in wrapping mode, giving
                   ' quarter-degree steps, and 1 otherwise. Example: 600 px in wrapping mode gives
                   ' 150º, while 2000 px gives 500 and is clamped to 360.
-                  Dim AngulosPorCutrada As Integer = If(SinBarreras = True, 4, 1)
+                  Dim PixelesPorGrado As Integer = If(SinBarreras = True, 4, 1)
 
-                  If (X2 - X0) / AngulosPorCutrada > 0 Then
+                  If (X2 - X0) / PixelesPorGrado > 0 Then
 
-                     ValorGrados = Math.Min((X2 - X0) / AngulosPorCutrada, 360)
+                     ValorGrados = Math.Min((X2 - X0) / PixelesPorGrado, 360)
 
-                  ElseIf (X2 - X0) / AngulosPorCutrada < 0 Then
+                  ElseIf (X2 - X0) / PixelesPorGrado < 0 Then
 
-                     ValorGrados = Math.Max((X2 - X0) / AngulosPorCutrada, -360)
+                     ValorGrados = Math.Max((X2 - X0) / PixelesPorGrado, -360)
 
                   Else
 
