@@ -210,23 +210,23 @@ Partial Friend Class FRMLienzo
                 Else
                     Diametro = MBOperaciones.Height * Fibonacci.Phi
                 End If
-                Dim BMASunto As Bitmap = Fibonacci.DibujaEspiralAurea(Diametro, False)
+                Dim BMEspiralAurea As Bitmap = Fibonacci.DibujaEspiralAurea(Diametro, False)
                 ' The offset is taken from the returned bitmap's own size, so the spiral stays
                 ' centred. When it is larger than the canvas, the offset goes negative.
-                GRMBOperaciones.DrawImage(BMASunto, New PointF(CSng(MBOperaciones.Width / 2 - BMASunto.Width / 2), CSng(MBOperaciones.Height / 2 - BMASunto.Height / 2)))
-                BMASunto.Dispose()
+                GRMBOperaciones.DrawImage(BMEspiralAurea, New PointF(CSng(MBOperaciones.Width / 2 - BMEspiralAurea.Width / 2), CSng(MBOperaciones.Height / 2 - BMEspiralAurea.Height / 2)))
+                BMEspiralAurea.Dispose()
             Else
                 If MBOperaciones.Height / MBOperaciones.Width < Fibonacci.Phi Then
                     Diametro = MBOperaciones.Height
                 Else
                     Diametro = MBOperaciones.Width * Fibonacci.Phi
                 End If
-                Dim BMASunto As Bitmap = Fibonacci.DibujaEspiralAurea(Diametro, False)
+                Dim BMEspiralAurea As Bitmap = Fibonacci.DibujaEspiralAurea(Diametro, False)
                 ' On portrait canvases the spiral is built for the long side and turned 90 degrees
                 ' to stand upright.
-                BMASunto.RotateFlip(RotateFlipType.Rotate90FlipNone)
-                GRMBOperaciones.DrawImage(BMASunto, New PointF(CSng(MBOperaciones.Width / 2 - BMASunto.Width / 2), CSng(MBOperaciones.Height / 2 - BMASunto.Height / 2)))
-                BMASunto.Dispose()
+                BMEspiralAurea.RotateFlip(RotateFlipType.Rotate90FlipNone)
+                GRMBOperaciones.DrawImage(BMEspiralAurea, New PointF(CSng(MBOperaciones.Width / 2 - BMEspiralAurea.Width / 2), CSng(MBOperaciones.Height / 2 - BMEspiralAurea.Height / 2)))
+                BMEspiralAurea.Dispose()
             End If
         End If
 
@@ -240,19 +240,19 @@ Partial Friend Class FRMLienzo
                 End If
                 ' True selects the left-handed spiral. The sizing is the same as for the reflected
                 ' one.
-                Dim BMASunto As Bitmap = Fibonacci.DibujaEspiralAurea(Diametro, True)
-                GRMBOperaciones.DrawImage(BMASunto, New PointF(CSng(MBOperaciones.Width / 2 - BMASunto.Width / 2), CSng(MBOperaciones.Height / 2 - BMASunto.Height / 2)))
-                BMASunto.Dispose()
+                Dim BMEspiralAurea As Bitmap = Fibonacci.DibujaEspiralAurea(Diametro, True)
+                GRMBOperaciones.DrawImage(BMEspiralAurea, New PointF(CSng(MBOperaciones.Width / 2 - BMEspiralAurea.Width / 2), CSng(MBOperaciones.Height / 2 - BMEspiralAurea.Height / 2)))
+                BMEspiralAurea.Dispose()
             Else
                 If MBOperaciones.Height / MBOperaciones.Width < Fibonacci.Phi Then
                     Diametro = MBOperaciones.Height
                 Else
                     Diametro = MBOperaciones.Width * Fibonacci.Phi
                 End If
-                Dim BMASunto As Bitmap = Fibonacci.DibujaEspiralAurea(Diametro, True)
-                BMASunto.RotateFlip(RotateFlipType.Rotate90FlipNone)
-                GRMBOperaciones.DrawImage(BMASunto, New PointF(CSng(MBOperaciones.Width / 2 - BMASunto.Width / 2), CSng(MBOperaciones.Height / 2 - BMASunto.Height / 2)))
-                BMASunto.Dispose()
+                Dim BMEspiralAurea As Bitmap = Fibonacci.DibujaEspiralAurea(Diametro, True)
+                BMEspiralAurea.RotateFlip(RotateFlipType.Rotate90FlipNone)
+                GRMBOperaciones.DrawImage(BMEspiralAurea, New PointF(CSng(MBOperaciones.Width / 2 - BMEspiralAurea.Width / 2), CSng(MBOperaciones.Height / 2 - BMEspiralAurea.Height / 2)))
+                BMEspiralAurea.Dispose()
             End If
         End If
 
