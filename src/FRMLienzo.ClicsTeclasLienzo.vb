@@ -153,8 +153,8 @@ Partial Friend Class FRMLienzo
         Dim CentroR As New PointF(CSng(MBLienzo.Width / 2 + (COFractalVisorR.Real + RecorridoOrbita.Real) / DecX),
                                   CSng(MBLienzo.Height / 2 - (COFractalVisorR.Imaginary + RecorridoOrbita.Imaginary) / DecY))
         ' The first point is z0 itself, so the array never starts empty.
-        Dim ArrCObritas() As PointF = {New PointF(CSng(CentroR.X + np0.Real / DecX), CSng(CentroR.Y - np0.Imaginary / DecY))}
-        Dim ArrNOrbita() As Double = {New Complex(ArrCObritas(0).X, ArrCObritas(0).Y).Magnitude}
+        Dim ArrCOrbitas() As PointF = {New PointF(CSng(CentroR.X + np0.Real / DecX), CSng(CentroR.Y - np0.Imaginary / DecY))}
+        Dim ArrNOrbita() As Double = {New Complex(ArrCOrbitas(0).X, ArrCOrbitas(0).Y).Magnitude}
 
         ' The test runs before each step, so if the orbit escapes, the last stored point is the
         ' first one beyond auxRadioEscape2. The green marker lands on that point.
@@ -162,10 +162,10 @@ Partial Friend Class FRMLienzo
 
             np0 = Complex.Pow(np0, _Parametros.ExponenteDeZ) + nc
             COFractalVisorR = ComplexPlugin.Rotar(np0, -_Parametros.Rotacion)
-            ReDim Preserve ArrCObritas(ArrCObritas.Length)
-            ArrCObritas(ArrCObritas.Length - 1) = New PointF(CSng(CentroR.X + COFractalVisorR.Real / DecX), CSng(CentroR.Y - COFractalVisorR.Imaginary / DecY))
+            ReDim Preserve ArrCOrbitas(ArrCOrbitas.Length)
+            ArrCOrbitas(ArrCOrbitas.Length - 1) = New PointF(CSng(CentroR.X + COFractalVisorR.Real / DecX), CSng(CentroR.Y - COFractalVisorR.Imaginary / DecY))
             ReDim Preserve ArrNOrbita(ArrNOrbita.Length)
-            ArrNOrbita(ArrNOrbita.Length - 1) = New Complex(ArrCObritas(ArrCObritas.Length - 1).X, ArrCObritas(ArrCObritas.Length - 1).Y).Magnitude
+            ArrNOrbita(ArrNOrbita.Length - 1) = New Complex(ArrCOrbitas(ArrCOrbitas.Length - 1).X, ArrCOrbitas(ArrCOrbitas.Length - 1).Y).Magnitude
             i += 1
 
         End While
@@ -179,10 +179,10 @@ Partial Friend Class FRMLienzo
         GRMBLienzo = Graphics.FromImage(MBLienzo)
         GRMBLienzo.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
-        GRMBLienzo.DrawLines(Pens.Red, ArrCObritas)
+        GRMBLienzo.DrawLines(Pens.Red, ArrCOrbitas)
 
-        Call GRMBLienzo.DrawImage(MapaDeBitsVisorVerde, New RectangleF(New Point(CInt(ArrCObritas(ArrCObritas.Length - 1).X - MapaDeBitsVisorVerde.Width / 2),
-                                                                                 CInt(ArrCObritas(ArrCObritas.Length - 1).Y - MapaDeBitsVisorVerde.Height / 2)), MapaDeBitsVisorVerde.Size))
+        Call GRMBLienzo.DrawImage(MapaDeBitsVisorVerde, New RectangleF(New Point(CInt(ArrCOrbitas(ArrCOrbitas.Length - 1).X - MapaDeBitsVisorVerde.Width / 2),
+                                                                                 CInt(ArrCOrbitas(ArrCOrbitas.Length - 1).Y - MapaDeBitsVisorVerde.Height / 2)), MapaDeBitsVisorVerde.Size))
         PBLienzo.Image = CType(MBLienzo, Image)
 
     End Sub
