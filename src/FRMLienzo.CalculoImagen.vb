@@ -46,21 +46,21 @@ Partial Friend Class FRMLienzo
 
             For Each Area As Rectangle In AreasVacias
 
-                Dim ProgesoLocalX As Integer = 0
+                Dim ProgresoLocalX As Integer = 0
 
                 ' A single area means a whole-canvas run that may be resuming, so it starts at the
                 ' column held in Interrupcion; otherwise each area starts at its own left edge.
                 If AreasVacias.Length = 1 Then
                     FX = _Parametros.FXmin + SaltoX * Interrupcion
                     FY = _Parametros.FYmax
-                    ProgesoLocalX = Interrupcion
+                    ProgresoLocalX = Interrupcion
                 Else
                     FX = _Parametros.FXmin + SaltoX * Area.X
                     FY = _Parametros.FYmax - SaltoY * Area.Y
-                    ProgesoLocalX = Area.X
+                    ProgresoLocalX = Area.X
                 End If
 
-                For CoordenadaX As Integer = ProgesoLocalX To Area.X + (Area.Width - 1)
+                For CoordenadaX As Integer = ProgresoLocalX To Area.X + (Area.Width - 1)
 
                     Application.DoEvents()
                     ActualizaTituloDescriptivo(FormateaNumero(100 * Interrupcion / MBCalculo.Width, 2, False) & "% " & DameCadenaTiempo(InicializadorCronometro + Cronometro.ElapsedMilliseconds, Nothing))
