@@ -183,7 +183,7 @@ Partial Friend Class FRMLienzo
 
         Call GRMBLienzo.DrawImage(MapaDeBitsVisorVerde, New RectangleF(New Point(CInt(ArrCOrbitas(ArrCOrbitas.Length - 1).X - MapaDeBitsVisorVerde.Width / 2),
                                                                                  CInt(ArrCOrbitas(ArrCOrbitas.Length - 1).Y - MapaDeBitsVisorVerde.Height / 2)), MapaDeBitsVisorVerde.Size))
-        PBLienzo.Image = CType(MBLienzo, Image)
+        PBLienzo.Image = MBLienzo
 
     End Sub
 
@@ -205,7 +205,7 @@ Partial Friend Class FRMLienzo
                 GRMBOperaciones.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                 GRMBOperaciones.DrawImage(MBLienzo, 0, 0)
                 If MostrarGuiasMedios OrElse MostrarGuiasTercios OrElse MostrarGuiasAureasR OrElse MostrarGuiasAureasL OrElse MostrarGuiasCirculoMaximo OrElse MostrarGuiasCirculoTercio Then DibujaGuiasEncuadre()
-                PBLienzo.Image = CType(MBOperaciones, Image)
+                PBLienzo.Image = MBOperaciones
                 Exit Sub
             End If
         End If
