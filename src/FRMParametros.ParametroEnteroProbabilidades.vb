@@ -83,11 +83,11 @@ Partial Friend Class FRMParametros
                                         End If
                                     Else
                                         'mientras no hay slide para juliter activo, las iteraciones juliter se igualan a las principales, siempre que no sean negativas o cero
-                                        ._Parametros.IteracionJ = CInt(Math.Max(._Parametros.Iteraciones, 1))
+                                        ._Parametros.IteracionJ = Math.Max(._Parametros.Iteraciones, 1)
                                     End If
                                 End With
                             Case Enumeraciones.Parametros.TOLERANCIA
-                                MainFormInstance.FRMActivo._Parametros.Tolerancia = CDbl(StringToDouble(CajaTexto.Text, CIMostrar))
+                                MainFormInstance.FRMActivo._Parametros.Tolerancia = StringToDouble(CajaTexto.Text, CIMostrar)
                         End Select
                     Case Enumeraciones.ComponentesParametro.P_TRANSFORMACION
                         With MainFormInstance.FRMActivo._Parametros
