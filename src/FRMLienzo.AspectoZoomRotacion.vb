@@ -460,7 +460,7 @@ Partial Friend Class FRMLienzo
                 ' A percentage is shown only once InterrupcionNube exceeds Interrupcion; before
                 ' that the generic processing text is shown. Example: 2500 of 10000 iterations
                 ' shows 25%.
-                ActualizaTituloDescriptivo(If(InterrupcionNube > Interrupcion, Comun.FormateaNumero(100 * CDbl(InterrupcionNube) / _Parametros.Iteraciones, 2, False) & "% ", Comun.Recursos.GetString("General_Procesando", Comun.CIRecursos) & " ") & Comun.DameCadenaTiempo(InicializadorCronometro + Cronometro.ElapsedMilliseconds, Nothing))
+                ActualizaTituloDescriptivo(If(InterrupcionNube > Interrupcion, Comun.FormateaNumero(100 * InterrupcionNube / _Parametros.Iteraciones, 2, False) & "% ", Comun.Recursos.GetString("General_Procesando", Comun.CIRecursos) & " ") & Comun.DameCadenaTiempo(InicializadorCronometro + Cronometro.ElapsedMilliseconds, Nothing))
                 Application.DoEvents()
             Loop
         End If
