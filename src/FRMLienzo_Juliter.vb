@@ -418,7 +418,7 @@ ComprobarRefresco:
                              AcumulatorColorB = ((AcumulatorColorB / Correccion) ^ (1 / 2.2)) * 255
 
                              ' --> Coloca el Pixel
-                             Imagen.SetPixel(CInt(X), CInt(Y), Color.FromArgb(CInt(AcumulatorColorR), CInt(AcumulatorColorG), CInt(AcumulatorColorB)))
+                             Imagen.SetPixel(X, Y, Color.FromArgb(CInt(AcumulatorColorR), CInt(AcumulatorColorG), CInt(AcumulatorColorB)))
 
                          End Sub)
 
