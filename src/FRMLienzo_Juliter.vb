@@ -107,8 +107,8 @@ Partial Friend Class FRMLienzo
                             Me.InterrumpirCalculo = True
 
                             ' --> Implementa una lógica para refrescar el visor
-                            If (System.Windows.Forms.Control.MouseButtons = 0) OrElse
-                                (System.Windows.Forms.Control.MouseButtons <> 0 AndAlso (Comun.MainFormInstance.FRMActivo.TeclaPulsada = Keys.U OrElse Comun.MainFormInstance.FRMActivo.TeclaPulsada = Keys.L)) Then
+                            If (System.Windows.Forms.Control.MouseButtons = System.Windows.Forms.MouseButtons.None) OrElse
+                                (System.Windows.Forms.Control.MouseButtons <> System.Windows.Forms.MouseButtons.None AndAlso (Comun.MainFormInstance.FRMActivo.TeclaPulsada = Keys.U OrElse Comun.MainFormInstance.FRMActivo.TeclaPulsada = Keys.L)) Then
 
                                 Me.Icon = My.Resources.CirculoSi
 
