@@ -17,7 +17,7 @@ Partial Friend Class FRMParametros
                 Dim Longitud As Integer = Len(TXTParametro.Text & e.KeyChar)
                 ' This is the maximum number of characters allowed after the decimal separator.
                 Dim MAXPrecision As Integer = 17
-                If e.KeyChar = ChrW(13) Then
+                If e.KeyChar = ControlChars.Cr Then
                     TXTParametroLostFocus(sender, Componentes, Parametro)
                     ' The field's value is stored first so the redraw uses it. The redraw is
                     ' skipped while LimiteZoom is True. The first argument is True only for
@@ -129,7 +129,7 @@ Partial Friend Class FRMParametros
         If Not IsNothing(sender) Then
             If sender.GetType().Name = GetType(TextBox).Name Then
                 Dim TXTParametro As TextBox = CType(sender, TextBox)
-                If e.KeyChar = ChrW(13) Then
+                If e.KeyChar = ControlChars.Cr Then
                     TXTParametroEnteroLostFocus(TXTParametro, Componentes, Parametro)
                     ' Unlike the decimal handler, this always redraws regardless of LimiteZoom,
                     ' and passes False as the first argument.
