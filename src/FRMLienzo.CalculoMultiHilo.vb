@@ -603,11 +603,6 @@ Partial Friend Class FRMLienzo
                     maxValorA = 0
                 End If
 
-                Dim FZ As Double = (_Parametros.FXmax - _Parametros.FXmin) / w
-                Dim FK As Double = (_Parametros.FYmax - _Parametros.FYmin) / h
-                Dim FJ As Double = _Parametros.FXmin / FZ
-                Dim FL As Double = _Parametros.FYmin / FK
-
                 SistemaFuncionesIteradas.EstableceMarcasProbabilidadSistema(_Parametros.Transformaciones)
 
                 Dim tareas() As System.Action = New System.Action() {}
