@@ -130,7 +130,6 @@ Partial Friend Class FRMLienzo
     ''' </summary>
     Private Sub AjustaRelacionDeAspecto()
 
-        Dim AlturaZoomSeleccionado, AnchuraZoomSeleccionado As Double
         Dim RatioSeleccion, RatioCalculo As Double
         Dim NuevaAltura, NuevaAnchura, CentroZoomSeleccionado As Double
 
