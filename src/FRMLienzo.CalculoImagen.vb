@@ -22,7 +22,6 @@ Partial Friend Class FRMLienzo
         Dim SubSaltoRealX As Double = SubSaltoX, SubSaltoRealY As Double = SubSaltoY
         Dim FX As Double = _Parametros.FXmin, FY As Double = _Parametros.FYmax
         Dim subFX As Double = FX, subFY As Double = FY
-        Dim NumeroPixelActual As Integer = 0
         Dim ColorPixelActual As Color = Color.Empty
         Dim BufferR As Double = 0, BufferG As Double = 0, BufferB As Double = 0
         Dim CuentaSub As Integer = CInt(Rejilla ^ 2)
