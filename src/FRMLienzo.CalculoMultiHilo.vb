@@ -162,7 +162,6 @@ Partial Friend Class FRMLienzo
 
                 Dim HCB As New HiloCalculoBuddhabrot(Me)
 
-                Dim HRU As Boolean = _Parametros.Algoritmo = Enumeraciones.AlgoritmoFractal.ANTIBUDDHABROT OrElse _Parametros.Algoritmo = Enumeraciones.AlgoritmoFractal.ANTIBUDDHABROT_HOMOGENEO
                 Dim HT As Boolean =
                 _Parametros.Algoritmo = Enumeraciones.AlgoritmoFractal.BUDDHABROT_HOMOGENEO OrElse
                 _Parametros.Algoritmo = Enumeraciones.AlgoritmoFractal.ANTIBUDDHABROT_HOMOGENEO
