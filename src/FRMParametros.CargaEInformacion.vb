@@ -9,7 +9,6 @@ Partial Friend Class FRMParametros
         ' Restaurar
         TTBotones.SetToolTip(BTNRestablecer, Recursos.GetString("General_Restablecer", CIRecursos))
 
-        Dim MuestraColores() As Color = {}
         Dim PaletaColores As System.Drawing.Drawing2D.ColorBlend
 
         ' Si el número de fórmulas es mayor que 0
