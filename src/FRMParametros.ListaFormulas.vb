@@ -101,7 +101,6 @@ Partial Friend Class FRMParametros
                 Dim Lienzo As Graphics = Graphics.FromImage(Miniatura)
                 Lienzo.SmoothingMode = SmoothingMode.HighQuality
                 Lienzo.Clear(Color.Transparent)
-                Dim ColorMiniatura As Color = MyAlphaColors(e.Index)
                 Using RellenoMiniatura As New SolidBrush(MyAlphaColors(e.Index))
                     Lienzo.FillRectangle(RellenoMiniatura, New RectangleF(New PointF(0, 0), New SizeF(Miniatura.Width - 1, Miniatura.Height - 1)))
                 End Using
