@@ -243,17 +243,17 @@ Partial Friend Class FRMLienzo
 
                '      En el caso 2. se hace la fórmula inversa de nueva anchura.
 
-               Dim NuevaAnchura As Double
+               Dim NuevaAltura As Double
 
                ' The box is too wide, so its height becomes the width times Alto/Ancho. Example:
                ' on an 800 x 600 canvas, a box 2 wide and 1 tall has Resto1 0.5 < 0.75, so its
                ' height becomes 1.5 around the old centre.
-               NuevaAnchura = (NuevaX1 - NuevaX2) * Resto2
+               NuevaAltura = (NuevaX1 - NuevaX2) * Resto2
 
                Dim YCentral As Double = (NuevaY1 + NuevaY2) / 2
 
-               NuevaY1 = YCentral - (NuevaAnchura / 2)
-               NuevaY2 = YCentral + (NuevaAnchura / 2)
+               NuevaY1 = YCentral - (NuevaAltura / 2)
+               NuevaY2 = YCentral + (NuevaAltura / 2)
 
 
             End If
