@@ -205,40 +205,40 @@ Partial Friend Class FRMLienzo
             End If
 
             '   Las variables que siguen son para el remodelado del Selector
-            Dim Resto1 As Double = 0
+            Dim ProporcionActual As Double = 0
             ' After the block below, the box's height/width in plane units equals Alto/Ancho. Only
             ' the short side grows, and it grows around the same centre. A zero-size box gives 0/0
             ' = NaN, so both tests fail and the box stays as it is. Zero width with some height
             ' gives +Infinity and takes the first branch.
-            Dim Resto2 As Double = 0
+            Dim ProporcionOriginal As Double = 0
 
             '   1 Se calcula la proporción actual.
-            Resto1 = (NuevaY2 - NuevaY1) / (NuevaX1 - NuevaX2)
+            ProporcionActual = (NuevaY2 - NuevaY1) / (NuevaX1 - NuevaX2)
             '   2 Se calcula la proporciòn original.
-            Resto2 = Alto / Ancho
+            ProporcionOriginal = Alto / Ancho
 
             '   3 Se hace la comparativa para ver cual de las dos medidas ha de ser ensanchada.
             '   Se aplicaría dar valor al ancho o bien al alto y rehacer las coordenadas en un sentido u otro.
 
-            If Resto1 > Resto2 Then
+            If ProporcionActual > ProporcionOriginal Then
 
                Dim NuevoAlto As Double = NuevaY2 - NuevaY1
 
                ' The box is too tall, so its width becomes the height divided by Alto/Ancho,
                ' centred on the old middle.
-               Dim NuevoAncho As Double = NuevoAlto / Resto2
+               Dim NuevoAncho As Double = NuevoAlto / ProporcionOriginal
 
                Dim XCentral As Double = (NuevaX2 + NuevaX1) / 2
 
                NuevaX2 = XCentral - (NuevoAncho / 2)
                NuevaX1 = XCentral + (NuevoAncho / 2)
 
-               '      Si NuevaAltura es mayor que NuevaAnchura, sabiendo que Resto1 es mayor que Resto2.
+               '      Si NuevaAltura es mayor que NuevaAnchura, sabiendo que ProporcionActual es mayor que ProporcionOriginal.
                '      NuevaY2 - NuevaY1 es mucho más grande que NuevaX2 - NuevaX1.
                '      El nuevo rectángulo de selección tiene que estar estirado horizontalmente.
                '      Estamos en el caso 1.
 
-            ElseIf Resto1 < Resto2 Then
+            ElseIf ProporcionActual < ProporcionOriginal Then
 
 
                '      En el caso 2. se hace la fórmula inversa de nueva anchura.
@@ -246,9 +246,9 @@ Partial Friend Class FRMLienzo
                Dim NuevaAltura As Double
 
                ' The box is too wide, so its height becomes the width times Alto/Ancho. Example:
-               ' on an 800 x 600 canvas, a box 2 wide and 1 tall has Resto1 0.5 < 0.75, so its
+               ' on an 800 x 600 canvas, a box 2 wide and 1 tall has ProporcionActual 0.5 < 0.75, so its
                ' height becomes 1.5 around the old centre.
-               NuevaAltura = (NuevaX1 - NuevaX2) * Resto2
+               NuevaAltura = (NuevaX1 - NuevaX2) * ProporcionOriginal
 
                Dim YCentral As Double = (NuevaY1 + NuevaY2) / 2
 
