@@ -13,7 +13,6 @@ Partial Friend Class FRMLienzo
     ''' isn't a Mandelbrot type.
     ''' </summary>
     Friend Sub ConfiguraFormulario_VisorJulia(ByVal Modo As Enumeraciones.ModoConfiguracionFormularios)
-        Const SI As Boolean = True
 
         Select Case Modo
 
@@ -59,7 +58,7 @@ Partial Friend Class FRMLienzo
 
             Case Enumeraciones.ModoConfiguracionFormularios.ACTUALIZADO
                 If MainFormInstance.FRMLienzoDisponible(MainFormInstance.FRMActivo) Then
-                    If Consultas.EsModoMandelbrot(MainFormInstance.FRMActivo._Parametros.Algoritmo) = SI Then
+                    If Consultas.EsModoMandelbrot(MainFormInstance.FRMActivo._Parametros.Algoritmo) Then
 
                         Dim CambioPaletas As Boolean = Not PaletaColor.Equals(MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, _Parametros.PaletaPrincipal)
 
