@@ -184,12 +184,9 @@ Partial Friend Class FRMLienzo
     ''' </summary>
     Friend Function CompruebaLimiteRedimensionado(ValorFYmin As Double, ValorFYmax As Double, ValorFXmin As Double, ValorFXmax As Double) As Boolean
 
-        Dim AlturaZoomSeleccionado, AnchuraZoomSeleccionado As Double
         Dim RatioSeleccion, RatioCalculo As Double
         Dim NuevaAltura, NuevaAnchura, CentroZoomSeleccionado As Double
 
-        AlturaZoomSeleccionado = 0
-        AnchuraZoomSeleccionado = 0
         RatioSeleccion = 0
         RatioCalculo = 0
         NuevaAltura = 0
