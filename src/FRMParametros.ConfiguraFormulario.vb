@@ -958,27 +958,27 @@ Partial Friend Class FRMParametros
 
                             LBFormulas.SelectedItem = NombreFormula
 
-                            Dim EsFormulaTitilante As Boolean = False
-                            Dim EsFormulaConvertible As Boolean = False
+                            Dim TieneCondicionRadio As Boolean = False
+                            Dim TieneCondicionTolerancia As Boolean = False
                             ' A RADIO condition enables the escape radius field and a TOLERANCIA
                             ' condition enables the tolerance field. The loop stops once both
                             ' kinds have been seen. A formula with no conditions leaves both
                             ' fields disabled and empty.
                             For Each Condicion In MainFormInstance.FRMActivo._Parametros.Formula.Condiciones
                                 If Condicion.Tipo = Enumeraciones.TipoCondicion.RADIO Then
-                                    EsFormulaTitilante = True
+                                    TieneCondicionRadio = True
                                 ElseIf Condicion.Tipo = Enumeraciones.TipoCondicion.TOLERANCIA Then
-                                    EsFormulaConvertible = True
+                                    TieneCondicionTolerancia = True
                                 End If
 
-                                If EsFormulaTitilante AndAlso EsFormulaConvertible Then
+                                If TieneCondicionRadio AndAlso TieneCondicionTolerancia Then
                                     Exit For
                                 End If
                             Next
 
                             ' The escape radius field is shown only for formulas with an ESCAPE
                             ' condition.
-                            If EsFormulaTitilante Then
+                            If TieneCondicionRadio Then
                                 TXTRadioEscapeFormula.Enabled = True
                                 TXTRadioEscapeFormula.Text = FormateaNumero(MainFormInstance.FRMActivo._Parametros.RadioEscape, 17, True)
                             Else
@@ -988,7 +988,7 @@ Partial Friend Class FRMParametros
 
                             ' The tolerance field is shown only for formulas with a TOLERANCIA
                             ' condition.
-                            If EsFormulaConvertible Then
+                            If TieneCondicionTolerancia Then
                                 TXTToleranciaFormula.Enabled = True
                                 TXTToleranciaFormula.Text = FormateaNumero(MainFormInstance.FRMActivo._Parametros.Tolerancia, 17, True)
                             Else
