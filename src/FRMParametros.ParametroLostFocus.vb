@@ -47,7 +47,7 @@ Partial Class FRMParametros
                     ' de escape = 0, lo que significa no activar el radio de escape y su uso para colorear, así que
                     ' no tiene sentido que este parámetro tome un valor negativo por lo que forzaremos su mínimo
                     ' a 0 en este caso
-                    If Parametro = Enumeraciones.Parametros.RADIO_ESCAPE AndAlso TXTBox.Text.ToString.StartsWith("-") Then
+                    If Parametro = Enumeraciones.Parametros.RADIO_ESCAPE AndAlso TXTBox.Text.StartsWith("-") Then
                         ' These branches are exclusive and are tested in order. A lone "-" for the
                         ' escape radius becomes "0" here and never reaches the "-" case below. Any
                         ' radius text starting with "-", even "-0.5", is replaced rather than
@@ -55,13 +55,13 @@ Partial Class FRMParametros
                         TXTBox.Text = "0"
 
                         ' 12.8.- Si se trata de la tolerancia
-                    ElseIf Parametro = Enumeraciones.Parametros.TOLERANCIA AndAlso TXTBox.Text.ToString.StartsWith("-") Then
+                    ElseIf Parametro = Enumeraciones.Parametros.TOLERANCIA AndAlso TXTBox.Text.StartsWith("-") Then
                         ' Tolerance and zoom must stay positive. 1.0E-17 is also the floor that
                         ' both are held to further down.
                         TXTBox.Text = FormateaNumero(1.0E-17, 17, False)
 
                         ' 12.9.- Si se trata del zoom - Es otro de los casos especiales que no toma valores negativos
-                    ElseIf Parametro = Enumeraciones.Parametros.ZOOM AndAlso TXTBox.Text.ToString.StartsWith("-") Then
+                    ElseIf Parametro = Enumeraciones.Parametros.ZOOM AndAlso TXTBox.Text.StartsWith("-") Then
                         TXTBox.Text = FormateaNumero(1.0E-17, 17, False)
                     ElseIf TXTBox.Text = "-" Or TXTBox.Text = Comun.SeparadorDecimal Then
                         ' 12.10.- Situación especial, para permitir borrar el último caracter y dejar el input en blanco '
@@ -71,7 +71,7 @@ Partial Class FRMParametros
                         TXTBox.Text = "0"
 
                         ' 12.11.- Se ha borrado el número entero y el separador decimal nos quedamos con el 0 entero
-                    ElseIf TXTBox.Text.ToString.StartsWith(Comun.SeparadorDecimal) Then
+                    ElseIf TXTBox.Text.StartsWith(Comun.SeparadorDecimal) Then
                         ' ".5" becomes "0.5". This is reached only when the text does not start
                         ' with "-".
                         TXTBox.Text = Replace(TXTBox.Text, Comun.SeparadorDecimal, "0" & Comun.SeparadorDecimal)
@@ -89,7 +89,7 @@ Partial Class FRMParametros
 
                         ' 12.13.- Se ha borrado el número entero y el separador decimal nos quedamos con el 0 entero y negativo
                         '            Caso extremo de borrar mucho.
-                    ElseIf TXTBox.Text.ToString.StartsWith("-" & Comun.SeparadorDecimal) Then
+                    ElseIf TXTBox.Text.StartsWith("-" & Comun.SeparadorDecimal) Then
                         ' "-.5" becomes "-0.5". Radius, tolerance and zoom never reach this
                         ' branch, because a leading "-" for them was already replaced above.
                         TXTBox.Text = Replace(TXTBox.Text, "-" & Comun.SeparadorDecimal, "-0" & Comun.SeparadorDecimal)
