@@ -85,11 +85,11 @@ Partial Friend Class MDIPrincipal
 		ChequeaItemsDeColoracionAutomatas(sender)
 	End Sub
 
-	Private Sub SubmenuAutomatasColorearCuadriculaDeColor_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubmenuAutomatasColorearCelulaDeColor.DropDownOpening
+	Private Sub SubmenuAutomatasColorearCelulaDeColor_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubmenuAutomatasColorearCelulaDeColor.DropDownOpening
 		ChequeaItemsDeColoracionAutomatas(sender)
 	End Sub
 
-	Private Sub SubmenuAutomatasColorearCelulaDeColor_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubmenuAutomatasColorearCuadriculaDeColor.DropDownOpening
+	Private Sub SubmenuAutomatasColorearCuadriculaDeColor_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubmenuAutomatasColorearCuadriculaDeColor.DropDownOpening
 		ChequeaItemsDeColoracionAutomatas(sender)
 	End Sub
 
