@@ -34,7 +34,7 @@ Partial Friend Class MDIPrincipal
 		End Select
 	End Sub
 
-	Private Sub SubmenuLaberintosNuevo_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubmenuLaberintoNuevoTamaño.DropDownOpening
+	Private Sub SubmenuLaberintoNuevoTamaño_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubmenuLaberintoNuevoTamaño.DropDownOpening
 		Dim Elemento As Object
 
 		For Each Elemento In SubmenuLaberintoNuevoTamaño.DropDownItems
