@@ -389,7 +389,7 @@ Partial Friend Class MDIPrincipal
         'Actualiza la cuadrícula
         If Not FRMAutomataCelular.Detenido Then
             FRMAutomataCelular.PBCuadricula.Enabled = True
-            SubmenuAutomatasLimpiarLimpiar_Click(Nothing, Nothing)
+            SubmenuAutomatasLimpiar_Click(Nothing, Nothing)
 
         End If
 

@@ -491,7 +491,7 @@ Partial Class MDIPrincipal
         FRMAutomataCelular.PBCuadricula_MouseDown(Nothing, New MouseEventArgs(MouseButtons.Right, 0, 0, 0, 0), Nothing)
     End Sub
 
-    Private Sub SubmenuAutomatasLimpiarLimpiar_Click(sender As Object, e As EventArgs) Handles SubmenuAutomatasLimpiar.Click
+    Private Sub SubmenuAutomatasLimpiar_Click(sender As Object, e As EventArgs) Handles SubmenuAutomatasLimpiar.Click
         ' Clearing is a simulated middle-button press on the grid.
         FRMAutomataCelular.PBCuadricula_MouseDown(Nothing, New MouseEventArgs(MouseButtons.Middle, 0, 0, 0, 0), Nothing)
     End Sub
