@@ -301,9 +301,9 @@ Partial Class MDIPrincipal
     Private Sub SubmenuDibujarUltimaIteracionSobreTrampa_Click(sender As Object, e As EventArgs) Handles SubmenuDibujarUltimaIteracionSobreTrampa.Click
 
         ' Parche para actualizar el panel al utilizar checkbox invisibles
-        Dim estadoCheckLiminiarVerPaletaActual = FRMEdicion.CHKVerPaletaActual.CheckState
+        Dim estadoCheckVerPaletaActual = FRMEdicion.CHKVerPaletaActual.CheckState
 
-        Select Case estadoCheckLiminiarVerPaletaActual
+        Select Case estadoCheckVerPaletaActual
             Case CheckState.Checked
                 FRMEdicion.CHKVerPaletaActual_CheckStateChanged(Nothing, Nothing)
             Case Else
@@ -311,9 +311,9 @@ Partial Class MDIPrincipal
                 FRMEdicion.CHKVerPaletaActual.CheckState = CheckState.Checked
         End Select
 
-        Dim estadoCheckLiminiarVerColoracionActual = FRMEdicion.CHKVerColoracionActual.CheckState
+        Dim estadoCheckVerColoracionActual = FRMEdicion.CHKVerColoracionActual.CheckState
 
-        Select Case estadoCheckLiminiarVerColoracionActual
+        Select Case estadoCheckVerColoracionActual
             Case CheckState.Checked
                 FRMEdicion.CHKVerColoracionActual_CheckStateChanged(Nothing, Nothing)
             Case Else
@@ -321,13 +321,13 @@ Partial Class MDIPrincipal
                 FRMEdicion.CHKVerColoracionActual.CheckState = CheckState.Checked
         End Select
 
-        Dim estadoCheckLiminiarVerPaletaActualPrincipal = FRMPaletas.CHKVerPaletaActualPrincipal.CheckState
+        Dim estadoCheckVerPaletaActualPrincipal = FRMPaletas.CHKVerPaletaActualPrincipal.CheckState
 
         ' The main palette panel is forced visible only when the active canvas's main palette is
         ' editable, but its saved state is written back at 297 in every case.
         If (Consultas.EsPaletaEditable(FRMActivo._Parametros.PaletaPrincipal.Nombre)) Then
 
-            Select Case estadoCheckLiminiarVerPaletaActualPrincipal
+            Select Case estadoCheckVerPaletaActualPrincipal
                 Case CheckState.Checked
                     FRMPaletas.CHKVerPaletaActualPrincipal_CheckStateChanged(Nothing, Nothing)
                 Case Else
@@ -342,9 +342,9 @@ Partial Class MDIPrincipal
         ' The menu item itself is passed as sender here, where the other apply calls pass Nothing.
         FRMEdicion.BTNAplicarPaleta_Click(SubmenuDibujarUltimaIteracionSobreTrampa, Nothing) ' Importante debido a la doble importación
 
-        FRMEdicion.CHKVerPaletaActual.CheckState = estadoCheckLiminiarVerPaletaActual
-        FRMEdicion.CHKVerColoracionActual.CheckState = estadoCheckLiminiarVerColoracionActual
-        FRMPaletas.CHKVerPaletaActualPrincipal.CheckState = estadoCheckLiminiarVerPaletaActualPrincipal
+        FRMEdicion.CHKVerPaletaActual.CheckState = estadoCheckVerPaletaActual
+        FRMEdicion.CHKVerColoracionActual.CheckState = estadoCheckVerColoracionActual
+        FRMPaletas.CHKVerPaletaActualPrincipal.CheckState = estadoCheckVerPaletaActualPrincipal
 
 
     End Sub
