@@ -107,8 +107,8 @@ Partial Friend Class MDIPrincipal
                 If SubmenuImantarPerimetro.Checked Then
                     ' Both flags start False. They are set when any visible Normal child extends
                     ' past the workspace vertically or horizontally.
-                    Dim SeSalexArriba, SeSalexAbajo As Boolean
-                    SeSalexArriba = False : SeSalexAbajo = False
+                    Dim SeSaleVertical, SeSaleHorizontal As Boolean
+                    SeSaleVertical = False : SeSaleHorizontal = False
 
                     For Each frmHijo2 As Form In Me.MdiChildren
 
@@ -117,21 +117,21 @@ Partial Friend Class MDIPrincipal
                         If Not frmHijo2.Visible Then Continue For
                         If Not frmHijo2.WindowState = FormWindowState.Normal Then Continue For
 
-                        If (frmHijo2.Top < 0) Or (frmHijo2.Top + frmHijo2.Height > Espacio.ClientSize.Height) Then SeSalexArriba = True
-                        If (frmHijo2.Left < 0) Or (frmHijo2.Left + frmHijo2.Width > Espacio.ClientSize.Width) Then SeSalexAbajo = True
+                        If (frmHijo2.Top < 0) Or (frmHijo2.Top + frmHijo2.Height > Espacio.ClientSize.Height) Then SeSaleVertical = True
+                        If (frmHijo2.Left < 0) Or (frmHijo2.Left + frmHijo2.Width > Espacio.ClientSize.Width) Then SeSaleHorizontal = True
                         ' Scanning stops once both flags are set, because further windows cannot
                         ' change the result.
-                        If SeSalexAbajo And SeSalexArriba Then Exit For
+                        If SeSaleHorizontal And SeSaleVertical Then Exit For
                     Next
 
                     ' When a window spills vertically, the default width of a new vertical scroll
                     ' bar is added to the right-edge snap. The bottom-edge snap adds a horizontal
                     ' scroll bar height in the same way.
-                    If (.Left + .Width) > (Espacio.ClientSize.Width - FuerzaH) Then .Left = (Espacio.ClientSize.Width - .Width) + (If(SeSalexArriba, New VScrollBar().Width, 0))
+                    If (.Left + .Width) > (Espacio.ClientSize.Width - FuerzaH) Then .Left = (Espacio.ClientSize.Width - .Width) + (If(SeSaleVertical, New VScrollBar().Width, 0))
                     ' Any Left below the snap distance is pinned to 0. This includes negative
                     ' positions.
                     If .Left < FuerzaH Then .Left = 0
-                    If (.Top + .Height) > (Espacio.ClientSize.Height - FuerzaV) Then .Top = (Espacio.ClientSize.Height - .Height) + (If(SeSalexAbajo, New HScrollBar().Height, 0))
+                    If (.Top + .Height) > (Espacio.ClientSize.Height - FuerzaV) Then .Top = (Espacio.ClientSize.Height - .Height) + (If(SeSaleHorizontal, New HScrollBar().Height, 0))
                     If .Top < FuerzaV Then .Top = 0
                 End If
             End With
