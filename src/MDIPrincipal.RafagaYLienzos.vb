@@ -29,7 +29,7 @@ Partial Class MDIPrincipal
     Private Sub SubmenuNuevaRafaga_Click(sender As Object, e As EventArgs) Handles SubmenuNuevaRafaga.Click
 
 
-        ' Stays disabled until all four canvases are shown at 71. This blocks re-entry through the
+        ' Stays disabled until all four canvases are shown. This blocks re-entry through the
         ' DoEvents calls in both loops.
         SubmenuNuevaRafaga.Enabled = False
 
@@ -70,8 +70,8 @@ Partial Class MDIPrincipal
 
             End If
 
-            ' DoEvents keeps the window responsive while drawing. The menu item was disabled at
-            ' 32, so pumped messages cannot start a second burst inside this one.
+            ' DoEvents keeps the window responsive while drawing. The menu item was disabled
+            ' first, so pumped messages cannot start a second burst inside this one.
             Application.DoEvents()
         End While
 
@@ -221,7 +221,7 @@ Partial Class MDIPrincipal
         ' Parche para actualizar el panel al utilizar checkbox invisibles
         Dim estadoCheckSuavizarVerPaletaActual = FRMEdicion.CHKVerPaletaActual.CheckState
 
-        ' The view checkbox is saved first and restored at 215. If it is already Checked,
+        ' The view checkbox is saved first and restored at the end. If it is already Checked,
         ' assigning Checked again raises no CheckStateChanged, so the handler is called directly.
         ' Any other state, including Indeterminate, is set to Checked so the event fires by
         ' itself.
@@ -244,7 +244,7 @@ Partial Class MDIPrincipal
         End Select
 
         FRMEdicion.CHKSuavizadoColoracion.Focus()
-        ' The hidden checkbox takes the new menu state, toggled at 188, before the apply call
+        ' The hidden checkbox takes the new menu state, toggled at the start, before the apply call
         ' reads it.
         FRMEdicion.CHKSuavizadoColoracion.Checked = SubmenuSuavizarColoracion.Checked
         FRMEdicion.BTNAplicarColoracion_Click(Nothing, Nothing) ' Importante debido a la doble importación
@@ -296,7 +296,7 @@ Partial Class MDIPrincipal
 
     ''' <summary>
     ''' Unlike the colouring handlers, this one does not toggle its own Checked. It copies whatever
-    ''' the menu item holds at 292 and applies the palette rather than the colouring.
+    ''' the menu item holds and applies the palette rather than the colouring.
     ''' </summary>
     Private Sub SubmenuDibujarUltimaIteracionSobreTrampa_Click(sender As Object, e As EventArgs) Handles SubmenuDibujarUltimaIteracionSobreTrampa.Click
 
@@ -324,7 +324,7 @@ Partial Class MDIPrincipal
         Dim estadoCheckVerPaletaActualPrincipal = FRMPaletas.CHKVerPaletaActualPrincipal.CheckState
 
         ' The main palette panel is forced visible only when the active canvas's main palette is
-        ' editable, but its saved state is written back at 297 in every case.
+        ' editable, but its saved state is written back at the end in every case.
         If (Consultas.EsPaletaEditable(FRMActivo._Parametros.PaletaPrincipal.Nombre)) Then
 
             Select Case estadoCheckVerPaletaActualPrincipal
@@ -420,7 +420,7 @@ Partial Class MDIPrincipal
     End Sub
 
     Private Sub SubmenuLinealesEliminarPunto_Click(sender As Object, e As EventArgs) Handles SubmenuLinealesEliminarPunto.Click
-        ' The last screen point becomes the touched one, so the simulated double-click at 374 acts
+        ' The last screen point becomes the touched one, so the simulated double-click below acts
         ' on it. With no points the index is -1.
         FRMFractalesLineales.UltimoPuntoTocado = FRMFractalesLineales.PuntosPantalla.Length - 1
         ' With three or more points the draw timer restarts at 5000. With fewer, the title shows
@@ -534,8 +534,8 @@ Partial Class MDIPrincipal
     End Sub
 
     Private Sub SubmenuAutomatasColorearFondoDePersonalizado_Click(sender As Object, e As EventArgs) Handles SubmenuAutomatasColorearFondoDePersonalizado.Click
-        ' Nothing, instead of a colour, selects the custom option. The grid at 508 and the cells
-        ' at 548 use the same convention.
+        ' Nothing, instead of a colour, selects the custom option. The grid and the cell
+        ' colour handlers use the same convention.
         FRMAutomataCelular.CambiarColorFondo(Nothing)
     End Sub
 
