@@ -29,8 +29,7 @@ Partial Friend Class MDIPrincipal
             End While
             FRMActivo.ComunicaEstado(False)
             SubmenuCopiarLienzo.Enabled = True
-            Dim Formularios As Form() = Me.MdiChildren
-            For Each Formulario In Formularios
+            For Each Formulario In Me.MdiChildren
                 If (FRMEsLienzo(Formulario)) Then
                     ' Only the active canvas shows its icon. Non-canvas children are left
                     ' untouched.
