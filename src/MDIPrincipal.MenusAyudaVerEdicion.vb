@@ -487,14 +487,12 @@ Partial Class MDIPrincipal
     Private Sub SubmenuAjustarATamañoPorDefecto_Click(sender As Object, e As EventArgs) Handles SubmenuAjustarATamañoPorDefecto.Click
         ' Each dimension is scaled from its own PPP component. With PPP 96x96: 96 × 4.23 / 2.54 ≈
         ' 159.87, which CInt rounds to 160, giving 160x160.
-        Dim TamañoDefecto = New Size(CInt(PPP.Width * 4.23 / 2.54), CInt(PPP.Height * 4.23 / 2.54))
-        EjecutaEventoAjustaTamaño(Nothing, Nothing, TamañoDefecto)
+        EjecutaEventoAjustaTamaño(Nothing, Nothing, New Size(CInt(PPP.Width * 4.23 / 2.54), CInt(PPP.Height * 4.23 / 2.54)))
     End Sub
 
     Private Sub SubmenuAjustarATamañoOriginal_Click(sender As Object, e As EventArgs) Handles SubmenuAjustarATamañoOriginal.Click
         ' Restores the canvas to its stored Ancho and Alto, not its current window size.
-        Dim TamañoOriginal = New Size(FRMActivo.Ancho, FRMActivo.Alto)
-        EjecutaEventoAjustaTamaño(Nothing, Nothing, TamañoOriginal)
+        EjecutaEventoAjustaTamaño(Nothing, Nothing, New Size(FRMActivo.Ancho, FRMActivo.Alto))
     End Sub
 
 #End Region
