@@ -243,8 +243,7 @@ Partial Friend Class MDIPrincipal
         ' Types are compared by name, so only a sender whose type is named ToolStripMenuItem is
         ' handled; Nothing or any other sender does nothing.
         If Not IsNothing(sender) AndAlso sender.GetType().Name = GetType(ToolStripMenuItem).Name Then
-            Dim Boton As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
-            Dim Algoritmo As String = Boton.Text
+            Dim Algoritmo As String = DirectCast(sender, ToolStripMenuItem).Text
 
             'Simulamos lo que hacemos manualmente al crear un nuevo lienzo de fractal elemental, seleccionando en el combo
             'de algoritmos el fractal elemental deseado y pulsando seguidamente en el botón de nuevo lienzo.
