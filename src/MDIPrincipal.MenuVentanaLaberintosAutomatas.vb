@@ -38,9 +38,9 @@ Partial Friend Class MDIPrincipal
             Strings.Left(FormateaNumero(TamañoDefectoRectificado.Width / TamañoDefectoRectificado.Height, 3, False), 4) & _
             ")"
         ' The size and rotation commands are treated as having no usable canvas when the canvas is
-        ' hidden, has a task (Tarea other than 0) or is still calculating.
+        ' hidden, has a task (Tarea other than NINGUNA) or is still calculating.
         If Not FRMActivo.Visible OrElse
-        FRMActivo.Tarea <> 0 OrElse
+        FRMActivo.Tarea <> TipoTarea.NINGUNA OrElse
         FRMActivo.CalculandoFractal Then
             ' No hay lienzo activo
             For Each Elemento As Object In SubmenuAjustarTamaño.DropDownItems
@@ -66,7 +66,7 @@ Partial Friend Class MDIPrincipal
             ' hidden gets the bare label.
             SubmenuAjustarATamañoOriginal.Text =
             Recursos.GetString("MDIPrincipal_TamañoOriginal", CIRecursos) &
-            If(FRMActivo.Tarea <> 0 Or FRMActivo.CalculandoFractal,
+            If(FRMActivo.Tarea <> TipoTarea.NINGUNA Or FRMActivo.CalculandoFractal,
             ": " & FRMActivo.Ancho & " x " & FRMActivo.Alto &
             " (" & Strings.Left(FormateaNumero(FRMActivo.Ancho / FRMActivo.Alto, 3, False), 4) & ")",
             "")
