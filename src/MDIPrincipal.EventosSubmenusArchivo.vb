@@ -352,7 +352,7 @@ Partial Friend Class MDIPrincipal
                 ' the right edge (X + Width) of every intermediate menu item up the OwnerItem
                 ' chain. For example, an item ending at 150 under one intermediate item ending at
                 ' 200 gives 350.
-                Dim ImportanciaDelAncestro As Integer = TSMIHovered.Bounds.Location.X + TSMIHovered.Bounds.Width
+                Dim DesplazamientoX As Integer = TSMIHovered.Bounds.Location.X + TSMIHovered.Bounds.Width
                 Dim TSRoot As ToolStripItem = Papa.OwnerItem
                 ' The walk stops at the first ancestor with no OwnerItem, which is the top-level
                 ' menu item. That item becomes Ancestro, and its own edge is not added.
@@ -361,7 +361,7 @@ Partial Friend Class MDIPrincipal
                         Ancestro = TSRoot
                         Exit While
                     Else
-                        ImportanciaDelAncestro = ImportanciaDelAncestro + (TSRoot.Bounds.Location.X + TSRoot.Bounds.Width)
+                        DesplazamientoX = DesplazamientoX + (TSRoot.Bounds.Location.X + TSRoot.Bounds.Width)
                     End If
                     TSRoot = TSRoot.OwnerItem
                 End While
@@ -369,7 +369,7 @@ Partial Friend Class MDIPrincipal
                 ' MenuArchivo's X and the form's X. Y is the item's Y inside its dropdown, plus
                 ' the dropdown's client Y, minus the menu strip height. The tip hides after 5000
                 ' ms.
-                TTInfoAlgoritmos.Show(TSMIHovered.ToolTipText, Espacio, New Point(Ancestro.DropDown.Bounds.Location.X + ImportanciaDelAncestro + (0 - MenuArchivo.Bounds.X) + (0 - Location.X), TSMIHovered.Bounds.Location.Y + PointToClient(Papa.Bounds.Location).Y - MSPrincipal.Height), 5000)
+                TTInfoAlgoritmos.Show(TSMIHovered.ToolTipText, Espacio, New Point(Ancestro.DropDown.Bounds.Location.X + DesplazamientoX + (0 - MenuArchivo.Bounds.X) + (0 - Location.X), TSMIHovered.Bounds.Location.Y + PointToClient(Papa.Bounds.Location).Y - MSPrincipal.Height), 5000)
             End If
         End If
     End Sub
