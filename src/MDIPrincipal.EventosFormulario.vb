@@ -219,8 +219,7 @@ Partial Friend Class MDIPrincipal
 
         ' Si se ha detectado la cadena "/H" al inicio del programa, se mostrará un mensaje advirtiendo de que se van a recargar las pestañas hibernadas en la sesión anterior
         If BuscarParametroInicio("/H") AndAlso Hibernaciones.Length > 0 Then
-            Dim Fecha As New DLGMensajes(Enumeraciones.TipoDialogo.INFORMACION_SI_NO, Recursos.GetString("MDIPrincipal_Mensaje06", CIRecursos), System.Drawing.SystemIcons.Information.ToBitmap(), "", 5, False)
-            Select Case Fecha.DialogResult
+            Select Case New DLGMensajes(Enumeraciones.TipoDialogo.INFORMACION_SI_NO, Recursos.GetString("MDIPrincipal_Mensaje06", CIRecursos), System.Drawing.SystemIcons.Information.ToBitmap(), "", 5, False).DialogResult
                 Case DialogResult.Cancel
 
                 Case DialogResult.Yes
