@@ -47,11 +47,11 @@ Partial Friend Class MDIPrincipal
             ' One menu caption per running calculation, each ending in a new line, with "&"
             ' removed so mnemonic markers do not show, e.g. "&Renderizador" becomes
             ' "Renderizador".
-            Dim Calculadora As String = Replace(If(HayRenderizador, SubmenuVerRenderizador.Text & ControlChars.NewLine, "") & If(HayLagrangiano, SubmenuVerDiseñadorDLD.Text & ControlChars.NewLine, "") & If(HayRuido, SubmenuVerDiseñadorRuido.Text & ControlChars.NewLine, "") & If(HayRiemann, SubmenuVerDiseñadorEsferasRiemann.Text & ControlChars.NewLine, "") & If(HayAgregado, SubmenuVerDiseñadorAgregados.Text & ControlChars.NewLine, "") & If(HayJulia, SubmenuVerDiseñadorMapasJulia.Text & ControlChars.NewLine, "") & If(HayTareas, SubmenuVerTareas.Text & ControlChars.NewLine, ""), "&", "")
+            Dim CalculosEnCurso As String = Replace(If(HayRenderizador, SubmenuVerRenderizador.Text & ControlChars.NewLine, "") & If(HayLagrangiano, SubmenuVerDiseñadorDLD.Text & ControlChars.NewLine, "") & If(HayRuido, SubmenuVerDiseñadorRuido.Text & ControlChars.NewLine, "") & If(HayRiemann, SubmenuVerDiseñadorEsferasRiemann.Text & ControlChars.NewLine, "") & If(HayAgregado, SubmenuVerDiseñadorAgregados.Text & ControlChars.NewLine, "") & If(HayJulia, SubmenuVerDiseñadorMapasJulia.Text & ControlChars.NewLine, "") & If(HayTareas, SubmenuVerTareas.Text & ControlChars.NewLine, ""), "&", "")
 
             ' The "###" placeholder in General_MensajeM is replaced by the list of running
             ' calculations.
-            Select Case MsgBox(Replace(Recursos.GetString("General_MensajeM", CIRecursos), "###", Calculadora), MsgBoxStyle.Question + MsgBoxStyle.YesNo, Recursos.GetString("General_Atencion", CIRecursos))
+            Select Case MsgBox(Replace(Recursos.GetString("General_MensajeM", CIRecursos), "###", CalculosEnCurso), MsgBoxStyle.Question + MsgBoxStyle.YesNo, Recursos.GetString("General_Atencion", CIRecursos))
                 ' On Yes, only the renderer and the Lagrangian descriptor get a cancel request and
                 ' a stop flag here, and execution then falls out of the Select into the closing
                 ' steps below.
