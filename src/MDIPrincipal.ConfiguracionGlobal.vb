@@ -202,10 +202,9 @@ Partial Friend Class MDIPrincipal
 
             SubmenuActivarCalculoParaleloPorDefecto.Checked = BuscarParametroInicio("/PF")
 
-            Dim Hilos As Boolean = True
             ' Select Case True runs the first case whose test returns True. If several /SPxx
             ' options are present, the lowest number wins. With none, 8 threads are used.
-            Select Case Hilos
+            Select Case True
                 Case BuscarParametroInicio("/SP01") : NumeroHilos = 1
                 Case BuscarParametroInicio("/SP02") : NumeroHilos = 2
                 Case BuscarParametroInicio("/SP03") : NumeroHilos = 3
@@ -227,9 +226,8 @@ Partial Friend Class MDIPrincipal
             ' Caps the thread count at the processor count. /SP12 on a 4-core machine gives 4.
             NumeroHilos = Math.Min(Environment.ProcessorCount, NumeroHilos)
 
-            Dim TamañoSVG As Boolean = True
             ' Same first-match rule: 1024 beats 2048 beats 4096, and 2048 is the default.
-            Select Case TamañoSVG
+            Select Case True
                 Case BuscarParametroInicio("/SVG1024") : Comun.TamañoSVG = 1024
                 Case BuscarParametroInicio("/SVG2048") : Comun.TamañoSVG = 2048
                 Case BuscarParametroInicio("/SVG4096") : Comun.TamañoSVG = 4096
