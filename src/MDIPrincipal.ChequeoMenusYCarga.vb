@@ -341,17 +341,17 @@ Partial Class MDIPrincipal
         'tamaño, la existencia de juliacion si las hubiera, y argumentos que pudieran hacer de este 
         'ejecutable una aplicación super básica compatible con otras plataformas.
 
-        Dim comandoinicio2 As String = ComandoInicio
+        Dim NombreAlgoritmoInicio As String = ComandoInicio
 
         ' Each recognised parameter is removed from the command line without regard to case. The
         ' text left over, in upper case, is taken as the name of the starting algorithm.
         For Each CParam As String In ParametrosReconocidos
-            comandoinicio2 = Replace(UCase(comandoinicio2), UCase(CParam), Nothing)
+            NombreAlgoritmoInicio = Replace(UCase(NombreAlgoritmoInicio), UCase(CParam), Nothing)
         Next
 
-        comandoinicio2 = Trim(comandoinicio2)
+        NombreAlgoritmoInicio = Trim(NombreAlgoritmoInicio)
 
-        AlgoritmoLienzoInicial = DameCadenaNoNula(AlgoritmoCargaNombre(comandoinicio2), SubmenuNuevoMandelbrot.Text)
+        AlgoritmoLienzoInicial = DameCadenaNoNula(AlgoritmoCargaNombre(NombreAlgoritmoInicio), SubmenuNuevoMandelbrot.Text)
 
         ' With "none" no canvas is opened, and only the Mandelbrot entry is selected in the combo.
         If AlgoritmoLienzoInicial <> Recursos.GetString("General_Ninguno", CIRecursos) Then
