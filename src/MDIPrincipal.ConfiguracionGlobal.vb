@@ -438,7 +438,7 @@ Partial Friend Class MDIPrincipal
 
                     ' CDbl parses the Tag with the thread's current culture, which is not changed
                     ' at startup.
-                    Dim Factor As Double = CDbl(DirectCast(Item, ToolStripMenuItem).Tag)
+                    Dim Factor As Double = CDbl(ItemRA.Tag)
 
                     If FRMLienzoDisponible(FRMActivo) AndAlso Not IsNothing(FRMActivo.MBLienzo) Then
                         ' A ratio is disabled when the height it would need exceeds the screen's
