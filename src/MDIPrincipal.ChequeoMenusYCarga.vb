@@ -28,7 +28,7 @@ Partial Class MDIPrincipal
                         If Grupo.Name = SubmenuAplicarTrampaOrbitalPatron.Name Then
                             ' The menu text is translated before it is compared with the stored
                             ' pattern, and the same goes for the stored formula below.
-                            If FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo = AlgoritmoTrampaOrbital.PATRON AndAlso TraduceCadena(CType(SubElemento, ToolStripMenuItem).Text) = FRMActivo._Parametros.TrampaOrbital.Trampas(0).Patron Then
+                            If FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo = AlgoritmoTrampaOrbital.PATRON AndAlso TraduceCadena(Item.Text) = FRMActivo._Parametros.TrampaOrbital.Trampas(0).Patron Then
                                 Item.Checked = True
                                 If IndiceChequeado = -1 Then
                                     IndiceChequeado = SubmenuAplicarTrampaOrbital.DropDown.Items.IndexOf(Grupo)
@@ -37,7 +37,7 @@ Partial Class MDIPrincipal
                                 Item.Checked = False
                             End If
                         ElseIf Grupo.Name = SubmenuAplicarTrampaOrbitalSuperForma.Name Then
-                            If FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo = AlgoritmoTrampaOrbital.SUPERFORMULA AndAlso TraduceCadena(CType(SubElemento, ToolStripMenuItem).Text) = FRMActivo._Parametros.TrampaOrbital.Trampas(0).Formula Then
+                            If FRMActivo._Parametros.TrampaOrbital.Trampas(0).Tipo = AlgoritmoTrampaOrbital.SUPERFORMULA AndAlso TraduceCadena(Item.Text) = FRMActivo._Parametros.TrampaOrbital.Trampas(0).Formula Then
                                 Item.Checked = True
                                 If IndiceChequeado = -1 Then
                                     IndiceChequeado = SubmenuAplicarTrampaOrbital.DropDown.Items.IndexOf(Grupo)
