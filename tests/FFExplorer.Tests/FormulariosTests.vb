@@ -57,14 +57,14 @@ Public Class FormulariosTests
             ' Las fórmulas compiladas entran en el menú con su propia clave.
             If Clave.StartsWith("~formula") Then Continue For
             If Tipo = "ninguno" Then
-                ' Los patrones lineales se reconocen por estas palabras (FRMArchivo.10.vb:484, .22.vb:100).
+                ' Los patrones lineales se reconocen por estas palabras (FRMArchivo.BuscarArchivosPatron.vb:484, FRMArchivo.InicializaControlesAlgoritmos.vb:100).
                 Assert.StartsWith("~lineal", Clave)
                 Assert.StartsWith(Lineal, Entrada.Text.ToLower)
                 Assert.Equal(Clave.StartsWith("~linealaleatorio"), Entrada.Text.ToLower.Contains(Puntos))
             Else
                 Assert.True(Clave = "~" & Tipo OrElse Clave = "~" & Tipo & "_a", Entrada.Name & " -> " & Clave)
             End If
-            ' Las variantes aleatorias se distinguen por su texto (FRMArchivo.19.vb:399).
+            ' Las variantes aleatorias se distinguen por su texto (FRMArchivo.Hibernaciones.vb:399).
             Assert.Equal(Clave.EndsWith("_a") OrElse Clave.StartsWith("~linealaleatorio"), Entrada.Text.Contains("random"))
         Next
     End Sub
