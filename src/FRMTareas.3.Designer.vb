@@ -1,4 +1,0 @@
-Partial Class FRMTareas
-    Inherits System.Windows.Forms.Form
-
-End Class
