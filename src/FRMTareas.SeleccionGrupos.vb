@@ -784,7 +784,7 @@ Partial Friend Class FRMTareas
         RBTrampa.Checked = True
     End Sub
 
-    Private Sub CHKCHKRotacionTrampa_Click(sender As Object, e As EventArgs) Handles CHKRotacionTrampa.Click
+    Private Sub CHKRotacionTrampa_Click(sender As Object, e As EventArgs) Handles CHKRotacionTrampa.Click
         RBTrampa.Checked = True
     End Sub
 
