@@ -523,7 +523,7 @@ Partial Friend Class FRMTareas
         RBIncrementoC.Checked = True
     End Sub
 
-    Private Sub LBLJuliaC_Click(sender As Object, e As EventArgs) Handles LBLConstanteC.Click
+    Private Sub LBLConstanteC_Click(sender As Object, e As EventArgs) Handles LBLConstanteC.Click
         RBIncrementoC.Checked = True
     End Sub
 
