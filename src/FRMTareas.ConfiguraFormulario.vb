@@ -691,7 +691,7 @@ Partial Friend Class FRMTareas
     ''' <summary>
     ''' Sets the scrollbar ranges once and decides how the decimal section starts.
     ''' </summary>
-    Private Sub FRMTAreas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FRMTareas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Icon = My.Resources.Herramientas
 
         Dim AyudaEmergente As New ToolTip With {
