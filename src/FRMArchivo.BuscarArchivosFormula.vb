@@ -105,7 +105,7 @@ Partial Class FRMArchivo
                             If Not strAuxParámetros = "error" Then
                                 Dim ppAuxParams As ParametrosPortables = Serializador.DeserializaParametrosPortables(SanearParametros(strAuxParámetros))
                                 If Not String.IsNullOrEmpty(ppAuxParams.Informacion.MiniaturaFractalB64) Then
-                                    Dim auxImagenPeque As Bitmap = CType(Imagenes.DameImagenB64(ppAuxParams.Informacion.MiniaturaFractalB64), Bitmap)
+                                    Dim auxImagenPeque As Bitmap = Imagenes.DameImagenB64(ppAuxParams.Informacion.MiniaturaFractalB64)
                                     ' Centres the thumbnail on the 64x64 image, e.g. a 48x48
                                     ' thumbnail lands at (8, 8).
                                     gr.DrawImage(auxImagenPeque, New PointF(CSng(auxImagenGrande.Width / 2 - auxImagenPeque.Width / 2), CSng(auxImagenGrande.Height / 2 - auxImagenPeque.Height / 2)))

@@ -118,7 +118,7 @@ Partial Friend Class FRMArchivo
         MainFormInstance.SubmenuAplicarDistanciaSuperFormas.DropDown.ShowItemToolTips = False
 
         For i = 0 To MainFormInstance.SuperFormulas.Length - 1
-            bitmaptemp = CType(Imagenes.DameImagenB64(MainFormInstance.SuperFormulas(i).MiniaturaB64), Bitmap)
+            bitmaptemp = Imagenes.DameImagenB64(MainFormInstance.SuperFormulas(i).MiniaturaB64)
 
             'Hago una miniatura de la SuperFormula
             Dim minipic As Bitmap
@@ -249,7 +249,7 @@ Partial Friend Class FRMArchivo
                 Dim VMiniaturaReducidaEscala As Bitmap
                 Dim minipic As Bitmap
 
-                VMiniatura = CType(Imagenes.DameImagenB64(VSF3rdParty.MiniaturaB64), Bitmap)
+                VMiniatura = Imagenes.DameImagenB64(VSF3rdParty.MiniaturaB64)
 
                 If VMiniatura.Width = 64 Then
                     DLGSelector.ILMiniaturasSuperFormulas.Images.Add(VSF3rdParty.Nombre, VMiniatura)
