@@ -68,13 +68,13 @@ Partial Class FRMArchivo
             'Añadimos al menú de cargar el item FFE:
             Dim smnSMNFFE As New ToolStripMenuItem("* FFE", MainFormInstance.SubmenuTipoFormula.Image, Nothing, "* FFE")
             smnSMNFFE.ImageScaling = ToolStripItemImageScaling.None
-            MainFormInstance.SubmenuTipoFormula.DropDown.Items.Add(CType(smnSMNFFE, ToolStripItem))
+            MainFormInstance.SubmenuTipoFormula.DropDown.Items.Add(smnSMNFFE)
             MainFormInstance.SubmenuTipoFormula.DropDown.Items.Add(New ToolStripSeparator)
 
             'Añadimos al menú de borrar el item FFE:
             Dim smnSMNFFB As New ToolStripMenuItem("* FFE", MainFormInstance.SubmenuTipoFormula.Image, Nothing, "* FFE")
             smnSMNFFB.ImageScaling = ToolStripItemImageScaling.None
-            MainFormInstance.SubmenuBorrarFormula.DropDown.Items.Add(CType(smnSMNFFB, ToolStripItem))
+            MainFormInstance.SubmenuBorrarFormula.DropDown.Items.Add(smnSMNFFB)
             MainFormInstance.SubmenuBorrarFormula.DropDown.Items.Add(New ToolStripSeparator)
 
             Dim smnSMNSinClasificarC As New ToolStripMenuItem(Recursos.GetString("General_SinClasificar", CIRecursos), MainFormInstance.SubmenuTipoFormula.Image, Nothing, Recursos.GetString("General_SinClasificar", CIRecursos))
