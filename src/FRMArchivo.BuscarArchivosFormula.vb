@@ -406,7 +406,7 @@ Partial Class FRMArchivo
                 gd.Dispose()
 
                 ' A single item gets Yes/No only. Several items add yes-to-all and cancel, which answers no to all.
-                Select Case New DLGMensajes(CType(If(strLstHibernDesc.Length = 1, Enumeraciones.TipoDialogo.SI_NO, Enumeraciones.TipoDialogo.SI_NO_SITODO_CANCELAR), Enumeraciones.TipoDialogo), _
+                Select Case New DLGMensajes(If(strLstHibernDesc.Length = 1, Enumeraciones.TipoDialogo.SI_NO, Enumeraciones.TipoDialogo.SI_NO_SITODO_CANCELAR), _
                                             Replace(Recursos.GetString("FRMArchivo_Mensaje18", CIRecursos), "###", UCase(Replace(UCase(strLstHibernDesc(0)), ".F2ZH", Nothing))) & "" & _
                                             vbNewLine & vbNewLine _
                                             & LVHibernaciones.Columns(1).Text & ": " & LVHibernaciones.Items(LVHibernaciones.Items.IndexOfKey(strLstHibernDesc(0))).SubItems(1).Text & ", " _
