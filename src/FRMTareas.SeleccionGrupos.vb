@@ -253,12 +253,12 @@ Partial Friend Class FRMTareas
             ' Compares simple type names, so only an exact CheckBox passes. A Nothing sender or
             ' any other control is ignored.
             If sender.GetType().Name = GetType(CheckBox).Name Then
-                Dim hola As CheckBox = sender
+                Dim Casilla As CheckBox = sender
                 ' Options whose parent is disabled are skipped, so clearing a box inside a
                 ' disabled container leaves the master box as it is.
-                If hola.Checked = False And
+                If Casilla.Checked = False And
                     CHKSeleccionarTodo.CheckState = CheckState.Checked And
-                    hola.Parent.Enabled = True Then
+                    Casilla.Parent.Enabled = True Then
                     CHKSeleccionarTodo.CheckState = CheckState.Indeterminate
                 End If
             End If
