@@ -634,20 +634,20 @@ FINFIN:
                     'Inicio del Incremento de IteraciónJuliter (Última que se Incrementa)
                     If CHKIncrementoJuliter.Checked = True Then
                         If HSBIncrementoJuliter.Value <> 0 Then
-                            Dim FZOOMTMP As Integer
+                            Dim NuevaIteracionJ As Integer
                             ' IteracionJ is kept within 1 .. Iteraciones, using a Double sum so
                             ' the addition cannot overflow. A step past the top stops at
                             ' Iteraciones, and one below 1 stops at 1.
                             If MainFormInstance.FRMLienzoTarea._Parametros.IteracionJ <= MainFormInstance.FRMLienzoTarea._Parametros.Iteraciones AndAlso CDbl(MainFormInstance.FRMLienzoTarea._Parametros.IteracionJ) + CDbl(HSBIncrementoJuliter.Value) >= MainFormInstance.FRMLienzoTarea._Parametros.Iteraciones Then
-                                FZOOMTMP = MainFormInstance.FRMLienzoTarea._Parametros.Iteraciones 'Limita al tope
+                                NuevaIteracionJ = MainFormInstance.FRMLienzoTarea._Parametros.Iteraciones 'Limita al tope
                             ElseIf MainFormInstance.FRMLienzoTarea._Parametros.IteracionJ > 1 AndAlso MainFormInstance.FRMLienzoTarea._Parametros.IteracionJ + HSBIncrementoJuliter.Value < 1 Then
-                                FZOOMTMP = 1 'Limita el mínimo
+                                NuevaIteracionJ = 1 'Limita el mínimo
                             Else
-                                FZOOMTMP = MainFormInstance.FRMLienzoTarea._Parametros.IteracionJ + HSBIncrementoJuliter.Value
+                                NuevaIteracionJ = MainFormInstance.FRMLienzoTarea._Parametros.IteracionJ + HSBIncrementoJuliter.Value
                             End If
                             ' When Iteraciones is 0 no value fits, so IteracionJ keeps its value.
-                            If FZOOMTMP >= 1 AndAlso FZOOMTMP <= MainFormInstance.FRMLienzoTarea._Parametros.Iteraciones Then
-                                MainFormInstance.FRMLienzoTarea._Parametros.IteracionJ = FZOOMTMP 'NUEVA -IteraciónJ
+                            If NuevaIteracionJ >= 1 AndAlso NuevaIteracionJ <= MainFormInstance.FRMLienzoTarea._Parametros.Iteraciones Then
+                                MainFormInstance.FRMLienzoTarea._Parametros.IteracionJ = NuevaIteracionJ 'NUEVA -IteraciónJ
                             End If
                         End If
                     End If
