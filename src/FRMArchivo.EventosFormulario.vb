@@ -216,10 +216,10 @@ Partial Class FRMArchivo
             Select Case CHKPublicar.CheckState
                 Case CheckState.Unchecked
                     LNKPublicar.Font = New Font(LNKPublicar.Font, FontStyle.Bold)
-                    Dim MenuItemVioleta As Color = Color.FromArgb(0, 102, 204)
-                    LNKPublicar.LinkColor = MenuItemVioleta
-                    LNKPublicar.VisitedLinkColor = MenuItemVioleta
-                    LNKPublicar.ActiveLinkColor = MenuItemVioleta
+                    Dim ColorEnlace As Color = Color.FromArgb(0, 102, 204)
+                    LNKPublicar.LinkColor = ColorEnlace
+                    LNKPublicar.VisitedLinkColor = ColorEnlace
+                    LNKPublicar.ActiveLinkColor = ColorEnlace
                     PInfo.Visible = True
                     ' The startup parameter "/@" is removed when publishing is off. Otherwise it
                     ' is added only if BuscarParametroInicio does not already find it.
