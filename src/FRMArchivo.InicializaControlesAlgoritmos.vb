@@ -38,25 +38,25 @@ Partial Friend Class FRMArchivo
             End If
         Next i
 
-        Dim StringAlgoritmoJSON_POr_Defecto As String
-        StringAlgoritmoJSON_POr_Defecto = FormulaPorDefecto.Nombre
+        Dim NombreFormulaPorDefecto As String
+        NombreFormulaPorDefecto = FormulaPorDefecto.Nombre
 
         ' The name is stored in the saving culture. When it equals the localized "default" text,
         ' it is shown in the display culture instead.
-        If StringAlgoritmoJSON_POr_Defecto = Comun.Recursos.GetString("General_STRPorDefecto", CIGuardar) Then
-            StringAlgoritmoJSON_POr_Defecto = Comun.Recursos.GetString("General_STRPorDefecto", CIMostrar)
+        If NombreFormulaPorDefecto = Comun.Recursos.GetString("General_STRPorDefecto", CIGuardar) Then
+            NombreFormulaPorDefecto = Comun.Recursos.GetString("General_STRPorDefecto", CIMostrar)
         End If
 
-        SubMenuFormulaPorDefecto.DropDown.Items.Add(New Windows.Forms.ToolStripMenuItem(StringAlgoritmoJSON_POr_Defecto, Nothing, ManejadorEvento, StringAlgoritmoJSON_POr_Defecto))
-        SubMenuFormulaPorDefecto.DropDown.Items(StringAlgoritmoJSON_POr_Defecto).Tag = FormulaPorDefecto
-        SubMenuFormulaPorDefecto.DropDown.Items(StringAlgoritmoJSON_POr_Defecto).Image = MainFormInstance.SubmenuTipoFormula.Image
-        SubMenuFormulaPorDefecto.DropDown.Items(StringAlgoritmoJSON_POr_Defecto).ImageScaling = Windows.Forms.ToolStripItemImageScaling.None
-        SubMenuFormulaPorDefecto.DropDown.Items(StringAlgoritmoJSON_POr_Defecto).ToolTipText = Join(StringsOperacionIter, vbNewLine)
+        SubMenuFormulaPorDefecto.DropDown.Items.Add(New Windows.Forms.ToolStripMenuItem(NombreFormulaPorDefecto, Nothing, ManejadorEvento, NombreFormulaPorDefecto))
+        SubMenuFormulaPorDefecto.DropDown.Items(NombreFormulaPorDefecto).Tag = FormulaPorDefecto
+        SubMenuFormulaPorDefecto.DropDown.Items(NombreFormulaPorDefecto).Image = MainFormInstance.SubmenuTipoFormula.Image
+        SubMenuFormulaPorDefecto.DropDown.Items(NombreFormulaPorDefecto).ImageScaling = Windows.Forms.ToolStripItemImageScaling.None
+        SubMenuFormulaPorDefecto.DropDown.Items(NombreFormulaPorDefecto).ToolTipText = Join(StringsOperacionIter, vbNewLine)
         ' The built-in tooltip is turned off. ToolTipText is still filled, and the hover and leave
         ' handlers attached below are added to the item.
         SubMenuFormulaPorDefecto.DropDown.ShowItemToolTips = False
-        AddHandler SubMenuFormulaPorDefecto.DropDown.Items(StringAlgoritmoJSON_POr_Defecto).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-        AddHandler SubMenuFormulaPorDefecto.DropDown.Items(StringAlgoritmoJSON_POr_Defecto).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+        AddHandler SubMenuFormulaPorDefecto.DropDown.Items(NombreFormulaPorDefecto).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+        AddHandler SubMenuFormulaPorDefecto.DropDown.Items(NombreFormulaPorDefecto).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
         MainFormInstance.SubmenuFormulasEjemplo.DropDown.Items.Add(SubMenuFormulaPorDefecto)
         MainFormInstance.SubmenuFormulasEjemplo.DropDown.Items.Add(New Windows.Forms.ToolStripSeparator())
         FormulaPorDefecto = Nothing
