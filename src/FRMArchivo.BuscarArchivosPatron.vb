@@ -227,14 +227,14 @@ Partial Friend Class FRMArchivo
             Array.Sort(Archivos)
             For Each ArchivoOrigen As String In Archivos
                 Application.DoEvents()
-                Dim NombreUnataponido As String = UCase(Path.GetFileNameWithoutExtension(ArchivoOrigen))
+                Dim NombrePatron As String = UCase(Path.GetFileNameWithoutExtension(ArchivoOrigen))
                 Try
                     Dim ResultadoGrande As Bitmap = Nothing
                     Dim ResultadoPequeño As Bitmap = Nothing
                     Dim ToolTipPatron As String = Nothing
                     Dim Md5Cache As String = Nothing
 
-                    ArchivosCache = DirectorioCache.GetFiles(NombreUnataponido & "_" & Extension & "_*.F2B")
+                    ArchivosCache = DirectorioCache.GetFiles(NombrePatron & "_" & Extension & "_*.F2B")
 
                     If ArchivosCache.Length = 1 Then
                         ' The base name may itself contain underscores, so width, height and hash
@@ -291,7 +291,7 @@ Partial Friend Class FRMArchivo
                                 ' Cache name layout is NAME_EXT_WIDTH_HEIGHT_HASH.F2B, for example
                                 ' ROSA_PNG_300_200_<hex>.F2B. It stores the original size so later
                                 ' runs can show the tooltip without opening the source image.
-                                ArchivoDestino = Path.Combine(DirectorioCache.FullName, NombreUnataponido & "_" & Extension _
+                                ArchivoDestino = Path.Combine(DirectorioCache.FullName, NombrePatron & "_" & Extension _
                                    & "_" & Patron.Width & "_" & Patron.Height & "_" & Md5Cache & ".F2B")
                                 ResultadoGrande.Save(ArchivoDestino, Imaging.ImageFormat.Png)
 
@@ -306,32 +306,32 @@ Partial Friend Class FRMArchivo
                     End If
 
                     ' The display key takes the form NAME.EXT, for example ROSA.PNG.
-                    NombreUnataponido = UCase(NombreUnataponido) & "." & UCase(Extension)
+                    NombrePatron = UCase(NombrePatron) & "." & UCase(Extension)
                     ReDim Preserve MainFormInstance.Patrones(MainFormInstance.Patrones.Length)
-                    MainFormInstance.Patrones(MainFormInstance.Patrones.Length - 1) = NombreUnataponido
+                    MainFormInstance.Patrones(MainFormInstance.Patrones.Length - 1) = NombrePatron
 
-                    MainFormInstance.SubmenuBorrarPatron.DropDown.Items.Add(New ToolStripMenuItem(NombreUnataponido, ResultadoPequeño, ManejadorBorrar, NombreUnataponido))
-                    MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreUnataponido).ToolTipText = ToolTipPatron
-                    AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreUnataponido).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                    AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombreUnataponido).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                    MainFormInstance.SubmenuBorrarPatron.DropDown.Items.Add(New ToolStripMenuItem(NombrePatron, ResultadoPequeño, ManejadorBorrar, NombrePatron))
+                    MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombrePatron).ToolTipText = ToolTipPatron
+                    AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombrePatron).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                    AddHandler MainFormInstance.SubmenuBorrarPatron.DropDown.Items(NombrePatron).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
-                    MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items.Add(New ToolStripMenuItem(NombreUnataponido, ResultadoPequeño, ManejadorAplicaTrampa, NombreUnataponido))
-                    MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreUnataponido).ToolTipText = ToolTipPatron
-                    MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreUnataponido).Tag = ArchivoDestino
-                    AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreUnataponido).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
-                    AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombreUnataponido).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
+                    MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items.Add(New ToolStripMenuItem(NombrePatron, ResultadoPequeño, ManejadorAplicaTrampa, NombrePatron))
+                    MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombrePatron).ToolTipText = ToolTipPatron
+                    MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombrePatron).Tag = ArchivoDestino
+                    AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombrePatron).MouseHover, MainFormInstance.ManejadorEventoToolStripMenuItem_Hover
+                    AddHandler MainFormInstance.SubmenuAplicarTrampaOrbitalPatron.DropDown.Items(NombrePatron).MouseLeave, MainFormInstance.ManejadorEventoToolStripMenuItem_Leave
 
 
-                    DLGSelector.ILMiniaturasPatrones.Images.Add(NombreUnataponido, ResultadoGrande)
-                    ILMiniaturasPatrones.Images.Add(NombreUnataponido, ResultadoPequeño)
-                    LVPatrones.Items.Add(NombreUnataponido, NombreUnataponido, NombreUnataponido)
-                    LVPatrones.Items(NombreUnataponido).SubItems.Add(ToolTipPatron)
-                    LVPatrones.Items(NombreUnataponido).Tag = Md5Cache
+                    DLGSelector.ILMiniaturasPatrones.Images.Add(NombrePatron, ResultadoGrande)
+                    ILMiniaturasPatrones.Images.Add(NombrePatron, ResultadoPequeño)
+                    LVPatrones.Items.Add(NombrePatron, NombrePatron, NombrePatron)
+                    LVPatrones.Items(NombrePatron).SubItems.Add(ToolTipPatron)
+                    LVPatrones.Items(NombrePatron).Tag = Md5Cache
 
-                    FRMEdicion.LBPatrones.Items.Add(NombreUnataponido)
+                    FRMEdicion.LBPatrones.Items.Add(NombrePatron)
 
                     If Not My.SplashScreenProperties.SplashClosing Then
-                        SplashScreenInstance.Texto = Recursos.GetString("FRMArchivo_Estado09", CIRecursos) & ": " & NombreUnataponido
+                        SplashScreenInstance.Texto = Recursos.GetString("FRMArchivo_Estado09", CIRecursos) & ": " & NombrePatron
                         SplashScreenInstance.Porcentaje = CInt(100 * LVPatrones.Items.Count / ArchivosEncontrados)
                     End If
 
