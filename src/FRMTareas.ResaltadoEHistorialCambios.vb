@@ -428,19 +428,19 @@ Friend Class HistorialCambiosJSON
                     ParametrosPosicionDeshacer = Serializador.SerializaParametrosPortables(DeserializadaDeshacer)
 
 
-                    Dim PaletasModificadas As Boolean = False
+                    Dim UsaPaletasVolatiles As Boolean = False
                     For Each NombrePaleta As String In Consultas.PaletasVolatiles
                         ' A plain substring test: any volatile palette name appearing anywhere in
                         ' the JSON triggers the deeper palette comparison.
                         If ParametrosActualesJSON.Contains(NombrePaleta) Then
-                            PaletasModificadas = True
+                            UsaPaletasVolatiles = True
                             Exit For
                         End If
                     Next
 
-                    Dim Paletas2Modificadas As Boolean = False
+                    Dim PaletasModificadas As Boolean = False
 
-                    If PaletasModificadas Then
+                    If UsaPaletasVolatiles Then
                         If Not IsNothing(Objetos.PaletasVolatiles) AndAlso Not IsNothing(ObjetosHistorial(PosicionDeshacer).PaletasVolatiles) Then
 
                             ' Only palettes present now but absent from the stored slot count as a
@@ -459,7 +459,7 @@ Friend Class HistorialCambiosJSON
                                 Next
 
                                 If Not PaletaEncontrada Then
-                                    Paletas2Modificadas = True
+                                    PaletasModificadas = True
                                     Exit For
                                 End If
 
@@ -470,7 +470,7 @@ Friend Class HistorialCambiosJSON
 
                     ' Same parameters, same image size and no new volatile palette: the current
                     ' slot's objects are replaced and no undo step is added.
-                    If ParametrosActualesJSON = ParametrosPosicionDeshacer AndAlso Not ObjetosDistintos AndAlso Not Paletas2Modificadas Then
+                    If ParametrosActualesJSON = ParametrosPosicionDeshacer AndAlso Not ObjetosDistintos AndAlso Not PaletasModificadas Then
                         ObjetosHistorial(PosicionDeshacer) = Objetos
                         Exit Sub
                     End If
