@@ -10,7 +10,7 @@ Partial Friend Class FRMTareas
             ' For trap 9 the stored radius belongs to the longer side of the canvas, and the
             ' shorter side is scaled down by the ratio. With radius 0.5 and ratio 0.5 (taller than
             ' wide) this returns 0.25.
-            Case 9
+            Case Enumeraciones.AlgoritmoTrampaOrbital.PATRON
                 If RelacionDeAspecto >= 1 Then
                     Return Comun.MainFormInstance.FRMLienzoTarea._Parametros.TrampaOrbital.Trampas(0).Radio
                 Else
@@ -27,7 +27,7 @@ Partial Friend Class FRMTareas
     ''' </summary>
     Private Function DameRadioVerticalDeTrampa(ByVal NumeroDeTrampa As Byte, ByVal RelacionDeAspecto As Double) As Double
         Select Case NumeroDeTrampa
-            Case 9
+            Case Enumeraciones.AlgoritmoTrampaOrbital.PATRON
                 ' With radius 0.5 and ratio 2 (twice as wide as tall) this returns 0.25, while the
                 ' horizontal radius stays 0.5. The ratio is at least 1 on this branch, so the
                 ' division cannot be by zero.
