@@ -277,7 +277,7 @@ Friend Module Consultas
         Return False
     End Function
 
-    Friend Function EsComponenteHosueholder(Alg As AlgoritmoFractal) As Boolean
+    Friend Function EsComponenteHouseholder(Alg As AlgoritmoFractal) As Boolean
         Select Case Alg
             Case AlgoritmoFractal.HOUSEHOLDER, AlgoritmoFractal.HOUSEHOLDERI, AlgoritmoFractal.HOUSEHOLDERM,
                  AlgoritmoFractal.NOVAMHO, AlgoritmoFractal.NOVAMHOI, AlgoritmoFractal.NOVAMHOM,

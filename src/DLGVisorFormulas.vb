@@ -96,7 +96,7 @@ Friend Class DLGVisorFormulas
                                 Formula = My.Resources.Halley
                             Case Consultas.EsFamiliaIRF(.Algoritmo) AndAlso Consultas.EsComponenteSecante(.Algoritmo)
                                 Formula = My.Resources.Secante
-                            Case Consultas.EsFamiliaIRF(.Algoritmo) AndAlso Consultas.EsComponenteHosueholder(.Algoritmo)
+                            Case Consultas.EsFamiliaIRF(.Algoritmo) AndAlso Consultas.EsComponenteHouseholder(.Algoritmo)
                                 Formula = My.Resources.Householder
                             Case Consultas.EsFamiliaIRF(.Algoritmo) AndAlso Consultas.EsComponenteSchroder(.Algoritmo)
                                 Formula = My.Resources.Schroder
@@ -116,7 +116,7 @@ Friend Class DLGVisorFormulas
                                 Formula = My.Resources.NovaNewton
                             Case Consultas.EsFamiliaNova(.Algoritmo) AndAlso Consultas.EsComponenteHalley(.Algoritmo)
                                 Formula = My.Resources.NovaHalley
-                            Case Consultas.EsFamiliaNova(.Algoritmo) AndAlso Consultas.EsComponenteHosueholder(.Algoritmo)
+                            Case Consultas.EsFamiliaNova(.Algoritmo) AndAlso Consultas.EsComponenteHouseholder(.Algoritmo)
                                 Formula = My.Resources.NovaHouseholder
                             Case Consultas.EsFamiliaNova(.Algoritmo) AndAlso Consultas.EsComponenteSchroder(.Algoritmo)
                                 Formula = My.Resources.NovaSchroder

@@ -471,7 +471,7 @@ Friend Class DescriptorLagrangianoDiscreto
 
                     Next
                     '###########################################################'##
-                ElseIf Consultas.EsComponenteHosueholder(modo) Then
+                ElseIf Consultas.EsComponenteHouseholder(modo) Then
 
                     Dim e As Double = parametros.ExponenteDeZ
                     Dim newZ As Complex
@@ -789,7 +789,7 @@ Friend Class DescriptorLagrangianoDiscreto
                         z -= disc
                     Next
                     '###########################################################'##
-                ElseIf Consultas.EsComponenteHosueholder(modo) Then
+                ElseIf Consultas.EsComponenteHouseholder(modo) Then
 
                     Dim e As Double = parametros.ExponenteDeZ
                     Dim disc As New Complex(1.0, 0.0)  'para hallar el discriminante

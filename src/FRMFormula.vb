@@ -1668,7 +1668,7 @@ End Class"
                         Case Consultas.EsFamiliaNova(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo) AndAlso Consultas.EsComponenteHalley(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo)
                             Formula = If(Consultas.EsModoMandelbrot(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo), Serializador.DeserializaFormulaDLL(My.Resources.JSON_FORMULA_036_NOVA_H_M), Serializador.DeserializaFormulaDLL(My.Resources.JSON_FORMULA_038_NOVA_H_J))
 
-                        Case Consultas.EsFamiliaNova(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo) AndAlso Consultas.EsComponenteHosueholder(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo)
+                        Case Consultas.EsFamiliaNova(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo) AndAlso Consultas.EsComponenteHouseholder(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo)
                             Formula = If(Consultas.EsModoMandelbrot(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo), Serializador.DeserializaFormulaDLL(My.Resources.JSON_FORMULA_040_NOVA_HO_M), Serializador.DeserializaFormulaDLL(My.Resources.JSON_FORMULA_042_NOVA_HO_J))
 
                         Case Consultas.EsFamiliaNova(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo) AndAlso Consultas.EsComponenteSchroder(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo)
@@ -1686,7 +1686,7 @@ End Class"
                         Case Consultas.EsFamiliaIRF(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo) AndAlso Consultas.EsComponenteHalley(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo)
                             Formula = Serializador.DeserializaFormulaDLL(My.Resources.JSON_FORMULA_016_IRF_HALLEY)
 
-                        Case Consultas.EsFamiliaIRF(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo) AndAlso Consultas.EsComponenteHosueholder(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo)
+                        Case Consultas.EsFamiliaIRF(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo) AndAlso Consultas.EsComponenteHouseholder(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo)
                             Formula = Serializador.DeserializaFormulaDLL(My.Resources.JSON_FORMULA_020_IRF_HOUSEHOLDER)
 
                         Case Consultas.EsFamiliaIRF(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo) AndAlso Consultas.EsComponenteLaguerre(Comun.MainFormInstance.FRMActivo._Parametros.Algoritmo)

@@ -188,7 +188,7 @@ Partial Friend Class FRMParametros
                                 LBIRF.SelectedItem = "Halley"
                             ElseIf Consultas.EsComponenteSecante(Algoritmo) Then
                                 LBIRF.SelectedItem = Recursos.GetString("FRMParametros_Secante", CIRecursos)
-                            ElseIf Consultas.EsComponenteHosueholder(Algoritmo) Then
+                            ElseIf Consultas.EsComponenteHouseholder(Algoritmo) Then
                                 LBIRF.SelectedItem = "Householder"
                             ElseIf Consultas.EsComponenteSchroder(Algoritmo) Then
                                 LBIRF.SelectedItem = "Schröder"
@@ -263,7 +263,7 @@ Partial Friend Class FRMParametros
                                     CBMetodoIRF.SelectedItem = "Newton"
                                 Case Consultas.EsComponenteHalley(Algoritmo)
                                     CBMetodoIRF.SelectedItem = "Halley"
-                                Case Consultas.EsComponenteHosueholder(Algoritmo)
+                                Case Consultas.EsComponenteHouseholder(Algoritmo)
                                     CBMetodoIRF.SelectedItem = "Householder"
                                 Case Consultas.EsComponenteSchroder(Algoritmo)
                                     CBMetodoIRF.SelectedItem = "Schröder"

@@ -46,7 +46,7 @@ Public Class ConsultasTests
     Public Sub RaicesYNovasDanUnSoloMetodo()
         Dim Metodos As New Dictionary(Of String, Func(Of AlgoritmoFractal, Boolean)) From {
             {"NEWTON", AddressOf Consultas.EsComponenteNewton}, {"HALLEY", AddressOf Consultas.EsComponenteHalley},
-            {"HOUSEHOLDER", AddressOf Consultas.EsComponenteHosueholder}, {"SCHRODER", AddressOf Consultas.EsComponenteSchroder},
+            {"HOUSEHOLDER", AddressOf Consultas.EsComponenteHouseholder}, {"SCHRODER", AddressOf Consultas.EsComponenteSchroder},
             {"WHITTAKER", AddressOf Consultas.EsComponenteWhittaker}, {"CHEBYSHEV", AddressOf Consultas.EsComponenteChebyshev},
             {"SECANTE", AddressOf Consultas.EsComponenteSecante}, {"STEFFENSEN", AddressOf Consultas.EsComponenteSteffensen},
             {"LAGUERRE", AddressOf Consultas.EsComponenteLaguerre}, {"MULLER", AddressOf Consultas.EsComponenteMuller},
