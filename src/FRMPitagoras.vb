@@ -141,7 +141,7 @@ Friend Class FRMPitagoras
         End If
     End Sub
 
-    Private Sub FRMMapasJulia_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
+    Private Sub FRMPitagoras_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
         MainFormInstance.CompruebaCampoMagnetico(New Form() {Me}, 35, 35)
     End Sub
 
