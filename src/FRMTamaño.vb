@@ -236,7 +236,7 @@ Friend Class FRMTamaño
         MainFormInstance.SubmenuVerTamaño.CheckState = CheckState.Checked
     End Sub
 
-    Private Sub DLGAjustarTamaño_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FRMTamaño_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Icon = My.Resources.Herramientas
 
         ' With PPP.Width = 96: 96 * 4.23 / 2.54 = 159.87, which becomes 160 when converted to
@@ -531,7 +531,7 @@ Friend Class FRMTamaño
 #End Region
 
 #Region " Eventos de Controles "
-    Private Sub FRMAjustarTamaño_ResizeEnd(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
+    Private Sub FRMTamaño_ResizeEnd(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         MainFormInstance.CompruebaCampoMagnetico(New Form() {Me}, 35, 35)
     End Sub
     ''' <summary>
