@@ -219,15 +219,15 @@ Friend Class FRMRegistrarParametros
 
 #Region "Formulario"
 
-    Private Sub DLGRegistrarPunto_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub FRMRegistrarParametros_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Escape Then Close()
     End Sub
 
-    Private Sub DLGRegistrarPunto_ResizeEnd(sender As Object, e As EventArgs) Handles MyBase.ResizeEnd
+    Private Sub FRMRegistrarParametros_ResizeEnd(sender As Object, e As EventArgs) Handles MyBase.ResizeEnd
         MainFormInstance.CompruebaCampoMagnetico({Me}, 35, 35)
     End Sub
 
-    Private Sub FRMRegistrarPunto_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FRMRegistrarParametros_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Icon = My.Resources.Formularios
 
         ' The publish controls start hidden whenever the form loads.
