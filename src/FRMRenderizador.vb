@@ -69,18 +69,18 @@ Partial Friend Class FRMRenderizador
 #End Region
 
 #Region "Eventos"
-    Private Sub FRMAltaResolucion_Activated(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub FRMRenderizador_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Comun.MainFormInstance.SubmenuVerRenderizador.CheckState = CheckState.Checked
     End Sub
-    Private Sub FRMAltaResolucion_Deactivate(sender As Object, e As EventArgs) Handles Me.Deactivate
+    Private Sub FRMRenderizador_Deactivate(sender As Object, e As EventArgs) Handles Me.Deactivate
         ' While the form is open but inactive, the menu item shows the indeterminate state.
         If Comun.MainFormInstance.SubmenuVerRenderizador.Checked Then Comun.MainFormInstance.SubmenuVerRenderizador.CheckState = CheckState.Indeterminate
     End Sub
-    Private Sub FRMAltaResolucion_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub FRMRenderizador_Load(sender As Object, e As EventArgs) Handles Me.Load
         PBVistaPreviaAltaResolucion.BackgroundImage = My.Resources.Transparencia
         InicializaBGW()
     End Sub
-    Private Sub FRMAltaResolucion_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
+    Private Sub FRMRenderizador_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
         Comun.MainFormInstance.CompruebaCampoMagnetico({Me}, 35, 35)
     End Sub
 
@@ -870,7 +870,7 @@ Partial Friend Class FRMRenderizador
         If e.KeyCode = Keys.Enter And BTNIniciar.Enabled Then BTNIniciar_Click(sender, e)
         CBRejillas.Focus()
     End Sub
-    Private Sub FRMAltaResolucion_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FRMRenderizador_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If e.CloseReason = CloseReason.UserClosing Then
             Comun.MainFormInstance.SubmenuVerRenderizador.Checked = False
             ' A user close only hides the form, so the render state and backup link stay alive.
