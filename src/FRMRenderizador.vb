@@ -521,13 +521,12 @@ Partial Friend Class FRMRenderizador
             PuntoArranque = 0
             Continuar = False
             If Deteniendo Then
-                Dim C As Button = BTNIniciar
                 Select Case New DLGMensajes(TipoDialogo.SI_NO_DESCARTAR, Comun.Recursos.GetString("General_ProcesoMensaje01A", CIRecursos) & vbCrLf & Comun.Recursos.GetString("General_ProcesoMensaje01B", CIRecursos), DameImagenMSG(AjustarGamma(MBRenderizador.Clone, If(MultiprocesoUsado, 1, _Parametros.CorreccionGamma)), New Size(54, 54), Color.Transparent), "", 0, False).DialogResult
                     Case DialogResult.No, DialogResult.Cancel
                     Case DialogResult.Yes : BTNGuardarImagen_Click(sender, Nothing)
                     ' The stop dialog already asked the user, and BTNIniciar as sender skips the
                     ' first confirmation in BTNDescartar_Click.
-                    Case DialogResult.Abort : BTNDescartar_Click(C, Nothing)
+                    Case DialogResult.Abort : BTNDescartar_Click(BTNIniciar, Nothing)
                 End Select
             Else
                 If Not IsNothing(MBRenderizador) Then
