@@ -666,7 +666,7 @@ Partial Friend Class FRMRenderizador
                                                                           Next
                                                                           SubX += SaltoXSub : SubY = YNumero - SaltoY * YActual
                                                                       Next
-                                                                      R = CDbl(R / PorSubdiv) ^ (1 / 2.2) * 255
+                                                                      R = (R / PorSubdiv) ^ (1 / 2.2) * 255
                                                                       V = (V / PorSubdiv) ^ (1 / 2.2) * 255
                                                                       A = (A / PorSubdiv) ^ (1 / 2.2) * 255
                                                                       Imagen.SetPixel(XActual, YActual, Color.FromArgb(R, V, A))
