@@ -574,9 +574,8 @@ Partial Friend Class FRMRenderizador
             FRMArchivo.BuscarArchivosHibernacion()
             Me.Cursor = Cursors.Default
         Else
-            ' A 4 in the style selects Yes/No buttons. The text warns differently depending on
-            ' whether a backup exists.
-            If MsgBox((If(BackupRealizado, LBLUltimoBackup.Text, Comun.Recursos.GetString("FRMRenderizador_Mensaje01_Backup", CIRecursos)) & "." & vbCrLf & vbCrLf & Comun.Recursos.GetString("FRMRenderizador_Mensaje01_Proceso", CIRecursos)), 4 + If(BackupRealizado, MsgBoxStyle.Question, MsgBoxStyle.Exclamation), Text & " - " & Comun.Recursos.GetString("General_Atencion", CIRecursos)) = MsgBoxResult.Yes Then
+            ' The text warns differently depending on whether a backup exists.
+            If MsgBox((If(BackupRealizado, LBLUltimoBackup.Text, Comun.Recursos.GetString("FRMRenderizador_Mensaje01_Backup", CIRecursos)) & "." & vbCrLf & vbCrLf & Comun.Recursos.GetString("FRMRenderizador_Mensaje01_Proceso", CIRecursos)), MsgBoxStyle.YesNo + If(BackupRealizado, MsgBoxStyle.Question, MsgBoxStyle.Exclamation), Text & " - " & Comun.Recursos.GetString("General_Atencion", CIRecursos)) = MsgBoxResult.Yes Then
                 InterrumpeSubprocesos()
                 Deteniendo = True
                 If CHKUsarSubprocesos.Checked Then Mensaje03 = New DLGMensajes(TipoDialogo.ACTIVIDAD, Comun.Recursos.GetString("FRMRenderizador_Mensaje03_Esperando", CIRecursos), My.Resources.FFExplorer.ToBitmap, Text, 0, False)
