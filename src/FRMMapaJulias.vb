@@ -443,7 +443,7 @@ Friend Class FRMMapaJulias
 
             'Dibujo la imagen directamente
             Dim Gr As System.Drawing.Graphics = Nothing
-            Dim ΔX As Double = _Parametros.Rotacion 'Parámetro de rotación del mapa de julia
+            Dim Rotacion As Double = _Parametros.Rotacion 'Parámetro de rotación del mapa de julia
             'Configuro los parámetros de dibuo
             Dim SaltoX As Double = (_Parametros.FXmax - _Parametros.FXmin) / HSBNumeroCeldas.Value
             Dim SaltoY As Double = (_Parametros.FYmax - _Parametros.FYmin) / HSBNumeroCeldas.Value
@@ -476,7 +476,7 @@ Friend Class FRMMapaJulias
                     If UCase(BTNIniciar.Text) = UCase(Recursos.GetString("General_Iniciar", CIRecursos)) Then Exit For 'Salgo del bucle de salto X
 
                     'Actualizo los valores de la constante según el punto de inicio y rotación
-                    _Parametros.ConstanteC = Rotar(ImaginarioInicial, ΔX)
+                    _Parametros.ConstanteC = Rotar(ImaginarioInicial, Rotacion)
 
                     ' A new cell bitmap is created for every cell. IniciarCalculoAsincrono returns
                     ' only once MBCelda holds the finished cell, so the DrawImage that follows
