@@ -182,9 +182,8 @@ Friend Class FRMMapaJulias
         ' When sender is Nothing, a new render starts once the file is saved.
         If SFDGuardarMapa.ShowDialog = Windows.Forms.DialogResult.OK Then
             'Guardo la vista previa
-            Dim Imagen As Bitmap = MBMapaJulias
             ' Parameters are embedded only for a .PNG extension, compared without regard to case.
-            FRMArchivo.GuardaImagenEnArchivo(Imagen, SFDGuardarMapa.FileName, If(UCase(IO.Path.GetExtension(SFDGuardarMapa.FileName)) = ".PNG", LineaParametros, ""))
+            FRMArchivo.GuardaImagenEnArchivo(MBMapaJulias, SFDGuardarMapa.FileName, If(UCase(IO.Path.GetExtension(SFDGuardarMapa.FileName)) = ".PNG", LineaParametros, ""))
             SFDGuardarMapa.InitialDirectory = IO.Path.GetDirectoryName(SFDGuardarMapa.FileName)
             'Repito el proceso
             If IsNothing(sender) Then BTNIniciar_Click(Nothing, Nothing)
