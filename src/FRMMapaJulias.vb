@@ -830,7 +830,7 @@ CancelarProceso:
         ' larger than TamañoVZoom so the last line, at the full width or height, still falls
         ' inside the bitmap.
         Using LapizRejilla As New Pen(Color.FromArgb(255, 128, 128), 1)
-            For a As Integer = 0 To CInt(HSBNumeroCeldas.Value)
+            For a As Integer = 0 To HSBNumeroCeldas.Value
                 'Creo las celdas
                 LienzoIAUX.DrawLine(LapizRejilla, New Point(CInt(a * TamañoCeldaPreliminar.Width), 0), New Point(CInt(a * TamañoCeldaPreliminar.Width), ImagenAUX.Height - 1)) 'Vertical
                 LienzoIAUX.DrawLine(LapizRejilla, New Point(0, CInt(a * TamañoCeldaPreliminar.Height)), New Point(ImagenAUX.Width - 1, CInt(a * TamañoCeldaPreliminar.Height))) 'Horizontal
@@ -893,7 +893,7 @@ CancelarProceso:
         AspectF = (FYmax - FYmin) / (FXmax - FXmin)
 
         'Relación de aspecto de la salida
-        AspectB = CDbl(TamañoCelda.Height) / CDbl(TamañoCelda.Width)
+        AspectB = TamañoCelda.Height / TamañoCelda.Width
 
         ' When the ratios are equal, neither branch runs and the bounds stay as they are.
         If (AspectF > AspectB) Then
