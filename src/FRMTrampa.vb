@@ -215,7 +215,7 @@ Friend Class FRMTrampa
         End Select
 
         'Estado BTNAplicar
-        Icon = CType(If(BTNAplicar.Enabled, My.Resources.CuadradoSi, My.Resources.CuadradoNo), Icon)
+        Icon = If(BTNAplicar.Enabled, My.Resources.CuadradoSi, My.Resources.CuadradoNo)
 
         'Fin análisis formulario
         TraspasandoEstado = False
@@ -1299,7 +1299,7 @@ Friend Class FRMTrampa
             If Not TraspasandoEstado Then
 
                 'Avisamos del valor del slider
-                If Not IsNothing(sender) Then TTAlpha.Show("Alpha: " & CInt(HSBOpacidadTrampa.Value).ToString, HSBOpacidadTrampa, New Point(HSBOpacidadTrampa.Width + 1, -2), TemporizadorTrampa.Interval * 2)
+                If Not IsNothing(sender) Then TTAlpha.Show("Alpha: " & HSBOpacidadTrampa.Value.ToString, HSBOpacidadTrampa, New Point(HSBOpacidadTrampa.Width + 1, -2), TemporizadorTrampa.Interval * 2)
 
                 'Ajustamos la opacidad de las capas en proporción a la trampa de mayor opacidad
                 For CadenaDato As Integer = 0 To TrampasGestor.Length - 1
@@ -1795,7 +1795,7 @@ Friend Class FRMTrampa
                 GraficosMapaDeBitsTrampaMultipleCopia.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
 
                 'Verificamos la posición del cursor
-                Dim BrochaZona As New SolidBrush(Color.FromArgb(96, CInt(ColorAzulMuyOscuro.R), CInt(ColorAzulMuyOscuro.G), CInt(ColorAzulMuyOscuro.B)))
+                Dim BrochaZona As New SolidBrush(Color.FromArgb(96, ColorAzulMuyOscuro.R, ColorAzulMuyOscuro.G, ColorAzulMuyOscuro.B))
                 If RectanguloSueriorIzquierdo.Contains(PBVistaPreviaTrampaMultiple.PointToClient(Cursor.Position)) Then
                     PBVistaPreviaTrampaMultiple.Cursor = Cursors.PanNW
                     ' Alpha 96 makes the edge strip a translucent overlay over the preview.
@@ -2421,7 +2421,7 @@ Friend Class FRMTrampa
         TTAlpha = New ToolTip With {.InitialDelay = 1000,
                                     .AutoPopDelay = 10000,
                                     .ReshowDelay = 0}
-        TTAlpha.SetToolTip(HSBOpacidadTrampa, "Alpha: " & CInt(HSBOpacidadTrampa.Value).ToString)
+        TTAlpha.SetToolTip(HSBOpacidadTrampa, "Alpha: " & HSBOpacidadTrampa.Value.ToString)
 
     End Sub
 
