@@ -662,13 +662,13 @@ Friend Class FRMRuido
         If CHKColor.Checked Then
             ' Alpha records whether single-colour mode is on (255) or off (0). RGB is kept, so
             ' switching back restores the last colour.
-            CDColor.Color = Drawing.Color.FromArgb(255, CInt(CDColor.Color.R), CInt(CDColor.Color.G), CInt(CDColor.Color.B))
+            CDColor.Color = Drawing.Color.FromArgb(255, CDColor.Color.R, CDColor.Color.G, CDColor.Color.B)
             PColor.BackColor = CDColor.Color
             PColor.BackgroundImage = Nothing
             PColor.Enabled = True
             Color = CDColor.Color
         Else
-            CDColor.Color = Drawing.Color.FromArgb(0, CInt(CDColor.Color.R), CInt(CDColor.Color.G), CInt(CDColor.Color.B))
+            CDColor.Color = Drawing.Color.FromArgb(0, CDColor.Color.R, CDColor.Color.G, CDColor.Color.B)
             PColor.BackColor = SystemColors.Control
             PColor.BackgroundImage = My.Resources.Transparencia
             PColor.Enabled = False
