@@ -263,7 +263,7 @@ Partial Friend Class FRMPaletas
             ' Clamping to 1..512 keeps GetPixel(PosicionCursor - 1) inside the 512-pixel bitmap.
             ' It also makes the two ends map exactly to positions 0 and 1, where stops always
             ' exist, so a click at either end recolours a stop instead of adding one.
-            PosicionCursor = CInt(Clamp(PosicionCursor, 1, Me.DimensionesEditor.Width))
+            PosicionCursor = Clamp(PosicionCursor, 1, Me.DimensionesEditor.Width)
             Me.CDColor.Color = Me.MBEditor.GetPixel(PosicionCursor - 1, 0)
             If Me.CDColor.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Pixels 1..512 map to 0..1 through (pixel - 1) / 511. FormatNumber then rounds to
@@ -502,7 +502,7 @@ Partial Friend Class FRMPaletas
         Dim PosicionCursor As Integer = (e.X * Me.DimensionesEditor.Width) / Me.PBEdicionDegradado.ClientRectangle.Width
         ' The upper bound of 511 keeps GetPixel(PosicionCursor) inside the bitmap; column 0 is
         ' never sampled here.
-        PosicionCursor = CInt(Clamp(PosicionCursor, 1, Me.DimensionesEditor.Width - 1))
+        PosicionCursor = Clamp(PosicionCursor, 1, Me.DimensionesEditor.Width - 1)
         If Not Equals(sender, Me.PBMarcas) Or (Equals(sender, Me.PBMarcas) And Me.PBMarcas.Cursor = Cursors.NoMoveHoriz) Then
             'Eliminamos el resto de marcas
             If Not IsNothing(Me.GRLinea) Then Me.GRLinea.Dispose()
@@ -634,7 +634,7 @@ Partial Friend Class FRMPaletas
             Dim PosicionCursorX As Integer = Clamp(e.X, Me.PosicionMarcasPx(Me.IndiceSeleccionado - 1), Me.PosicionMarcasPx(Me.IndiceSeleccionado + 1))
             'La posición sobre el editor real
             Dim PosicionCursor As Integer = (PosicionCursorX * Me.DimensionesEditor.Width) / Me.PBEdicionDegradado.ClientRectangle.Width
-            PosicionCursor = CInt(Clamp(PosicionCursor, 1, Me.DimensionesEditor.Width))
+            PosicionCursor = Clamp(PosicionCursor, 1, Me.DimensionesEditor.Width)
 
             ' Pixel 0 is reachable only when the clamp's lower bound, the left neighbour's pixel,
             ' is 0, which means that neighbour is the start stop. The dragged stop then takes its
