@@ -255,19 +255,19 @@ Calcula:
                         ValorRejillaAntiAlias = New Complex(ValorRejillaAntiAlias.Real + MovimientoRejillaX, ValorRejillaActual.Imaginary)
                     Next
                     'Hacemos la media de lo acumulado en el antiAlias
-                    OpacidadMedia /= CDbl(CInt(TamañoRejillaAntiAlias) ^ 2)
+                    OpacidadMedia /= CInt(TamañoRejillaAntiAlias) ^ 2
                     ' Every channel and the opacity are divided by N², the number of subsamples
                     ' taken.
-                    PromedioR /= CDbl(CInt(TamañoRejillaAntiAlias) ^ 2)
-                    PromedioG /= CDbl(CInt(TamañoRejillaAntiAlias) ^ 2)
-                    PromedioB /= CDbl(CInt(TamañoRejillaAntiAlias) ^ 2)
+                    PromedioR /= CInt(TamañoRejillaAntiAlias) ^ 2
+                    PromedioG /= CInt(TamañoRejillaAntiAlias) ^ 2
+                    PromedioB /= CInt(TamañoRejillaAntiAlias) ^ 2
                     'Corregimiento del Gamma
-                    OpacidadMedia = OpacidadMedia ^ CDbl(1 / 2.2) * 255
+                    OpacidadMedia = OpacidadMedia ^ (1 / 2.2) * 255
                     ' The power 1/2.2 returns to display values. Half black, half white subsamples
                     ' average 0.5, which gives about 186, not 128.
-                    PromedioR = PromedioR ^ CDbl(1 / 2.2) * 255
-                    PromedioG = PromedioG ^ CDbl(1 / 2.2) * 255
-                    PromedioB = PromedioB ^ CDbl(1 / 2.2) * 255
+                    PromedioR = PromedioR ^ (1 / 2.2) * 255
+                    PromedioG = PromedioG ^ (1 / 2.2) * 255
+                    PromedioB = PromedioB ^ (1 / 2.2) * 255
                     'Introducimos pixel
                     MBSuperFormula.SetPixel(i, j, Color.FromArgb(CInt(OpacidadMedia), CInt(PromedioR), CInt(PromedioG), CInt(PromedioB)))
                     'Aumentamos el valor Y para el siguiente pixel
