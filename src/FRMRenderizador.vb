@@ -210,12 +210,12 @@ Partial Friend Class FRMRenderizador
                                     Dim VentanaWidth As Integer = Comun.MainFormInstance.FRMActivo.MBLienzo.Width, VentanaHeight As Integer = Comun.MainFormInstance.FRMActivo.MBLienzo.Height
                                     ' The logo is drawn as a centred square of the shorter side.
                                     ' An 800x600 canvas gets a 600 square at (100, 0).
-                                    Dim Mayor As Integer = Min(VentanaHeight, VentanaWidth)
+                                    Dim Menor As Integer = Min(VentanaHeight, VentanaWidth)
                                     If Not IsNothing(ImagenRefrescoMultihilo) Then ImagenRefrescoMultihilo.Dispose()
                                     ImagenRefrescoMultihilo = New Bitmap(VentanaWidth, VentanaHeight)
                                     Dim Gra As Graphics = Graphics.FromImage(ImagenRefrescoMultihilo)
                                     Gra.Clear(Color.White)
-                                    Gra.DrawImage(My.Resources.MandelbrotByN, New RectangleF(New PointF(((VentanaWidth - Mayor) / 2), ((VentanaHeight - Mayor) / 2)), New SizeF(Mayor, Mayor)))
+                                    Gra.DrawImage(My.Resources.MandelbrotByN, New RectangleF(New PointF(((VentanaWidth - Menor) / 2), ((VentanaHeight - Menor) / 2)), New SizeF(Menor, Menor)))
                                     Gra.Dispose()
                                     FXmin = _Parametros.FXmin : FXmax = _Parametros.FXmax : FYmin = _Parametros.FYmin : FYmax = _Parametros.FYmax
                                     GBImagen.Enabled = True
