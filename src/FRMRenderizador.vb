@@ -635,15 +635,15 @@ Partial Friend Class FRMRenderizador
         Dim XNumero As Double = FXmin + ((PuntoArranque + Hilo) * SaltoX)
         Dim YNumero As Double = FYmax
         Dim PorSubdiv As Integer = (Rejilla) ^ 2
-        Dim Intervalo As New AlgoritmoDibujo(_Parametros)
+        Dim SubDibujo As New AlgoritmoDibujo(_Parametros)
         Dim FormulaRadioEscape As Boolean = False,
             NombreVariableI As String = Nothing,
             NombreVariableP As String = Nothing,
             NombreVariableT As String = Nothing
         _Parametros.DameDatosAlgoritmo(FormulaRadioEscape, NombreVariableI, NombreVariableP, NombreVariableT)
         If _Parametros.ModoIluminacion = TipoIluminacionBase.DIFERENCIACION Then
-            SaltoXSubSprite *= Intervalo.ReguladorSalto
-            SaltoYSubSprite *= Intervalo.ReguladorSalto
+            SaltoXSubSprite *= SubDibujo.ReguladorSalto
+            SaltoYSubSprite *= SubDibujo.ReguladorSalto
         End If
         For XActual As Integer = (PuntoArranque + Hilo) To Imagen.Width - 1 Step NumeroHilos
             ' Rows of a column run out of order here, so each row's Y is computed from the row
@@ -689,15 +689,15 @@ Partial Friend Class FRMRenderizador
         Dim SubX As Double = XNumero, SubY As Double = YNumero
         Dim MiColor As Color = Nothing, RFin As Double = 0, VFin As Double = 0, AFin As Double = 0
         Dim PorSubdiv As Integer = (Rejilla) ^ 2
-        Dim Intervalo As New AlgoritmoDibujo(_Parametros)
+        Dim SubDibujo As New AlgoritmoDibujo(_Parametros)
         Dim FormulaRadioEscape As Boolean = False,
             NombreVariableI As String = Nothing,
             NombreVariableP As String = Nothing,
             NombreVariableT As String = Nothing
         _Parametros.DameDatosAlgoritmo(FormulaRadioEscape, NombreVariableI, NombreVariableP, NombreVariableT)
         If _Parametros.ModoIluminacion = TipoIluminacionBase.DIFERENCIACION Then
-            SaltoXSubSprite *= Intervalo.ReguladorSalto
-            SaltoYSubSprite *= Intervalo.ReguladorSalto
+            SaltoXSubSprite *= SubDibujo.ReguladorSalto
+            SaltoYSubSprite *= SubDibujo.ReguladorSalto
         End If
         For XActual As Integer = (PuntoArranque + Hilo) To Imagen.Width - 1 Step NumeroHilos
             For YActual = 0 To Imagen.Height - 1
