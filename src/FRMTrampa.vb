@@ -1473,10 +1473,10 @@ Friend Class FRMTrampa
 
                     'Establecemos el punto inicial para cada grupo de subunidades
                     Dim SubPunto As Numerics.Complex = Punto
-                    Dim ARed As Double = 0
-                    Dim ARedC As Double = 0
-                    Dim ARedP As Double = 0
-                    Dim ARedT As Double = 0
+                    Dim OpacidadMedia As Double = 0
+                    Dim PromedioR As Double = 0
+                    Dim PromedioG As Double = 0
+                    Dim PromedioB As Double = 0
 
                     'Empezamos a realizar el cálculo de las subunidades
                     For SubUnidadReal As Integer = 0 To ASO - 1
@@ -1488,16 +1488,16 @@ Friend Class FRMTrampa
                             If ResultadoTrampa.X <> -1 Then
                                 C = AlgoritmoDibujo.DameColorTrampaMonocapa(ResultadoTrampa, 1, 0, Nothing, Nothing, 0, SubPunto, ParametrosAlgoritmo.Iteraciones, ParametrosAlgoritmo.Coloracion, ParametrosAlgoritmo.ColorUltimaIteracion)
                                 'Tratamos de mezclar los colores con el 2.2 gamma
-                                ARed += (C.A / 255) ^ 2.2
-                                ARedC += (C.R / 255) ^ 2.2
-                                ARedP += (C.G / 255) ^ 2.2
-                                ARedT += (C.B / 255) ^ 2.2
+                                OpacidadMedia += (C.A / 255) ^ 2.2
+                                PromedioR += (C.R / 255) ^ 2.2
+                                PromedioG += (C.G / 255) ^ 2.2
+                                PromedioB += (C.B / 255) ^ 2.2
                             Else
                                 'Tratamos de mezclar los colores con el 2.2 gamma
-                                ARed += (Trampa.ColorExterior.A / 255) ^ 2.2
-                                ARedC += (Trampa.ColorExterior.R / 255) ^ 2.2
-                                ARedP += (Trampa.ColorExterior.G / 255) ^ 2.2
-                                ARedT += (Trampa.ColorExterior.B / 255) ^ 2.2
+                                OpacidadMedia += (Trampa.ColorExterior.A / 255) ^ 2.2
+                                PromedioR += (Trampa.ColorExterior.R / 255) ^ 2.2
+                                PromedioG += (Trampa.ColorExterior.G / 255) ^ 2.2
+                                PromedioB += (Trampa.ColorExterior.B / 255) ^ 2.2
                             End If
 
                             'Desplazamos el punto de la subunidad
@@ -1511,18 +1511,18 @@ Friend Class FRMTrampa
                     Next
 
                     'Gestión multicapa
-                    ARed /= (ASO ^ 2)
-                    ARedC /= (ASO ^ 2)
-                    ARedP /= (ASO ^ 2)
-                    ARedT /= (ASO ^ 2)
+                    OpacidadMedia /= (ASO ^ 2)
+                    PromedioR /= (ASO ^ 2)
+                    PromedioG /= (ASO ^ 2)
+                    PromedioB /= (ASO ^ 2)
                     'Configuración entre modo de mezcla y opacidad
-                    ARed = (ARed ^ (1 / 2.2)) * 255
-                    ARedC = (ARedC ^ (1 / 2.2)) * 255
-                    ARedP = (ARedP ^ (1 / 2.2)) * 255
-                    ARedT = (ARedT ^ (1 / 2.2)) * 255
+                    OpacidadMedia = (OpacidadMedia ^ (1 / 2.2)) * 255
+                    PromedioR = (PromedioR ^ (1 / 2.2)) * 255
+                    PromedioG = (PromedioG ^ (1 / 2.2)) * 255
+                    PromedioB = (PromedioB ^ (1 / 2.2)) * 255
                     ' Each average of values in 0..1 maps back into 0..255, so the channel values
                     ' stay in range.
-                    TrampaMultiple.SetPixel(X, Y, Color.FromArgb(ARed, ARedC, ARedP, ARedT))
+                    TrampaMultiple.SetPixel(X, Y, Color.FromArgb(OpacidadMedia, PromedioR, PromedioG, PromedioB))
 
                     'Establecemos el mismo realC y desplazamos el imaginario
                     Punto = New Numerics.Complex(Punto.Real, Punto.Imaginary - ImagenaryStep)
