@@ -1165,8 +1165,7 @@ Partial Friend Class AlgoritmoDibujo
             If d < ancho AndAlso Boundary < alto Then
 
                ' escalado_ancho holds the horizontal scale, from Width, and escalado_alto the
-               ' vertical one, from Height. A span of 2 * ancho maps onto
-               ' Width - 1 pixels.
+               ' vertical one, from Height. A span of 2 * ancho maps onto Width - 1 pixels.
                escalado_ancho = (Trampa.PatronMB.Width - 1) / (ancho * 2) 'Escala de ancho de la imagen.
                escalado_alto = (Trampa.PatronMB.Height - 1) / (alto * 2) 'Escala de alto de la imagen.
 

@@ -110,9 +110,8 @@ Friend Class FRMDiagrama
         Dim Abajo As Double = -2
         Dim Arriba As Double = 2
         Dim Centro As New PointF(0, 0)
-        ' 4 × 0.98 = 3.92 logical units, so on an
-        ' 800-pixel-wide bitmap (200 px per unit) the circle spans 784 px and leaves 8 px on each
-        ' side.
+        ' 4 × 0.98 = 3.92 logical units, so on an 800-pixel-wide bitmap (200 px per unit) the
+        ' circle spans 784 px and leaves 8 px on each side.
         Dim DiametroExteriorLogico As Double = (Derecha - Izquierda) * 0.98
         Dim FactorConversionX As Double = MBDiagrama.Width / (Derecha - Izquierda)
         Dim FactorConversionY As Double = MBDiagrama.Height / (Arriba - Abajo)

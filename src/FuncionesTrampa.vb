@@ -46,8 +46,7 @@ Friend Module FuncionesTrampa
         Punto = New Numerics.Complex(Punto.Real, Punto.Imaginary + Posicionador_Aplicable)
 
         Angulo_de_Lado = 2 * Math.PI / Numero_de_Lados
-        ' Mitad_de_Lado is half of one side. Hexagon example: 1.74 * tan(30°) ≈
-        ' 1.005.
+        ' Mitad_de_Lado is half of one side. Hexagon example: 1.74 * tan(30°) ≈ 1.005.
         Mitad_de_Lado = Tamaño_Interno_de_Lado * Math.Tan(0.5 * Angulo_de_Lado)
 
         ' swap x and y to get the orientation of vector Punto

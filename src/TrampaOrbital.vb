@@ -204,9 +204,9 @@ Friend Class TrampaOrbital
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO03, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO03H
 
-                    ' Every PosicionadorPoligono is 0, so the centre's imaginary part is zero for any Radio and every
-                    ' polygon is measured from the origin. The capsules below instead use a centre
-                    ' at (0, -Radio / 2).
+                    ' Every PosicionadorPoligono is 0, so the centre's imaginary part is zero for any
+                    ' Radio, and every polygon is measured from the origin. The capsules below instead
+                    ' use a centre at (0, -Radio / 2).
                     MargenMinimo = Poligono(New Complex(0, -(.Radio * ConstantesTrampa.DimensionadorPoligono03 / 2 * ConstantesTrampa.PosicionadorPoligono03 / ConstantesTrampa.DimensionadorPoligono03)), .Radio, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO03)
 
                 Case Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO05, Enumeraciones.AlgoritmoTrampaOrbital.POLIGONO05H
