@@ -136,7 +136,7 @@ Friend Class Trampa
                              CStr(Paleta.Desplazamiento) & ";" &
                              If(ModoColoracion = Enumeraciones.ModoColoracionTrampa.SEPARARCOLORES, "", AnguloReferencia.ToString(CIGuardar) & ";")
         If (Me.Tipo = Enumeraciones.AlgoritmoTrampaOrbital.SUPERFORMULA) Then
-            Return Temp & Formula & ";" & FormulaSF.M1 & ";" & FormulaSF.N1 & ";" & FormulaSF.N2 & ";" & FormulaSF.N3 & ";" & FormulaSF.A & ";" & FormulaSF.B & ";" & FormulaSF.Escala & ";" & FormulaSF.Anular.ToString
+            Return Temp & Formula & ";" & FormulaSF.M1 & ";" & FormulaSF.M2 & ";" & FormulaSF.N1 & ";" & FormulaSF.N2 & ";" & FormulaSF.N3 & ";" & FormulaSF.A & ";" & FormulaSF.B & ";" & FormulaSF.Escala & ";" & FormulaSF.Anular.ToString
         Else
             Return Temp & ";" & Recursos.GetString("General_STRPorDefecto", CIGuardar)
         End If

@@ -116,6 +116,14 @@ Public Class ConsultasTests
         Assert.True(Consultas.EsTrampaAnular(SF))
     End Sub
 
+    ' Dos trampas de superfórmula que solo difieren en M2 no son la misma trampa.
+    <Fact>
+    Public Sub LasSuperformulasQueDifierenEnM2SonTrampasDistintas()
+        Dim A As New Trampa With {.Tipo = AlgoritmoTrampaOrbital.SUPERFORMULA, .FormulaSF = New Trampa.SuperFormula With {.M1 = 4, .M2 = 4}}
+        Dim B As New Trampa With {.Tipo = AlgoritmoTrampaOrbital.SUPERFORMULA, .FormulaSF = New Trampa.SuperFormula With {.M1 = 4, .M2 = 6}}
+        Assert.False(Trampa.Equals({A}, {B}))
+    End Sub
+
     ' Las paletas aleatorias y la del editor no se recuperan por su nombre y viajan con los
     ' parámetros; el editor carga las personalizadas (entre comillas).
     <Fact>
