@@ -63,7 +63,7 @@ Partial Friend Class FRMLienzo
                         Dim CambioPaletas As Boolean = Not PaletaColor.Equals(MainFormInstance.FRMActivo._Parametros.PaletaPrincipal, _Parametros.PaletaPrincipal)
 
                         If Not CambioPaletas Then
-                            CambioPaletas = Object.Equals(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas, _Parametros.TrampaOrbital.Trampas)
+                            CambioPaletas = Not Trampa.Equals(MainFormInstance.FRMActivo._Parametros.TrampaOrbital.Trampas, _Parametros.TrampaOrbital.Trampas)
                         End If
 
                         ' The key joins the canvas identifier with its last applied parameters as

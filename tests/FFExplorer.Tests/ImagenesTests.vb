@@ -193,6 +193,20 @@ Public Class ImagenesTests
         Assert.InRange(Asimetricos(Dibujos(0)), 0, Dibujos(0).Width * Dibujos(0).Height \ 1000)
     End Sub
 
+    ' El visor de Julia toma la trampa cambiada del lienzo aunque sus parámetros JSON sigan iguales:
+    ' la paleta de trampa que se prueba desde el editor de paletas cambia sus colores, no su nombre.
+    <Fact>
+    Public Sub ElVisorDeJuliaTomaLaTrampaCambiadaDelLienzo()
+        Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
+        Comun.MainFormInstance.SubmenuVerVisorJulias.PerformClick()
+        Dim Visor As FRMLienzo = Comun.MainFormInstance.FRMLienzoVisorJulias
+        Visor.ConfiguraFormulario_VisorJulia(Enumeraciones.ModoConfiguracionFormularios.ACTUALIZADO)
+        Dim Nombre As String = Lienzo._Parametros.TrampaOrbital.Trampas(0).Paleta.Nombre
+        Lienzo._Parametros.TrampaOrbital.Trampas(0).Paleta = New PaletaColor.Paleta(Nombre, {Color.Red, Color.Blue})
+        Visor.ConfiguraFormulario_VisorJulia(Enumeraciones.ModoConfiguracionFormularios.ACTUALIZADO)
+        Assert.True(Trampa.Equals(Lienzo._Parametros.TrampaOrbital.Trampas, Visor._Parametros.TrampaOrbital.Trampas))
+    End Sub
+
     ' Una pasada del visor de Juliter que se interrumpe (se pulsa el ratón sobre el lienzo) deja su
     ' lienzo del mismo tamaño, que no es cuadrado: lleva debajo la barra de iteraciones.
     <Fact>
