@@ -795,6 +795,9 @@ TAMAÑO:
             Y1T = e.Y
             X2T = e.X
             Y2T = e.Y
+            ' A click without a move must not commit the previous drag's delta again.
+            NuevoDesplazamientoX = 0
+            NuevoDesplazamientoY = 0
         End If
     End Sub
     Private Sub PBVistaPreviaTriangulo_MouseMove(sender As Object, e As MouseEventArgs) Handles PBVistaPreviaTriangulo.MouseMove

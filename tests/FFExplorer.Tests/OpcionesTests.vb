@@ -281,4 +281,28 @@ Public Class OpcionesTests
         Assert.False(Formula.BTNIncluirEjemplo.Enabled)
     End Sub
 
+    ' Un clic sin mover en la vista previa del caleidoscopio, tras un arrastre, deja el triángulo
+    ' donde estaba: MouseDown no ponía a cero el desplazamiento y el clic lo sumaba otra vez.
+    <Fact>
+    Public Sub UnClicSinMoverNoDesplazaElTrianguloDelCaleidoscopio()
+        Dim Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "FFE-OpcionesTests-Caleidoscopio.png")
+        Using Imagen As New Bitmap(300, 300)
+            Imagen.Save(Ruta, Imaging.ImageFormat.Png)
+        End Using
+        Using Caleidoscopio As New FRMCaleidoscopio
+            GetType(FRMCaleidoscopio).GetField("RutaImagen", Privado).SetValue(Caleidoscopio, Ruta)
+            Caleidoscopio.RBFractal.Checked = False
+            Caleidoscopio.RBImagen.Checked = True
+            Caleidoscopio.ConfiguraFormulario(Enumeraciones.ModoConfiguracionFormularios.ACTUALIZADO)
+            Dim Raton = Sub(Metodo As String, X As Integer)
+                            GetType(FRMCaleidoscopio).GetMethod("PBVistaPreviaTriangulo_" & Metodo, Privado).Invoke(Caleidoscopio, {Caleidoscopio.PBVistaPreviaTriangulo, New MouseEventArgs(MouseButtons.Left, 1, X, 50, 0)})
+                        End Sub
+            Raton("MouseDown", 50) : Raton("MouseMove", 55) : Raton("MouseUp", 55)
+            Dim Posicion = GetType(FRMCaleidoscopio).GetField("DesplazamientoX", Privado).GetValue(Caleidoscopio)
+            Raton("MouseDown", 50) : Raton("MouseUp", 50)
+            Assert.Equal(Posicion, GetType(FRMCaleidoscopio).GetField("DesplazamientoX", Privado).GetValue(Caleidoscopio))
+        End Using
+        IO.File.Delete(Ruta)
+    End Sub
+
 End Class
