@@ -32,7 +32,10 @@ Partial Friend Class FRMArchivo
             ' The given parameters object is renamed in place.
             Parametros.Informacion.NombreParametros = Nombre
             ComentarioParametros = Parametros.Informacion.ComentarioParametros
-            If Not String.IsNullOrEmpty(Parametros.Informacion.MiniaturaFractalB64) Then Miniatura = DameImagenB64(Parametros.Informacion.MiniaturaFractalB64)
+            ' Parameters without a thumbnail get a blank one, stored with them, so the menus, the
+            ' list and the next read of the file all have an image.
+            If String.IsNullOrEmpty(Parametros.Informacion.MiniaturaFractalB64) Then Parametros.Informacion.MiniaturaFractalB64 = DameB64Imagen(New Bitmap(24, 24), False, Enumeraciones.TamañosDeMiniatura.x24)
+            Miniatura = DameImagenB64(Parametros.Informacion.MiniaturaFractalB64)
 
         End If
 

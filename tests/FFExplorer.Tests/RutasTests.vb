@@ -297,4 +297,24 @@ Public Class RutasTests
         End Try
     End Sub
 
+    ' Unos parámetros dados sin miniatura (texto vacío) se registran: se listan, y su línea del
+    ' archivo de puntos se lee de nuevo en el arranque siguiente.
+    <Fact>
+    Public Sub LosParametrosSinMiniaturaSeRegistran()
+        InicioTests.Arranca("")
+        Dim Archivo As FRMArchivo = Global.FFExplorer.My.MyProject.Forms.FRMArchivo
+        Dim Ruta As String = Rutas.ArchivoParametrosFF
+        Dim Anterior As Byte() = If(IO.File.Exists(Ruta), IO.File.ReadAllBytes(Ruta), Nothing)
+        Dim Punto As ParametrosPortables = Serializador.DeserializaParametrosPortables(Replace(Global.FFExplorer.My.Resources.Resources.JSON_MANDELBROT, """###""", """"""))
+        Try
+            Archivo.RegistrarParametros("RutasSinMiniatura", False, Punto)
+            Assert.True(Archivo.LVParametrosRegistrados.Items.ContainsKey("RutasSinMiniatura"))
+            Archivo.LeerArchivoParametros()
+            Assert.True(Archivo.LVParametrosRegistrados.Items.ContainsKey("RutasSinMiniatura"))
+        Finally
+            If Anterior Is Nothing Then IO.File.Delete(Ruta) Else IO.File.WriteAllBytes(Ruta, Anterior)
+            Archivo.LeerArchivoParametros()
+        End Try
+    End Sub
+
 End Class
