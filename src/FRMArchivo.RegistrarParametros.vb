@@ -66,8 +66,9 @@ Partial Friend Class FRMArchivo
 
                     Dim ParametrosJSON As String = Cifrado(True, SerializaParametrosPortables(Parametros), Nothing, Nothing, Codificacion.B64)
 
-                    ' Cifrado reports failure with the string "error", and then no record is
-                    ' written.
+                    ' Cifrado reports failure with the string "error". Then no record is written,
+                    ' and the failure is thrown to the Catch below, which tells the user and leaves
+                    ' before anything is listed.
                     If ParametrosJSON <> "error" Then
 
                         ParametrosJSON = CambiaTerminacionB64(ParametrosJSON, True)
@@ -83,6 +84,8 @@ Partial Friend Class FRMArchivo
                         Archivo.Flush()
                         Archivo.Close()
 
+                    Else
+                        Throw New CryptographicException
                     End If
 
                 End Using
