@@ -63,6 +63,7 @@ Partial Class FRMEdicion
                     ' The icon's top-left corner sits on the row's own top-left corner, inside the
                     ' white strip painted above.
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     ' The label's x is Left + 12 + 2 = Left + 14, just past the white strip. Its
                     ' top is aligned with the icon. e.ForeColor carries the selected or unselected
                     ' text colour for this row.
@@ -75,42 +76,49 @@ Partial Class FRMEdicion
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalVertical_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalVertical.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalVertical.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 2
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCruz_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCruz.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCruz.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 3
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalMiniCruz_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalMiniCruz.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalMiniCruz.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 4
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalDiagonalA_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalDiagonalA.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalDiagonalA.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 5
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalDiagonalB_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalDiagonalB.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalDiagonalB.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 6
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalAspa_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalAspa.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalAspa.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 7
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalMiniAspa_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalMiniAspa.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalMiniAspa.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 ' From here the icon and menu names differ in spelling, such as Poligono3 against
@@ -119,12 +127,14 @@ Partial Class FRMEdicion
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono3_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono03.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono03.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 9
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono3H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono03A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono03A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 ' The square icon is paired with the four-sided polygon command. The next case
@@ -133,162 +143,189 @@ Partial Class FRMEdicion
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCuadrado_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono04.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono04.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 11
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalHipercubo_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono04A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono04A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 12
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalRectangulo075_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo075.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo075.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 13
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalRectangulo075H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo075A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo075A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 14
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalRectanguloPHI_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectanguloPHI.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectanguloPHI.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 15
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalRectanguloPHIH_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectanguloPHIA.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectanguloPHIA.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 16
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalRectangulo050_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo050.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo050.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 17
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalRectangulo050H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo050A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo050A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 18
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalRectangulo025_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo025.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo025.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 19
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalRectangulo025H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo025A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo025A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 20
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono5_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono05.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono05.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 21
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono5H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono05A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono05A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 22
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono6_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono06.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono06.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 23
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono6H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono06A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono06A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 24
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono7_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono07.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono07.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 25
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono7H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono07A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono07A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 26
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono8_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono08.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono08.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 27
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono8H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono08A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono08A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 28
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono9_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono09.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono09.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 29
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono9H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono09A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono09A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 30
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono10_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono10.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono10.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 31
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono10H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono10A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono10A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 32
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono11_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono11.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono11.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 33
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono11H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono11A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono11A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 34
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono12_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono12.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono12.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 35
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalPoligono12H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono12A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono12A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 36
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCirculo_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCirculo.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCirculo.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 ' The Toroide icon is paired with the CirculoA command. This follows the even/odd
@@ -297,78 +334,91 @@ Partial Class FRMEdicion
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalToroide_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCirculoA.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCirculoA.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 38
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCorazon_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCorazon.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCorazon.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 39
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCorazonH_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCorazonA.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCorazonA.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 40
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCardioide_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCardioide.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCardioide.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 41
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCardioideH_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCardioideA.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCardioideA.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 42
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella2_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella02.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella02.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 43
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella2H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella02A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella02A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 44
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella3_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella03.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella03.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 45
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella3H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella03A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella03A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 46
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella4_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella04.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella04.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 47
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella4H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella04A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella04A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 48
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella5_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 49
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella5H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 ' Index 50 to 53 add Slim and Thick forms of the five-pointed star, each followed
@@ -377,156 +427,182 @@ Partial Class FRMEdicion
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella5Slim_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05Slim.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05Slim.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 51
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella5HSlim_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05ASlim.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05ASlim.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 52
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella5Thick_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05Thick.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05Thick.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 53
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella5HThick_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05AThick.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05AThick.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 54
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella6_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella06.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella06.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 55
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella6H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella06A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella06A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 56
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella7_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella07.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella07.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 57
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella7H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella07A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella07A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 58
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella8_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella08.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella08.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 59
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella8H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella08A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella08A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 60
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella9_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella09.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella09.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 61
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella9H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella09A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella09A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 62
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella10_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella10.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella10.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 63
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella10H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella10A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella10A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 64
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella11_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella11.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella11.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 65
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella11H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella11A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella11A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 66
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella12_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella12.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella12.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 67
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalEstrella12H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella12A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella12A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 68
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCapsula100_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula100.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula100.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 69
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCapsula100H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula100A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula100A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 70
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCapsula075_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula075.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula075.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 71
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCapsula075H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula075A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula075A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 72
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCapsula050_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula050.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula050.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 73
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCapsula050H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula050A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula050A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 74
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCapsula025_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula025.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula025.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 75
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCapsula025H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula025A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula025A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 ' Index 76 and 77 close the list. Any shape added after them needs a new case
@@ -536,12 +612,14 @@ Partial Class FRMEdicion
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCapsula000_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula000.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula000.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
                 Case 77
                     Dim Imagen As New Bitmap(My.Resources.TrampaOrbitalCapsula000H_Mini, New Size(AnchoyAltoImagenLBFormas, AnchoyAltoImagenLBFormas))
                     Dim TamañoItem As System.Drawing.Size = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula000A.Text, e.Font)
                     e.Graphics.DrawImage(Imagen, New PointF(e.Bounds.Left, e.Bounds.Top))
+                    Imagen.Dispose()
                     e.Graphics.DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula000A.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + AnchoyAltoImagenLBFormas + MarginItemsForma, e.Bounds.Top)
                     AnchoItemsLBFormas(e.Index) = CByte(AnchoyAltoImagenLBFormas + MarginItemsForma) + TamañoItem.Width
             End Select
