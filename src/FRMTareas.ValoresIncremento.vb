@@ -134,6 +134,8 @@ Partial Friend Class FRMTareas
             RectSel.Height = CInt(Comun.MainFormInstance.FRMActivo.MBLienzo.Height - If(Math.Abs(ValorActual / Relacion) Mod 2 = 0, Math.Abs(ValorActual / Relacion) + 1, Math.Abs(ValorActual / Relacion)))
             RectSel.Y = CInt((Comun.MainFormInstance.FRMActivo.MBLienzo.Height - 1 - RectSel.Height) / 2)
 
+            Dim Anterior As Image = Comun.MainFormInstance.FRMActivo.MBOperaciones
+            Comun.MainFormInstance.FRMActivo.GRMBOperaciones?.Dispose()
             If ValorActual >= 0 Then
                 ' The step is shown as a percentage of the canvas width. A value of 100 on an
                 ' 800-pixel canvas gives 12.5, formatted by FormateaNumero with two decimals. A
@@ -176,6 +178,7 @@ Partial Friend Class FRMTareas
                 LapizRojoRect.Dispose()
                 Comun.MainFormInstance.FRMActivo.PBLienzo.Image = Comun.MainFormInstance.FRMActivo.MBOperaciones
             End If
+            If Anterior IsNot Nothing AndAlso Anterior IsNot Comun.MainFormInstance.FRMActivo.MBLienzo Then Anterior.Dispose()
         End If
     End Sub
 

@@ -212,4 +212,16 @@ Public Class RecursosFormulariosTests
         Assert.Throws(Of KeyNotFoundException)(Function() Gestor.RenovarImagen("FALTA.PNG"))
     End Sub
 
+    <Fact>
+    Public Sub ElZoomDeTareasSueltaLaCopiaDelLienzoQueSustituye()
+        ' Cada movimiento del zoom pone en PBLienzo una copia nueva del lienzo con el marco.
+        Dim Lienzo As FRMLienzo = InicioTests.Arranca("")
+        Dim Tareas As FRMTareas = Global.FFExplorer.My.MyProject.Forms.FRMTareas
+        Tareas.HSBZoom.Value = 10
+        Dim Anterior As Bitmap = Lienzo.MBOperaciones
+        Tareas.HSBZoom.Value = 20
+        Assert.Same(Lienzo.MBOperaciones, Lienzo.PBLienzo.Image)
+        Assert.Throws(Of ArgumentException)(Function() Anterior.Width)
+    End Sub
+
 End Class
