@@ -2300,8 +2300,12 @@ Public Class FRMBoids
     ''' <remarks></remarks>
     Private Sub BTNIniciar_Click(sender As Object, e As EventArgs) Handles BTNIniciar.Click
         ' Stopping only clears Iniciado. The worker finishes its current frame and exits at the
-        ' next loop check.
+        ' next loop check; starting again first waits for it, as FormClosing does.
         If Not Iniciado Then
+            While BGWorker.IsBusy
+                Application.DoEvents()
+                Thread.Sleep(100)
+            End While
             BTNIniciar.Text = Recursos.GetString("General_Detener", CIRecursos)
             Iniciado = True
 

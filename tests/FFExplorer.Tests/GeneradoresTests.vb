@@ -160,6 +160,20 @@ Public Class GeneradoresTests
         End Using
     End Sub
 
+    ' Detener los boids y volver a iniciarlos antes de que el hilo acabe su fotograma no falla:
+    ' el inicio espera a que el hilo termine.
+    <Fact>
+    Public Sub BoidsVuelvenAIniciarseAntesDeAcabarElFotograma()
+        Using Boids As New FRMBoids
+            Boids.Show()
+            For Each Pulsacion In {"Iniciar", "Detener", "Iniciar"}
+                Boids.BTNIniciar.PerformClick()
+            Next
+            Assert.Equal(Comun.Recursos.GetString("General_Detener", Comun.CIRecursos), Boids.BTNIniciar.Text)
+            Boids.Close()
+        End Using
+    End Sub
+
     ' Un reloj que, una vez en marcha, cierra cada 100 ms los diálogos modales abiertos.
     Private Shared Function RelojQueCierraLosModales() As Timer
         Dim Reloj As New Timer With {.Interval = 100}
