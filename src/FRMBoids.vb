@@ -997,8 +997,8 @@ Public Class FRMBoids
                     Dim PausaGuardada As Integer
 
                     ' Three cases. Birds with migration use the fixed anchor range and angle. Ants
-                    ' with inspection keep their countdown. Everyone else uses the per-role values
-                    ' from the sliders.
+                    ' with inspection keep their countdown. Everyone else, inspecting ants too, uses
+                    ' the per-role values from the sliders.
                     If CHKReglaEspecial.Checked AndAlso TipoBoid = Boid.TipoBoid.AVE Then
                         'Este sector solo comprende a las aves: migración con líder y en formación en V.
                         MiAlcanceVision = CInt(If(B1.Depredador, AlcanceVisionAnclajeDepredador, AlcanceVisionAnclaje))
@@ -1021,6 +1021,8 @@ Public Class FRMBoids
                         'Este sector solo comprende a las hormigas: inspección con frenado.
                         'Guardamos el valor del control de pausa
                         PausaGuardada = B1.CuentaAtrasPausa
+                        MiAlcanceVision = CInt(If(B1.Depredador, AlcanceVisionDepredador, AlcanceVision))
+                        AlcanceVisionRad = If(B1.Depredador, AnguloVisionRadDepredador, AnguloVisionRad)
                     Else
                         ' Predators use their own range and angle. CInt rounds the range, for
                         ' example 103.94 → 104.
