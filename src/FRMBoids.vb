@@ -960,10 +960,9 @@ Public Class FRMBoids
         While Iniciado
             'Al empezar cada frame no hay líder ni reducción de velocidad.
             Dim Lider As Boid = Nothing
-            ' Lider and ReducirVel are declared once per frame, not once per boid. Lider is reset
-            ' for each bird in the migration branch. ReducirVel is never set back to 1 inside the
-            ' boid loop, so a value set by one bird also scales the speed cap of every boid
-            ' handled after it in the same frame.
+            ' Lider and ReducirVel are declared once per frame, not once per boid. Both are reset
+            ' for each bird in the migration branch, so a value set by one bird scales only that
+            ' bird's speed cap.
             Dim ReducirVel As Single = 1
 
             'Calculamos el movimiento de cada Boid activo y lo movemos hacia su siguiente posición.
@@ -1011,6 +1010,7 @@ Public Class FRMBoids
                                 AlcanceVisionRad = AnguloVisionAnclajeRad
                         End Select
                         Lider = Nothing
+                        ReducirVel = 1
                         DistLiderX = 0
                         DistLiderY = 0
                         ' The best leader distance starts at the vision range, so only birds
@@ -1432,7 +1432,7 @@ Public Class FRMBoids
                     'y es necesario calcular el módulo de ambas y acotar el módulo entre VelocidadMin y VelocidadMax.
                     Dim Modulo As Single = Math.Sqrt(B1.Vx ^ 2 + B1.Vy ^ 2)
                     ' The cap is multiplied by ReducirVel, which is 1 unless the migration branch
-                    ' has changed it during this frame.
+                    ' has changed it for this bird.
                     Dim VelocidadActual As Single = If(B1.Depredador, VelocidadMaxDepredador, VelocidadMax) * ReducirVel
 
                     ' Clamp example: velocity (6, 8) has modulus 10 > 6, so it becomes (3.6, 4.8).
