@@ -1691,11 +1691,14 @@ Public Class FRMBoids
         End While
 
         'Dibujo diferido después y suave para no sufrir con el antialiasing en tiempo real.
-        GRLienzo.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-        ' After stopping, one antialiased redraw replaces the last aliased frame.
-        DibujarTodo(GRLienzo, True)
-        GRLienzo.SmoothingMode = Drawing2D.SmoothingMode.None
-        PBLienzo.Image = MBLienzo
+        Invoke(Sub()
+                   GRLienzo.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+                   ' After stopping, one antialiased redraw replaces the last aliased frame, on
+                   ' the UI thread like the frames.
+                   DibujarTodo(GRLienzo, True)
+                   GRLienzo.SmoothingMode = Drawing2D.SmoothingMode.None
+                   PBLienzo.Image = MBLienzo
+               End Sub)
     End Sub
 
     ''' <summary>
