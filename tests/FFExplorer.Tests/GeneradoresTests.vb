@@ -174,6 +174,27 @@ Public Class GeneradoresTests
         End Using
     End Sub
 
+    ' Una hormiga con la inspección ve lo que tiene alrededor: va a por el cursor de interés que
+    ' tiene a 45 px, delante y a su derecha, en vez de seguir recta.
+    <Fact>
+    Public Sub LaHormigaQueInspeccionaVaHaciaElCursor()
+        Using Boids As New FRMBoids
+            Boids.Show()
+            Boids.RBTierra.PerformClick()
+            Boids.CHKReglaEspecial.Checked = True
+            Boids.RBInteres.PerformClick()
+            Dim Hormiga As New Boid(100, 100, False, 0) With {.Vx = 1, .Vy = 0, .CuentaAtrasPausa = 600}
+            GetType(FRMBoids).GetField("ListaBoids", Privado).SetValue(Boids, New List(Of Boid) From {Hormiga})
+            GetType(FRMBoids).GetField("CoordenadasCursor", Privado).SetValue(Boids, New PointF(120, 140))
+            Boids.BTNIniciar.PerformClick()
+            While Hormiga.X = 100
+                Application.DoEvents()
+            End While
+            Boids.Close()
+            Assert.True(Hormiga.Y > 100, CStr(Hormiga.Y))
+        End Using
+    End Sub
+
     ' Un reloj que, una vez en marcha, cierra cada 100 ms los diálogos modales abiertos.
     Private Shared Function RelojQueCierraLosModales() As Timer
         Dim Reloj As New Timer With {.Interval = 100}
