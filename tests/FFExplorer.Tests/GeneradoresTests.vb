@@ -195,6 +195,26 @@ Public Class GeneradoresTests
         End Using
     End Sub
 
+    ' En migración, el ave que sigue de cerca a un líder frena su tope de velocidad, pero el ave
+    ' sola que se calcula después en el mismo fotograma mantiene el suyo.
+    <Fact>
+    Public Sub ElAveSolaNoHeredaLaFrenadaDeLaQueSigueAlLider()
+        Using Boids As New FRMBoids
+            Boids.Show()
+            Boids.RBAire.PerformClick()
+            Boids.CHKReglaEspecial.Checked = True
+            Dim Sola As New Boid(100, 150, False, 2) With {.Vx = 0, .Vy = 12}
+            GetType(FRMBoids).GetField("ListaBoids", Privado).SetValue(Boids, New List(Of Boid) From {
+                New Boid(120, 100, False, 0) With {.Vx = 4, .Vy = 0}, New Boid(100, 100, False, 1) With {.Vx = 4, .Vy = 0}, Sola})
+            Boids.BTNIniciar.PerformClick()
+            While Sola.Y = 150
+                Application.DoEvents()
+            End While
+            Boids.Close()
+            Assert.Equal(CSng(GetType(FRMBoids).GetField("VelocidadMax", Privado).GetValue(Boids)), Math.Sqrt(Sola.Vx ^ 2 + Sola.Vy ^ 2), 3)
+        End Using
+    End Sub
+
     ' Un reloj que, una vez en marcha, cierra cada 100 ms los diálogos modales abiertos.
     Private Shared Function RelojQueCierraLosModales() As Timer
         Dim Reloj As New Timer With {.Interval = 100}
