@@ -62,6 +62,7 @@ Partial Class FRMEdicion
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalHorizontal.Text, e.Font)
                         'Dibujamos la imagen
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         'Dibujamos el texto (se pone una posición más de desplazamiento MiniatureSize+Margin)
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalHorizontal.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         'Esta variable de ancho de items (y alto mas adelante) se utilizara en el evento MeasureItem del control
@@ -82,6 +83,7 @@ Partial Class FRMEdicion
                         ' The caption is drawn from the same top edge, so both are aligned to the
                         ' top of the entry rather than centred in it.
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         ' e.ForeColor switches to the highlight text colour when the item is
                         ' selected. That keeps the caption readable on the background drawn by
                         ' DrawBackground, and the brush has to be created per call for that
@@ -95,36 +97,42 @@ Partial Class FRMEdicion
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalCruz_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCruz.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCruz.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 3
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalMiniCruz_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalMiniCruz.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalMiniCruz.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 4
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalDiagonalA_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalDiagonalA.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalDiagonalA.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 5
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalDiagonalB_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalDiagonalB.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalDiagonalB.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 6
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalAspa_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalAspa.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalAspa.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 7
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalMiniAspa_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalMiniAspa.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalMiniAspa.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 8
@@ -134,6 +142,7 @@ Partial Class FRMEdicion
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalPoligono3_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono03.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono03.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 9
@@ -143,192 +152,224 @@ Partial Class FRMEdicion
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalCuadrado_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono04.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono04.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 10
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalRectangulo075_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo075.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo075.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 11
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalRectanguloPHI_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectanguloPHI.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectanguloPHI.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 12
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalRectangulo050_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo050.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo050.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 13
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalRectangulo025_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo025.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalRectangulo025.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 14
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalPoligono5_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono05.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono05.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 15
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalPoligono6_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono06.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono06.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 16
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalPoligono7_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono07.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono07.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 17
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalPoligono8_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono08.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono08.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 18
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalPoligono9_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono09.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono09.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 19
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalPoligono10_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono10.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono10.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 20
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalPoligono11_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono11.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono11.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 21
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalPoligono12_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono12.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalPoligono12.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 22
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalCorazon_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCorazon.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCorazon.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 23
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalCardioide_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCardioide.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCardioide.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 24
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella2_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella02.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella02.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 25
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella3_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella03.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella03.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 26
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella4_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella04.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella04.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 27
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella5_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 28
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella5Slim_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05Slim.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05Slim.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 29
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella5Thick_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05Thick.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella05Thick.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 30
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella6_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella06.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella06.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 31
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella7_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella07.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella07.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 32
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella8_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella08.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella08.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 33
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella9_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella09.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella09.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 34
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella10_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella10.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella10.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 35
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella11_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella11.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella11.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 36
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalEstrella12_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella12.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalEstrella12.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 37
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalCapsula100_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula100.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula100.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 38
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalCapsula075_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula075.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula075.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 39
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalCapsula050_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula050.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula050.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 40
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalCapsula025_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula025.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula025.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                     Case 41
@@ -337,6 +378,7 @@ Partial Class FRMEdicion
                         Dim ImageMiniature = New Bitmap(My.Resources.TrampaOrbitalCapsula000_Mini, New Size(MiniatureSize, MiniatureSize))
                         Dim Medidas = TextRenderer.MeasureText(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula000.Text, e.Font)
                         .DrawImage(ImageMiniature, New PointF(e.Bounds.Left, e.Bounds.Top))
+                        ImageMiniature.Dispose()
                         .DrawString(Comun.MainFormInstance.SubmenuAplicarTrampaOrbitalCapsula000.Text, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + MiniatureSize + Margin, e.Bounds.Top)
                         AnchoItemsCBFormasEscape(e.Index) = (MiniatureSize + Margin) + Medidas.Width
                 End Select
